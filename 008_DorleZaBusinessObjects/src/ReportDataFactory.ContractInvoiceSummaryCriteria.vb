@@ -30,7 +30,7 @@ Partial Public Class ReportDataFactory : Implements IReportDataFactory
                 ' view and column only, so StockTakeGroupId(">") returns the same as
                 ' StockTakeGroupId(). Zero is passed as the fallback, so a read of 0 cannot tell
                 ' "no filter" from a filter on 0.
-                Return GetFilterValue(ViewTableName, "StockTakeGroupID", CType(0, Integer))
+                Return GetFilterValue(ViewTableName, "StockTakeGroupID", 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(ViewTableName, "StockTakeGroupID", System.Data.DbType.Int32, value, arithOperator, "Stock Take Group " & arithOperator & " " & Convert.ToString(value), "StockTakeGroupID")
@@ -128,7 +128,7 @@ Partial Public Class ReportDataFactory : Implements IReportDataFactory
         <RadListFilterAttribute(True, 0)> _
         Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(ViewTableName, "PackrunId", CType(0, Integer))
+                Return GetFilterValue(ViewTableName, "PackrunId", 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(ViewTableName, "PackrunId", System.Data.DbType.Int32, value, arithOperator, "Packrun " & arithOperator & " " & Convert.ToString(value), "PackrunId")
@@ -299,7 +299,7 @@ Partial Public Class ReportDataFactory : Implements IReportDataFactory
 
         Public Property SupplierId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(ViewTableName, "SupplierId", CType(0, Integer))
+                Return GetFilterValue(ViewTableName, "SupplierId", 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(ViewTableName, "SupplierId", System.Data.DbType.Int32, value, arithOperator, "Supplier " & arithOperator & " " & Convert.ToString(value), "SupplierId")
@@ -326,7 +326,7 @@ Partial Public Class ReportDataFactory : Implements IReportDataFactory
 
         Public Property ProduceId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(ViewTableName, "ProduceId", CType(0, Integer))
+                Return GetFilterValue(ViewTableName, "ProduceId", 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(ViewTableName, "ProduceId", System.Data.DbType.Int32, value, arithOperator, "Produce " & arithOperator & " " & Convert.ToString(value), "ProduceId")
@@ -353,7 +353,7 @@ Partial Public Class ReportDataFactory : Implements IReportDataFactory
 
         Public Property DeductionTypeId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(ViewTableName, "DeductionTypeID", CType(0, Integer))
+                Return GetFilterValue(ViewTableName, "DeductionTypeID", 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(ViewTableName, "DeductionTypeID", System.Data.DbType.Int32, value, arithOperator, "Deduction Type " & arithOperator & " " & Convert.ToString(value), "DeductionTypeID")
@@ -616,7 +616,7 @@ Partial Public Class ReportDataFactory : Implements IReportDataFactory
 
         Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(ViewTableName, "PackrunId", CType(0, Integer))
+                Return GetFilterValue(ViewTableName, "PackrunId", 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(ViewTableName, "PackrunId", System.Data.DbType.Int32, value, arithOperator, "Packrun " & arithOperator & " " & Convert.ToString(value), "PackrunId")
@@ -630,7 +630,7 @@ Partial Public Class ReportDataFactory : Implements IReportDataFactory
 
         Public Property SupplierId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(ViewTableName, "SupplierId", CType(0, Integer))
+                Return GetFilterValue(ViewTableName, "SupplierId", 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(ViewTableName, "SupplierId", System.Data.DbType.Int32, value, arithOperator, "Supplier " & arithOperator & " " & Convert.ToString(value), "SupplierId")
@@ -644,7 +644,7 @@ Partial Public Class ReportDataFactory : Implements IReportDataFactory
 
         Public Property SupplierModuleId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(ViewTableName, "SupplierModuleId", CType(0, Integer))
+                Return GetFilterValue(ViewTableName, "SupplierModuleId", 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(ViewTableName, "SupplierModuleId", System.Data.DbType.Int32, value, arithOperator, "Supplier Module " & arithOperator & " " & Convert.ToString(value), "SupplierModuleId")
@@ -671,7 +671,7 @@ Partial Public Class ReportDataFactory : Implements IReportDataFactory
 
         Public Property PackrunTypeId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(ViewTableName, "PackrunTypeID", CType(0, Integer))
+                Return GetFilterValue(ViewTableName, "PackrunTypeID", 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(ViewTableName, "PackrunTypeID", System.Data.DbType.Int32, value, arithOperator, "Packrun Type " & arithOperator & " " & Convert.ToString(value), "PackrunTypeID")

@@ -27,7 +27,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property PackrunPaymentRunId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(ViewTableName, "PackrunPaymentRunId", CInt(0))
+                Return GetFilterValue(ViewTableName, "PackrunPaymentRunId", 0)
             End Get
             Set(value As Integer)
                 ' For example, PackrunPaymentRunId(">=") = 5 passes operator ">=" and the summary

@@ -99,7 +99,7 @@ Partial Public Class ReportDataFactory
 
 		Public Property InstoreQuantity(Optional ByVal arithOperator As String = "=") As Integer
 			Get
-				Return GetFilterValue(ViewTableName, FieldNames.InstoreQuantity, CInt(0))
+				Return GetFilterValue(ViewTableName, FieldNames.InstoreQuantity, 0)
 			End Get
 			Set(ByVal value As Integer)
 				SetFilter(ViewTableName, FieldNames.InstoreQuantity, DbType.Int32, value, arithOperator, "Instore Quantity " & arithOperator & " " & Convert.ToString(value), FieldNames.InstoreQuantity)
@@ -399,7 +399,7 @@ Partial Public Class ReportDataFactory
 		End Sub
 		Public Property InwardsReceiptId(Optional ByVal arithOperator As String = "=") As Integer
 			Get
-				Return GetFilterValue(ViewTableName, "InwardsReceiptId", CInt(0))
+				Return GetFilterValue(ViewTableName, "InwardsReceiptId", 0)
 			End Get
 			Set(ByVal value As Integer)
 				SetFilter(ViewTableName, "InwardsReceiptId", DbType.Int32, value, arithOperator, "Inwards Receipt " & arithOperator & " " & Convert.ToString(value), "InwardsReceiptId")

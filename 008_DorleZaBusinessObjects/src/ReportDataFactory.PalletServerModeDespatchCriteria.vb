@@ -35,7 +35,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property PackrunChargeTypeId(Optional ByVal arithOperator As String = "=") As Int32
             Get
-                Return GetFilterValue(ViewTableName, "PackrunChargeTypeId", CInt(0))
+                Return GetFilterValue(ViewTableName, "PackrunChargeTypeId", 0)
             End Get
             Set(ByVal Value As Int32)
                 SetFilter(ViewTableName, "PackrunChargeTypeId", System.Data.DbType.Int32, Value, arithOperator, "Packrun Charge Type " + arithOperator + " " + Convert.ToString(Value), "PackrunChargeTypeId")
@@ -123,7 +123,7 @@ Partial Public Class ReportDataFactory
         End Sub
         Public Property PackrunTypeId(Optional ByVal arithOperator As String = "=") As Int32
             Get
-                Return GetFilterValue(ViewTableName, "PackrunTypeID", CInt(0))
+                Return GetFilterValue(ViewTableName, "PackrunTypeID", 0)
             End Get
             Set(ByVal Value As Int32)
                 SetFilter(ViewTableName, "PackrunTypeID", System.Data.DbType.Int32, Value, arithOperator, "Packrun Type " + arithOperator + " " + Convert.ToString(Value), "PackrunTypeID")
@@ -199,7 +199,7 @@ Partial Public Class ReportDataFactory
         End Sub
         Public Property AllocatedPackrunId(Optional ByVal arithOperator As String = "=") As Int32
             Get
-                Return GetFilterValue(ViewTableName, "AllocatedPackrunId", CInt(0))
+                Return GetFilterValue(ViewTableName, "AllocatedPackrunId", 0)
             End Get
             Set(ByVal Value As Int32)
                 SetFilter(ViewTableName, "AllocatedPackrunId", System.Data.DbType.Int32, Value, arithOperator, "Allocated Packrun " + arithOperator + " " + Convert.ToString(Value), "AllocatedPackrunId")
@@ -657,7 +657,7 @@ Partial Public Class ReportDataFactory
         End Sub
         Public Property CountryOfOriginId(Optional ByVal arithOperator As String = "=") As Int32
             Get
-                Return GetFilterValue(ViewTableName, "CountryOfOriginId", CInt(0))
+                Return GetFilterValue(ViewTableName, "CountryOfOriginId", 0)
             End Get
             Set(ByVal Value As Int32)
                 SetFilter(ViewTableName, "CountryOfOriginId", System.Data.DbType.Int32, Value, arithOperator, "CountryOfOrigin " + arithOperator + " " + Convert.ToString(Value), "CountryOfOriginId")

@@ -186,7 +186,7 @@ Partial Public Class ReportDataFactory
             Get
                 ' Zero is the fallback passed when no supplier filter is stored. The setter
                 ' does not treat 0 specially and would store it as a real filter value.
-                Return Me.GetFilterValue(ViewTableName, FieldNames.SupplierId, CInt(0))
+                Return Me.GetFilterValue(ViewTableName, FieldNames.SupplierId, 0)
             End Get
             Set(value As Integer)
                 Me.SetFilter(ViewTableName, FieldNames.SupplierId, DbType.Int32, value, arithOperator, String.Format("Supplier {0} {1}", arithOperator, Convert.ToString(value)), FieldNames.SupplierId)
@@ -305,7 +305,7 @@ Partial Public Class ReportDataFactory
 
         Public Property PlantingId(Optional arithOperator As String = "=") As Integer
             Get
-                Return Me.GetFilterValue(ViewTableName, FieldNames.PlantingId, CInt(0))
+                Return Me.GetFilterValue(ViewTableName, FieldNames.PlantingId, 0)
             End Get
             Set(value As Integer)
                 Me.SetFilter(ViewTableName, FieldNames.PlantingId, DbType.Int32, value, arithOperator, String.Format("Planting {0} {1}", arithOperator, Convert.ToString(value)), FieldNames.PlantingId)
@@ -394,7 +394,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property VarietyId(Optional arithOperator As String = "=") As Integer
             Get
-                Return Me.GetFilterValue(ViewTableName, FieldNames.VarietyId, CInt(0))
+                Return Me.GetFilterValue(ViewTableName, FieldNames.VarietyId, 0)
             End Get
             Set(value As Integer)
                 Me.SetFilter(ViewTableName, FieldNames.VarietyId, DbType.Int32, value, arithOperator, String.Format("Variety {0} {1}", arithOperator, Convert.ToString(value)), FieldNames.VarietyId)
@@ -484,7 +484,7 @@ Partial Public Class ReportDataFactory
 
         Public Property SubVarietyId(Optional arithOperator As String = "=") As Integer
             Get
-                Return Me.GetFilterValue(ViewTableName, FieldNames.SubVarietyId, CInt(0))
+                Return Me.GetFilterValue(ViewTableName, FieldNames.SubVarietyId, 0)
             End Get
             Set(value As Integer)
                 Me.SetFilter(ViewTableName, FieldNames.SubVarietyId, DbType.Int32, value, arithOperator, String.Format("Sub Variety {0} {1}", arithOperator, Convert.ToString(value)), FieldNames.SubVarietyId)
@@ -579,7 +579,7 @@ Partial Public Class ReportDataFactory
 
         Public Property SeasonId(Optional arithOperator As String = "=") As Integer
             Get
-                Return Me.GetFilterValue(ViewTableName, FieldNames.SeasonId, CInt(0))
+                Return Me.GetFilterValue(ViewTableName, FieldNames.SeasonId, 0)
             End Get
             Set(value As Integer)
                 Me.SetFilter(ViewTableName, FieldNames.SeasonId, DbType.Int32, value, arithOperator, String.Format("Season {0} {1}", arithOperator, Convert.ToString(value)), FieldNames.SeasonId)
@@ -663,7 +663,7 @@ Partial Public Class ReportDataFactory
 
         Public Property PaymentAccountId(Optional arithOperator As String = "=") As Integer
             Get
-                Return Me.GetFilterValue(ViewTableName, FieldNames.PaymentAccountId, CInt(0))
+                Return Me.GetFilterValue(ViewTableName, FieldNames.PaymentAccountId, 0)
             End Get
             Set(value As Integer)
                 Me.SetFilter(ViewTableName, FieldNames.PaymentAccountId, DbType.Int32, value, arithOperator, String.Format("Payment Account {0} {1}", arithOperator, Convert.ToString(value)), FieldNames.PaymentAccountId)

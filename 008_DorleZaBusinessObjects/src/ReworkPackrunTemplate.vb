@@ -171,7 +171,7 @@ Public Class ReworkPackrunTemplate
 
             With _packrunInstructionsTemplate
                 If CInt(.ID) <> Me.PackrunInstructionsTemplateId Then
-                    If Me.PackrunInstructionsTemplateId = CInt(-1) Then
+                    If Me.PackrunInstructionsTemplateId = -1 Then
                         .AddNew()
                     Else
                         Dim result As IMethodResult = .OpenRecord(Me.PackrunInstructionsTemplateId)
@@ -250,7 +250,7 @@ Public Class ReworkPackrunTemplate
 
             With _growingMethod
                 If CInt(.ID) <> Me.GrowingMethodId Then
-                    If Me.GrowingMethodId = CInt(-1) Then
+                    If Me.GrowingMethodId = -1 Then
                         .AddNew()
                     Else
                         Dim result As IMethodResult = .OpenRecord(Me.GrowingMethodId)

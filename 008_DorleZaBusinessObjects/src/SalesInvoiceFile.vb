@@ -738,12 +738,12 @@ Public Class SalesInvoiceFile
             results.Add(New ValidateRecordResult(CStr(DISPLAY_FIELDNAME), "File Name must be specified."))
         End If
         If Me.ImportDate = Constants.EmptyDateValue Then
-            results.Add(New ValidateRecordResult(CStr("ImportDate"), "Import Date must be specified."))
+            results.Add(New ValidateRecordResult("ImportDate", "Import Date must be specified."))
         End If
         ' Only 0, the column default, is rejected. The SalesInvoiceFileImportFormat property
         ' treats -1 as "no format" but it passes this check.
         If Me.SalesInvoiceFileImportFormatId = 0 Then
-            results.Add(New ValidateRecordResult(CStr("SalesInvoiceFileImportFormatId"), "Import Format must be specified."))
+            results.Add(New ValidateRecordResult("SalesInvoiceFileImportFormatId", "Import Format must be specified."))
         End If
 
         Return results

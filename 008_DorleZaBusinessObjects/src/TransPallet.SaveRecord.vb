@@ -42,7 +42,7 @@ Partial Public Class TransPallet
                 If (.ID Is Nothing AndAlso DebitNoteId.HasValue) OrElse CType(.ID, Integer) <> DebitNoteId.GetValueOrDefault(-1) Then
                     ' -1 means no debit note. A blank new record is returned instead of
                     ' querying.
-                    If DebitNoteId.GetValueOrDefault(-1) = CInt(-1) Then
+                    If DebitNoteId.GetValueOrDefault(-1) = -1 Then
                         .AddNew()
                     Else
                         Dim myResult As IMethodResult = .OpenRecord(DebitNoteId)
@@ -272,7 +272,7 @@ Partial Public Class TransPallet
     Public Overrides Function OpenRecord(value As Object) As IMethodResult
         ' 0 is the id of a record that was never saved or was cloned. It is refused with
         ' Denied instead of querying.
-        If CType(value, Integer) = CType(0, Integer) Then
+        If CType(value, Integer) = 0 Then
             Return New MethodResult With {.Result = IMethodResult.MethodResultStatus.Denied,
                                           .ErrorMessage = String.Concat("Unable to open record where Id has not been specified.")}
         Else

@@ -1487,7 +1487,7 @@ Public Class TruckLoadReportFormat
         ''' </summary>
         Public Property Id(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TruckLoadReportFormat.TABLE_NAME, TruckLoadReportFormat.FieldNames.TruckLoadReportFormatId, CInt(0))
+                Return GetFilterValue(TruckLoadReportFormat.TABLE_NAME, TruckLoadReportFormat.FieldNames.TruckLoadReportFormatId, 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TruckLoadReportFormat.TABLE_NAME, TruckLoadReportFormat.FieldNames.TruckLoadReportFormatId, DbType.Int32, Value, arithOperator)

@@ -14,7 +14,7 @@ Partial Public Class vw_CustomLabelData
                 ' The getter ignores arithOperator, so FruitLabelCode("<>") reads the same value
                 ' as FruitLabelCode. Only the setter passes the operator on, and every other
                 ' readable property here behaves the same way.
-                Return GetFilterValue(TABLE_NAME, FieldNames.FruitLabelCode, CStr(""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.FruitLabelCode, "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, FieldNames.FruitLabelCode, DbType.AnsiString, Value, arithOperator)
@@ -26,7 +26,7 @@ Partial Public Class vw_CustomLabelData
         ''' </summary>
         Public Property FruitLabelDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.FruitLabelDescription, CStr(""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.FruitLabelDescription, "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, FieldNames.FruitLabelDescription, DbType.AnsiString, Value, arithOperator)
@@ -38,7 +38,7 @@ Partial Public Class vw_CustomLabelData
         ''' </summary>
         Public Property FruitLabelPlu(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.FruitLabelPlu, CStr(""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.FruitLabelPlu, "")
             End Get
             Set(ByVal Value As String)
                 ' The value is sent as a string. If the column is text, "<" and ">" compare
@@ -50,7 +50,7 @@ Partial Public Class vw_CustomLabelData
 
         Public Property FruitLabelDatabar(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.FruitLabelDatabar, CStr(""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.FruitLabelDatabar, "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, FieldNames.FruitLabelDatabar, DbType.AnsiString, Value, arithOperator)
@@ -59,7 +59,7 @@ Partial Public Class vw_CustomLabelData
 
         Public Property ItemBrandCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.ItemBrandCode, CStr(""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.ItemBrandCode, "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, FieldNames.ItemBrandCode, DbType.AnsiString, Value, arithOperator)
@@ -68,7 +68,7 @@ Partial Public Class vw_CustomLabelData
 
         Public Property ItemBrandDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.ItemBrandDescription, CStr(""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.ItemBrandDescription, "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, FieldNames.ItemBrandDescription, DbType.AnsiString, Value, arithOperator)
@@ -77,7 +77,7 @@ Partial Public Class vw_CustomLabelData
 
         Public Property SubVarietyGroupCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.SubVarietyGroupCode, CStr(""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.SubVarietyGroupCode, "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, FieldNames.SubVarietyGroupCode, DbType.AnsiString, Value, arithOperator)
@@ -86,7 +86,7 @@ Partial Public Class vw_CustomLabelData
 
         Public Property SubVarietyGroupDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.SubVarietyGroupDescription, CStr(""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.SubVarietyGroupDescription, "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, FieldNames.SubVarietyGroupDescription, DbType.AnsiString, Value, arithOperator)
@@ -95,7 +95,7 @@ Partial Public Class vw_CustomLabelData
 
         Public Property GtinRawPackrun(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.GtinRawPackrun, CStr(""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.GtinRawPackrun, "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, FieldNames.GtinRawPackrun, DbType.AnsiString, Value, arithOperator)
@@ -104,7 +104,7 @@ Partial Public Class vw_CustomLabelData
 
         Public Property GtinCodePackrun(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.GtinCodePackrun, CStr(""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.GtinCodePackrun, "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, FieldNames.GtinCodePackrun, DbType.AnsiString, Value, arithOperator)
@@ -113,7 +113,7 @@ Partial Public Class vw_CustomLabelData
 
         Public Property CountryOfOriginCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.CountryOfOriginCode, CStr(""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.CountryOfOriginCode, "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, FieldNames.CountryOfOriginCode, DbType.AnsiString, Value, arithOperator)
@@ -122,7 +122,7 @@ Partial Public Class vw_CustomLabelData
 
         Public Property CountryOfOriginDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.CountryOfOriginDescription, CStr(""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.CountryOfOriginDescription, "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, FieldNames.CountryOfOriginDescription, DbType.AnsiString, Value, arithOperator)
@@ -131,7 +131,7 @@ Partial Public Class vw_CustomLabelData
 
         Public Property SeasonCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.SeasonCode, CStr(""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.SeasonCode, "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, FieldNames.SeasonCode, DbType.AnsiString, Value, arithOperator)
@@ -140,7 +140,7 @@ Partial Public Class vw_CustomLabelData
 
         Public Property LidlLotHyphenated(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.LidlLotHyphenated, CStr(""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.LidlLotHyphenated, "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, FieldNames.LidlLotHyphenated, DbType.AnsiString, Value, arithOperator)
@@ -149,7 +149,7 @@ Partial Public Class vw_CustomLabelData
 
         Public Property LidlLot(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.LidlLot, CStr(""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.LidlLot, "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, FieldNames.LidlLot, DbType.AnsiString, Value, arithOperator)
@@ -158,7 +158,7 @@ Partial Public Class vw_CustomLabelData
 
         Public Property SubVarietyDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.SubVarietyDescription, CStr(""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.SubVarietyDescription, "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, FieldNames.SubVarietyDescription, DbType.AnsiString, Value, arithOperator)
@@ -193,7 +193,7 @@ Partial Public Class vw_CustomLabelData
 
         Public Property ExternalLoadNumber(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.ExternalLoadNumber, CStr(""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.ExternalLoadNumber, "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, FieldNames.ExternalLoadNumber, DbType.AnsiString, Value, arithOperator)
@@ -202,7 +202,7 @@ Partial Public Class vw_CustomLabelData
 
         Public Property ExternalLoadRef(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.ExternalLoadRef, CStr(""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.ExternalLoadRef, "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, FieldNames.ExternalLoadRef, DbType.AnsiString, Value, arithOperator)

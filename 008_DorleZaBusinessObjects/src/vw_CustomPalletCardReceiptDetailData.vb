@@ -376,7 +376,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
         <RadPropertyKey(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PalletNumber")>
         Public Property PalletNumber(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PalletNumber", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PalletNumber", "")
             End Get
             Set(value As String)
                 ' The value is sent as a non-Unicode string parameter, like every other text
@@ -387,7 +387,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property PalletTypeCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PalletTypeCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PalletTypeCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PalletTypeCode", DbType.AnsiString, value, arithOperator)
@@ -396,7 +396,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property PalletTypeDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PalletTypeDescription", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PalletTypeDescription", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PalletTypeDescription", DbType.AnsiString, value, arithOperator)
@@ -405,7 +405,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property FacilityCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "FacilityCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "FacilityCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "FacilityCode", DbType.AnsiString, value, arithOperator)
@@ -414,7 +414,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property FacilityDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "FacilityDescription", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "FacilityDescription", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "FacilityDescription", DbType.AnsiString, value, arithOperator)
@@ -423,7 +423,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property IpNumber(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "IpNumber", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "IpNumber", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "IpNumber", DbType.AnsiString, value, arithOperator)
@@ -436,7 +436,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
         ''' </summary>
         Public Property FruitPerPack(Optional ByVal arithOperator As String = "=") As Int32
             Get
-                Return CInt(GetFilterValue(of Int32)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "FruitPerPack", 0))
+                Return GetFilterValue(of Int32)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "FruitPerPack", 0)
             End Get
             Set(value As Int32)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "FruitPerPack", DbType.Int32, value, arithOperator)
@@ -445,7 +445,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property ProductCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductCode", DbType.AnsiString, value, arithOperator)
@@ -454,7 +454,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property ProductDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductDescription", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductDescription", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductDescription", DbType.AnsiString, value, arithOperator)
@@ -463,7 +463,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property BatchCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "BatchCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "BatchCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "BatchCode", DbType.AnsiString, value, arithOperator)
@@ -472,7 +472,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property GrowingRegionDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "GrowingRegionDescription", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "GrowingRegionDescription", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "GrowingRegionDescription", DbType.AnsiString, value, arithOperator)
@@ -481,7 +481,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property GrowingRegionCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "GrowingRegionCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "GrowingRegionCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "GrowingRegionCode", DbType.AnsiString, value, arithOperator)
@@ -490,7 +490,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property PackTypeCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PackTypeCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PackTypeCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PackTypeCode", DbType.AnsiString, value, arithOperator)
@@ -499,7 +499,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property PackTypeDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PackTypeDescription", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PackTypeDescription", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PackTypeDescription", DbType.AnsiString, value, arithOperator)
@@ -508,7 +508,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property HandlingUnitDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "HandlingUnitDescription", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "HandlingUnitDescription", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "HandlingUnitDescription", DbType.AnsiString, value, arithOperator)
@@ -517,7 +517,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property HandlingUnitCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "HandlingUnitCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "HandlingUnitCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "HandlingUnitCode", DbType.AnsiString, value, arithOperator)
@@ -526,7 +526,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property ExternalProductCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ExternalProductCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ExternalProductCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ExternalProductCode", DbType.AnsiString, value, arithOperator)
@@ -535,7 +535,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property ExternalProductBarCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ExternalProductBarCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ExternalProductBarCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ExternalProductBarCode", DbType.AnsiString, value, arithOperator)
@@ -544,7 +544,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property BrandDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "BrandDescription", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "BrandDescription", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "BrandDescription", DbType.AnsiString, value, arithOperator)
@@ -553,7 +553,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property LabelProductText(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "LabelProductText", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "LabelProductText", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "LabelProductText", DbType.AnsiString, value, arithOperator)
@@ -566,7 +566,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
         ''' </summary>
         Public Property Weight(Optional ByVal arithOperator As String = "=") As Decimal
             Get
-                Return CDec(GetFilterValue(of Decimal)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Weight", 0))
+                Return GetFilterValue(of Decimal)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Weight", 0)
             End Get
             Set(value As Decimal)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Weight", DbType.Decimal, value, arithOperator)
@@ -575,7 +575,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property BrandCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "BrandCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "BrandCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "BrandCode", DbType.AnsiString, value, arithOperator)
@@ -584,7 +584,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property VarietyDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "VarietyDescription", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "VarietyDescription", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "VarietyDescription", DbType.AnsiString, value, arithOperator)
@@ -593,7 +593,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property VarietyCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "VarietyCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "VarietyCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "VarietyCode", DbType.AnsiString, value, arithOperator)
@@ -602,7 +602,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property ProduceCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProduceCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProduceCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProduceCode", DbType.AnsiString, value, arithOperator)
@@ -611,7 +611,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property GradeDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "GradeDescription", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "GradeDescription", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "GradeDescription", DbType.AnsiString, value, arithOperator)
@@ -620,7 +620,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property GradeCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "GradeCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "GradeCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "GradeCode", DbType.AnsiString, value, arithOperator)
@@ -629,7 +629,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property ProductSizeDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductSizeDescription", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductSizeDescription", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductSizeDescription", DbType.AnsiString, value, arithOperator)
@@ -638,7 +638,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property ProductSizeCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductSizeCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductSizeCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductSizeCode", DbType.AnsiString, value, arithOperator)
@@ -647,7 +647,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property ProduceDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProduceDescription", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProduceDescription", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProduceDescription", DbType.AnsiString, value, arithOperator)
@@ -656,7 +656,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property FullPalletNumber(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "FullPalletNumber", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "FullPalletNumber", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "FullPalletNumber", DbType.AnsiString, value, arithOperator)
@@ -665,7 +665,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property TrimPalletNumber(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "TrimPalletNumber", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "TrimPalletNumber", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "TrimPalletNumber", DbType.AnsiString, value, arithOperator)
@@ -674,7 +674,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property SupplierModuleDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SupplierModuleDescription", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SupplierModuleDescription", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SupplierModuleDescription", DbType.AnsiString, value, arithOperator)
@@ -683,7 +683,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property SupplierModuleCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SupplierModuleCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SupplierModuleCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SupplierModuleCode", DbType.AnsiString, value, arithOperator)
@@ -692,7 +692,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property BlockDate(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "BlockDate", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "BlockDate", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "BlockDate", DbType.AnsiString, value, arithOperator)
@@ -701,7 +701,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property SupplierCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SupplierCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SupplierCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SupplierCode", DbType.AnsiString, value, arithOperator)
@@ -713,7 +713,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
                 ' This key has a space because the view column has one. It must match
                 ' FieldNames.PlantingHpin exactly, or the getter and the where clause will not
                 ' find the filter.
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Planting Hpin", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Planting Hpin", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Planting Hpin", DbType.AnsiString, value, arithOperator)
@@ -722,7 +722,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property PlantingCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PlantingCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PlantingCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PlantingCode", DbType.AnsiString, value, arithOperator)
@@ -731,7 +731,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property SupplierDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SupplierDescription", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SupplierDescription", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SupplierDescription", DbType.AnsiString, value, arithOperator)
@@ -741,7 +741,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
         Public Property SupplierHpin(Optional ByVal arithOperator As String = "=") As String
             Get
                 ' This key has a space in it to match the view column, just as Planting Hpin does.
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Supplier Hpin", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Supplier Hpin", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Supplier Hpin", DbType.AnsiString, value, arithOperator)
@@ -750,7 +750,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property SupplierModuleAddress(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SupplierModuleAddress", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SupplierModuleAddress", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SupplierModuleAddress", DbType.AnsiString, value, arithOperator)
@@ -763,7 +763,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
         ''' </summary>
         Public Property ReceiptedDate(Optional ByVal arithOperator As String = "=") As DateTime
             Get
-                Return CDate(GetFilterValue(Of DateTime)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ReceiptedDate", Nothing))
+                Return GetFilterValue(Of DateTime)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ReceiptedDate", Nothing)
             End Get
             Set(value As DateTime)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ReceiptedDate", DbType.DateTime, value, arithOperator)
@@ -780,7 +780,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property InwardsReceiptNumber(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "InwardsReceiptNumber", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "InwardsReceiptNumber", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "InwardsReceiptNumber", DbType.AnsiString, value, arithOperator)
@@ -789,7 +789,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property ExternalLoadNumber(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ExternalLoadNumber", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ExternalLoadNumber", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ExternalLoadNumber", DbType.AnsiString, value, arithOperator)
@@ -798,7 +798,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property ExternalLoadRef(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ExternalLoadRef", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ExternalLoadRef", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ExternalLoadRef", DbType.AnsiString, value, arithOperator)
@@ -807,7 +807,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property PropertyNumber(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PropertyNumber", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PropertyNumber", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PropertyNumber", DbType.AnsiString, value, arithOperator)
@@ -816,7 +816,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property SupplierAlias(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SupplierAlias", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SupplierAlias", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SupplierAlias", DbType.AnsiString, value, arithOperator)
@@ -825,7 +825,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property ScientificName(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ScientificName", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ScientificName", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ScientificName", DbType.AnsiString, value, arithOperator)
@@ -834,7 +834,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property ExcludedMarkets(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ExcludedMarkets", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ExcludedMarkets", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ExcludedMarkets", DbType.AnsiString, value, arithOperator)
@@ -843,7 +843,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property SpecWeight(Optional ByVal arithOperator As String = "=") As Decimal
             Get
-                Return CDec(GetFilterValue(of Decimal)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SpecWeight", 0))
+                Return GetFilterValue(of Decimal)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SpecWeight", 0)
             End Get
             Set(value As Decimal)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SpecWeight", DbType.Decimal, value, arithOperator)
@@ -856,7 +856,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
         ''' </summary>
         Public Property ReportingUnitId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return CInt(GetFilterValue(of Integer)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ReportingUnitID", 0))
+                Return GetFilterValue(of Integer)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ReportingUnitID", 0)
             End Get
             Set(value As Integer)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ReportingUnitID", DbType.Int32, value, arithOperator)
@@ -876,7 +876,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property Column(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return CInt(GetFilterValue(of Integer)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Column", 0))
+                Return GetFilterValue(of Integer)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Column", 0)
             End Get
             Set(value As Integer)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Column", DbType.Int32, value, arithOperator)
@@ -885,7 +885,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property Row(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Row", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Row", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Row", DbType.AnsiString, value, arithOperator)
@@ -894,7 +894,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property Room(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Room", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Room", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Room", DbType.AnsiString, value, arithOperator)
@@ -903,7 +903,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property CustomLabelText(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "CustomLabelText", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "CustomLabelText", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "CustomLabelText", DbType.AnsiString, value, arithOperator)
@@ -912,7 +912,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property GrowingMethodCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "GrowingMethodCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "GrowingMethodCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "GrowingMethodCode", DbType.AnsiString, value, arithOperator)
@@ -921,7 +921,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property GrowingMethodDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "GrowingMethodDescription", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "GrowingMethodDescription", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "GrowingMethodDescription", DbType.AnsiString, value, arithOperator)
@@ -930,7 +930,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property HarvestEventCode(Optional ByVal arithOperator As String = "=") As Int32
             Get
-                Return CInt(GetFilterValue(of Int32)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "HarvestEventCode", 0))
+                Return GetFilterValue(of Int32)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "HarvestEventCode", 0)
             End Get
             Set(value As Int32)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "HarvestEventCode", DbType.Int32, value, arithOperator)
@@ -939,7 +939,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property BinCardComment(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "BinCardComment", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "BinCardComment", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "BinCardComment", DbType.AnsiString, value, arithOperator)
@@ -948,7 +948,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property SeedBatchCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SeedBatchCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SeedBatchCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SeedBatchCode", DbType.AnsiString, value, arithOperator)
@@ -957,7 +957,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property SubVarietyCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SubVarietyCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SubVarietyCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SubVarietyCode", DbType.AnsiString, value, arithOperator)
@@ -966,7 +966,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property PlantingTableCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PlantingTableCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PlantingTableCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PlantingTableCode", DbType.AnsiString, value, arithOperator)
@@ -975,7 +975,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property CertifiedSmutFree(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "CertifiedSmutFree", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "CertifiedSmutFree", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "CertifiedSmutFree", DbType.AnsiString, value, arithOperator)
@@ -986,7 +986,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
             Get
                 ' The key uses the view's upper-case spelling SMUTCertNumber, while the property
                 ' name does not.
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SMUTCertNumber", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SMUTCertNumber", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "SMUTCertNumber", DbType.AnsiString, value, arithOperator)
@@ -999,7 +999,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
         ''' </summary>
         Public Property Units(Optional ByVal arithOperator As String = "=") As Decimal
             Get
-                Return CDec(GetFilterValue(of Decimal)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Units", 0))
+                Return GetFilterValue(of Decimal)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Units", 0)
             End Get
             Set(value As Decimal)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Units", DbType.Decimal, value, arithOperator)
@@ -1008,7 +1008,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property InwardsReceiptId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return CInt(GetFilterValue(of Integer)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "InwardsReceiptId", 0))
+                Return GetFilterValue(of Integer)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "InwardsReceiptId", 0)
             End Get
             Set(value As Integer)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "InwardsReceiptId", DbType.Int32, value, arithOperator)
@@ -1026,7 +1026,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property ProductId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return CInt(GetFilterValue(of Integer)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductId", 0))
+                Return GetFilterValue(of Integer)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductId", 0)
             End Get
             Set(value As Integer)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductId", DbType.Int32, value, arithOperator)
@@ -1044,7 +1044,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property PalletId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return CInt(GetFilterValue(of Integer)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PalletId", 0))
+                Return GetFilterValue(of Integer)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PalletId", 0)
             End Get
             Set(value As Integer)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PalletId", DbType.Int32, value, arithOperator)
@@ -1062,7 +1062,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property BatchId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return CInt(GetFilterValue(of Integer)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "BatchId", 0))
+                Return GetFilterValue(of Integer)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "BatchId", 0)
             End Get
             Set(value As Integer)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "BatchId", DbType.Int32, value, arithOperator)
@@ -1085,7 +1085,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
         ''' </summary>
         Public Property StorageTypeCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "StorageTypeCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "StorageTypeCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "StorageTypeCode", DbType.AnsiString, value, arithOperator)
@@ -1094,7 +1094,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property StorageTypeDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "StorageTypeDescription", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "StorageTypeDescription", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "StorageTypeDescription", DbType.AnsiString, value, arithOperator)
@@ -1107,7 +1107,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
         ''' </summary>
         Public Property PickTypeCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PickTypeCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PickTypeCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PickTypeCode", DbType.AnsiString, value, arithOperator)
@@ -1116,7 +1116,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property PickTypeDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PickTypeDescription", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PickTypeDescription", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PickTypeDescription", DbType.AnsiString, value, arithOperator)
@@ -1129,7 +1129,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
         ''' </summary>
         Public Property Comment(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Comment", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Comment", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "Comment", DbType.AnsiString, value, arithOperator)
@@ -1142,7 +1142,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
         ''' </summary>
         Public Property LatestReceiptedDate(Optional ByVal arithOperator As String = "=") As DateTime
             Get
-                Return CDate(GetFilterValue(Of DateTime)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "LatestReceiptedDate", Nothing))
+                Return GetFilterValue(Of DateTime)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "LatestReceiptedDate", Nothing)
             End Get
             Set(value As DateTime)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "LatestReceiptedDate", DbType.DateTime, value, arithOperator)
@@ -1159,7 +1159,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property AlternatePalletNumber(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "AlternatePalletNumber", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "AlternatePalletNumber", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "AlternatePalletNumber", DbType.AnsiString, value, arithOperator)
@@ -1168,7 +1168,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property CountryOfOriginCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "CountryOfOriginCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "CountryOfOriginCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "CountryOfOriginCode", DbType.AnsiString, value, arithOperator)
@@ -1177,7 +1177,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property CountryOfOriginDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "CountryOfOriginDescription", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "CountryOfOriginDescription", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "CountryOfOriginDescription", DbType.AnsiString, value, arithOperator)
@@ -1186,7 +1186,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property ProductColourCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductColourCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductColourCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductColourCode", DbType.AnsiString, value, arithOperator)
@@ -1195,7 +1195,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property ProductColourDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductColourDescription", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductColourDescription", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductColourDescription", DbType.AnsiString, value, arithOperator)
@@ -1208,7 +1208,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
         ''' </summary>
         Public Property ProductTce(Optional ByVal arithOperator As String = "=") As Decimal
             Get
-                Return CDec(GetFilterValue(of Decimal)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductTCE", 0))
+                Return GetFilterValue(of Decimal)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductTCE", 0)
             End Get
             Set(value As Decimal)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ProductTCE", DbType.Decimal, value, arithOperator)
@@ -1221,7 +1221,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
         ''' </summary>
         Public Property FillByWeight(Optional ByVal arithOperator As String = "=") As Boolean
             Get
-                Return CBool(GetFilterValue(of Boolean)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "FillByWeight", Nothing))
+                Return GetFilterValue(of Boolean)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "FillByWeight", Nothing)
             End Get
             Set(value As Boolean)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "FillByWeight", DbType.Boolean, value, arithOperator)
@@ -1234,7 +1234,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
         ''' </summary>
         Public Property ReceiptPickTypeId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return CInt(GetFilterValue(of Integer)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ReceiptPickTypeId", 0))
+                Return GetFilterValue(of Integer)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ReceiptPickTypeId", 0)
             End Get
             Set(value As Integer)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ReceiptPickTypeId", DbType.Int32, value, arithOperator)
@@ -1253,7 +1253,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property ReceiptPickTypeCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ReceiptPickTypeCode", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ReceiptPickTypeCode", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ReceiptPickTypeCode", DbType.AnsiString, value, arithOperator)
@@ -1262,7 +1262,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
 
         Public Property ReceiptPickTypeDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ReceiptPickTypeDescription", ""))
+                Return GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ReceiptPickTypeDescription", "")
             End Get
             Set(value As String)
                 SetFilter(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "ReceiptPickTypeDescription", DbType.AnsiString, value, arithOperator)

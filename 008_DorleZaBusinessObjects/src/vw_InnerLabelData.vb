@@ -305,7 +305,7 @@ Public Class vw_InnerLabelData
                 ' The getter ignores arithOperator and returns the stored value whichever operator
                 ' was used to set it. 0 is the fallback passed to GetFilterValue, and CType
                 ' converts the result to Integer.
-                Return CType(GetFilterValue(TABLE_NAME, FieldNames.FruitPerPack, 0), Integer)
+                Return GetFilterValue(TABLE_NAME, FieldNames.FruitPerPack, 0)
             End Get
             Set(ByVal value As Integer)
                 ' DbType.Int32 matches the Integer property type. A new property must pair its
@@ -324,7 +324,7 @@ Public Class vw_InnerLabelData
             Get
                 ' The same String pattern repeats for every text column below, with "" as the
                 ' fallback; only the FieldNames constant changes.
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.CustomerBarcode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.CustomerBarcode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.CustomerBarcode, DbType.String, value, arithOperator)
@@ -338,7 +338,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property FacilityCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.FacilityCode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.FacilityCode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.FacilityCode, DbType.String, value, arithOperator)
@@ -352,7 +352,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property ProductCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.ProductCode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.ProductCode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.ProductCode, DbType.String, value, arithOperator)
@@ -366,7 +366,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property ProductDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.ProductDescription, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.ProductDescription, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.ProductDescription, DbType.String, value, arithOperator)
@@ -380,7 +380,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property BatchCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.BatchCode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.BatchCode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.BatchCode, DbType.String, value, arithOperator)
@@ -394,7 +394,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property ProduceCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.ProduceCode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.ProduceCode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.ProduceCode, DbType.String, value, arithOperator)
@@ -408,7 +408,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property ProductSizeCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.ProductSizeCode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.ProductSizeCode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.ProductSizeCode, DbType.String, value, arithOperator)
@@ -422,7 +422,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property ProductSizeDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.ProductSizeDescription, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.ProductSizeDescription, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.ProductSizeDescription, DbType.String, value, arithOperator)
@@ -436,7 +436,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property GradeCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.GradeCode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.GradeCode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.GradeCode, DbType.String, value, arithOperator)
@@ -450,7 +450,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property GradeDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.GradeDescription, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.GradeDescription, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.GradeDescription, DbType.String, value, arithOperator)
@@ -464,7 +464,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property ProduceDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.ProduceDescription, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.ProduceDescription, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.ProduceDescription, DbType.String, value, arithOperator)
@@ -478,7 +478,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property FacilityDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.FacilityDescription, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.FacilityDescription, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.FacilityDescription, DbType.String, value, arithOperator)
@@ -492,7 +492,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property VarietyCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.VarietyCode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.VarietyCode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.VarietyCode, DbType.String, value, arithOperator)
@@ -506,7 +506,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property VarietyDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.VarietyDescription, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.VarietyDescription, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.VarietyDescription, DbType.String, value, arithOperator)
@@ -520,7 +520,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property IpNumber(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.IpNumber, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.IpNumber, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.IpNumber, DbType.String, value, arithOperator)
@@ -537,7 +537,7 @@ Public Class vw_InnerLabelData
                 ' Date.MinValue is the fallback passed to GetFilterValue; it plays the part that
                 ' "" and 0 play in the other getters. The setter sends the value as
                 ' DbType.DateTime.
-                Return CType(GetFilterValue(TABLE_NAME, FieldNames.HarvestDate, Date.MinValue), Date)
+                Return GetFilterValue(TABLE_NAME, FieldNames.HarvestDate, Date.MinValue)
             End Get
             Set(ByVal value As Date)
                 SetFilter(TABLE_NAME, FieldNames.HarvestDate, DbType.DateTime, value, arithOperator)
@@ -564,7 +564,7 @@ Public Class vw_InnerLabelData
             Get
                 ' Weight is the only Decimal filter. It is sent as DbType.Decimal, with
                 ' Decimal.Zero as the fallback.
-                Return CType(GetFilterValue(TABLE_NAME, FieldNames.Weight, Decimal.Zero), Decimal)
+                Return GetFilterValue(TABLE_NAME, FieldNames.Weight, Decimal.Zero)
             End Get
             Set(ByVal value As Decimal)
                 SetFilter(TABLE_NAME, FieldNames.Weight, DbType.Decimal, value, arithOperator)
@@ -578,7 +578,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property LabelProductText(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.LabelProductText, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.LabelProductText, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.LabelProductText, DbType.String, value, arithOperator)
@@ -592,7 +592,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property BrandCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.BrandCode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.BrandCode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.BrandCode, DbType.String, value, arithOperator)
@@ -606,7 +606,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property BrandDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.BrandDescription, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.BrandDescription, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.BrandDescription, DbType.String, value, arithOperator)
@@ -620,7 +620,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property ExternalProductCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.ExternalProductCode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.ExternalProductCode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.ExternalProductCode, DbType.String, value, arithOperator)
@@ -634,7 +634,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property PackrunCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.PackrunCode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.PackrunCode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.PackrunCode, DbType.String, value, arithOperator)
@@ -648,7 +648,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property GraderCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.GraderCode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.GraderCode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.GraderCode, DbType.String, value, arithOperator)
@@ -662,7 +662,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property GraderDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.GraderDescription, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.GraderDescription, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.GraderDescription, DbType.String, value, arithOperator)
@@ -676,7 +676,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property HandlingUnitCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.HandlingUnitCode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.HandlingUnitCode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.HandlingUnitCode, DbType.String, value, arithOperator)
@@ -690,7 +690,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property HandlingUnitDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.HandlingUnitDescription, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.HandlingUnitDescription, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.HandlingUnitDescription, DbType.String, value, arithOperator)
@@ -704,7 +704,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property PackTypeDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.PackTypeDescription, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.PackTypeDescription, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.PackTypeDescription, DbType.String, value, arithOperator)
@@ -718,7 +718,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property PackTypeCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.PackTypeCode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.PackTypeCode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.PackTypeCode, DbType.String, value, arithOperator)
@@ -732,7 +732,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property GrowingRegionCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.GrowingRegionCode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.GrowingRegionCode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.GrowingRegionCode, DbType.String, value, arithOperator)
@@ -746,7 +746,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property GrowingRegionDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.GrowingRegionDescription, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.GrowingRegionDescription, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.GrowingRegionDescription, DbType.String, value, arithOperator)
@@ -760,7 +760,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property LabelAddressText(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.LabelAddressText, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.LabelAddressText, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.LabelAddressText, DbType.String, value, arithOperator)
@@ -774,7 +774,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property CustomerProductDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.CustomerProductDescription, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.CustomerProductDescription, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.CustomerProductDescription, DbType.String, value, arithOperator)
@@ -788,7 +788,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property SupplierModuleCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.SupplierModuleCode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.SupplierModuleCode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.SupplierModuleCode, DbType.String, value, arithOperator)
@@ -802,7 +802,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property SupplierModuleDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.SupplierModuleDescription, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.SupplierModuleDescription, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.SupplierModuleDescription, DbType.String, value, arithOperator)
@@ -816,7 +816,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property PlantingCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.PlantingCode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.PlantingCode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.PlantingCode, DbType.String, value, arithOperator)
@@ -830,7 +830,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property PackerLabelAddressText(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.PackerLabelAddressText, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.PackerLabelAddressText, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.PackerLabelAddressText, DbType.String, value, arithOperator)
@@ -844,7 +844,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property ProductOfText(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.ProductOfText, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.ProductOfText, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.ProductOfText, DbType.String, value, arithOperator)
@@ -858,7 +858,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property CustomerProductNumber(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.CustomerProductNumber, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.CustomerProductNumber, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.CustomerProductNumber, DbType.String, value, arithOperator)
@@ -872,7 +872,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property Hpin(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.Hpin, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.Hpin, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.Hpin, DbType.String, value, arithOperator)
@@ -886,7 +886,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property SupplierModuleAddress(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.SupplierModuleAddress, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.SupplierModuleAddress, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.SupplierModuleAddress, DbType.String, value, arithOperator)
@@ -900,7 +900,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property HandlingUnitTypeDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.HandlingUnitTypeDescription, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.HandlingUnitTypeDescription, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.HandlingUnitTypeDescription, DbType.String, value, arithOperator)
@@ -914,7 +914,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property ExtraText(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.ExtraText, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.ExtraText, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.ExtraText, DbType.String, value, arithOperator)
@@ -928,7 +928,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property LargeText(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.LargeText, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.LargeText, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.LargeText, DbType.String, value, arithOperator)
@@ -942,7 +942,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property Grower(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.Grower, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.Grower, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.Grower, DbType.String, value, arithOperator)
@@ -956,7 +956,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property PackAlias(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.PackAlias, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.PackAlias, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.PackAlias, DbType.String, value, arithOperator)
@@ -970,7 +970,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property GrowerDetail(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.GrowerDetail, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.GrowerDetail, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.GrowerDetail, DbType.String, value, arithOperator)
@@ -984,7 +984,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property PropertyNumber(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.PropertyNumber, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.PropertyNumber, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.PropertyNumber, DbType.String, value, arithOperator)
@@ -998,7 +998,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property ExportLabelCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.ExportLabelCode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.ExportLabelCode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.ExportLabelCode, DbType.String, value, arithOperator)
@@ -1012,7 +1012,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property NzGapNumber(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.NzGapNumber, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.NzGapNumber, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.NzGapNumber, DbType.String, value, arithOperator)
@@ -1026,7 +1026,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property NzGapExpiryDate(Optional ByVal arithOperator As String = "=") As Date
             Get
-                Return CType(GetFilterValue(TABLE_NAME, FieldNames.NzGapExpiryDate, Date.MinValue), Date)
+                Return GetFilterValue(TABLE_NAME, FieldNames.NzGapExpiryDate, Date.MinValue)
             End Get
             Set(ByVal value As Date)
                 SetFilter(TABLE_NAME, FieldNames.NzGapExpiryDate, DbType.DateTime, value, arithOperator)
@@ -1049,7 +1049,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property SupplierCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.SupplierCode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.SupplierCode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.SupplierCode, DbType.String, value, arithOperator)
@@ -1063,7 +1063,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property SupplierDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.SupplierDescription, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.SupplierDescription, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.SupplierDescription, DbType.String, value, arithOperator)
@@ -1079,7 +1079,7 @@ Public Class vw_InnerLabelData
             Get
                 ' MmCount is filtered as a String with DbType.String, unlike FruitPerPack and
                 ' PackJobId, which use Integer and DbType.Int32.
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.MmCount, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.MmCount, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.MmCount, DbType.String, value, arithOperator)
@@ -1093,7 +1093,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property SupplierHpin(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.SupplierHpin, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.SupplierHpin, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.SupplierHpin, DbType.String, value, arithOperator)
@@ -1107,7 +1107,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property PackJobHarvestDate(Optional ByVal arithOperator As String = "=") As Date
             Get
-                Return CType(GetFilterValue(TABLE_NAME, FieldNames.PackJobHarvestDate, Date.MinValue), Date)
+                Return GetFilterValue(TABLE_NAME, FieldNames.PackJobHarvestDate, Date.MinValue)
             End Get
             Set(ByVal value As Date)
                 SetFilter(TABLE_NAME, FieldNames.PackJobHarvestDate, DbType.DateTime, value, arithOperator)
@@ -1130,7 +1130,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property IcaNumber(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.IcaNumber, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.IcaNumber, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.IcaNumber, DbType.String, value, arithOperator)
@@ -1144,7 +1144,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property CustomLabelText(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.CustomLabelText, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.CustomLabelText, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.CustomLabelText, DbType.String, value, arithOperator)
@@ -1158,7 +1158,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property GrowingMethodCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.GrowingMethodCode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.GrowingMethodCode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.GrowingMethodCode, DbType.String, value, arithOperator)
@@ -1172,7 +1172,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property GrowingMethodDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.GrowingMethodDescription, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.GrowingMethodDescription, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.GrowingMethodDescription, DbType.String, value, arithOperator)
@@ -1186,7 +1186,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property ProductColourCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.ProductColourCode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.ProductColourCode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.ProductColourCode, DbType.String, value, arithOperator)
@@ -1200,7 +1200,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property ProductColourDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.ProductColourDescription, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.ProductColourDescription, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.ProductColourDescription, DbType.String, value, arithOperator)
@@ -1216,7 +1216,7 @@ Public Class vw_InnerLabelData
             Get
                 ' Single-value filter on PackJobID. PackJobIds below writes to the same column
                 ' with a list.
-                Return CType(GetFilterValue(TABLE_NAME, FieldNames.PackJobId, CInt(0)), Integer)
+                Return GetFilterValue(TABLE_NAME, FieldNames.PackJobId, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.PackJobId, DbType.Int32, value, arithOperator)
@@ -1243,7 +1243,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property ExternalProductBarCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.ExternalProductBarCode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.ExternalProductBarCode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.ExternalProductBarCode, DbType.String, value, arithOperator)
@@ -1257,7 +1257,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property PackerCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.PackerCode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.PackerCode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.PackerCode, DbType.String, value, arithOperator)
@@ -1271,7 +1271,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property PackJobMarketCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.PackJobMarketCode, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.PackJobMarketCode, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.PackJobMarketCode, DbType.String, value, arithOperator)
@@ -1285,7 +1285,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property PackjobMarketDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.PackjobMarketDescription, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.PackjobMarketDescription, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.PackjobMarketDescription, DbType.String, value, arithOperator)
@@ -1299,7 +1299,7 @@ Public Class vw_InnerLabelData
         DisplayName("False")> _
         Public Property SmutCertNumber(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return CStr(GetFilterValue(TABLE_NAME, FieldNames.SmutCertNumber, ""))
+                Return GetFilterValue(TABLE_NAME, FieldNames.SmutCertNumber, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, FieldNames.SmutCertNumber, DbType.String, value, arithOperator)

@@ -48,7 +48,7 @@ Public Class vw_LastDespatchPalletForPack
 
         Public Property DespatchRef(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return MyBase.GetFilterValue(TABLE_NAME, "DespatchRef", CType("", String))
+                Return MyBase.GetFilterValue(TABLE_NAME, "DespatchRef", "")
             End Get
             Set(ByVal value As String)
                 MyBase.SetFilter(TABLE_NAME, vw_LastDespatchPalletForPack.FieldNames.DespatchRef, DbType.String, value, arithOperator)
@@ -57,7 +57,7 @@ Public Class vw_LastDespatchPalletForPack
 
         Public Property PackNumber(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return MyBase.GetFilterValue(TABLE_NAME, "PackNumber", CType("", String))
+                Return MyBase.GetFilterValue(TABLE_NAME, "PackNumber", "")
             End Get
             Set(ByVal value As String)
                 MyBase.SetFilter(TABLE_NAME, vw_LastDespatchPalletForPack.FieldNames.PackNumber, DbType.String, value, arithOperator)
@@ -66,7 +66,7 @@ Public Class vw_LastDespatchPalletForPack
 
         Public Property PalletNumber(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return MyBase.GetFilterValue(TABLE_NAME, "PalletNumber", CType("", String))
+                Return MyBase.GetFilterValue(TABLE_NAME, "PalletNumber", "")
             End Get
             Set(ByVal value As String)
                 MyBase.SetFilter(TABLE_NAME, vw_LastDespatchPalletForPack.FieldNames.PalletNumber, DbType.String, value, arithOperator)

@@ -47,7 +47,7 @@ Public Class vw_LastProcessedPallets
 
         Public Property PalletNumber(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return MyBase.GetFilterValue(TABLE_NAME, "PalletNumber", CType("", String))
+                Return MyBase.GetFilterValue(TABLE_NAME, "PalletNumber", "")
             End Get
             Set(ByVal value As String)
                 MyBase.SetFilter(TABLE_NAME, vw_LastProcessedPallets.FieldNames.PalletNumber, DbType.String, value, arithOperator)
@@ -71,7 +71,7 @@ Public Class vw_LastProcessedPallets
 
         Public Property ProductCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return MyBase.GetFilterValue(TABLE_NAME, "ProductCode", CType("", String))
+                Return MyBase.GetFilterValue(TABLE_NAME, "ProductCode", "")
             End Get
             Set(ByVal value As String)
                 MyBase.SetFilter(TABLE_NAME, vw_LastProcessedPallets.FieldNames.ProductCode, DbType.String, value, arithOperator)
@@ -80,7 +80,7 @@ Public Class vw_LastProcessedPallets
 
         Public Property ComputerName(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return MyBase.GetFilterValue(TABLE_NAME, "ComputerName", CType("", String))
+                Return MyBase.GetFilterValue(TABLE_NAME, "ComputerName", "")
             End Get
             Set(ByVal value As String)
                 MyBase.SetFilter(TABLE_NAME, vw_LastProcessedPallets.FieldNames.ComputerName, DbType.String, value, arithOperator)

@@ -155,7 +155,7 @@ Public Class vw_LatestPalletDespatch
            Get
                ' Only the setter uses the arithOperator argument. Reading ignores it, so
                ' DespatchId(">") and DespatchId("=") return the same value.
-               Return MyBase.GetFilterValue(Of Integer)(TABLE_NAME, "DespatchId", CType(0, Integer))
+               Return MyBase.GetFilterValue(Of Integer)(TABLE_NAME, "DespatchId", 0)
            End Get
            Set(ByVal Value As Integer)
 
@@ -176,7 +176,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property PalletId(Optional ByVal arithOperator As String = "=") As Integer
            Get
-               Return MyBase.GetFilterValue(Of Integer)(TABLE_NAME, "PalletId", CType(0, Integer))
+               Return MyBase.GetFilterValue(Of Integer)(TABLE_NAME, "PalletId", 0)
            End Get
            Set(ByVal Value As Integer)
 
@@ -193,7 +193,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property DespatchRef(Optional ByVal arithOperator As String = "=") As String
            Get
-               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "DespatchRef", CType("", String))
+               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "DespatchRef", "")
            End Get
            Set(ByVal Value As String)
 
@@ -222,7 +222,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property ConsignmentNo(Optional ByVal arithOperator As String = "=") As String
            Get
-               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "ConsignmentNo", CType("", String))
+               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "ConsignmentNo", "")
            End Get
            Set(ByVal Value As String)
 
@@ -251,7 +251,7 @@ Public Class vw_LatestPalletDespatch
                ' must stay equal to FieldNames.OrderId and to the mapping in
                ' GetPropertysFieldName. The same holds for PONumber, CustomerID, CustomerGroupID,
                ' LocalTransportCompanyID and POBOX below.
-               Return MyBase.GetFilterValue(Of Integer)(TABLE_NAME, "OrderID", CType(0, Integer))
+               Return MyBase.GetFilterValue(Of Integer)(TABLE_NAME, "OrderID", 0)
            End Get
            Set(ByVal Value As Integer)
 
@@ -268,7 +268,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property OrderNumber(Optional ByVal arithOperator As String = "=") As String
            Get
-               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "OrderNumber", CType("", String))
+               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "OrderNumber", "")
            End Get
            Set(ByVal Value As String)
 
@@ -278,7 +278,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property PoNumber(Optional ByVal arithOperator As String = "=") As String
            Get
-               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "PONumber", CType("", String))
+               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "PONumber", "")
            End Get
            Set(ByVal Value As String)
 
@@ -288,7 +288,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property PalletNumber(Optional ByVal arithOperator As String = "=") As String
            Get
-               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "PalletNumber", CType("", String))
+               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "PalletNumber", "")
            End Get
            Set(ByVal Value As String)
 
@@ -298,7 +298,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property CustomerCode(Optional ByVal arithOperator As String = "=") As String
            Get
-               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "CustomerCode", CType("", String))
+               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "CustomerCode", "")
            End Get
            Set(ByVal Value As String)
 
@@ -308,7 +308,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property CustomerDescription(Optional ByVal arithOperator As String = "=") As String
            Get
-               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "CustomerDescription", CType("", String))
+               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "CustomerDescription", "")
            End Get
            Set(ByVal Value As String)
 
@@ -318,7 +318,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property CustomerId(Optional ByVal arithOperator As String = "=") As Integer
            Get
-               Return MyBase.GetFilterValue(Of Integer)(TABLE_NAME, "CustomerID", CType(0, Integer))
+               Return MyBase.GetFilterValue(Of Integer)(TABLE_NAME, "CustomerID", 0)
            End Get
            Set(ByVal Value As Integer)
 
@@ -335,7 +335,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property CustomerGroupId(Optional ByVal arithOperator As String = "=") As Integer
            Get
-               Return MyBase.GetFilterValue(Of Integer)(TABLE_NAME, "CustomerGroupID", CType(0, Integer))
+               Return MyBase.GetFilterValue(Of Integer)(TABLE_NAME, "CustomerGroupID", 0)
            End Get
            Set(ByVal Value As Integer)
 
@@ -352,7 +352,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property LocalTransportCompanyId(Optional ByVal arithOperator As String = "=") As Integer
            Get
-               Return MyBase.GetFilterValue(Of Integer)(TABLE_NAME, "LocalTransportCompanyID", CType(0, Integer))
+               Return MyBase.GetFilterValue(Of Integer)(TABLE_NAME, "LocalTransportCompanyID", 0)
            End Get
            Set(ByVal Value As Integer)
 
@@ -369,7 +369,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property AddressSingleLine(Optional ByVal arithOperator As String = "=") As String
            Get
-               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "AddressSingleLine", CType("", String))
+               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "AddressSingleLine", "")
            End Get
            Set(ByVal Value As String)
 
@@ -379,7 +379,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property DespatchDocComment(Optional ByVal arithOperator As String = "=") As String
            Get
-               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "DespatchDocComment", CType("", String))
+               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "DespatchDocComment", "")
            End Get
            Set(ByVal Value As String)
 
@@ -389,7 +389,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property DespatchPalletId(Optional ByVal arithOperator As String = "=") As Integer
            Get
-               Return MyBase.GetFilterValue(Of Integer)(TABLE_NAME, "DespatchPalletId", CType(0, Integer))
+               Return MyBase.GetFilterValue(Of Integer)(TABLE_NAME, "DespatchPalletId", 0)
            End Get
            Set(ByVal Value As Integer)
 
@@ -406,7 +406,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property FormattedAddress(Optional ByVal arithOperator As String = "=") As String
            Get
-               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "FormattedAddress", CType("", String))
+               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "FormattedAddress", "")
            End Get
            Set(ByVal Value As String)
 
@@ -416,7 +416,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property TransportCompanyCode(Optional ByVal arithOperator As String = "=") As String
            Get
-               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "TransportCompanyCode", CType("", String))
+               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "TransportCompanyCode", "")
            End Get
            Set(ByVal Value As String)
 
@@ -426,7 +426,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property TransportCompanyDescription(Optional ByVal arithOperator As String = "=") As String
            Get
-               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "TransportCompanyDescription", CType("", String))
+               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "TransportCompanyDescription", "")
            End Get
            Set(ByVal Value As String)
 
@@ -436,7 +436,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property CareOf(Optional ByVal arithOperator As String = "=") As String
            Get
-               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "CareOf", CType("", String))
+               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "CareOf", "")
            End Get
            Set(ByVal Value As String)
 
@@ -446,7 +446,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property Pobox(Optional ByVal arithOperator As String = "=") As String
            Get
-               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "POBOX", CType("", String))
+               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "POBOX", "")
            End Get
            Set(ByVal Value As String)
 
@@ -456,7 +456,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property FruitPerPack(Optional ByVal arithOperator As String = "=") As Integer
            Get
-               Return MyBase.GetFilterValue(Of Integer)(TABLE_NAME, "FruitPerPack", CType(0, Integer))
+               Return MyBase.GetFilterValue(Of Integer)(TABLE_NAME, "FruitPerPack", 0)
            End Get
            Set(ByVal Value As Integer)
 
@@ -466,7 +466,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property GardeLinAddress(Optional ByVal arithOperator As String = "=") As String
            Get
-               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "GardeLinAddress", CType("", String))
+               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "GardeLinAddress", "")
            End Get
            Set(ByVal Value As String)
 
@@ -491,7 +491,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property CityTown(Optional ByVal arithOperator As String = "=") As String
            Get
-               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "CityTown", CType("", String))
+               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "CityTown", "")
            End Get
            Set(ByVal Value As String)
 
@@ -516,7 +516,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property GrowingMethodCode(Optional ByVal arithOperator As String = "=") As String
            Get
-               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "GrowingMethodCode", CType("", String))
+               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "GrowingMethodCode", "")
            End Get
            Set(ByVal Value As String)
 
@@ -526,7 +526,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property GrowingMethodDescription(Optional ByVal arithOperator As String = "=") As String
            Get
-               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "GrowingMethodDescription", CType("", String))
+               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "GrowingMethodDescription", "")
            End Get
            Set(ByVal Value As String)
 
@@ -536,7 +536,7 @@ Public Class vw_LatestPalletDespatch
 
        Public Property PalletTemperatures(Optional ByVal arithOperator As String = "=") As String
            Get
-               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "PalletTemperatures", CType("", String))
+               Return MyBase.GetFilterValue(Of String)(TABLE_NAME, "PalletTemperatures", "")
            End Get
            Set(ByVal Value As String)
 

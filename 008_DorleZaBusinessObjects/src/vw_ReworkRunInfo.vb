@@ -100,7 +100,7 @@ Public Class vw_ReworkRunInfo
         <RadPropertyKey("vw_ReworkRunInfo", "ReworkRunId")>
         Public Property ReworkRunId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.ReworkRunId, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.ReworkRunId, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.ReworkRunId, DbType.Int32, value, arithOperator)
@@ -192,7 +192,7 @@ Public Class vw_ReworkRunInfo
         ''' </summary>
         Public Property ReworkRunPackId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.ReworkRunPackId, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.ReworkRunPackId, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.ReworkRunPackId, DbType.Int32, value, arithOperator)
@@ -246,7 +246,7 @@ Public Class vw_ReworkRunInfo
         ''' </summary>
         Public Property ReworkResultId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.ReworkResultId, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.ReworkResultId, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.ReworkResultId, DbType.Int32, value, arithOperator)
@@ -264,7 +264,7 @@ Public Class vw_ReworkRunInfo
         ''' </summary>
         Public Property PackId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.PackId, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.PackId, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.PackId, DbType.Int32, value, arithOperator)
@@ -282,7 +282,7 @@ Public Class vw_ReworkRunInfo
         ''' </summary>
         Public Property Completed(Optional arithOperator As String = "=") As Boolean
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.Completed, CBool(False))
+                Return GetFilterValue(TABLE_NAME, FieldNames.Completed, False)
             End Get
             Set(ByVal value As Boolean)
                 SetFilter(TABLE_NAME, FieldNames.Completed, DbType.Boolean, value, arithOperator)
@@ -306,7 +306,7 @@ Public Class vw_ReworkRunInfo
         ''' </summary>
         Public Property CustomerGroupId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.CustomerGroupId, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.CustomerGroupId, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.CustomerGroupId, DbType.Int32, value, arithOperator)

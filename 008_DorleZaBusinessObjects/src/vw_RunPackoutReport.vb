@@ -470,7 +470,7 @@ Public Class vw_RunPackoutReport
 
         Public Property Marketable(Optional ByVal arithOperator As String = "=") As Boolean
             Get
-                Return CBool(GetFilterValue(Of Boolean)(TABLE_NAME, vw_RunPackoutReport.FieldNames.Marketable, False))
+                Return GetFilterValue(Of Boolean)(TABLE_NAME, vw_RunPackoutReport.FieldNames.Marketable, False)
             End Get
             Set(ByVal value As Boolean)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.Marketable, DbType.Boolean, value, arithOperator)
@@ -479,7 +479,7 @@ Public Class vw_RunPackoutReport
 
         Public Property IsRegrade(Optional ByVal arithOperator As String = "=") As Boolean
             Get
-                Return CBool(GetFilterValue(Of Boolean)(TABLE_NAME, vw_RunPackoutReport.FieldNames.IsRegrade, False))
+                Return GetFilterValue(Of Boolean)(TABLE_NAME, vw_RunPackoutReport.FieldNames.IsRegrade, False)
             End Get
             Set(ByVal value As Boolean)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.IsRegrade, DbType.Boolean, value, arithOperator)
@@ -488,7 +488,7 @@ Public Class vw_RunPackoutReport
 
         Public Property WasteProduct(Optional ByVal arithOperator As String = "=") As Boolean
             Get
-                Return CBool(GetFilterValue(Of Boolean)(TABLE_NAME, vw_RunPackoutReport.FieldNames.WasteProduct, False))
+                Return GetFilterValue(Of Boolean)(TABLE_NAME, vw_RunPackoutReport.FieldNames.WasteProduct, False)
             End Get
             Set(ByVal value As Boolean)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.WasteProduct, DbType.Boolean, value, arithOperator)
@@ -551,7 +551,7 @@ Public Class vw_RunPackoutReport
 
         Public Property FruitPerPack(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return CInt(GetFilterValue(Of Integer)(TABLE_NAME, vw_RunPackoutReport.FieldNames.FruitPerPack, 0))
+                Return GetFilterValue(Of Integer)(TABLE_NAME, vw_RunPackoutReport.FieldNames.FruitPerPack, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.FruitPerPack, DbType.Int32, value, arithOperator)
@@ -560,7 +560,7 @@ Public Class vw_RunPackoutReport
 
         Public Property PalletId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return CInt(GetFilterValue(Of Integer)(TABLE_NAME, vw_RunPackoutReport.FieldNames.PalletId, 0))
+                Return GetFilterValue(Of Integer)(TABLE_NAME, vw_RunPackoutReport.FieldNames.PalletId, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.PalletId, DbType.Int32, value, arithOperator)
@@ -597,7 +597,7 @@ Public Class vw_RunPackoutReport
 
         Public Property ProduceId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return CInt(GetFilterValue(Of Integer)(TABLE_NAME, vw_RunPackoutReport.FieldNames.ProduceId, 0))
+                Return GetFilterValue(Of Integer)(TABLE_NAME, vw_RunPackoutReport.FieldNames.ProduceId, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.ProduceId, DbType.Int32, value, arithOperator)
@@ -615,7 +615,7 @@ Public Class vw_RunPackoutReport
         End Property
         Public Property PackedQuantity(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return CInt(GetFilterValue(Of Integer)(TABLE_NAME, vw_RunPackoutReport.FieldNames.PackedQuantity, 0))
+                Return GetFilterValue(Of Integer)(TABLE_NAME, vw_RunPackoutReport.FieldNames.PackedQuantity, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.PackedQuantity, DbType.Int32, value, arithOperator)
@@ -624,7 +624,7 @@ Public Class vw_RunPackoutReport
 
         Public Property PackedWeight(Optional ByVal arithOperator As String = "=") As Decimal
             Get
-                Return CDec(GetFilterValue(Of Decimal)(TABLE_NAME, vw_RunPackoutReport.FieldNames.PackedWeight, 0))
+                Return GetFilterValue(Of Decimal)(TABLE_NAME, vw_RunPackoutReport.FieldNames.PackedWeight, 0)
             End Get
             Set(ByVal value As Decimal)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.PackedWeight, DbType.Decimal, value, arithOperator)
@@ -633,7 +633,7 @@ Public Class vw_RunPackoutReport
 
         Public Property TcEs(Optional ByVal arithOperator As String = "=") As Decimal
             Get
-                Return CDec(GetFilterValue(Of Decimal)(TABLE_NAME, vw_RunPackoutReport.FieldNames.TcEs, 0))
+                Return GetFilterValue(Of Decimal)(TABLE_NAME, vw_RunPackoutReport.FieldNames.TcEs, 0)
             End Get
             Set(ByVal value As Decimal)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.TcEs, DbType.Decimal, value, arithOperator)
@@ -647,7 +647,7 @@ Public Class vw_RunPackoutReport
         ''' </summary>
         Public Property Packout(Optional ByVal arithOperator As String = "=") As Double
             Get
-                Return CDbl(GetFilterValue(Of Double)(TABLE_NAME, vw_RunPackoutReport.FieldNames.Packout, 0))
+                Return GetFilterValue(Of Double)(TABLE_NAME, vw_RunPackoutReport.FieldNames.Packout, 0)
             End Get
             Set(ByVal value As Double)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.Packout, DbType.Double, value, arithOperator)
@@ -660,7 +660,7 @@ Public Class vw_RunPackoutReport
         ''' </summary>
         Public Property TotalPackedQuantity(Optional ByVal arithOperator As String = "=") As Double
             Get
-                Return CDbl(GetFilterValue(Of Double)(TABLE_NAME, vw_RunPackoutReport.FieldNames.TotalPackedQuantity, 0))
+                Return GetFilterValue(Of Double)(TABLE_NAME, vw_RunPackoutReport.FieldNames.TotalPackedQuantity, 0)
             End Get
             Set(ByVal value As Double)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.TotalPackedQuantity, DbType.Double, value, arithOperator)
@@ -669,7 +669,7 @@ Public Class vw_RunPackoutReport
 
         Public Property TotalPackedWeight(Optional ByVal arithOperator As String = "=") As Double
             Get
-                Return CDbl(GetFilterValue(Of Double)(TABLE_NAME, vw_RunPackoutReport.FieldNames.TotalPackedWeight, 0))
+                Return GetFilterValue(Of Double)(TABLE_NAME, vw_RunPackoutReport.FieldNames.TotalPackedWeight, 0)
             End Get
             Set(ByVal value As Double)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.TotalPackedWeight, DbType.Double, value, arithOperator)
@@ -678,7 +678,7 @@ Public Class vw_RunPackoutReport
 
         Public Property TotalTcEs(Optional ByVal arithOperator As String = "=") As Double
             Get
-                Return CDbl(GetFilterValue(Of Double)(TABLE_NAME, vw_RunPackoutReport.FieldNames.TotalTcEs, 0))
+                Return GetFilterValue(Of Double)(TABLE_NAME, vw_RunPackoutReport.FieldNames.TotalTcEs, 0)
             End Get
             Set(ByVal value As Double)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.TotalTcEs, DbType.Double, value, arithOperator)
@@ -687,7 +687,7 @@ Public Class vw_RunPackoutReport
 
         Public Property Inweight(Optional ByVal arithOperator As String = "=") As Decimal
             Get
-                Return CDec(GetFilterValue(Of Decimal)(TABLE_NAME, vw_RunPackoutReport.FieldNames.Inweight, 0))
+                Return GetFilterValue(Of Decimal)(TABLE_NAME, vw_RunPackoutReport.FieldNames.Inweight, 0)
             End Get
             Set(ByVal value As Decimal)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.Inweight, DbType.Decimal, value, arithOperator)
@@ -696,7 +696,7 @@ Public Class vw_RunPackoutReport
 
         Public Property FruitTipped(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return CInt(GetFilterValue(Of Integer)(TABLE_NAME, vw_RunPackoutReport.FieldNames.FruitTipped, 0))
+                Return GetFilterValue(Of Integer)(TABLE_NAME, vw_RunPackoutReport.FieldNames.FruitTipped, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.FruitTipped, DbType.Int32, value, arithOperator)
@@ -705,7 +705,7 @@ Public Class vw_RunPackoutReport
 
         Public Property Count(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return CInt(GetFilterValue(Of Integer)(TABLE_NAME, vw_RunPackoutReport.FieldNames.Count, 0))
+                Return GetFilterValue(Of Integer)(TABLE_NAME, vw_RunPackoutReport.FieldNames.Count, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.Count, DbType.Int32, value, arithOperator)
@@ -723,7 +723,7 @@ Public Class vw_RunPackoutReport
 
         Public Property MmCountMin(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return CInt(GetFilterValue(Of Integer)(TABLE_NAME, vw_RunPackoutReport.FieldNames.MmCountMin, 0))
+                Return GetFilterValue(Of Integer)(TABLE_NAME, vw_RunPackoutReport.FieldNames.MmCountMin, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.MmCountMin, DbType.Int32, value, arithOperator)
@@ -732,7 +732,7 @@ Public Class vw_RunPackoutReport
 
         Public Property MmCountMax(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return CInt(GetFilterValue(Of Integer)(TABLE_NAME, vw_RunPackoutReport.FieldNames.MmCountMax, 0))
+                Return GetFilterValue(Of Integer)(TABLE_NAME, vw_RunPackoutReport.FieldNames.MmCountMax, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.MmCountMax, DbType.Int32, value, arithOperator)
@@ -741,7 +741,7 @@ Public Class vw_RunPackoutReport
 
         Public Property IsWaste(Optional ByVal arithOperator As String = "=") As Boolean
             Get
-                Return CBool(GetFilterValue(Of Boolean)(TABLE_NAME, vw_RunPackoutReport.FieldNames.IsWaste, False))
+                Return GetFilterValue(Of Boolean)(TABLE_NAME, vw_RunPackoutReport.FieldNames.IsWaste, False)
             End Get
             Set(ByVal value As Boolean)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.IsWaste, DbType.Boolean, value, arithOperator)
@@ -777,7 +777,7 @@ Public Class vw_RunPackoutReport
 
         Public Property WasteProductId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return CInt(GetFilterValue(Of Integer)(TABLE_NAME, vw_RunPackoutReport.FieldNames.WasteProductId, 0))
+                Return GetFilterValue(Of Integer)(TABLE_NAME, vw_RunPackoutReport.FieldNames.WasteProductId, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.WasteProductId, DbType.Int32, value, arithOperator)
@@ -831,7 +831,7 @@ Public Class vw_RunPackoutReport
 
         Public Property WasteIncludeInSizeProfile(Optional ByVal arithOperator As String = "=") As Boolean
             Get
-                Return CBool(GetFilterValue(Of Boolean)(TABLE_NAME, vw_RunPackoutReport.FieldNames.WasteIncludeInSizeProfile, False))
+                Return GetFilterValue(Of Boolean)(TABLE_NAME, vw_RunPackoutReport.FieldNames.WasteIncludeInSizeProfile, False)
             End Get
             Set(ByVal value As Boolean)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.WasteIncludeInSizeProfile, DbType.Boolean, value, arithOperator)
@@ -840,7 +840,7 @@ Public Class vw_RunPackoutReport
 
         Public Property IncludeInSizeProfile(Optional ByVal arithOperator As String = "=") As Boolean
             Get
-                Return CBool(GetFilterValue(Of Boolean)(TABLE_NAME, vw_RunPackoutReport.FieldNames.IncludeInSizeProfile, False))
+                Return GetFilterValue(Of Boolean)(TABLE_NAME, vw_RunPackoutReport.FieldNames.IncludeInSizeProfile, False)
             End Get
             Set(ByVal value As Boolean)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.IncludeInSizeProfile, DbType.Boolean, value, arithOperator)
@@ -849,7 +849,7 @@ Public Class vw_RunPackoutReport
 
         Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return CInt(GetFilterValue(Of Integer)(TABLE_NAME, vw_RunPackoutReport.FieldNames.PackrunId, 0))
+                Return GetFilterValue(Of Integer)(TABLE_NAME, vw_RunPackoutReport.FieldNames.PackrunId, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.PackrunId, DbType.Int32, value, arithOperator)
@@ -867,7 +867,7 @@ Public Class vw_RunPackoutReport
         End Property
         Public Property StartDateTime(Optional ByVal arithOperator As String = "=") As DateTime
             Get
-                Return CDate(GetFilterValue(Of DateTime)(TABLE_NAME, vw_RunPackoutReport.FieldNames.StartDateTime, New DateTime))
+                Return GetFilterValue(Of DateTime)(TABLE_NAME, vw_RunPackoutReport.FieldNames.StartDateTime, New DateTime)
             End Get
             Set(ByVal value As DateTime)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.StartDateTime, DbType.DateTime, value, arithOperator)
@@ -883,7 +883,7 @@ Public Class vw_RunPackoutReport
         End Sub
         Public Property EndDateTime(Optional ByVal arithOperator As String = "=") As DateTime
             Get
-                Return CDate(GetFilterValue(Of DateTime)(TABLE_NAME, vw_RunPackoutReport.FieldNames.EndDateTime, New DateTime))
+                Return GetFilterValue(Of DateTime)(TABLE_NAME, vw_RunPackoutReport.FieldNames.EndDateTime, New DateTime)
             End Get
             Set(ByVal value As DateTime)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.EndDateTime, DbType.DateTime, value, arithOperator)
@@ -988,7 +988,7 @@ Public Class vw_RunPackoutReport
 
         Public Property AreaPlanted(Optional ByVal arithOperator As String = "=") As Decimal
             Get
-                Return CDec(GetFilterValue(Of Decimal)(TABLE_NAME, vw_RunPackoutReport.FieldNames.AreaPlanted, 0))
+                Return GetFilterValue(Of Decimal)(TABLE_NAME, vw_RunPackoutReport.FieldNames.AreaPlanted, 0)
             End Get
             Set(ByVal value As Decimal)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.AreaPlanted, DbType.Decimal, value, arithOperator)
@@ -1015,7 +1015,7 @@ Public Class vw_RunPackoutReport
 
         Public Property IncludeInTonnesPerHectareCalculation(Optional ByVal arithOperator As String = "=") As Boolean
             Get
-                Return CBool(GetFilterValue(Of Boolean)(TABLE_NAME, vw_RunPackoutReport.FieldNames.IncludeInTonnesPerHectareCalculation, False))
+                Return GetFilterValue(Of Boolean)(TABLE_NAME, vw_RunPackoutReport.FieldNames.IncludeInTonnesPerHectareCalculation, False)
             End Get
             Set(ByVal value As Boolean)
                 SetFilter(TABLE_NAME, vw_RunPackoutReport.FieldNames.IncludeInTonnesPerHectareCalculation, DbType.Boolean, value, arithOperator)

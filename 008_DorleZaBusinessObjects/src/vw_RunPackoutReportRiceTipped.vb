@@ -225,7 +225,7 @@ Public Class vw_RunPackoutReportRiceTipped
                 ' Date is a value type, so the Nothing passed here becomes Date.MinValue, not
                 ' a null. The getter never returns Nothing. The CType to Date leaves the value
                 ' unchanged because GetFilterValue(Of Date) already returns a Date.
-                Return CType(GetFilterValue(Of Date)(TABLE_NAME, "StartDateTime", Nothing), Date)
+                Return GetFilterValue(Of Date)(TABLE_NAME, "StartDateTime", Nothing)
             End Get
             Set(value As Date)
                 SetFilter(TABLE_NAME, "StartDateTime", DbType.DateTime, value, arithOperator)
@@ -243,7 +243,7 @@ Public Class vw_RunPackoutReportRiceTipped
 
         Public Property EndDateTime(Optional arithOperator As String = "=") As Date
             Get
-                Return CType(GetFilterValue(Of Date)(TABLE_NAME, "EndDateTime", Nothing), Date)
+                Return GetFilterValue(Of Date)(TABLE_NAME, "EndDateTime", Nothing)
             End Get
             Set(value As Date)
                 SetFilter(TABLE_NAME, "EndDateTime", DbType.DateTime, value, arithOperator)
@@ -395,7 +395,7 @@ Public Class vw_RunPackoutReportRiceTipped
 
         Public Property HarvestDate(Optional arithOperator As String = "=") As Date
             Get
-                Return CType(GetFilterValue(Of Date)(TABLE_NAME, "HarvestDate", Nothing), Date)
+                Return GetFilterValue(Of Date)(TABLE_NAME, "HarvestDate", Nothing)
             End Get
             Set(value As Date)
                 SetFilter(TABLE_NAME, "HarvestDate", DbType.DateTime, value, arithOperator)
@@ -504,7 +504,7 @@ Public Class vw_RunPackoutReportRiceTipped
 
         Public Property ReceiptedDate(Optional arithOperator As String = "=") As Date
             Get
-                Return CType(GetFilterValue(Of Date)(TABLE_NAME, "ReceiptedDate", Nothing), Date)
+                Return GetFilterValue(Of Date)(TABLE_NAME, "ReceiptedDate", Nothing)
             End Get
             Set(value As Date)
                 SetFilter(TABLE_NAME, "ReceiptedDate", DbType.DateTime, value, arithOperator)

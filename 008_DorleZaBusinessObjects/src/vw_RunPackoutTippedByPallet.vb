@@ -151,7 +151,7 @@ Public Class vw_RunPackoutTippedByPallet
         <RadPropertyKey(TABLE_NAME, "PackrunId")> _
         Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.PackrunId, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.PackrunId, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.PackrunId, DbType.Int32, value, arithOperator)
@@ -247,7 +247,7 @@ Public Class vw_RunPackoutTippedByPallet
         <RadPropertyKey(TABLE_NAME, "Units")> _
         Public Property Units(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.Units, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.Units, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.Units, DbType.Int32, value, arithOperator)
@@ -297,7 +297,7 @@ Public Class vw_RunPackoutTippedByPallet
         <RadPropertyKey(TABLE_NAME, "PackCount")> _
         Public Property PackCount(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.PackCount, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.PackCount, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.PackCount, DbType.Int32, value, arithOperator)
@@ -352,7 +352,7 @@ Public Class vw_RunPackoutTippedByPallet
         <RadPropertyKey(TABLE_NAME, "ProduceId")> _
         Public Property ProduceId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.ProduceId, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.ProduceId, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.ProduceId, DbType.Int32, value, arithOperator)
@@ -382,7 +382,7 @@ Public Class vw_RunPackoutTippedByPallet
         <RadPropertyKey(TABLE_NAME, "Bins")> _
         Public Property Bins(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.Bins, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.Bins, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.Bins, DbType.Int32, value, arithOperator)
@@ -392,7 +392,7 @@ Public Class vw_RunPackoutTippedByPallet
         <RadPropertyKey(TABLE_NAME, "Crates")> _
         Public Property Crates(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.Crates, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.Crates, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.Crates, DbType.Int32, value, arithOperator)

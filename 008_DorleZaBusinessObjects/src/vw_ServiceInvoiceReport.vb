@@ -355,7 +355,7 @@ Partial Public Class vw_ServiceInvoiceReport
         <RadPropertyKey(TABLE_NAME, "ServiceInvoiceId")> _
         Public Property ServiceInvoiceId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceId", CType(0, Integer))
+                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceId", 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, "ServiceInvoiceId", DbType.Int32, Value, arithOperator)
@@ -374,7 +374,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property ServiceInvoiceNumber(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceNumber", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceNumber", "")
             End Get
             Set(ByVal Value As String)
                 ' AnsiString sends the value as a non-Unicode parameter, which ADO.NET maps to
@@ -394,7 +394,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property Description(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "Description", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "Description", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "Description", DbType.AnsiString, Value, arithOperator)
@@ -439,7 +439,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property DebtorId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "DebtorId", CType(0, Integer))
+                Return GetFilterValue(TABLE_NAME, "DebtorId", 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, "DebtorId", DbType.Int32, Value, arithOperator)
@@ -454,7 +454,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property DebtorCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "DebtorCode", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "DebtorCode", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "DebtorCode", DbType.AnsiString, Value, arithOperator)
@@ -463,7 +463,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property DebtorDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "DebtorDescription", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "DebtorDescription", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "DebtorDescription", DbType.AnsiString, Value, arithOperator)
@@ -472,7 +472,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property DebtorAddress(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "DebtorAddress", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "DebtorAddress", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "DebtorAddress", DbType.AnsiString, Value, arithOperator)
@@ -481,7 +481,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property Reference(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "Reference", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "Reference", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "Reference", DbType.AnsiString, Value, arithOperator)
@@ -490,7 +490,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property PaymentTermsCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "PaymentTermsCode", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "PaymentTermsCode", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "PaymentTermsCode", DbType.AnsiString, Value, arithOperator)
@@ -499,7 +499,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property PaymentTermsText(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "PaymentTermsText", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "PaymentTermsText", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "PaymentTermsText", DbType.AnsiString, Value, arithOperator)
@@ -508,7 +508,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property ServiceInvoiceTypeId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceTypeId", CType(0, Integer))
+                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceTypeId", 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, "ServiceInvoiceTypeId", DbType.Int32, Value, arithOperator)
@@ -523,7 +523,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property ServiceInvoiceTypeCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceTypeCode", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceTypeCode", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "ServiceInvoiceTypeCode", DbType.AnsiString, Value, arithOperator)
@@ -532,7 +532,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property ServiceInvoiceTypeDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceTypeDescription", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceTypeDescription", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "ServiceInvoiceTypeDescription", DbType.AnsiString, Value, arithOperator)
@@ -541,7 +541,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property Comment(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "Comment", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "Comment", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "Comment", DbType.AnsiString, Value, arithOperator)
@@ -583,7 +583,7 @@ Partial Public Class vw_ServiceInvoiceReport
             Get
                 ' The view column is PONumber, matching GetPropertysFieldName and
                 ' FieldNames.PoNumber.
-                Return GetFilterValue(TABLE_NAME, "PONumber", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "PONumber", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "PONumber", DbType.AnsiString, Value, arithOperator)
@@ -592,7 +592,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property InwardsReceiptId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "InwardsReceiptId", CType(0, Integer))
+                Return GetFilterValue(TABLE_NAME, "InwardsReceiptId", 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, "InwardsReceiptId", DbType.Int32, Value, arithOperator)
@@ -607,7 +607,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property OrderId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "OrderId", CType(0, Integer))
+                Return GetFilterValue(TABLE_NAME, "OrderId", 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, "OrderId", DbType.Int32, Value, arithOperator)
@@ -622,7 +622,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property SupplierId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "SupplierId", CType(0, Integer))
+                Return GetFilterValue(TABLE_NAME, "SupplierId", 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, "SupplierId", DbType.Int32, Value, arithOperator)
@@ -637,7 +637,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property SupplierCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "SupplierCode", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "SupplierCode", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "SupplierCode", DbType.AnsiString, Value, arithOperator)
@@ -646,7 +646,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property SupplierDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "SupplierDescription", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "SupplierDescription", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "SupplierDescription", DbType.AnsiString, Value, arithOperator)
@@ -655,7 +655,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property ServiceInvoiceStatusId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceStatusId", CType(0, Integer))
+                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceStatusId", 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, "ServiceInvoiceStatusId", DbType.Int32, Value, arithOperator)
@@ -670,7 +670,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property ServiceInvoiceStatusDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceStatusDescription", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceStatusDescription", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "ServiceInvoiceStatusDescription", DbType.AnsiString, Value, arithOperator)
@@ -679,7 +679,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property ServiceInvoiceTemplateId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceTemplateId", CType(0, Integer))
+                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceTemplateId", 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, "ServiceInvoiceTemplateId", DbType.Int32, Value, arithOperator)
@@ -694,7 +694,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property ServiceInvoiceTemplateCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceTemplateCode", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceTemplateCode", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "ServiceInvoiceTemplateCode", DbType.AnsiString, Value, arithOperator)
@@ -703,7 +703,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property ServiceInvoiceTemplateDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceTemplateDescription", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceTemplateDescription", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "ServiceInvoiceTemplateDescription", DbType.AnsiString, Value, arithOperator)
@@ -722,7 +722,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property ReportName(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "ReportName", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "ReportName", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "ReportName", DbType.AnsiString, Value, arithOperator)
@@ -749,7 +749,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property CurrencyCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "CurrencyCode", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "CurrencyCode", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "CurrencyCode", DbType.AnsiString, Value, arithOperator)
@@ -778,7 +778,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property ServiceInvoiceServiceTypeCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceServiceTypeCode", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceServiceTypeCode", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "ServiceInvoiceServiceTypeCode", DbType.AnsiString, Value, arithOperator)
@@ -787,7 +787,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property ServiceInvoiceServiceTypeDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceServiceTypeDescription", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceServiceTypeDescription", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "ServiceInvoiceServiceTypeDescription", DbType.AnsiString, Value, arithOperator)
@@ -796,7 +796,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property SupplierModule(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "SupplierModule", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "SupplierModule", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "SupplierModule", DbType.AnsiString, Value, arithOperator)
@@ -806,7 +806,7 @@ Partial Public Class vw_ServiceInvoiceReport
     Public Property CustomerId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' The view column is CustomerID, with an uppercase D.
-                Return GetFilterValue(TABLE_NAME, "CustomerID", CType(0, Integer))
+                Return GetFilterValue(TABLE_NAME, "CustomerID", 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, "CustomerID", DbType.Int32, Value, arithOperator)
@@ -822,7 +822,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property CustomerCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "CustomerCode", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "CustomerCode", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "CustomerCode", DbType.AnsiString, Value, arithOperator)
@@ -831,7 +831,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property CustomerDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "CustomerDescription", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "CustomerDescription", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "CustomerDescription", DbType.AnsiString, Value, arithOperator)
@@ -854,7 +854,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property SourceFacilityId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "SourceFacilityId", CType(0, Integer))
+                Return GetFilterValue(TABLE_NAME, "SourceFacilityId", 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, "SourceFacilityId", DbType.Int32, Value, arithOperator)
@@ -869,7 +869,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property SourceFacilityCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "SourceFacilityCode", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "SourceFacilityCode", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "SourceFacilityCode", DbType.AnsiString, Value, arithOperator)
@@ -878,7 +878,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property SourceFacilityDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "SourceFacilityDescription", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "SourceFacilityDescription", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "SourceFacilityDescription", DbType.AnsiString, Value, arithOperator)
@@ -902,7 +902,7 @@ Partial Public Class vw_ServiceInvoiceReport
     Public Property GlCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 ' The view column is GLCode, in uppercase.
-                Return GetFilterValue(TABLE_NAME, "GLCode", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "GLCode", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "GLCode", DbType.AnsiString, Value, arithOperator)
@@ -911,7 +911,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property ReferenceNumber(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "ReferenceNumber", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "ReferenceNumber", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "ReferenceNumber", DbType.AnsiString, Value, arithOperator)
@@ -920,7 +920,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property NumberOfDays(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "NumberOfDays", CType(0, Integer))
+                Return GetFilterValue(TABLE_NAME, "NumberOfDays", 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, "NumberOfDays", DbType.Int32, Value, arithOperator)
@@ -929,7 +929,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property InvoiceTypeId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "InvoiceTypeId", CType(0, Integer))
+                Return GetFilterValue(TABLE_NAME, "InvoiceTypeId", 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, "InvoiceTypeId", DbType.Int32, Value, arithOperator)
@@ -944,7 +944,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property ServiceInvoiceTemplateComment(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceTemplateComment", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "ServiceInvoiceTemplateComment", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "ServiceInvoiceTemplateComment", DbType.AnsiString, Value, arithOperator)
@@ -953,7 +953,7 @@ Partial Public Class vw_ServiceInvoiceReport
 
     Public Property InvoiceFooter(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "InvoiceFooter", CType("", String))
+                Return GetFilterValue(TABLE_NAME, "InvoiceFooter", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(TABLE_NAME, "InvoiceFooter", DbType.AnsiString, Value, arithOperator)

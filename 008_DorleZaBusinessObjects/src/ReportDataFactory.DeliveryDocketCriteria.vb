@@ -68,7 +68,7 @@ Partial Public Class ReportDataFactory
                 ' CStr of a Nothing string gives Nothing, and concatenating Nothing adds
                 ' nothing. A Nothing value therefore leaves the description ending after the
                 ' operator.
-                SetFilter(ViewTableName, "PackagingMaterialCode", DbType.String, value, arithOperator, "Packaging Material Code" & arithOperator & " " & CStr(value), "PackagingMaterialCode")
+                SetFilter(ViewTableName, "PackagingMaterialCode", DbType.String, value, arithOperator, "Packaging Material Code" & arithOperator & " " & value, "PackagingMaterialCode")
             End Set
         End Property
 
@@ -85,7 +85,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of String)(ViewTableName, "PackagingMaterialDescription", String.Empty)
             End Get
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "PackagingMaterialDescription", DbType.String, value, arithOperator, "Packaging Material Description" & arithOperator & " " & CStr(value), "PackagingMaterialDescription")
+                SetFilter(ViewTableName, "PackagingMaterialDescription", DbType.String, value, arithOperator, "Packaging Material Description" & arithOperator & " " & value, "PackagingMaterialDescription")
             End Set
         End Property
 
@@ -245,7 +245,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of String)(ViewTableName, "DespatchRef", String.Empty)
             End Get
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "DespatchRef", DbType.String, value, arithOperator, "Despatch Ref" & arithOperator & " " & CStr(value), "DespatchRef")
+                SetFilter(ViewTableName, "DespatchRef", DbType.String, value, arithOperator, "Despatch Ref" & arithOperator & " " & value, "DespatchRef")
             End Set
         End Property
 
@@ -416,7 +416,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of String)(ViewTableName, "ChepDocketNumber", String.Empty)
             End Get
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "ChepDocketNumber", DbType.String, value, arithOperator, "Chep Docket Number" & arithOperator & " " & CStr(value), "ChepDocketNumber")
+                SetFilter(ViewTableName, "ChepDocketNumber", DbType.String, value, arithOperator, "Chep Docket Number" & arithOperator & " " & value, "ChepDocketNumber")
             End Set
         End Property
 
@@ -543,7 +543,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of String)(ViewTableName, "OrderNumber", String.Empty)
             End Get
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "OrderNumber", DbType.String, value, arithOperator, "Order Number" & arithOperator & " " & CStr(value), "OrderNumber")
+                SetFilter(ViewTableName, "OrderNumber", DbType.String, value, arithOperator, "Order Number" & arithOperator & " " & value, "OrderNumber")
             End Set
         End Property
 
@@ -559,7 +559,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of String)(ViewTableName, "PONumber", String.Empty)
             End Get
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "PONumber", DbType.String, value, arithOperator, "PONumber" & arithOperator & " " & CStr(value), "PONumber")
+                SetFilter(ViewTableName, "PONumber", DbType.String, value, arithOperator, "PONumber" & arithOperator & " " & value, "PONumber")
             End Set
         End Property
 
@@ -576,7 +576,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of String)(ViewTableName, "SourceFacilityCode", String.Empty)
             End Get
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "SourceFacilityCode", DbType.String, value, arithOperator, "Source Facility Code" & arithOperator & " " & CStr(value), "SourceFacilityCode")
+                SetFilter(ViewTableName, "SourceFacilityCode", DbType.String, value, arithOperator, "Source Facility Code" & arithOperator & " " & value, "SourceFacilityCode")
             End Set
         End Property
 
@@ -589,7 +589,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of String)(ViewTableName, "SourceFacilityDescription", String.Empty)
             End Get
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "SourceFacilityDescription", DbType.String, value, arithOperator, "Source Facility Description" & arithOperator & " " & CStr(value), "SourceFacilityDescription")
+                SetFilter(ViewTableName, "SourceFacilityDescription", DbType.String, value, arithOperator, "Source Facility Description" & arithOperator & " " & value, "SourceFacilityDescription")
             End Set
         End Property
 
@@ -606,7 +606,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of String)(ViewTableName, "DestinationCode", String.Empty)
             End Get
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "DestinationCode", DbType.String, value, arithOperator, "Destination Code" & arithOperator & " " & CStr(value), "DestinationCode")
+                SetFilter(ViewTableName, "DestinationCode", DbType.String, value, arithOperator, "Destination Code" & arithOperator & " " & value, "DestinationCode")
             End Set
         End Property
 
@@ -619,7 +619,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of String)(ViewTableName, "DestinationDescription", String.Empty)
             End Get
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "DestinationDescription", DbType.String, value, arithOperator, "Destination Description" & arithOperator & " " & CStr(value), "DestinationDescription")
+                SetFilter(ViewTableName, "DestinationDescription", DbType.String, value, arithOperator, "Destination Description" & arithOperator & " " & value, "DestinationDescription")
             End Set
         End Property
 
@@ -632,7 +632,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of String)(ViewTableName, "DestinationStreetNo", String.Empty)
             End Get
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "DestinationStreetNo", DbType.String, value, arithOperator, "Destination Street No" & arithOperator & " " & CStr(value), "DestinationStreetNo")
+                SetFilter(ViewTableName, "DestinationStreetNo", DbType.String, value, arithOperator, "Destination Street No" & arithOperator & " " & value, "DestinationStreetNo")
             End Set
         End Property
 
@@ -645,7 +645,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of String)(ViewTableName, "DestinationRoad", String.Empty)
             End Get
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "DestinationRoad", DbType.String, value, arithOperator, "Destination Road" & arithOperator & " " & CStr(value), "DestinationRoad")
+                SetFilter(ViewTableName, "DestinationRoad", DbType.String, value, arithOperator, "Destination Road" & arithOperator & " " & value, "DestinationRoad")
             End Set
         End Property
 
@@ -658,7 +658,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of String)(ViewTableName, "DestinationSuburb", String.Empty)
             End Get
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "DestinationSuburb", DbType.String, value, arithOperator, "Destination Suburb" & arithOperator & " " & CStr(value), "DestinationSuburb")
+                SetFilter(ViewTableName, "DestinationSuburb", DbType.String, value, arithOperator, "Destination Suburb" & arithOperator & " " & value, "DestinationSuburb")
             End Set
         End Property
 
@@ -671,7 +671,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of String)(ViewTableName, "DestinationTown", String.Empty)
             End Get
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "DestinationTown", DbType.String, value, arithOperator, "Destination Town" & arithOperator & " " & CStr(value), "DestinationTown")
+                SetFilter(ViewTableName, "DestinationTown", DbType.String, value, arithOperator, "Destination Town" & arithOperator & " " & value, "DestinationTown")
             End Set
         End Property
 
@@ -684,7 +684,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of String)(ViewTableName, "DestinationPostCode", String.Empty)
             End Get
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "DestinationPostCode", DbType.String, value, arithOperator, "Destination Post Code" & arithOperator & " " & CStr(value), "DestinationPostCode")
+                SetFilter(ViewTableName, "DestinationPostCode", DbType.String, value, arithOperator, "Destination Post Code" & arithOperator & " " & value, "DestinationPostCode")
             End Set
         End Property
 

@@ -119,7 +119,7 @@ Partial Public Class ReportDataFactory
 
         Public Property VarietyCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "VarietyCode", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "VarietyCode", String.Empty)
             End Get
             Set(value As String)
                 ' Convert.ToString turns a Nothing value into empty text, so the summary ends in
@@ -134,7 +134,7 @@ Partial Public Class ReportDataFactory
 
         Public Property VarietyDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "VarietyDescription", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "VarietyDescription", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "VarietyDescription", DbType.AnsiString, value, arithOperator, "Variety Description " & arithOperator & " " & Convert.ToString(value), "VarietyDescription")
@@ -147,7 +147,7 @@ Partial Public Class ReportDataFactory
 
         Public Property GradeCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "GradeCode", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "GradeCode", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "GradeCode", DbType.AnsiString, value, arithOperator, "Grade Code " & arithOperator & " " & Convert.ToString(value), "GradeCode")
@@ -160,7 +160,7 @@ Partial Public Class ReportDataFactory
 
         Public Property GradeDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "GradeDescription", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "GradeDescription", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "GradeDescription", DbType.AnsiString, value, arithOperator, "Grade Description " & arithOperator & " " & Convert.ToString(value), "GradeDescription")
@@ -173,7 +173,7 @@ Partial Public Class ReportDataFactory
 
         Public Property ProductSizeCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "ProductSizeCode", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "ProductSizeCode", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "ProductSizeCode", DbType.AnsiString, value, arithOperator, "Product Size Code " & arithOperator & " " & Convert.ToString(value), "ProductSizeCode")
@@ -186,7 +186,7 @@ Partial Public Class ReportDataFactory
 
         Public Property ProductSizeDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "ProductSizeDescription", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "ProductSizeDescription", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "ProductSizeDescription", DbType.AnsiString, value, arithOperator, "Product Size Description " & arithOperator & " " & Convert.ToString(value), "ProductSizeDescription")
@@ -199,7 +199,7 @@ Partial Public Class ReportDataFactory
 
         Public Property HandlingUnitCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "HandlingUnitCode", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "HandlingUnitCode", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "HandlingUnitCode", DbType.AnsiString, value, arithOperator, "Handling Unit Code " & arithOperator & " " & Convert.ToString(value), "HandlingUnitCode")
@@ -212,7 +212,7 @@ Partial Public Class ReportDataFactory
 
         Public Property HandlingUnitDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "HandlingUnitDescription", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "HandlingUnitDescription", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "HandlingUnitDescription", DbType.AnsiString, value, arithOperator, "Handling Unit Description " & arithOperator & " " & Convert.ToString(value), "HandlingUnitDescription")
@@ -225,7 +225,7 @@ Partial Public Class ReportDataFactory
 
         Public Property LabelProductText(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "LabelProductText", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "LabelProductText", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "LabelProductText", DbType.AnsiString, value, arithOperator, "Label Product Text " & arithOperator & " " & Convert.ToString(value), "LabelProductText")
@@ -238,7 +238,7 @@ Partial Public Class ReportDataFactory
 
         Public Property CurrencyCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "CurrencyCode", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "CurrencyCode", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "CurrencyCode", DbType.AnsiString, value, arithOperator, "Currency Code " & arithOperator & " " & Convert.ToString(value), "CurrencyCode")
@@ -266,7 +266,7 @@ Partial Public Class ReportDataFactory
 
         Public Property CustomOrderNumber(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "CustomOrderNumber", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "CustomOrderNumber", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "CustomOrderNumber", DbType.AnsiString, value, arithOperator, "Custom Order Number " & arithOperator & " " & Convert.ToString(value), "CustomOrderNumber")
@@ -279,7 +279,7 @@ Partial Public Class ReportDataFactory
 
         Public Property ShipmentTypeDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "ShipmentTypeDescription", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "ShipmentTypeDescription", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "ShipmentTypeDescription", DbType.AnsiString, value, arithOperator, "Shipment Type Description " & arithOperator & " " & Convert.ToString(value), "ShipmentTypeDescription")
@@ -292,7 +292,7 @@ Partial Public Class ReportDataFactory
 
         Public Property LoadPortCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "LoadPortCode", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "LoadPortCode", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "LoadPortCode", DbType.AnsiString, value, arithOperator, "Load Port Code " & arithOperator & " " & Convert.ToString(value), "LoadPortCode")
@@ -305,7 +305,7 @@ Partial Public Class ReportDataFactory
 
         Public Property LoadPortDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "LoadPortDescription", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "LoadPortDescription", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "LoadPortDescription", DbType.AnsiString, value, arithOperator, "Load Port Description " & arithOperator & " " & Convert.ToString(value), "LoadPortDescription")
@@ -318,7 +318,7 @@ Partial Public Class ReportDataFactory
 
         Public Property OrderDestinationPortCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "OrderDestinationPortCode", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "OrderDestinationPortCode", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "OrderDestinationPortCode", DbType.AnsiString, value, arithOperator, "Order Destination Port Code " & arithOperator & " " & Convert.ToString(value), "OrderDestinationPortCode")
@@ -331,7 +331,7 @@ Partial Public Class ReportDataFactory
 
         Public Property OrderDestinationPortDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "OrderDestinationPortDescription", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "OrderDestinationPortDescription", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "OrderDestinationPortDescription", DbType.AnsiString, value, arithOperator, "Order Destination Port Description " & arithOperator & " " & Convert.ToString(value), "OrderDestinationPortDescription")
@@ -344,7 +344,7 @@ Partial Public Class ReportDataFactory
 
         Public Property ShippingCompanyName(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "ShippingCompanyName", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "ShippingCompanyName", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "ShippingCompanyName", DbType.AnsiString, value, arithOperator, "Shipping Company Name " & arithOperator & " " & Convert.ToString(value), "ShippingCompanyName")
@@ -357,7 +357,7 @@ Partial Public Class ReportDataFactory
 
         Public Property VesselCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "VesselCode", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "VesselCode", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "VesselCode", DbType.AnsiString, value, arithOperator, "Vessel Code " & arithOperator & " " & Convert.ToString(value), "VesselCode")
@@ -370,7 +370,7 @@ Partial Public Class ReportDataFactory
 
         Public Property VesselDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "VesselDescription", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "VesselDescription", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "VesselDescription", DbType.AnsiString, value, arithOperator, "Vessel Description " & arithOperator & " " & Convert.ToString(value), "VesselDescription")
@@ -383,7 +383,7 @@ Partial Public Class ReportDataFactory
 
         Public Property Voyage(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "Voyage", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "Voyage", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "Voyage", DbType.AnsiString, value, arithOperator, "Voyage " & arithOperator & " " & Convert.ToString(value), "Voyage")
@@ -396,7 +396,7 @@ Partial Public Class ReportDataFactory
 
         Public Property BookingRefNo(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "BookingRefNo", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "BookingRefNo", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "BookingRefNo", DbType.AnsiString, value, arithOperator, "Booking Ref No " & arithOperator & " " & Convert.ToString(value), "BookingRefNo")
@@ -409,7 +409,7 @@ Partial Public Class ReportDataFactory
 
         Public Property DespatchContainerTypeCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "DespatchContainerTypeCode", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "DespatchContainerTypeCode", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "DespatchContainerTypeCode", DbType.AnsiString, value, arithOperator, "Despatch Container Type Code " & arithOperator & " " & Convert.ToString(value), "DespatchContainerTypeCode")
@@ -422,7 +422,7 @@ Partial Public Class ReportDataFactory
 
         Public Property DespatchContainerTypeDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "DespatchContainerTypeDescription", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "DespatchContainerTypeDescription", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "DespatchContainerTypeDescription", DbType.AnsiString, value, arithOperator, "Despatch Container Type Description " & arithOperator & " " & Convert.ToString(value), "DespatchContainerTypeDescription")
@@ -435,7 +435,7 @@ Partial Public Class ReportDataFactory
 
         Public Property OrderContainerTypeCode(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "OrderContainerTypeCode", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "OrderContainerTypeCode", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "OrderContainerTypeCode", DbType.AnsiString, value, arithOperator, "Order Container Type Code " & arithOperator & " " & Convert.ToString(value), "OrderContainerTypeCode")
@@ -448,7 +448,7 @@ Partial Public Class ReportDataFactory
 
         Public Property OrderContainerTypeDescription(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "OrderContainerTypeDescription", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "OrderContainerTypeDescription", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "OrderContainerTypeDescription", DbType.AnsiString, value, arithOperator, "Order Container Type Description " & arithOperator & " " & Convert.ToString(value), "OrderContainerTypeDescription")
@@ -461,7 +461,7 @@ Partial Public Class ReportDataFactory
 
         Public Property ContainerReleaseNo(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(ViewTableName, "ContainerReleaseNo", CStr(String.Empty))
+                Return GetFilterValue(ViewTableName, "ContainerReleaseNo", String.Empty)
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "ContainerReleaseNo", DbType.AnsiString, value, arithOperator, "Container Release No " & arithOperator & " " & Convert.ToString(value), "ContainerReleaseNo")

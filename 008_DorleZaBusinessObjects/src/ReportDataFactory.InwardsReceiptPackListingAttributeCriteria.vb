@@ -200,7 +200,7 @@ Partial Public Class ReportDataFactory
                 ' CStr of Nothing stays Nothing, which & treats as empty, so a Nothing value gives
                 ' a caption ending after the operator, such as "Produce Code = ".
                 SetFilter(ViewTableName, "ProduceCode", DbType.String, value, arithOperator,
-                    "Produce Code " & arithOperator & " " & CStr(value), "ProduceCode")
+                    "Produce Code " & arithOperator & " " & value, "ProduceCode")
             End Set
         End Property
 
@@ -219,7 +219,7 @@ Partial Public Class ReportDataFactory
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "VarietyCode", DbType.String, value, arithOperator,
-                    "Variety Code " & arithOperator & " " & CStr(value), "VarietyCode")
+                    "Variety Code " & arithOperator & " " & value, "VarietyCode")
             End Set
         End Property
 
@@ -238,7 +238,7 @@ Partial Public Class ReportDataFactory
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "HandlingUnitCode", DbType.String, value, arithOperator,
-                    "Handling Unit Code " & arithOperator & " " & CStr(value), "HandlingUnitCode")
+                    "Handling Unit Code " & arithOperator & " " & value, "HandlingUnitCode")
             End Set
         End Property
 
@@ -257,7 +257,7 @@ Partial Public Class ReportDataFactory
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "BrandCode", DbType.String, value, arithOperator,
-                    "Brand Code " & arithOperator & " " & CStr(value), "BrandCode")
+                    "Brand Code " & arithOperator & " " & value, "BrandCode")
             End Set
         End Property
 
@@ -276,7 +276,7 @@ Partial Public Class ReportDataFactory
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "ProductColourCode", DbType.String, value, arithOperator,
-                    "Product Colour Code " & arithOperator & " " & CStr(value), "ProductColourCode")
+                    "Product Colour Code " & arithOperator & " " & value, "ProductColourCode")
             End Set
         End Property
 
@@ -295,7 +295,7 @@ Partial Public Class ReportDataFactory
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "PackTypeCode", DbType.String, value, arithOperator,
-                    "Pack Type Code " & arithOperator & " " & CStr(value), "PackTypeCode")
+                    "Pack Type Code " & arithOperator & " " & value, "PackTypeCode")
             End Set
         End Property
 
@@ -314,7 +314,7 @@ Partial Public Class ReportDataFactory
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "ProductSizeCode", DbType.String, value, arithOperator,
-                    "Product Size Code " & arithOperator & " " & CStr(value), "ProductSizeCode")
+                    "Product Size Code " & arithOperator & " " & value, "ProductSizeCode")
             End Set
         End Property
 
@@ -333,7 +333,7 @@ Partial Public Class ReportDataFactory
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "GradeCode", DbType.String, value, arithOperator,
-                    "Grade Code " & arithOperator & " " & CStr(value), "GradeCode")
+                    "Grade Code " & arithOperator & " " & value, "GradeCode")
             End Set
         End Property
 
@@ -663,7 +663,7 @@ Partial Public Class ReportDataFactory
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "Product", DbType.String, value, arithOperator,
-                    "Product " & arithOperator & " " & CStr(value), "Product")
+                    "Product " & arithOperator & " " & value, "Product")
             End Set
         End Property
 
@@ -683,7 +683,7 @@ Partial Public Class ReportDataFactory
             End Get
             Set(value As String)
                 SetFilter(ViewTableName, "SupplierModule", DbType.String, value, arithOperator,
-                    "Supplier Module " & arithOperator & " " & CStr(value), "SupplierModule")
+                    "Supplier Module " & arithOperator & " " & value, "SupplierModule")
             End Set
         End Property
 

@@ -52,7 +52,7 @@ Partial Public Class ReportDataFactory
           ' gets a new list, and changing that list does not change the filter.
           If TypeOf filterParam.FieldValue Is IList Then
             For Each value As Object In CType(filterParam.FieldValue, IList)
-              values.Add(CType(value, Object))
+              values.Add(value)
             Next
           Else
             values.Add(CType(filterParam.FieldValue, Object))
@@ -144,7 +144,7 @@ Partial Public Class ReportDataFactory
           Dim values As New List(Of Object)
           If TypeOf filterParam.FieldValue Is IList Then
             For Each value As Object In CType(filterParam.FieldValue, IList)
-              values.Add(CType(value, Object))
+              values.Add(value)
             Next
           Else
             values.Add(CType(filterParam.FieldValue, Object))
@@ -230,7 +230,7 @@ Partial Public Class ReportDataFactory
           Dim values As New List(Of Object)
           If TypeOf filterParam.FieldValue Is IList Then
             For Each value As Object In CType(filterParam.FieldValue, IList)
-              values.Add(CType(value, Object))
+              values.Add(value)
             Next
           Else
             values.Add(CType(filterParam.FieldValue, Object))
@@ -337,7 +337,7 @@ Partial Public Class ReportDataFactory
           Dim values As New List(Of Object)
           If TypeOf filterParam.FieldValue Is IList Then
             For Each value As Object In CType(filterParam.FieldValue, IList)
-              values.Add(CType(value, Object))
+              values.Add(value)
             Next
           Else
             values.Add(CType(filterParam.FieldValue, Object))
@@ -487,7 +487,7 @@ Partial Public Class ReportDataFactory
           Dim values As New List(Of Object)
           If TypeOf filterParam.FieldValue Is IList Then
             For Each value As Object In CType(filterParam.FieldValue, IList)
-              values.Add(CType(value, Object))
+              values.Add(value)
             Next
           Else
             values.Add(CType(filterParam.FieldValue, Object))

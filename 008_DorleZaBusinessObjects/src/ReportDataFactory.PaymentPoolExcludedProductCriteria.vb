@@ -657,7 +657,7 @@ Partial Public Class ReportDataFactory
             End Get
 
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "PackNumber", DbType.String, value, arithOperator, "Pack Number " & arithOperator & " " & CStr(value))
+                SetFilter(ViewTableName, "PackNumber", DbType.String, value, arithOperator, "Pack Number " & arithOperator & " " & value)
             End Set
         End Property
 
@@ -676,7 +676,7 @@ Partial Public Class ReportDataFactory
             End Get
 
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "ProduceCode", DbType.String, value, arithOperator, "Produce Code " & arithOperator & " " & CStr(value))
+                SetFilter(ViewTableName, "ProduceCode", DbType.String, value, arithOperator, "Produce Code " & arithOperator & " " & value)
             End Set
         End Property
 
@@ -696,7 +696,7 @@ Partial Public Class ReportDataFactory
             End Get
 
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "ProduceDescription", DbType.String, value, arithOperator, "Produce Description " & arithOperator & " " & CStr(value))
+                SetFilter(ViewTableName, "ProduceDescription", DbType.String, value, arithOperator, "Produce Description " & arithOperator & " " & value)
             End Set
         End Property
 

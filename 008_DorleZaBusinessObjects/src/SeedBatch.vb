@@ -241,7 +241,7 @@ Public Class SeedBatch
             Return mDataRow("SeedingDate")
         End Get
         Set(ByVal value As Date)
-            mDataRow("SeedingDate") = CDate(value)
+            mDataRow("SeedingDate") = value
         End Set
     End Property
 
@@ -256,7 +256,7 @@ Public Class SeedBatch
             Return mDataRow("SupplierId")
         End Get
         Set(ByVal value As Integer)
-            mDataRow("SupplierId") = CInt(value)
+            mDataRow("SupplierId") = value
         End Set
     End Property
 
@@ -301,7 +301,7 @@ Public Class SeedBatch
             Return mDataRow("VarietyId")
         End Get
         Set(ByVal value As Integer)
-            mDataRow("VarietyId") = CInt(value)
+            mDataRow("VarietyId") = value
         End Set
     End Property
 
@@ -343,7 +343,7 @@ Public Class SeedBatch
             Return mDataRow("SubVarietyId")
         End Get
         Set(ByVal value As Integer)
-            mDataRow("SubVarietyId") = CInt(value)
+            mDataRow("SubVarietyId") = value
         End Set
     End Property
 
@@ -382,7 +382,7 @@ Public Class SeedBatch
             Return mDataRow("QuantitySeeded")
         End Get
         Set(ByVal value As Integer)
-            mDataRow("QuantitySeeded") = CInt(value)
+            mDataRow("QuantitySeeded") = value
         End Set
     End Property
 
@@ -394,7 +394,7 @@ Public Class SeedBatch
             Return mDataRow("PlantsLost")
         End Get
         Set(ByVal value As Integer)
-            mDataRow("PlantsLost") = CInt(value)
+            mDataRow("PlantsLost") = value
         End Set
     End Property
 
@@ -406,7 +406,7 @@ Public Class SeedBatch
             Return mDataRow("QuantityPutOut")
         End Get
         Set(ByVal value As Integer)
-            mDataRow("QuantityPutOut") = CInt(value)
+            mDataRow("QuantityPutOut") = value
         End Set
     End Property
 
@@ -475,7 +475,7 @@ Public Class SeedBatch
             Return mDataRow("PackTypeId")
         End Get
         Set(ByVal value As Integer)
-            mDataRow("PackTypeId") = CInt(value)
+            mDataRow("PackTypeId") = value
         End Set
     End Property
 
@@ -530,7 +530,7 @@ Public Class SeedBatch
             Return mDataRow("GerminationDate")
         End Get
         Set(ByVal value As Date)
-            mDataRow("GerminationDate") = CDate(value)
+            mDataRow("GerminationDate") = value
         End Set
     End Property
 
@@ -558,7 +558,7 @@ Public Class SeedBatch
             Return mDataRow("SupplierModuleId")
         End Get
         Set(ByVal value As Integer)
-            mDataRow("SupplierModuleId") = CInt(value)
+            mDataRow("SupplierModuleId") = value
         End Set
     End Property
 
@@ -599,7 +599,7 @@ Public Class SeedBatch
             Return mDataRow("PlantingTableId")
         End Get
         Set(ByVal value As Integer)
-            mDataRow("PlantingTableId") = CInt(value)
+            mDataRow("PlantingTableId") = value
         End Set
     End Property
 

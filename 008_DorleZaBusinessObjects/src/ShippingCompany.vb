@@ -584,7 +584,7 @@ Public Class ShippingCompany
                 ' success.
                 If iRowsAffected Then
                     If broadCastEvents Then
-                        Me.Broadcast(CType(mSoftAction, IObjectEvents.zalbeRexAction), Me.ID)
+                        Me.Broadcast(mSoftAction, Me.ID)
                     End If
                     mr.Result = IMethodResult.MethodResultStatus.Success
 
@@ -658,7 +658,7 @@ Public Class ShippingCompany
                         mDataRow.AcceptChanges()
 
                         If broadCastEvents Then
-                            Me.Broadcast(CType(mSoftAction, IObjectEvents.zalbeRexAction), Me.ID)
+                            Me.Broadcast(mSoftAction, Me.ID)
                         End If
                         ' OldId only moves to the new key after a successful save, so a
                         ' following update targets this row. If an exception is caught below,

@@ -196,7 +196,7 @@ Partial Public Class TemperatureSet
       ' other value, so setting this property also changes the deleted state.
       If Value = Nothing Then Value = Torvovia.Interfaces.Constants.EmptyDateValue
       RecordIsDeleted = (Value <> Torvovia.Interfaces.Constants.EmptyDateValue)
-      mDataRow(FieldNames.DeletedDate) = CType(Value, Date)
+      mDataRow(FieldNames.DeletedDate) = Value
     End Set
   End Property
 

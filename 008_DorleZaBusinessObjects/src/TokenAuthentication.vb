@@ -1345,7 +1345,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         With FilterArgs
             ' The ">=" keeps rows whose DeletedDate is at or after the given date. Which rows
             ' count as active therefore depends on the date passed in.
-            .DeletedDate(">=") = CDate(deletedDate)
+            .DeletedDate(">=") = deletedDate
             .ApiKeyId = value
             Return TokenAuthentications(FilterArgs)
         End With
@@ -1353,7 +1353,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
     Public Function ListAsDataTableByApiKeyId(ByVal value As Integer, ByVal deletedDate As Date) As DataTable
         Dim FilterArgs As New FilterArguments
         With FilterArgs
-            .DeletedDate(">=") = CDate(deletedDate)
+            .DeletedDate(">=") = deletedDate
             .ApiKeyId = value
             Return ListAsDataTable(FilterArgs)
         End With
@@ -1361,7 +1361,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
     Public Function ListAsTokenAuthenticationsByApiKeyId(ByVal value As Integer, ByVal deletedDate As Date) As List(Of TokenAuthentication)
         Dim FilterArgs As New FilterArguments
         With FilterArgs
-            .DeletedDate(">=") = CDate(deletedDate)
+            .DeletedDate(">=") = deletedDate
             .ApiKeyId = value
             Return ListAsTokenAuthentications(FilterArgs)
         End With
@@ -1376,7 +1376,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 	Public Function FetchListForComboControlByApiKeyId(ByVal value As Integer, ByVal deletedDate As Date) As DataTable
         Dim FilterArgs As New FilterArguments
         With FilterArgs
-            .DeletedDate(">=") = CDate(deletedDate)
+            .DeletedDate(">=") = deletedDate
             .ApiKeyId = value
             Return FetchListForComboControl(FilterArgs)
         End With
@@ -1391,21 +1391,21 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         Dim FilterArgs As New FilterArguments
         With FilterArgs
             ' The ">=" keeps rows whose DeletedDate is at or after value.
-            .DeletedDate(">=") = CDate(value)
+            .DeletedDate(">=") = value
             Return TokenAuthentications(FilterArgs)
         End With
     End Function
     Public Function ListAsDataTableByDeletedDate(ByVal value As Date) As DataTable
         Dim FilterArgs As New FilterArguments
         With FilterArgs
-            .DeletedDate(">=") = CDate(value)
+            .DeletedDate(">=") = value
             Return ListAsDataTable(FilterArgs)
         End With
     End Function
     Public Function ListAsTokenAuthenticationsByDeletedDate(ByVal value As Date) As List(Of TokenAuthentication)
         Dim FilterArgs As New FilterArguments
         With FilterArgs
-            .DeletedDate(">=") = CDate(value)
+            .DeletedDate(">=") = value
             Return ListAsTokenAuthentications(FilterArgs)
         End With
     End Function
@@ -1418,7 +1418,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 	Public Function FetchListForComboControlByDeletedDate(ByVal value As Date) As DataTable
         Dim FilterArgs As New FilterArguments
         With FilterArgs
-            .DeletedDate(">=") = CDate(value)
+            .DeletedDate(">=") = value
             Return FetchListForComboControl(FilterArgs)
         End With
     End Function
@@ -1434,7 +1434,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         With FilterArgs
             ' The count uses the same ">=" DeletedDate rule as the list methods, so counts and
             ' lists agree for the same arguments.
-            .DeletedDate(">=") = CDate(deletedDate)
+            .DeletedDate(">=") = deletedDate
             .ApiKeyId = value
             Return RecordCount(FilterArgs)
         End With
@@ -1448,7 +1448,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 	Public Function RecordCountByDeletedDate(ByVal value As Date) As Integer
         Dim FilterArgs As New FilterArguments
         With FilterArgs
-            .DeletedDate(">=") = CDate(value)
+            .DeletedDate(">=") = value
             Return RecordCount(FilterArgs)
         End With
     End Function

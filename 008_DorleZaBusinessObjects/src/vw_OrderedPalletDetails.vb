@@ -121,12 +121,12 @@ Public Class vw_OrderedPalletDetails
 " FROM dbo.vw_OrderedPalletDetails"
 
 		' The WHERE clause is built only from the filters set on filterArgs.
-		whereString = Torvovia.Core.Data.CreateWhereFromArrayList(CType(filterArgs, IFilterArguments))
+		whereString = Torvovia.Core.Data.CreateWhereFromArrayList(filterArgs)
 
 		Try
 			' The stored transaction is passed to both command creation and execution, so both
 			' steps use the same one.
-			Using cmd As System.Data.Common.DbCommand = Torvovia.Core.Data.CreateCommand(mSysArgs, mdbTransaction, CType(filterArgs, IFilterArguments), sqlText, whereString, selectString, filterString)
+			Using cmd As System.Data.Common.DbCommand = Torvovia.Core.Data.CreateCommand(mSysArgs, mdbTransaction, filterArgs, sqlText, whereString, selectString, filterString)
 				dt = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mdbTransaction, cmd)
 			End Using
 			' The table is returned after the Using block has disposed the command; a filled

@@ -88,7 +88,7 @@ Imports System.Runtime.Serialization
             "dbo.vw_PartPalletAllocationData.HandlingUnitCode, dbo.vw_PartPalletAllocationData.HandlingUnitDescription, dbo.vw_PartPalletAllocationData.BrandCode, dbo.vw_PartPalletAllocationData.BrandDescription, " &
             "dbo.vw_PartPalletAllocationData.PackDate, dbo.vw_PartPalletAllocationData.HarvestDate, dbo.vw_PartPalletAllocationData.PackNumber, dbo.vw_PartPalletAllocationData.Quantity, dbo.vw_PartPalletAllocationData.ScannedQuantity " &
             "FROM dbo.vw_PartPalletAllocationData"
-        Dim whereString As String = CreateWhereFromArrayList(CType(filterArgs, IFilterArguments))
+        Dim whereString As String = CreateWhereFromArrayList(filterArgs)
         Try
             Using dbCmd As DbCommand = CreateCommand(mSysArgs, mdbTransaction, filterArgs, sqlSelect, whereString, exceptionMessage, group)
                 ListAsDataTable = ExecuteDataTable(mSysArgs, mdbTransaction, dbCmd)

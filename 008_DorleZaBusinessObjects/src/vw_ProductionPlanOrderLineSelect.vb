@@ -167,7 +167,7 @@ Public Class FilterArguments
         End If
         ' The key is plain concatenation, so "Customer" gives "CustomerId". That key differs
         ' in case from the "CustomerID" key used by the CustomerId property.
-        Dim filterPropertyName As String = CStr(objectName) & "Id"
+        Dim filterPropertyName As String = objectName & "Id"
         ' The operator argument is left out, so SetFilter's own default applies.
         Me.SetFilter(TABLE_NAME, filterPropertyName, DbType.Int32, values, , codeRanges, filterPropertyName)
     End Sub

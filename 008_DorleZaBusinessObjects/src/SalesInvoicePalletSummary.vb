@@ -876,8 +876,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             Return New MethodResult(IMethodResult.MethodResultStatus.Succeeded)
 
         Catch ex As Exception
-            Dim methodResult As IMethodResult = New MethodResult("Error deleting child records for " + "Sales Invoice Pallet Summary", ex)
-            Return methodResult
+            Return New MethodResult("Error deleting child records for " + "Sales Invoice Pallet Summary", ex)
         End Try
 
     End Function

@@ -137,8 +137,7 @@ Public Class SeedYields
 
 	Public Overrides ReadOnly Property ObjectHasBeenUpdated() As Boolean
 		Get
-			Dim rowUpdated As Boolean = MyBase.ObjectHasBeenUpdated()
-			Return rowUpdated
+			Return MyBase.ObjectHasBeenUpdated()
 		End Get
 	End Property
 
@@ -614,8 +613,7 @@ Public Class SeedYields
 
 	Public Overrides ReadOnly Property HasChanges() As Boolean
 		Get
-			Dim bhasChanges As Boolean = MyBase.HasChanges
-			Return bhasChanges
+			Return MyBase.HasChanges
 		End Get
 	End Property
 

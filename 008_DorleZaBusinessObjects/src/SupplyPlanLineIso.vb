@@ -127,9 +127,7 @@ Imports Torvovia.Interfaces
 
     Public Overrides ReadOnly Property ObjectHasBeenUpdated As Boolean
         Get
-            Dim result As Boolean = MyBase.ObjectHasBeenUpdated
-
-            Return result
+            Return MyBase.ObjectHasBeenUpdated
         End Get
     End Property
 #End Region

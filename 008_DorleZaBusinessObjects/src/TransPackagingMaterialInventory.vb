@@ -2266,9 +2266,7 @@ Public Class TransPackagingMaterialInventory
     Public Function GetLastTransactionDate(ByVal transType As List(Of DorleZaConstants.TransTypeIndex)) As Date
 
         ' The value comes from the application registry, not from this table.
-        Dim lastCalc As Date = Registry.AppReg(mSysArgs).PackagingMaterialLastBulkCalculationDate
-
-        Return lastCalc
+        Return Registry.AppReg(mSysArgs).PackagingMaterialLastBulkCalculationDate
 
     End Function
 

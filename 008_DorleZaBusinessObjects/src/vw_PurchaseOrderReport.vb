@@ -46,8 +46,7 @@ Public Class vw_PurchaseOrderReport
     ''' Returns only the type name and never includes any filter or row data.
     ''' </summary>
     Public Overrides Function ToString() As String
-        Dim meStr As String = Me.GetType.Name
-        Return meStr
+        Return Me.GetType.Name
     End Function
 
     Public ReadOnly Property TableName As String

@@ -195,8 +195,7 @@ Public Class vw_SELRETORPassing
 				' The last argument is the fallback passed for this field: "" for text, 0 for
 				' numbers and Date.MinValue for dates. An unset text filter and one set to ""
 				' read back the same.
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "ShipStreetNum", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "ShipStreetNum", "")
 			End Get
 			Set(ByVal value As String)
 				' AnsiString sends the value as a non-Unicode string parameter. Keep each
@@ -208,8 +207,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property ShipRoad(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "ShipRoad", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "ShipRoad", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "ShipRoad", DbType.AnsiString, value, arithOperator)
@@ -218,8 +216,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property ShipSuburb(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "ShipSuburb", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "ShipSuburb", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "ShipSuburb", DbType.AnsiString, value, arithOperator)
@@ -228,8 +225,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property ShipTown(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "ShipTown", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "ShipTown", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "ShipTown", DbType.AnsiString, value, arithOperator)
@@ -238,8 +234,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property ShipCountry(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "ShipCountry", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "ShipCountry", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "ShipCountry", DbType.AnsiString, value, arithOperator)
@@ -248,8 +243,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property ShipPostalCode(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "ShipPostalCode", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "ShipPostalCode", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "ShipPostalCode", DbType.AnsiString, value, arithOperator)
@@ -258,8 +252,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property OrderNumber(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "OrderNumber", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "OrderNumber", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "OrderNumber", DbType.AnsiString, value, arithOperator)
@@ -268,8 +261,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property ShipDate(Optional ByVal arithOperator As String = "=") As Date
 			Get
-				Dim propVal As Date = GetFilterValue(Of Date)(TABLE_NAME, "ShipDate", Date.MinValue)
-				Return propVal
+				Return GetFilterValue(Of Date)(TABLE_NAME, "ShipDate", Date.MinValue)
 			End Get
 			Set(ByVal value As Date)
 				' DbType.DateTime carries both date and time. An "=" filter therefore compares
@@ -292,8 +284,7 @@ Public Class vw_SELRETORPassing
 				' The key is "PONumber", not the property's spelling. The getter, the setter
 				' and GetPropertysFieldName must all use this same key, or the value read back
 				' is not the one that was stored.
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "PONumber", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "PONumber", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "PONumber", DbType.AnsiString, value, arithOperator)
@@ -302,8 +293,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property TraderCode(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "TraderCode", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "TraderCode", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "TraderCode", DbType.AnsiString, value, arithOperator)
@@ -312,8 +302,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property TraderDescription(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "TraderDescription", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "TraderDescription", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "TraderDescription", DbType.AnsiString, value, arithOperator)
@@ -322,8 +311,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property Quantity(Optional ByVal arithOperator As String = "=") As Decimal
 			Get
-				Dim propVal As Decimal = GetFilterValue(Of Decimal)(TABLE_NAME, "Quantity", 0)
-				Return propVal
+				Return GetFilterValue(Of Decimal)(TABLE_NAME, "Quantity", 0)
 			End Get
 			Set(ByVal value As Decimal)
 				' Numeric filters use DbType.Decimal. The one exception is DespatchID, which
@@ -334,8 +322,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property FullPalletQuantity(Optional ByVal arithOperator As String = "=") As Decimal
 			Get
-				Dim propVal As Decimal = GetFilterValue(Of Decimal)(TABLE_NAME, "FullPalletQuantity", 0)
-				Return propVal
+				Return GetFilterValue(Of Decimal)(TABLE_NAME, "FullPalletQuantity", 0)
 			End Get
 			Set(ByVal value As Decimal)
 				SetFilter(TABLE_NAME, "FullPalletQuantity", DbType.Decimal, value, arithOperator)
@@ -344,8 +331,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property PackWeight(Optional ByVal arithOperator As String = "=") As Decimal
 			Get
-				Dim propVal As Decimal = GetFilterValue(Of Decimal)(TABLE_NAME, "PackWeight", 0)
-				Return propVal
+				Return GetFilterValue(Of Decimal)(TABLE_NAME, "PackWeight", 0)
 			End Get
 			Set(ByVal value As Decimal)
 				SetFilter(TABLE_NAME, "PackWeight", DbType.Decimal, value, arithOperator)
@@ -354,8 +340,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property DeliveryDate(Optional ByVal arithOperator As String = "=") As Date
 			Get
-				Dim propVal As Date = GetFilterValue(Of Date)(TABLE_NAME, "DeliveryDate", Date.MinValue)
-				Return propVal
+				Return GetFilterValue(Of Date)(TABLE_NAME, "DeliveryDate", Date.MinValue)
 			End Get
 			Set(ByVal value As Date)
 				SetFilter(TABLE_NAME, "DeliveryDate", DbType.DateTime, value, arithOperator)
@@ -368,8 +353,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property CarrierCode(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "CarrierCode", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "CarrierCode", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "CarrierCode", DbType.AnsiString, value, arithOperator)
@@ -378,8 +362,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property CarrierDescription(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "CarrierDescription", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "CarrierDescription", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "CarrierDescription", DbType.AnsiString, value, arithOperator)
@@ -388,8 +371,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property ShipperCode(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "ShipperCode", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "ShipperCode", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "ShipperCode", DbType.AnsiString, value, arithOperator)
@@ -398,8 +380,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property ShipperDescription(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "ShipperDescription", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "ShipperDescription", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "ShipperDescription", DbType.AnsiString, value, arithOperator)
@@ -408,8 +389,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property WhrseCode(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "WhrseCode", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "WhrseCode", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "WhrseCode", DbType.AnsiString, value, arithOperator)
@@ -418,8 +398,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property WhrseDescription(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "WhrseDescription", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "WhrseDescription", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "WhrseDescription", DbType.AnsiString, value, arithOperator)
@@ -428,8 +407,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property Phone(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "Phone", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "Phone", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "Phone", DbType.AnsiString, value, arithOperator)
@@ -438,8 +416,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property TransportTemp(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "TransportTemp", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "TransportTemp", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "TransportTemp", DbType.AnsiString, value, arithOperator)
@@ -448,8 +425,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property BrandCode(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "BrandCode", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "BrandCode", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "BrandCode", DbType.AnsiString, value, arithOperator)
@@ -458,8 +434,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property ProductOf(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "ProductOf", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "ProductOf", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "ProductOf", DbType.AnsiString, value, arithOperator)
@@ -468,8 +443,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property PalletCount(Optional ByVal arithOperator As String = "=") As Decimal
 			Get
-				Dim propVal As Decimal = GetFilterValue(Of Decimal)(TABLE_NAME, "PalletCount", 0)
-				Return propVal
+				Return GetFilterValue(Of Decimal)(TABLE_NAME, "PalletCount", 0)
 			End Get
 			Set(ByVal value As Decimal)
 				SetFilter(TABLE_NAME, "PalletCount", DbType.Decimal, value, arithOperator)
@@ -478,8 +452,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property CarrierConfirmationComments(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "CarrierConfirmationComments", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "CarrierConfirmationComments", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "CarrierConfirmationComments", DbType.AnsiString, value, arithOperator)
@@ -488,8 +461,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property WhrseStreetNum(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "WhrseStreetNum", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "WhrseStreetNum", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "WhrseStreetNum", DbType.AnsiString, value, arithOperator)
@@ -498,8 +470,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property WhrseRoad(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "WhrseRoad", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "WhrseRoad", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "WhrseRoad", DbType.AnsiString, value, arithOperator)
@@ -508,8 +479,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property WhrseSuburb(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "WhrseSuburb", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "WhrseSuburb", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "WhrseSuburb", DbType.AnsiString, value, arithOperator)
@@ -518,8 +488,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property WhrseCity(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "WhrseCity", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "WhrseCity", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "WhrseCity", DbType.AnsiString, value, arithOperator)
@@ -528,8 +497,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property WhrseCountry(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "WhrseCountry", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "WhrseCountry", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "WhrseCountry", DbType.AnsiString, value, arithOperator)
@@ -538,8 +506,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property WhrsePostalCode(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "WhrsePostalCode", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "WhrsePostalCode", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "WhrsePostalCode", DbType.AnsiString, value, arithOperator)
@@ -548,8 +515,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property CustomerCode(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "CustomerCode", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "CustomerCode", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "CustomerCode", DbType.AnsiString, value, arithOperator)
@@ -558,8 +524,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property CustomerDescription(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "CustomerDescription", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "CustomerDescription", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "CustomerDescription", DbType.AnsiString, value, arithOperator)
@@ -568,8 +533,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property DespatchRef(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "DespatchRef", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "DespatchRef", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "DespatchRef", DbType.AnsiString, value, arithOperator)
@@ -580,8 +544,7 @@ Public Class vw_SELRETORPassing
 			Get
 				' DespatchIds below writes to this same "DespatchID" key, so both properties
 				' set filters on the same column.
-				Dim propVal As Integer = GetFilterValue(Of Integer)(TABLE_NAME, "DespatchID", 0)
-				Return propVal
+				Return GetFilterValue(Of Integer)(TABLE_NAME, "DespatchID", 0)
 			End Get
 			Set(ByVal value As Integer)
 				SetFilter(TABLE_NAME, "DespatchID", DbType.Int32, value, arithOperator)
@@ -601,8 +564,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property PricePerUnit(Optional ByVal arithOperator As String = "=") As Decimal
 			Get
-				Dim propVal As Decimal = GetFilterValue(Of Decimal)(TABLE_NAME, "PricePerUnit", 0)
-				Return propVal
+				Return GetFilterValue(Of Decimal)(TABLE_NAME, "PricePerUnit", 0)
 			End Get
 			Set(ByVal value As Decimal)
 				SetFilter(TABLE_NAME, "PricePerUnit", DbType.Decimal, value, arithOperator)
@@ -611,8 +573,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property Amount(Optional ByVal arithOperator As String = "=") As Decimal
 			Get
-				Dim propVal As Decimal = GetFilterValue(Of Decimal)(TABLE_NAME, "Amount", 0)
-				Return propVal
+				Return GetFilterValue(Of Decimal)(TABLE_NAME, "Amount", 0)
 			End Get
 			Set(ByVal value As Decimal)
 				SetFilter(TABLE_NAME, "Amount", DbType.Decimal, value, arithOperator)
@@ -621,8 +582,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property DeliveryDocketNumber(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "DeliveryDocketNumber", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "DeliveryDocketNumber", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "DeliveryDocketNumber", DbType.AnsiString, value, arithOperator)
@@ -631,8 +591,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property PaymentTerms(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "PaymentTerms", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "PaymentTerms", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "PaymentTerms", DbType.AnsiString, value, arithOperator)
@@ -641,8 +600,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property OrderQuantity(Optional ByVal arithOperator As String = "=") As Decimal
 			Get
-				Dim propVal As Decimal = GetFilterValue(Of Decimal)(TABLE_NAME, "OrderQuantity", 0)
-				Return propVal
+				Return GetFilterValue(Of Decimal)(TABLE_NAME, "OrderQuantity", 0)
 			End Get
 			Set(ByVal value As Decimal)
 				SetFilter(TABLE_NAME, "OrderQuantity", DbType.Decimal, value, arithOperator)
@@ -651,8 +609,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property ProductDescription(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "ProductDescription", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "ProductDescription", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "ProductDescription", DbType.AnsiString, value, arithOperator)
@@ -661,8 +618,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property OrderDate(Optional ByVal arithOperator As String = "=") As Date
 			Get
-				Dim propVal As Date = GetFilterValue(Of Date)(TABLE_NAME, "OrderDate", Date.MinValue)
-				Return propVal
+				Return GetFilterValue(Of Date)(TABLE_NAME, "OrderDate", Date.MinValue)
 			End Get
 			Set(ByVal value As Date)
 				SetFilter(TABLE_NAME, "OrderDate", DbType.DateTime, value, arithOperator)
@@ -675,8 +631,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property PickTicketComments(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "PickTicketComments", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "PickTicketComments", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "PickTicketComments", DbType.AnsiString, value, arithOperator)
@@ -685,8 +640,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property PaymentMethodDescription(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "PaymentMethodDescription", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "PaymentMethodDescription", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "PaymentMethodDescription", DbType.AnsiString, value, arithOperator)
@@ -695,8 +649,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property FreightChargeCode(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "FreightChargeCode", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "FreightChargeCode", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "FreightChargeCode", DbType.AnsiString, value, arithOperator)
@@ -705,8 +658,7 @@ Public Class vw_SELRETORPassing
 
 		Public Overloads Property FreightChargeDescription(Optional ByVal arithOperator As String = "=") As String
 			Get
-				Dim propVal As String = GetFilterValue(Of String)(TABLE_NAME, "FreightChargeDescription", "")
-				Return propVal
+				Return GetFilterValue(Of String)(TABLE_NAME, "FreightChargeDescription", "")
 			End Get
 			Set(ByVal value As String)
 				SetFilter(TABLE_NAME, "FreightChargeDescription", DbType.AnsiString, value, arithOperator)

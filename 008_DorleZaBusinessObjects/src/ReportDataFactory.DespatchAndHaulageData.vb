@@ -76,7 +76,7 @@ Partial Public Class ReportDataFactory
     ''' line facility settings.
     ''' </summary>
     Public Shared Function GetDespatchReportDataSource(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction, ByVal args As DespatchReportCriteriaArguments) As DataTable
-        Dim despatchAddresssCost As String = ""
+        Dim defaultCurrencyCode As String = ""
         Dim useForex As Boolean
         Dim enableTrader As Boolean
         Dim table As DataTable
@@ -92,7 +92,7 @@ Partial Public Class ReportDataFactory
         useForex = appReg.UseForex
         enableTrader = appReg.EnableTrader
         If c.OpenRecord(appReg.DefaultCurrencyId).Result = IMethodResult.MethodResultStatus.Success Then
-            despatchAddresssCost = c.CurrencyCode
+            defaultCurrencyCode = c.CurrencyCode
         End If
         Dim orderlineFacilityCode As Boolean = appReg.EnableFacilityOnOrderLine
         ' All needed settings have been copied to locals by this point, so the registry wrapper is
@@ -103,7 +103,7 @@ Partial Public Class ReportDataFactory
             ' The default currency code is embedded as a literal. Single quotes are doubled so a
             ' code containing an apostrophe still yields a valid string. The code is empty if the
             ' currency record fails to open.
-            additionalFields += ",[CurrencyCode],[ExchangeRate], " & "'" & If(despatchAddresssCost, "").Replace("'", "''") & "' AS DefaultCurrencyCode" & ", [PriceDefaultCurrency]"
+            additionalFields += ",[CurrencyCode],[ExchangeRate], " & "'" & If(defaultCurrencyCode, "").Replace("'", "''") & "' AS DefaultCurrencyCode" & ", [PriceDefaultCurrency]"
         End If
 
         If enableTrader Then

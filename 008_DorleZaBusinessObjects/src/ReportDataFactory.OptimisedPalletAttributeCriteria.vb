@@ -29,21 +29,21 @@ Partial Public Class ReportDataFactory
             End Set
             Get
                 'product colour ID
-                Dim filterParamter = GetFilterParameter("PackProductColourId")
+                Dim filterParameter = GetFilterParameter("PackProductColourId")
                 ' When no filter is set, this returns an empty list and never Nothing, so
                 ' callers can iterate without a null check.
-                If filterParamter Is Nothing Then Return New List(Of Object)
+                If filterParameter Is Nothing Then Return New List(Of Object)
                 Dim list As New List(Of Object)
                 ' The stored value may be one item or a list. A list, or an array, which also
                 ' implements IList, is copied item by item. Anything else is wrapped as a
                 ' single-item list. The caller always receives a new list, so adding to or
                 ' removing from it leaves the filter unchanged.
-                If TypeOf (filterParamter.FieldValue) Is IList Then
-                    For Each fieldValue In CType(filterParamter.FieldValue, IList)
+                If TypeOf (filterParameter.FieldValue) Is IList Then
+                    For Each fieldValue In CType(filterParameter.FieldValue, IList)
                         list.Add(fieldValue)
                     Next
                 Else
-                    list.Add(filterParamter.FieldValue)
+                    list.Add(filterParameter.FieldValue)
                 End If
                 Return list
             End Get
@@ -105,15 +105,15 @@ Partial Public Class ReportDataFactory
             End Set
             Get
                 'pack brand ID
-                Dim filterParamter = GetFilterParameter("PackBrandId")
-                If filterParamter Is Nothing Then Return New List(Of Object)
+                Dim filterParameter = GetFilterParameter("PackBrandId")
+                If filterParameter Is Nothing Then Return New List(Of Object)
                 Dim list As New List(Of Object)
-                If TypeOf (filterParamter.FieldValue) Is IList Then
-                    For Each fieldValue In CType(filterParamter.FieldValue, IList)
+                If TypeOf (filterParameter.FieldValue) Is IList Then
+                    For Each fieldValue In CType(filterParameter.FieldValue, IList)
                         list.Add(fieldValue)
                     Next
                 Else
-                    list.Add(filterParamter.FieldValue)
+                    list.Add(filterParameter.FieldValue)
                 End If
                 Return list
             End Get
@@ -162,15 +162,15 @@ Partial Public Class ReportDataFactory
             End Set
             Get
                 'pack batch ID
-                Dim filterParamter = GetFilterParameter("PackBatchId")
-                If filterParamter Is Nothing Then Return New List(Of Object)
+                Dim filterParameter = GetFilterParameter("PackBatchId")
+                If filterParameter Is Nothing Then Return New List(Of Object)
                 Dim list As New List(Of Object)
-                If TypeOf (filterParamter.FieldValue) Is IList Then
-                    For Each fieldValue In CType(filterParamter.FieldValue, IList)
+                If TypeOf (filterParameter.FieldValue) Is IList Then
+                    For Each fieldValue In CType(filterParameter.FieldValue, IList)
                         list.Add(fieldValue)
                     Next
                 Else
-                    list.Add(filterParamter.FieldValue)
+                    list.Add(filterParameter.FieldValue)
                 End If
                 Return list
             End Get
@@ -222,15 +222,15 @@ Partial Public Class ReportDataFactory
             End Set
             Get
                 'pack planting ID
-                Dim filterParamter = GetFilterParameter("PackPlantingId")
-                If filterParamter Is Nothing Then Return New List(Of Object)
+                Dim filterParameter = GetFilterParameter("PackPlantingId")
+                If filterParameter Is Nothing Then Return New List(Of Object)
                 Dim list As New List(Of Object)
-                If TypeOf (filterParamter.FieldValue) Is IList Then
-                    For Each fieldValue In CType(filterParamter.FieldValue, IList)
+                If TypeOf (filterParameter.FieldValue) Is IList Then
+                    For Each fieldValue In CType(filterParameter.FieldValue, IList)
                         list.Add(fieldValue)
                     Next
                 Else
-                    list.Add(filterParamter.FieldValue)
+                    list.Add(filterParameter.FieldValue)
                 End If
                 Return list
             End Get
@@ -278,15 +278,15 @@ Partial Public Class ReportDataFactory
             End Set
             Get
                 'pack supplier module ID
-                Dim filterParamter = GetFilterParameter("PackSupplierModuleId")
-                If filterParamter Is Nothing Then Return New List(Of Object)
+                Dim filterParameter = GetFilterParameter("PackSupplierModuleId")
+                If filterParameter Is Nothing Then Return New List(Of Object)
                 Dim list As New List(Of Object)
-                If TypeOf (filterParamter.FieldValue) Is IList Then
-                    For Each fieldValue In CType(filterParamter.FieldValue, IList)
+                If TypeOf (filterParameter.FieldValue) Is IList Then
+                    For Each fieldValue In CType(filterParameter.FieldValue, IList)
                         list.Add(fieldValue)
                     Next
                 Else
-                    list.Add(filterParamter.FieldValue)
+                    list.Add(filterParameter.FieldValue)
                 End If
                 Return list
             End Get
@@ -334,15 +334,15 @@ Partial Public Class ReportDataFactory
             End Set
             Get
                 'pack supplier ID
-                Dim filterParamter = GetFilterParameter("PackSupplierId")
-                If filterParamter Is Nothing Then Return New List(Of Object)
+                Dim filterParameter = GetFilterParameter("PackSupplierId")
+                If filterParameter Is Nothing Then Return New List(Of Object)
                 Dim list As New List(Of Object)
-                If TypeOf (filterParamter.FieldValue) Is IList Then
-                    For Each fieldValue In CType(filterParamter.FieldValue, IList)
+                If TypeOf (filterParameter.FieldValue) Is IList Then
+                    For Each fieldValue In CType(filterParameter.FieldValue, IList)
                         list.Add(fieldValue)
                     Next
                 Else
-                    list.Add(filterParamter.FieldValue)
+                    list.Add(filterParameter.FieldValue)
                 End If
                 Return list
             End Get

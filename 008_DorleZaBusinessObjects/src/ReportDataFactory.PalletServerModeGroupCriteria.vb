@@ -296,19 +296,19 @@ Partial Public Class ReportDataFactory
         Public Property PackCountryOfOriginIds As List(Of Object)
             Get
 
-                Dim krp As FilterParameter = GetFilterParameter(FieldNames.PackCountryOfOriginId)
-                If krp Is Nothing Then Return New List(Of Object)
+                Dim filterParam As FilterParameter = GetFilterParameter(FieldNames.PackCountryOfOriginId)
+                If filterParam Is Nothing Then Return New List(Of Object)
                 Dim values As New List(Of Object)
                 ' The single-value setters store one Integer under the same field where the
                 ' list setters store a List, so the stored value can have either shape. Both
                 ' shapes come back as a list: a single id of 7 is returned as a one-element
                 ' list holding 7.
-                If TypeOf krp.FieldValue Is IList Then
-                    For Each v As Object In DirectCast(krp.FieldValue, System.Collections.IList)
+                If TypeOf filterParam.FieldValue Is IList Then
+                    For Each v As Object In DirectCast(filterParam.FieldValue, System.Collections.IList)
                         values.Add(v)
                     Next
                 Else
-                    values.Add(krp.FieldValue)
+                    values.Add(filterParam.FieldValue)
                 End If
                 Return values
 
@@ -372,15 +372,15 @@ Partial Public Class ReportDataFactory
         Public Property ItemBrandIds As List(Of Object)
             Get
 
-                Dim krp As FilterParameter = GetFilterParameter(FieldNames.ItemBrandId)
-                If krp Is Nothing Then Return New List(Of Object)
+                Dim filterParam As FilterParameter = GetFilterParameter(FieldNames.ItemBrandId)
+                If filterParam Is Nothing Then Return New List(Of Object)
                 Dim values As New List(Of Object)
-                If TypeOf krp.FieldValue Is IList Then
-                    For Each v As Object In DirectCast(krp.FieldValue, System.Collections.IList)
+                If TypeOf filterParam.FieldValue Is IList Then
+                    For Each v As Object In DirectCast(filterParam.FieldValue, System.Collections.IList)
                         values.Add(v)
                     Next
                 Else
-                    values.Add(krp.FieldValue)
+                    values.Add(filterParam.FieldValue)
                 End If
                 Return values
 
@@ -442,15 +442,15 @@ Partial Public Class ReportDataFactory
         Public Property PackItemBrandIds As List(Of Object)
             Get
 
-                Dim krp As FilterParameter = GetFilterParameter(FieldNames.PackItemBrandId)
-                If krp Is Nothing Then Return New List(Of Object)
+                Dim filterParam As FilterParameter = GetFilterParameter(FieldNames.PackItemBrandId)
+                If filterParam Is Nothing Then Return New List(Of Object)
                 Dim values As New List(Of Object)
-                If TypeOf krp.FieldValue Is IList Then
-                    For Each v As Object In DirectCast(krp.FieldValue, System.Collections.IList)
+                If TypeOf filterParam.FieldValue Is IList Then
+                    For Each v As Object In DirectCast(filterParam.FieldValue, System.Collections.IList)
                         values.Add(v)
                     Next
                 Else
-                    values.Add(krp.FieldValue)
+                    values.Add(filterParam.FieldValue)
                 End If
                 Return values
 
@@ -512,15 +512,15 @@ Partial Public Class ReportDataFactory
         Public Property ProductGroupIds As List(Of Object)
             Get
 
-                Dim krp As FilterParameter = GetFilterParameter("ProductGroupId")
-                If krp Is Nothing Then Return New List(Of Object)
+                Dim filterParam As FilterParameter = GetFilterParameter("ProductGroupId")
+                If filterParam Is Nothing Then Return New List(Of Object)
                 Dim values As New List(Of Object)
-                If TypeOf krp.FieldValue Is IList Then
-                    For Each v As Object In DirectCast(krp.FieldValue, System.Collections.IList)
+                If TypeOf filterParam.FieldValue Is IList Then
+                    For Each v As Object In DirectCast(filterParam.FieldValue, System.Collections.IList)
                         values.Add(v)
                     Next
                 Else
-                    values.Add(krp.FieldValue)
+                    values.Add(filterParam.FieldValue)
                 End If
                 Return values
 
@@ -581,15 +581,15 @@ Partial Public Class ReportDataFactory
         Public Property PackProductGroupIds As List(Of Object)
             Get
 
-                Dim krp As FilterParameter = GetFilterParameter(FieldNames.PackProductGroupId)
-                If krp Is Nothing Then Return New List(Of Object)
+                Dim filterParam As FilterParameter = GetFilterParameter(FieldNames.PackProductGroupId)
+                If filterParam Is Nothing Then Return New List(Of Object)
                 Dim values As New List(Of Object)
-                If TypeOf krp.FieldValue Is IList Then
-                    For Each v As Object In DirectCast(krp.FieldValue, System.Collections.IList)
+                If TypeOf filterParam.FieldValue Is IList Then
+                    For Each v As Object In DirectCast(filterParam.FieldValue, System.Collections.IList)
                         values.Add(v)
                     Next
                 Else
-                    values.Add(krp.FieldValue)
+                    values.Add(filterParam.FieldValue)
                 End If
                 Return values
 
@@ -722,15 +722,15 @@ Partial Public Class ReportDataFactory
 
                 ' Unlike the pallet list getters, this lookup passes the view name along with
                 ' the field name.
-                Dim krp As FilterParameter = GetFilterParameter(ViewTableName, "TypeId")
-                If krp Is Nothing Then Return New List(Of Object)
+                Dim filterParam As FilterParameter = GetFilterParameter(ViewTableName, "TypeId")
+                If filterParam Is Nothing Then Return New List(Of Object)
                 Dim values As New List(Of Object)
-                If TypeOf krp.FieldValue Is IList Then
-                    For Each v As Object In DirectCast(krp.FieldValue, System.Collections.IList)
+                If TypeOf filterParam.FieldValue Is IList Then
+                    For Each v As Object In DirectCast(filterParam.FieldValue, System.Collections.IList)
                         values.Add(v)
                     Next
                 Else
-                    values.Add(krp.FieldValue)
+                    values.Add(filterParam.FieldValue)
                 End If
                 Return values
 

@@ -942,15 +942,15 @@ Public Class SalesInvoice
             End If
 
             Dim rtnApproval As IMethodResult = Nothing
-            Dim approverManag As New InvoiceApproval(mSysArgs, mDbTransaction)
-            approverManag.EnforceDelete = EnforceDelete
+            Dim approvalManager As New InvoiceApproval(mSysArgs, mDbTransaction)
+            approvalManager.EnforceDelete = EnforceDelete
             Dim filterArgs As New InvoiceApproval.FilterArguments()
             ' Approvals are matched on InvoiceTypeId 1 and this instance's ID, not the value
             ' argument. The record must therefore already be open; DeleteRecord opens it
             ' first.
             filterArgs.InvoiceTypeId = 1
             filterArgs.InvoiceId = ID
-            rtnApproval = approverManag.BulkDeleteRecordsByFilterArguments(filterArgs, EnforceDelete)
+            rtnApproval = approvalManager.BulkDeleteRecordsByFilterArguments(filterArgs, EnforceDelete)
             If rtnApproval.Result <> IMethodResult.MethodResultStatus.Success Then
                 Return rtnApproval
             End If

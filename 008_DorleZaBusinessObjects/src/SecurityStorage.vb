@@ -916,13 +916,13 @@ Partial Public Class SecurityStorage
             ' Read before DeletedDate is cleared below. The cutoff is one minute before the
             ' parent's delete stamp, so child rows stamped by the same delete a few seconds apart
             ' still fall after it. For example, a parent deleted at 10:15:30 gives 10:14:30.
-            Dim dddOrininalDeletedDate As Date = oSecurityStorage.DeletedDate.AddMinutes(-1)
+            Dim originalDeletedDate As Date = oSecurityStorage.DeletedDate.AddMinutes(-1)
             oSecurityStorage.DeletedDate = Constants.EmptyDateValue
             result = oSecurityStorage.SaveRecord
             If result.Result <> IMethodResult.MethodResultStatus.Success Then
                 Throw New ApplicationException(result.ErrorMessage)
             Else
-                ReActivateChildRecords(value, dddOrininalDeletedDate)
+                ReActivateChildRecords(value, originalDeletedDate)
             End If
         End If
     End Sub

@@ -516,13 +516,13 @@ Public Class SeedYields
 					Try
 
 						Dim myDbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
-						Dim iRowsEffected As Integer
-						iRowsEffected = Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand)
+						Dim iRowsAffected As Integer
+						iRowsAffected = Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand)
 
 						' The UPDATE matches on both OldId and the loaded ConcurTimeStamp, so
 						' zero rows means the row was changed or removed after it was loaded.
 						' ReOpenRequired tells the caller to reload before retrying.
-						If iRowsEffected = 0 Then
+						If iRowsAffected = 0 Then
 							ReOpenRequired = True
 							SaveRecord = New MethodResult(IMethodResult.MethodResultStatus.ConcurrencyClash)
 							Exit Function

@@ -1840,7 +1840,7 @@ Public Class ServiceInvoice
 		End Select
 
 		Dim withStatement As String = ""
-		Dim invoiceAprrovedSelect As String = ""
+		Dim invoiceApprovedSelect As String = ""
 		Dim approvalFullJoin As String = ""
 
 		' The approval column and join are added only when the configuration for invoice type
@@ -1857,7 +1857,7 @@ Public Class ServiceInvoice
 					vbTab & vbTab & vbTab & vbTab & vbTab & ")", 3)
 				' An invoice counts as approved if at least one InvoiceApproval row of type 3
 				' points at it. The LEFT JOIN turns a missing row into 0.
-				invoiceAprrovedSelect = ", CAST((CASE WHEN CTE_Approval.ServiceInvoiceId IS NULL THEN 0 ELSE 1 END) AS bit) AS ServiceInvoiceApproved"
+				invoiceApprovedSelect = ", CAST((CASE WHEN CTE_Approval.ServiceInvoiceId IS NULL THEN 0 ELSE 1 END) AS bit) AS ServiceInvoiceApproved"
 				approvalFullJoin = " LEFT OUTER JOIN CTE_Approval ON ServiceInvoice.ServiceInvoiceId = CTE_Approval.ServiceInvoiceId"
 			End If
 		End If
@@ -1875,7 +1875,7 @@ Public Class ServiceInvoice
 			"CASE ServiceInvoice.InvoiceTypeId WHEN " & CInt(ServiceInvoiceType.ServiceInvoiceTypeIndex.ServiceInvoice) & " THEN DespatchRef WHEN " & CInt(ServiceInvoiceType.ServiceInvoiceTypeIndex.InwardsInvoice) & " THEN InwardsReceiptNumber WHEN " & CInt(ServiceInvoiceType.ServiceInvoiceTypeIndex.PackrunInvoice) & " THEN Packrun.PackrunCode ELSE '' END AS Reference, " &
 			"PaymentTerms.PaymentTermsId, PaymentTerms.PaymentTermsText AS [Payment Terms], ServiceInvoice.DeletedDate AS [Deleted Date], " &
 			"ServiceInvoice.ConcurTimeStamp AS [Concur Time Stamp], ServiceInvoice.Exported, ServiceInvoice.Emailed, " &
-			"Currency.CurrencyDescription AS Currency, ServiceInvoice.ExchangeRate AS [Exchange Rate]" & invoiceAprrovedSelect &
+			"Currency.CurrencyDescription AS Currency, ServiceInvoice.ExchangeRate AS [Exchange Rate]" & invoiceApprovedSelect &
 			" FROM ServiceInvoice INNER JOIN ServiceInvoiceType ON ServiceInvoice.InvoiceTypeId = ServiceInvoiceType.ServiceInvoiceTypeId " &
 			"INNER JOIN ServiceInvoiceStatus ON ServiceInvoice.ServiceInvoiceStatusId = ServiceInvoiceStatus.ServiceInvoiceStatusId " &
 			"INNER JOIN ServiceInvoiceTemplate ON ServiceInvoice.ServiceInvoiceTemplateId = ServiceInvoiceTemplate.ServiceInvoiceTemplateId " &

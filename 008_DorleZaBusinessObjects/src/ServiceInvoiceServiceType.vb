@@ -1181,43 +1181,43 @@ Imports System.Runtime.Serialization
     Public Overrides Sub ReActivateChildRecords(ByVal value As Object, ByVal originalDeletedDate As Date)
 
         'service invoice lines
-        Dim servicInvoiceLineData As New ServiceInvoiceLine(mSysArgs, mDbTransaction)
-        Dim servicInvoiceLineList As List(Of ServiceInvoiceLine) = servicInvoiceLineData.ListAsServiceInvoiceLinesByServiceInvoiceServiceTypeId(CInt(value), originalDeletedDate)
+        Dim serviceInvoiceLineData As New ServiceInvoiceLine(mSysArgs, mDbTransaction)
+        Dim serviceInvoiceLineList As List(Of ServiceInvoiceLine) = serviceInvoiceLineData.ListAsServiceInvoiceLinesByServiceInvoiceServiceTypeId(CInt(value), originalDeletedDate)
 
-        For Each servicInvoiceLine As ServiceInvoiceLine In servicInvoiceLineList
-            servicInvoiceLine.ReActivateRecord(servicInvoiceLine.ID)
+        For Each serviceInvoiceLine As ServiceInvoiceLine In serviceInvoiceLineList
+            serviceInvoiceLine.ReActivateRecord(serviceInvoiceLine.ID)
         Next
 
         'service invoice service type grades
-        Dim servicInvoiceServiceTypeGradeData As New ServiceInvoiceServiceTypeGrade(mSysArgs, mDbTransaction)
-        Dim servicInvoiceServiceTypeGradeList As List(Of ServiceInvoiceServiceTypeGrade) = servicInvoiceServiceTypeGradeData.ListAsServiceInvoiceServiceTypeGradesByServiceInvoiceServiceTypeId(CInt(value), originalDeletedDate)
+        Dim serviceInvoiceServiceTypeGradeData As New ServiceInvoiceServiceTypeGrade(mSysArgs, mDbTransaction)
+        Dim serviceInvoiceServiceTypeGradeList As List(Of ServiceInvoiceServiceTypeGrade) = serviceInvoiceServiceTypeGradeData.ListAsServiceInvoiceServiceTypeGradesByServiceInvoiceServiceTypeId(CInt(value), originalDeletedDate)
 
-        For Each servicInvoiceServiceTypeGrade As ServiceInvoiceServiceTypeGrade In servicInvoiceServiceTypeGradeList
-            servicInvoiceServiceTypeGrade.ReActivateRecord(servicInvoiceServiceTypeGrade.ID)
+        For Each serviceInvoiceServiceTypeGrade As ServiceInvoiceServiceTypeGrade In serviceInvoiceServiceTypeGradeList
+            serviceInvoiceServiceTypeGrade.ReActivateRecord(serviceInvoiceServiceTypeGrade.ID)
         Next
 
         'service invoice service type packrun types
-        Dim servicInvoiceServicetypePackrunTypeData As New ServiceInvoiceServiceTypePackrunType(mSysArgs, mDbTransaction)
-        Dim servicInvoiceServicetypePackrunTypeList As List(Of ServiceInvoiceServiceTypePackrunType) = servicInvoiceServicetypePackrunTypeData.ListAsServiceInvoiceServiceTypePackrunTypesByServiceInvoiceServiceTypeId(CInt(value), originalDeletedDate)
+        Dim serviceInvoiceServiceTypePackrunTypeData As New ServiceInvoiceServiceTypePackrunType(mSysArgs, mDbTransaction)
+        Dim serviceInvoiceServiceTypePackrunTypeList As List(Of ServiceInvoiceServiceTypePackrunType) = serviceInvoiceServiceTypePackrunTypeData.ListAsServiceInvoiceServiceTypePackrunTypesByServiceInvoiceServiceTypeId(CInt(value), originalDeletedDate)
 
-        For Each servicInvoiceServiceTypePackrunType As ServiceInvoiceServiceTypePackrunType In servicInvoiceServicetypePackrunTypeList
-            servicInvoiceServiceTypePackrunType.ReActivateRecord(servicInvoiceServiceTypePackrunType.ID)
+        For Each serviceInvoiceServiceTypePackrunType As ServiceInvoiceServiceTypePackrunType In serviceInvoiceServiceTypePackrunTypeList
+            serviceInvoiceServiceTypePackrunType.ReActivateRecord(serviceInvoiceServiceTypePackrunType.ID)
         Next
 
         'service invoice service type poor quality lines
-        Dim servicInvoiceServiceTypePoorQualityLineData As New ServiceInvoiceServiceTypePoorQualityLine(mSysArgs, mDbTransaction)
-        Dim servicInvoiceServiceTypePoorQualityLineList As List(Of ServiceInvoiceServiceTypePoorQualityLine) = servicInvoiceServiceTypePoorQualityLineData.ListAsServiceInvoiceServiceTypePoorQualityLinesByServiceInvoiceServiceTypeid(CInt(value), originalDeletedDate)
+        Dim serviceInvoiceServiceTypePoorQualityLineData As New ServiceInvoiceServiceTypePoorQualityLine(mSysArgs, mDbTransaction)
+        Dim serviceInvoiceServiceTypePoorQualityLineList As List(Of ServiceInvoiceServiceTypePoorQualityLine) = serviceInvoiceServiceTypePoorQualityLineData.ListAsServiceInvoiceServiceTypePoorQualityLinesByServiceInvoiceServiceTypeid(CInt(value), originalDeletedDate)
 
-        For Each servicInvoiceServiceTypePoorQualityLine As ServiceInvoiceServiceTypePoorQualityLine In servicInvoiceServiceTypePoorQualityLineList
-            servicInvoiceServiceTypePoorQualityLine.ReActivateRecord(servicInvoiceServiceTypePoorQualityLine.ID)
+        For Each serviceInvoiceServiceTypePoorQualityLine As ServiceInvoiceServiceTypePoorQualityLine In serviceInvoiceServiceTypePoorQualityLineList
+            serviceInvoiceServiceTypePoorQualityLine.ReActivateRecord(serviceInvoiceServiceTypePoorQualityLine.ID)
         Next
 
         'service invoice template lines
-        Dim servicInvoiceTemplateLineData As New ServiceInvoiceTemplateLine(mSysArgs, mDbTransaction)
-        Dim servicInvoiceTemplateLineList As List(Of ServiceInvoiceTemplateLine) = servicInvoiceTemplateLineData.ListAsServiceInvoiceTemplateLinesByServiceInvoiceServiceTypeId(CInt(value), originalDeletedDate)
+        Dim serviceInvoiceTemplateLineData As New ServiceInvoiceTemplateLine(mSysArgs, mDbTransaction)
+        Dim serviceInvoiceTemplateLineList As List(Of ServiceInvoiceTemplateLine) = serviceInvoiceTemplateLineData.ListAsServiceInvoiceTemplateLinesByServiceInvoiceServiceTypeId(CInt(value), originalDeletedDate)
 
-        For Each servicInvoiceTemplateLine As ServiceInvoiceTemplateLine In servicInvoiceTemplateLineList
-            servicInvoiceTemplateLine.ReActivateRecord(servicInvoiceTemplateLine.ID)
+        For Each serviceInvoiceTemplateLine As ServiceInvoiceTemplateLine In serviceInvoiceTemplateLineList
+            serviceInvoiceTemplateLine.ReActivateRecord(serviceInvoiceTemplateLine.ID)
         Next
 
     End Sub

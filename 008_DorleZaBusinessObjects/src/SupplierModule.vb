@@ -1574,7 +1574,7 @@ Public Class SupplierModule
 
 		' The deleted date is moved back one minute before the child lists use it. For a module
 		' deleted at 10:30, the lists receive 10:29.
-		Dim orignalDeletedDate As Date = myObj.DeletedDate.AddMinutes(-1)
+		Dim originalDeletedDate As Date = myObj.DeletedDate.AddMinutes(-1)
 		myObj.DeletedDate = Torvovia.Interfaces.Constants.EmptyDateValue
 		' Saving runs full validation. A module whose code now clashes with an active one cannot
 		' be reactivated, and the failure is thrown before any child is touched.
@@ -1583,7 +1583,7 @@ Public Class SupplierModule
 			Throw New InvalidOperationException(myResult.ErrorMessage)
 		End If
 
-		ReActivateChildRecords(value, orignalDeletedDate)
+		ReActivateChildRecords(value, originalDeletedDate)
 
 	End Sub
 

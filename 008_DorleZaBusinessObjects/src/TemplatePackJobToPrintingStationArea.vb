@@ -437,19 +437,19 @@ Imports System.Runtime.Serialization
                 Return Imr2
 
             Case Else
-                Dim thingId As Integer = CType(parentId, Integer)
+                Dim parentTemplatePackJobId As Integer = CType(parentId, Integer)
                 Dim filArgs As New TemplatePackJobToPrintingStationArea.FilterArguments
                 With filArgs
                     For Each id As Integer In checkedValues
                         .ClearFilterParameters()
-                        .TemplatePackJobId = thingId
+                        .TemplatePackJobId = parentTemplatePackJobId
                         .PrintingStationAreaId = id
                         'I cant see any code that would have CurrentValue be anything but an INTEGER
 
                         'Check for an existing row
                         If Me.RecordExists(filArgs) = False Then
                             Me.AddNew()
-                            Me.TemplatePackJobId = thingId
+                            Me.TemplatePackJobId = parentTemplatePackJobId
                             Me.PrintingStationAreaId = id
                             imr = Me.SaveRecord(False)
                             If imr.Result <> IMethodResult.MethodResultStatus.Success Then Return imr
@@ -457,7 +457,7 @@ Imports System.Runtime.Serialization
                     Next
                     For Each id As Integer In unCheckedValues
                         .ClearFilterParameters()
-                        .TemplatePackJobId = thingId
+                        .TemplatePackJobId = parentTemplatePackJobId
                         .PrintingStationAreaId = id
                         If Me.RecordExists(filArgs) Then
                             Me.EnforceDelete = True

@@ -690,14 +690,14 @@ Public Class TruckLoad
     Public Overrides Function SaveRecord(ByVal broadCastEvents As Boolean) As IMethodResult
         Dim result As IMethodResult
         Dim src As IMethodResult = New MethodResult
-        Dim aciton As IObjectEvents.zalbeRexAction
+        Dim action As IObjectEvents.zalbeRexAction
 
         ' The action is decided before writing, because mbIsNew is cleared only after a
         ' successful write. The same action feeds both the audit and the broadcast.
         If mbIsNew Then
-            aciton = IObjectEvents.zalbeRexAction.SaveNew
+            action = IObjectEvents.zalbeRexAction.SaveNew
         Else
-            aciton = IObjectEvents.zalbeRexAction.SaveUpdate
+            action = IObjectEvents.zalbeRexAction.SaveUpdate
         End If
 
         'get the truck load number
@@ -738,7 +738,7 @@ Public Class TruckLoad
             Case Is = ISystemArguments.ClientTypeIndex.WeldeMex, ISystemArguments.ClientTypeIndex.WCF
                 Dim r As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveRecordData(Me, r.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(aciton, Me.ID)
+                    If broadCastEvents Then Broadcast(action, Me.ID)
                     r.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     r.Result = IMethodResult.MethodResultStatus.Failed
@@ -796,7 +796,7 @@ Public Class TruckLoad
                             mDataRow(FieldNames.ConcurTimeStamp) = mDb.GetParameterValue(myDbCommand, "ConcurTimeStamp")
                         End If
 
-                        SaveRecordAudit(aciton)
+                        SaveRecordAudit(action)
 
                         mDataRow.AcceptChanges()
 
@@ -807,7 +807,7 @@ Public Class TruckLoad
                         ' row is already written and accepted. In that case OldId and mbIsNew
                         ' keep the values they had before the save.
                         If broadCastEvents Then
-                            Broadcast(aciton, Me.ID)
+                            Broadcast(action, Me.ID)
                         End If
 
                         'update un-matched truck list to despatches
@@ -1206,11 +1206,11 @@ Public Class TruckLoad
 
                     If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
                         'Check for foreign key constraints.
-                        Dim etest As System.Data.SqlClient.SqlException = CType(ex, System.Data.SqlClient.SqlException)
+                        Dim sqlEx As System.Data.SqlClient.SqlException = CType(ex, System.Data.SqlClient.SqlException)
                         ' Only SqlExceptions with this Number are reworded through
                         ' CoreApplication.CreateForeignKeyConstraintErrorMessage. Every other
                         ' error returns its raw message after the class prefix.
-                        If etest.Number = 547 Then
+                        If sqlEx.Number = 547 Then
                             'Convert to a nice error message as it's a common occurrence in app
                             'usage and the client should not see a horrid message.
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)

@@ -1307,9 +1307,9 @@ Public Class PackrunProcessingType : Inherits BaseBusinessClass
 
     Private Function ListAsPackrunProcessingTypes(ByVal filterArgs As IFilterArguments) As List(Of PackrunProcessingType)
 
-        Dim czidm As New List(Of PackrunProcessingType)
+        Dim processingTypes As New List(Of PackrunProcessingType)
         Dim dt As DataTable
-        Dim czid As PackrunProcessingType
+        Dim processingType As PackrunProcessingType
 
         Dim szSQL = "SELECT  PackrunProcessingTypeId, PackrunProcessingTypeCode, PackrunProcessingTypeDescription, DeletedDate, CreatedDateTime, ConcurTimeStamp FROM [dbo].[PackrunProcessingType]"
         Dim szOrderBySQL As String = String.Empty
@@ -1320,13 +1320,13 @@ Public Class PackrunProcessingType : Inherits BaseBusinessClass
 
         For Each dr As DataRow In dt.Rows
 
-            czid = New PackrunProcessingType(Me.mSysArgs, Me.mDbTransaction)
-            czid.OpenRecordByDataRow(dr)
-            czidm.Add(czid)
+            processingType = New PackrunProcessingType(Me.mSysArgs, Me.mDbTransaction)
+            processingType.OpenRecordByDataRow(dr)
+            processingTypes.Add(processingType)
 
         Next dr
 
-        Return czidm
+        Return processingTypes
 
     End Function
 

@@ -605,7 +605,7 @@ Public Function ListAsDataTableForSalesBoard(filterArgs As FilterArguments, from
   ' Used in the Instore branch's HAVING, which works because Facility.FacilityId is in that
   ' GROUP BY. Allocated, Despatched and Committed take their facility limits from the CTE
   ' filters or from the despatch source facility, not from this clause.
-  Dim AllocatedDespatchedCommittedWher As String = If(sCodes <> "", "Facility.FacilityId IN (" & sCodes & ") AND ", "")
+  Dim AllocatedDespatchedCommittedWhere As String = If(sCodes <> "", "Facility.FacilityId IN (" & sCodes & ") AND ", "")
 
   ' toDate is an exclusive bound in cte_Allocated and in
   ' the Despatched branch.
@@ -1334,7 +1334,7 @@ Public Function ListAsDataTableForSalesBoard(filterArgs As FilterArguments, from
                 Product.LabelTypeID,
                 Product.ProductGroupID,
                 Product.ProductSizeId
-		", PackedAndInstoreWhere, Productclause, palletIndicatorClause, seasonClause, palletIndicatorClause, seasonClause, AllocatedDespatchedCommittedWher, Productclause, fromDate, toDate, If(sCodes <> "", " AND Despatch_4.SourceFacilityId IN (" & sCodes & ")", "") & Productclause, palletIndicatorClause, seasonClause, Productclause, Productclause)
+		", PackedAndInstoreWhere, Productclause, palletIndicatorClause, seasonClause, palletIndicatorClause, seasonClause, AllocatedDespatchedCommittedWhere, Productclause, fromDate, toDate, If(sCodes <> "", " AND Despatch_4.SourceFacilityId IN (" & sCodes & ")", "") & Productclause, palletIndicatorClause, seasonClause, Productclause, Productclause)
 
   Try
     Using cmd As DbCommand = Data.CreateCommand(mSysArgs, mdbTransaction, filterArgs, sql, where, orderBy, groupBy)

@@ -66,8 +66,7 @@ Public Class ZBulkInsertHelper
   End Sub
 
   Function InitNewRow() As DataRow
-    Dim row = Me._dataTable.NewRow
-    Return row
+    Return Me._dataTable.NewRow
   End Function
 
   Function AddRow(row As DataRow) As Integer
@@ -75,8 +74,7 @@ Public Class ZBulkInsertHelper
 
     ' AutoIncrement assigns the id during Rows.Add, so it is read afterwards; with the default
     ' seed and step the rows get 0, 1, 2...
-    Dim rowId = row.NzInt(ROW_ID_FIELDNAME)
-    Return rowId
+    Return row.NzInt(ROW_ID_FIELDNAME)
   End Function
 
   Public Function AddRow(bo As BaseBusinessClass) As Integer
@@ -88,9 +86,8 @@ Public Class ZBulkInsertHelper
         row(item.Item1.ColumnName) = item.Item2
       End If
     Next
-    Dim rowId = Me.AddRow(row)
 
-    Return rowId
+    Return Me.AddRow(row)
 
   End Function
 

@@ -948,7 +948,7 @@ Public Class SalesInvoice
             ' Approvals are matched on InvoiceTypeId 1 and this instance's ID, not the value
             ' argument. The record must therefore already be open; DeleteRecord opens it
             ' first.
-            filterArgs.InvoiceTypeId = 1
+            filterArgs.InvoiceTypeId = InvoiceType.InvoiceTypeIndex.SalesInvoice
             filterArgs.InvoiceId = ID
             rtnApproval = approvalManager.BulkDeleteRecordsByFilterArguments(filterArgs, EnforceDelete)
             If rtnApproval.Result <> IMethodResult.MethodResultStatus.Success Then

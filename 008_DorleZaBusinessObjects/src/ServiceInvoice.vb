@@ -1517,7 +1517,7 @@ Public Class ServiceInvoice
 			Dim approval = New InvoiceApproval(mSysArgs, mDbTransaction)
 			approval.EnforceDelete = Me.EnforceDelete
 			Dim invoiceApprovalFilterArgs = New InvoiceApproval.FilterArguments
-			invoiceApprovalFilterArgs.InvoiceTypeId = 3
+			invoiceApprovalFilterArgs.InvoiceTypeId = BusinessObjects.InvoiceType.InvoiceTypeIndex.ServiceInvoice
 			' Uses Me.ID, not value. DeleteRecord opens the record with value before calling
 			' here, so the two agree.
 			invoiceApprovalFilterArgs.InvoiceId = CInt(Me.ID)
@@ -2770,7 +2770,7 @@ Public Class ServiceInvoice
 			transaction = dbConnection.BeginTransaction()
 
 			'Get the suppliers assigned to the daily invoice supplier default service invoice id.
-			Dim templateDefaults As DataTable = New ServiceInvoiceTemplateDefault(sysArgs, transaction).ListAsDataTableByServiceInvoiceTypeId(2000, Now)
+			Dim templateDefaults As DataTable = New ServiceInvoiceTemplateDefault(sysArgs, transaction).ListAsDataTableByServiceInvoiceTypeId(ServiceInvoiceType.ServiceInvoiceTypeIndex.DailyChargeInvoice, Now)
 			Dim supplierList As New Generic.List(Of Supplier)
 			' Having no templates is fatal. Having suppliers without a debtor is not: they are
 			' gathered into errors and shown after commit, and only an empty supplierList
@@ -2839,7 +2839,7 @@ Public Class ServiceInvoice
 					' not used to find it.
 					serviceInvoiceFilterArgs.ServiceInvoiceDateRangeSet(invoiceDate.StartOfDay(), invoiceDate.EndOfDay())
 					serviceInvoiceFilterArgs.SupplierId = CInt(supplierItem.ID)
-					serviceInvoiceFilterArgs.InvoiceTypeId = 2000
+					serviceInvoiceFilterArgs.InvoiceTypeId = ServiceInvoiceType.ServiceInvoiceTypeIndex.DailyChargeInvoice
 					Dim invoiceResult As IMethodResult = currentServiceInvoice.OpenRecordByFilterArguments(serviceInvoiceFilterArgs)
 					' Status 2 is reported as finalised and left untouched. Otherwise an
 					' invoice that is already exported or emailed is regenerated only if the
@@ -2854,7 +2854,7 @@ Public Class ServiceInvoice
 						Dim templateDefault As New ServiceInvoiceTemplateDefault(sysArgs, transaction)
 						Dim defaultFilterArguments As New ServiceInvoiceTemplateDefault.FilterArguments
 						defaultFilterArguments.SupplierId = CInt(supplierItem.ID)
-						defaultFilterArguments.ServiceInvoiceTypeId = 2000
+						defaultFilterArguments.ServiceInvoiceTypeId = ServiceInvoiceType.ServiceInvoiceTypeIndex.DailyChargeInvoice
 						' If the supplier has no type-2000 template default, this supplier is
 						' skipped for the day and no error is added. The supplier still counts
 						' as active, so its existing invoice survives the clean-up.
@@ -2863,7 +2863,7 @@ Public Class ServiceInvoice
 							Dim invoiceTemplate As New ServiceInvoiceTemplate(sysArgs, transaction)
 							invoiceTemplate = templateDefault.ServiceInvoiceTemplate
 
-							currentServiceInvoice.InvoiceTypeId = 2000
+							currentServiceInvoice.InvoiceTypeId = ServiceInvoiceType.ServiceInvoiceTypeIndex.DailyChargeInvoice
 							currentServiceInvoice.ServiceInvoiceStatusId = 1
 							' Daily invoices are not tied to one despatch or packrun, so
 							' ReferenceId is -1. The lines below carry the per-despatch and
@@ -2929,7 +2929,7 @@ Public Class ServiceInvoice
 												packrunEntriesCreated.Add(CInt(packrunRecord.ID))
 											End If
 
-											invoiceResult = ServiceInvoiceLine.CreatePackrunInvoiceLines(sysArgs, packrunRecord, CInt(currentServiceInvoice.ID), transaction, serviceTypeId, templateLine, 2000)
+											invoiceResult = ServiceInvoiceLine.CreatePackrunInvoiceLines(sysArgs, packrunRecord, CInt(currentServiceInvoice.ID), transaction, serviceTypeId, templateLine, ServiceInvoiceType.ServiceInvoiceTypeIndex.DailyChargeInvoice)
 											If invoiceResult.Result <> IMethodResult.MethodResultStatus.Success Then Throw New Exception(invoiceResult.ErrorMessage)
 										Next
 
@@ -2953,7 +2953,7 @@ Public Class ServiceInvoice
 														packrunEntriesCreated.Add(CInt(packrunRecord.ID))
 													End If
 
-													invoiceResult = ServiceInvoiceLine.CreatePackrunInvoiceLines(sysArgs, packrunRecord, CInt(currentServiceInvoice.ID), transaction, serviceTypeId, templateLine, 2000)
+													invoiceResult = ServiceInvoiceLine.CreatePackrunInvoiceLines(sysArgs, packrunRecord, CInt(currentServiceInvoice.ID), transaction, serviceTypeId, templateLine, ServiceInvoiceType.ServiceInvoiceTypeIndex.DailyChargeInvoice)
 													If invoiceResult.Result <> IMethodResult.MethodResultStatus.Success Then Throw New Exception(invoiceResult.ErrorMessage)
 												Next
 
@@ -2984,7 +2984,7 @@ Public Class ServiceInvoice
 				' dated that day whose supplier had no packruns or despatches is removed,
 				' whatever its status, exported or emailed flag.
 				invoiceFilterArguments.ServiceInvoiceDateRangeSet(invoiceDate.StartOfDay(), invoiceDate.EndOfDay())
-				invoiceFilterArguments.InvoiceTypeId = 2000
+				invoiceFilterArguments.InvoiceTypeId = ServiceInvoiceType.ServiceInvoiceTypeIndex.DailyChargeInvoice
 
 				Dim serviceInvoiceList As Generic.List(Of ServiceInvoice) = New ServiceInvoice(sysArgs, transaction).ListAsServiceInvoices(invoiceFilterArguments)
 				For Each invoice As ServiceInvoice In serviceInvoiceList

@@ -2625,7 +2625,7 @@ Public Class ServiceInvoice
 							' An existing invoice at status 2 is left as it is for despatch
 							' and inwards types. Packrun invoices are rewritten even at status
 							' 2.
-							If invoice.ServiceInvoiceStatusId = 2 AndAlso type <> ServiceInvoiceType.ServiceInvoiceTypeIndex.PackrunInvoice Then Continue For
+							If invoice.ServiceInvoiceStatusId = BusinessObjects.ServiceInvoiceStatus.ServiceInvoiceStatusIndex.Finalised AndAlso type <> ServiceInvoiceType.ServiceInvoiceTypeIndex.PackrunInvoice Then Continue For
 						End If
 					Else
 						.AddNew()
@@ -2845,7 +2845,7 @@ Public Class ServiceInvoice
 					' invoice that is already exported or emailed is regenerated only if the
 					' user answers anything other than No. The prompt appears while the
 					' transaction above is still open.
-					If currentServiceInvoice.ServiceInvoiceStatusId = 2 Then
+					If currentServiceInvoice.ServiceInvoiceStatusId = BusinessObjects.ServiceInvoiceStatus.ServiceInvoiceStatusIndex.Finalised Then
 						'don't create an invoice because one has already been finalised
 						errors &= String.Format("Invoice {0} has been finalised and cannot be regenerated.", currentServiceInvoice.ServiceInvoiceNumber) & vbCrLf
 
@@ -3068,7 +3068,7 @@ Public Class ServiceInvoice
 					Else
 						' On regenerate, an existing invoice at status 2 is kept unchanged and
 						' Success is returned.
-						If invoice.ServiceInvoiceStatusId = 2 Then
+						If invoice.ServiceInvoiceStatusId = BusinessObjects.ServiceInvoiceStatus.ServiceInvoiceStatusIndex.Finalised Then
 							transaction.Rollback()
 							Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 						End If

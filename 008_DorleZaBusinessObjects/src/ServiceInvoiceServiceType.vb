@@ -884,7 +884,7 @@ Imports System.Runtime.Serialization
 
         ' Minimum kilograms are required only when ChargeMethodId is 21. Zero counts as not
         ' given, so 0.5 passes and 0 fails.
-        If Me.MinimumKgs = 0 AndAlso Me.ChargeMethodId = 21 Then
+        If Me.MinimumKgs = 0 AndAlso Me.ChargeMethodId = BusinessObjects.ChargeMethod.ChargeMethodIndex.SmallPackrun Then
             result.Add(New ValidateRecordResult(FieldNames.MinimumKgs, "Minimum Kgs must be specified."))
         End If
 

@@ -943,7 +943,7 @@ Public Class ServiceInvoiceTemplateLine
         End If
 
         ' 2000 = Daily invoice type, 9 = Per Pallet Space charge method
-        If Me.ServiceInvoiceTemplate.ServiceInvoiceTypeId = 2000 AndAlso Me.ChargeMethodId = 9 Then
+        If Me.ServiceInvoiceTemplate.ServiceInvoiceTypeId = ServiceInvoiceType.ServiceInvoiceTypeIndex.DailyChargeInvoice AndAlso Me.ChargeMethodId = BusinessObjects.ChargeMethod.ChargeMethodIndex.PerPalletSpace Then
             result.Add(New ValidateRecordResult("ChargeMethodId", "Charge Method cannot be Per Pallet Space on a Daily Invoice."))
         End If
 

@@ -1179,7 +1179,7 @@ Public Class SundryCostType
         ' CostAnalysisTypeId 1 is also the value FetchListForComboControl leaves out unless
         ' IncludeFOBCosts is set.
         If ChargeMethodId = 48 OrElse ChargeMethodId = 5 Then
-            If CostAnalysisTypeId = 1 Then
+            If CostAnalysisTypeId = BusinessObjects.CostAnalysisType.CostAnalysisTypeIndex.FreeOnBoard Then
                 errors.Add(New ValidateRecordResult(FieldNames.ChargeMethodId, "This Charge Method can not be used with the Free On Board Cost Analysis Type."))
             End If
         End If

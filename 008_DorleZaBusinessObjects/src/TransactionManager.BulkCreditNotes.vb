@@ -63,7 +63,7 @@ Partial Public Class TransactionManager
 
         ' Only credit type 1 blocks a pack despatched after the credit note was created. This runs
         ' before the credit pack is deleted, though the pack itself has already been saved above.
-        If selectedDespatchPack.Despatch.DespatchDate > processObjects.CreditNote.CreatedDateTime AndAlso processObjects.CreditNote.CreditTypeId = 1 Then
+        If selectedDespatchPack.Despatch.DespatchDate > processObjects.CreditNote.CreatedDateTime AndAlso processObjects.CreditNote.CreditTypeId = CreditType.CreditTypeIndex.StockReturn Then
 
             Throw New ArgumentException("Process_TransPack_CreditNoteCreation :  Pack has been despatched since this credit note was created, cannot delete Credit Pack")
 
@@ -200,7 +200,7 @@ Partial Public Class TransactionManager
 
         ' This path compares against the credit note's CreatedDateTime, while the bulk path
         ' compares the trans pallet's DespatchDate with CreditDate.
-        If palDespatchDate > credDespatchDate AndAlso creditnote.CreditTypeId = 1 Then
+        If palDespatchDate > credDespatchDate AndAlso creditnote.CreditTypeId = CreditType.CreditTypeIndex.StockReturn Then
             Throw New ArgumentException("Process_TransPallet_CreditNoteCreation :  Pallet has been added to another Despatch and cannot be removed from this Credit.")
         End If
         creditnote = Nothing
@@ -423,7 +423,7 @@ Partial Public Class TransactionManager
                     End If
 
 
-                    If .CreditTypeId = 1 AndAlso
+                    If .CreditTypeId = CreditType.CreditTypeIndex.StockReturn AndAlso
                         transPallet.DespatchDate > .CreditDate Then
                         Throw New ArgumentException("Process_TransPallet_CreditNoteCreation :  Pallet has been despatched since this credit note was created, cannot delete Credit Note")
                     End If
@@ -490,7 +490,7 @@ Partial Public Class TransactionManager
                     .GstApplicable = transPack.First.GstApplicable
                     ' For credit type 2 a new line stores rate 0, while the total below still uses
                     ' the rate from the first pack.
-                    If processObjects.CreditNote.CreditTypeId <> 2 Then
+                    If processObjects.CreditNote.CreditTypeId <> CreditType.CreditTypeIndex.PriceNegotiation Then
                         .Rate = rate
                     Else
                         .Rate = 0
@@ -597,7 +597,7 @@ Partial Public Class TransactionManager
             Else
 
                 ''Determine whether pack has been despatched since this credit note was created, if so, raise an exception.
-                If processObjects.CreditNote.CreditTypeId = 1 AndAlso
+                If processObjects.CreditNote.CreditTypeId = CreditType.CreditTypeIndex.StockReturn AndAlso
                     transPack.DespatchDate > processObjects.CreditNote.CreditDate Then
                     ' Only credit type 1 blocks the reversal, and only when the pack's
                     ' DespatchDate is later than the note's CreditDate.

@@ -545,7 +545,7 @@ Partial Public Class TransactionManager
                     'Sanity check for the pack status before amending
                     If .PackStatusId <> DorleZaConstants.PackStatusIndex.BulkPalletDespatched AndAlso
                 .PackStatusId <> DorleZaConstants.PackStatusIndex.Despatched AndAlso
-                orderTypeId <> 2 AndAlso orderTypeId <> 3 Then
+                orderTypeId <> OrderType.OrderTypeIndex.Transfer AndAlso orderTypeId <> OrderType.OrderTypeIndex.SaleAndTransfer Then
                         Throw New Exception($"Pack {.LookupField} must already be despatched to amend the record.")
                     End If
                 End If

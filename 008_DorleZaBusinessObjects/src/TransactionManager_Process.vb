@@ -334,12 +334,12 @@ Partial Public Class TransactionManager
                     ' With transit status on, only status 5 ('InTransit') passes. Otherwise only
                     ' status 1 ('InStore') passes.
                     If _useTransitStatus Then
-                        If _Pallet.PalletStatusId <> 5 Then
+                        If _Pallet.PalletStatusId <> PalletStatus.PalletStatusIndex.InTransit Then
                             errmsg = $"Pallet {.LookupField} has a status of {.PalletStatus.PalletStatusDescription}. Only 'InTransit' pallets may be receipted."
                             Return False
                         End If
                     Else
-                        If _Pallet.PalletStatusId <> 1 Then
+                        If _Pallet.PalletStatusId <> PalletStatus.PalletStatusIndex.Instore Then
                             errmsg = $"Pallet {.LookupField} has a status of {.PalletStatus.PalletStatusDescription}. Only 'InStore' pallets may be receipted."
                             Return False
                         End If
@@ -501,12 +501,12 @@ Partial Public Class TransactionManager
                     ' For an amendment this condition is False, so even with transit status on,
                     ' the pallet must have status 1 ('InStore').
                     If AppReg(mSysArgs, mDbTransaction).UseTransitStatus AndAlso Not amendment Then
-                        If .PalletStatusId <> 5 Then
+                        If .PalletStatusId <> PalletStatus.PalletStatusIndex.InTransit Then
                             errmsg = $"Pallet {.LookupField} has a status of {.PalletStatus.PalletStatusDescription}. Only 'InTransit' pallets may be receipted."
                             Return False
                         End If
                     Else
-                        If .PalletStatusId <> 1 Then
+                        If .PalletStatusId <> PalletStatus.PalletStatusIndex.Instore Then
                             errmsg = $"Pallet {.LookupField} has a status of {.PalletStatus.PalletStatusDescription}. Only 'InStore' pallets may be receipted."
                             Return False
                         End If

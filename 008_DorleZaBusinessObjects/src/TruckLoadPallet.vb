@@ -472,7 +472,7 @@ Public Class TruckLoadPallet
                                                                     pallet.PalletStatus.PalletStatusDescription.ToLower,
                                                                     latestDespatch.DespatchRef))
                 result.Throw()
-            ElseIf pallet.PalletStatusId = 8 Then
+            ElseIf pallet.PalletStatusId = PalletStatus.PalletStatusIndex.Allocated Then
                 result = New MethodResult(IMethodResult.MethodResultStatus.Failed,
                                                                   String.Format("Pallet {0} is {1} on despatch #{2}.",
                                                                     pallet.LookupField,

@@ -1140,7 +1140,7 @@ dbo.vw_RiceProgressRemittanceAdvice.Type desc"
                 Dim freightChargeTypeId As Integer = paymentRow.NzInt("FreightChargeTypeId")
                 ' 2 is the FreightChargeTypeId that the progress SQL labels 'RET'. Such a payment
                 ' leaves the source row untouched and produces a separate copy instead.
-                If freightChargeTypeId = 2 Then
+                If freightChargeTypeId = FreightChargeType.FreightChargeTypeIndex.ReturntoGrower Then
                     Dim returnRow As DataRow = sourceTable.NewRow()
                     ' The copy starts from every value of the source row, so its supplier,
                     ' planting and invoice columns are identical. Only the fields set below

@@ -137,8 +137,7 @@ Public Class SeedYields
 
 	Public Overrides ReadOnly Property ObjectHasBeenUpdated() As Boolean
 		Get
-			Dim rowUpdated As Boolean = MyBase.ObjectHasBeenUpdated()
-			Return rowUpdated
+			Return MyBase.ObjectHasBeenUpdated()
 		End Get
 	End Property
 
@@ -517,13 +516,13 @@ Public Class SeedYields
 					Try
 
 						Dim myDbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
-						Dim iRowsEffected As Integer
-						iRowsEffected = Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand)
+						Dim iRowsAffected As Integer
+						iRowsAffected = Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand)
 
 						' The UPDATE matches on both OldId and the loaded ConcurTimeStamp, so
 						' zero rows means the row was changed or removed after it was loaded.
 						' ReOpenRequired tells the caller to reload before retrying.
-						If iRowsEffected = 0 Then
+						If iRowsAffected = 0 Then
 							ReOpenRequired = True
 							SaveRecord = New MethodResult(IMethodResult.MethodResultStatus.ConcurrencyClash)
 							Exit Function
@@ -614,8 +613,7 @@ Public Class SeedYields
 
 	Public Overrides ReadOnly Property HasChanges() As Boolean
 		Get
-			Dim bhasChanges As Boolean = MyBase.HasChanges
-			Return bhasChanges
+			Return MyBase.HasChanges
 		End Get
 	End Property
 

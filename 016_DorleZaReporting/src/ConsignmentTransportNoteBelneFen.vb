@@ -163,7 +163,7 @@ Partial Public Class ConsignmentTransportNoteBelneFen
             ReportHelper.SetPictureBoxImage(Me, pbCompanyLogo.Name, appRegistry.CompanyLogo)
             appRegistry = Nothing
         End If
-        ReportHelper.SetMarketerDetails(_sysArgs, CType(Me, XtraReport), selectedMarketer)
+        ReportHelper.SetMarketerDetails(_sysArgs, Me, selectedMarketer)
     End Sub
 
     ''' <summary>

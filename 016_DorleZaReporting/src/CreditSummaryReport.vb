@@ -44,7 +44,7 @@ Public Class CreditSummaryReport
 
             'Determine if the data has been selected
             If IsDBNull(GetCurrentColumnValue("Product")) Then
-                CType(txtGLCode, DevExpress.XtraReports.UI.XRFieldEmbeddableControl).Text = ""
+                txtGLCode.Text = ""
                 Exit Sub
             End If
 
@@ -67,10 +67,10 @@ Public Class CreditSummaryReport
 
             regAppInfo = Nothing
 
-            CType(txtGLCode, DevExpress.XtraReports.UI.XRFieldEmbeddableControl).Text = szGLCode
+            txtGLCode.Text = szGLCode
 
         Catch ex As Exception
-            CType(txtGLCode, DevExpress.XtraReports.UI.XRFieldEmbeddableControl).Text = ""
+            txtGLCode.Text = ""
         End Try
 
     End Sub
@@ -87,7 +87,7 @@ Public Class CreditSummaryReport
             Else
                 szOutput = Format(Me._currentGST, "$0.00")
             End If
-            CType(txtTotalGST, DevExpress.XtraReports.UI.XRFieldEmbeddableControl).Text = szOutput
+            txtTotalGST.Text = szOutput
 
             'set to zero
             _currentGST = 0
@@ -116,7 +116,7 @@ Public Class CreditSummaryReport
             Else
                 szOutput = Format(_currentTotal + CDec(txtTotalGST.Text.Replace("$", "")), "$0.00")
             End If
-            CType(txtTotalIncGST, DevExpress.XtraReports.UI.XRFieldEmbeddableControl).Text = szOutput
+            txtTotalIncGST.Text = szOutput
 
             'set to zero
             _currentTotal = 0
@@ -181,7 +181,7 @@ Public Class CreditSummaryReport
     Private Sub GroupHeader1_BeforePrint(sender As Object, e As Drawing.Printing.PrintEventArgs) Handles GroupHeader1.BeforePrint
         'Update the currency header
         If _useForex = False Then
-            CType(lblCurrencyHeader, DevExpress.XtraReports.UI.XRFieldEmbeddableControl).Text = ""
+            lblCurrencyHeader.Text = ""
         End If
 
 
@@ -192,12 +192,12 @@ Public Class CreditSummaryReport
             Dim xrLabel = CType(sender, DevExpress.XtraReports.UI.XRTableCell)
 
             ' If the bound text does not parse as a decimal, the cell keeps its bound format.
-            Dim rate = CDec(CType(xrLabel, DevExpress.XtraReports.UI.XRFieldEmbeddableControl).Text)
+            Dim rate = CDec(xrLabel.Text)
 
             If _useForex = True Then
-                CType(xrLabel, DevExpress.XtraReports.UI.XRFieldEmbeddableControl).Text = String.Format("{0:n2}", rate)
+                xrLabel.Text = String.Format("{0:n2}", rate)
             Else
-                CType(xrLabel, DevExpress.XtraReports.UI.XRFieldEmbeddableControl).Text = String.Format("{0:c2}", rate)
+                xrLabel.Text = String.Format("{0:c2}", rate)
             End If
         Catch ex As Exception
 
@@ -213,9 +213,9 @@ Public Class CreditSummaryReport
             Dim xrLabel = CType(sender, DevExpress.XtraReports.UI.XRTableCell)
 
             If _useForex = True Then
-                CType(xrLabel, DevExpress.XtraReports.UI.XRLabel).Summary.FormatString = "{0:0.00}"
+                xrLabel.Summary.FormatString = "{0:0.00}"
             Else
-                CType(xrLabel, DevExpress.XtraReports.UI.XRLabel).Summary.FormatString = "{0:$0.00}"
+                xrLabel.Summary.FormatString = "{0:$0.00}"
             End If
         Catch ex As Exception
 
@@ -225,7 +225,7 @@ Public Class CreditSummaryReport
     Private Sub lblRowCurrency_BeforePrint(sender As Object, e As Drawing.Printing.PrintEventArgs) Handles lblRowCurrency.BeforePrint
         'Update the row currency
         If _useForex = False Then
-            CType(lblRowCurrency, DevExpress.XtraReports.UI.XRFieldEmbeddableControl).Text = ""
+            lblRowCurrency.Text = ""
         End If
     End Sub
 

@@ -183,9 +183,9 @@ Public Class InvoiceSummaryReport
         Try
             With CType(sender, XRTableCell)
                 If _useForex Then
-                    CType(.Summary, XRSummary).FormatString = "{0:0.00}"
+                    .Summary.FormatString = "{0:0.00}"
                 Else
-                    CType(.Summary, XRSummary).FormatString = "{0:$0.00}"
+                    .Summary.FormatString = "{0:$0.00}"
                 End If
             End With
 

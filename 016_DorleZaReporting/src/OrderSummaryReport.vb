@@ -49,9 +49,9 @@ Public Class OrderSummaryReport
             If _useForex Then
                 ' This replaces the designer's "{0:c2}" on the order total. With forex on, the
                 ' currency code prints in its own column instead.
-                CType(lbl, XRLabel).Summary.FormatString = "{0:0.00}"
+                lbl.Summary.FormatString = "{0:0.00}"
             Else
-                CType(lbl, XRLabel).Summary.FormatString = "{0:$0.00}"
+                lbl.Summary.FormatString = "{0:$0.00}"
             End If
         Catch ex As Exception
             'do nothing

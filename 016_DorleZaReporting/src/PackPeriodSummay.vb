@@ -75,28 +75,28 @@ Public Class PackPeriodSummay
             insertleft = If(availableWidth < GroupHeader1LabelTable0.WidthF + GroupHeader1XrTableRowLabelCellAverageSize.WidthF, True, insertleft)
 
             Dim addedcell As XRTableCell() = GroupHeader1LabelTable0.InsertColumnToRight(GroupHeader1XrTableRowLabelCellAverageSize, True)
-            CType(addedcell(0), XRFieldEmbeddableControl).Text = agrade.GradeDescription & " Trays"
-            CType(addedcell(0), XRControl).Font = CType(GroupHeader1XrTableRowLabelCellMmCountMin, XRControl).Font
-            CType(addedcell(0), XRControl).TextAlignment = CType(GroupHeader1XrTableRowLabelCellMmCountMin, XRControl).TextAlignment
-            CType(addedcell(0), XRControl).Borders = CType(GroupHeader1XrTableRowLabelCellMmCountMin, XRControl).Borders
-            AddHandler CType(addedcell(0), XRControl).BeforePrint, AddressOf addedCell_BeforePrint
+            addedcell(0).Text = agrade.GradeDescription & " Trays"
+            addedcell(0).Font = GroupHeader1XrTableRowLabelCellMmCountMin.Font
+            addedcell(0).TextAlignment = GroupHeader1XrTableRowLabelCellMmCountMin.TextAlignment
+            addedcell(0).Borders = GroupHeader1XrTableRowLabelCellMmCountMin.Borders
+            AddHandler addedcell(0).BeforePrint, AddressOf addedCell_BeforePrint
             additionalCells.Add(addedcell(0))
 
             addedcell = DetailFieldTable0.InsertColumnToRight(DetailXrTableRowFieldCellAverageSize, True)
-            CType(addedcell(0), XRControl).Font = CType(DetailXrTableRowFieldCellProductSizeCode, XRControl).Font
-            CType(addedcell(0), XRControl).TextAlignment = CType(DetailXrTableRowFieldCellProductSizeCode, XRControl).TextAlignment
-            CType(addedcell(0), XRControl).Borders = CType(DetailXrTableRowFieldCellProductSizeCode, XRControl).Borders
-            CType(addedcell(0), XRControl).DataBindings.Add(New XRBinding("Text", Nothing, String.Format("Grade_{0}", agrade.ID.ToString), "{0:#,#}"))
-            CType(addedcell(0), XRLabel).Summary = grSum
-            AddHandler CType(addedcell(0), XRControl).BeforePrint, AddressOf addedCell_BeforePrint
+            addedcell(0).Font = DetailXrTableRowFieldCellProductSizeCode.Font
+            addedcell(0).TextAlignment = DetailXrTableRowFieldCellProductSizeCode.TextAlignment
+            addedcell(0).Borders = DetailXrTableRowFieldCellProductSizeCode.Borders
+            addedcell(0).DataBindings.Add(New XRBinding("Text", Nothing, String.Format("Grade_{0}", agrade.ID.ToString), "{0:#,#}"))
+            addedcell(0).Summary = grSum
+            AddHandler addedcell(0).BeforePrint, AddressOf addedCell_BeforePrint
             additionalCells.Add(addedcell(0))
 
             addedcell = XrTableTotals.InsertColumnToRight(txtExportTrayPerBinTotal, True)
-            CType(addedcell(0), XRControl).Font = CType(XrTableCell5, XRControl).Font
-            CType(addedcell(0), XRControl).TextAlignment = CType(XrTableCell5, XRControl).TextAlignment
-            CType(addedcell(0), XRControl).DataBindings.Add(New XRBinding("Text", Nothing, String.Format("Grade_{0}", agrade.ID.ToString)))
-            CType(addedcell(0), XRLabel).Summary = New XRSummary(SummaryRunning.Group, SummaryFunc.Sum, "{0:#,#}")
-            AddHandler CType(addedcell(0), XRControl).BeforePrint, AddressOf addedCell_BeforePrint
+            addedcell(0).Font = XrTableCell5.Font
+            addedcell(0).TextAlignment = XrTableCell5.TextAlignment
+            addedcell(0).DataBindings.Add(New XRBinding("Text", Nothing, String.Format("Grade_{0}", agrade.ID.ToString)))
+            addedcell(0).Summary = New XRSummary(SummaryRunning.Group, SummaryFunc.Sum, "{0:#,#}")
+            AddHandler addedcell(0).BeforePrint, AddressOf addedCell_BeforePrint
             additionalCells.Add(addedcell(0))
 
         Next
@@ -123,8 +123,8 @@ Public Class PackPeriodSummay
 
             GroupHeader1XrTableRowLabelCellVarietyDescription.Borders = DevExpress.XtraPrinting.BorderSide.Top Or DevExpress.XtraPrinting.BorderSide.Right Or DevExpress.XtraPrinting.BorderSide.Bottom
         Else
-            CType(XrXPerBin1, XRFieldEmbeddableControl).Text = "at " & _binForPack.ToString & "/bin"
-            CType(XrXPerBin2, XRFieldEmbeddableControl).Text = "at " & _binForPack.ToString & "/bin"
+            XrXPerBin1.Text = "at " & _binForPack.ToString & "/bin"
+            XrXPerBin2.Text = "at " & _binForPack.ToString & "/bin"
 
             GroupHeader1XrTableRowLabelCellVarietyDescription.Borders = DevExpress.XtraPrinting.BorderSide.Top Or DevExpress.XtraPrinting.BorderSide.Bottom
         End If
@@ -256,21 +256,21 @@ Public Class PackPeriodSummay
     End Function
 
     Private Sub ReportFooter_BeforePrint(sender As Object, e As PrintEventArgs) Handles ReportFooter.BeforePrint
-        CType(txtExportAverageSizeTotal, XRFieldEmbeddableControl).Text = _exportAverageSizeTotal.ToString("n1")
+        txtExportAverageSizeTotal.Text = _exportAverageSizeTotal.ToString("n1")
         ' These ratios come from grand totals, not row averages. With a zero divisor the cell
         ' stays blank.
         If _tippedBinTotal > 0 Then
-            CType(txtExportTrayPerBinTotal, XRFieldEmbeddableControl).Text = (_exportTraysTotal / If(_tippedBinTotal = 0, 1, _tippedBinTotal)).ToString("n1")
+            txtExportTrayPerBinTotal.Text = (_exportTraysTotal / If(_tippedBinTotal = 0, 1, _tippedBinTotal)).ToString("n1")
         End If
         If _totalTrays > 0 Then
-            CType(txtExportPackPecentageTotal, XRFieldEmbeddableControl).Text = ((_exportTraysTotal / If(_totalTrays = 0, 1, _totalTrays)) * 100).ToString("n1")
+            txtExportPackPecentageTotal.Text = ((_exportTraysTotal / If(_totalTrays = 0, 1, _totalTrays)) * 100).ToString("n1")
         End If
 
         If _binForPack > 0 Then
-            CType(XrBinHold1, XRFieldEmbeddableControl).Text = String.Format("{0:n0}", _totalAtBin)
+            XrBinHold1.Text = String.Format("{0:n0}", _totalAtBin)
             ' Mean of the per-row ratios, so a grower with few bins weighs as much as a large one.
             ' p2 shows 0.75 as 75.00 %.
-            CType(XrBinHold2, XRFieldEmbeddableControl).Text = String.Format("{0:p2}", _AverageAtBin / If(_totalRows = 0, 1, _totalRows))
+            XrBinHold2.Text = String.Format("{0:p2}", _AverageAtBin / If(_totalRows = 0, 1, _totalRows))
         End If
 
 
@@ -310,11 +310,11 @@ Public Class PackPeriodSummay
             End If
             _AverageAtBin += averageAtBin
             _totalRows += 1
-            CType(XrTrayAtBin, XRFieldEmbeddableControl).Text = String.Format("{0:n0}", trayAtBin)
-            CType(XrPackAtBin, XRFieldEmbeddableControl).Text = String.Format("{0:p2}", averageAtBin)
+            XrTrayAtBin.Text = String.Format("{0:n0}", trayAtBin)
+            XrPackAtBin.Text = String.Format("{0:p2}", averageAtBin)
         Else
-            CType(XrTrayAtBin, XRFieldEmbeddableControl).Text = ""
-            CType(XrPackAtBin, XRFieldEmbeddableControl).Text = ""
+            XrTrayAtBin.Text = ""
+            XrPackAtBin.Text = ""
         End If
 
     End Sub

@@ -19,7 +19,7 @@ Partial Public Class RiceRemittanceAdvice
         ' its current text and the report still prints.
         Try
             'get the type from the object recordset
-            CType(cellInvoiceType, XRFieldEmbeddableControl).Text = Payment.PaymentType.PaymentTypeDescription
+            cellInvoiceType.Text = Payment.PaymentType.PaymentTypeDescription
         Catch
             'do nothing
         End Try
@@ -36,7 +36,7 @@ Partial Public Class RiceRemittanceAdvice
         ' unchanged.
         Try
             'set the invoice date
-            CType(cellInvoiceDate, XRFieldEmbeddableControl).Text = FormatDateTime(Payment.PaymentDate, DateFormat.ShortDate)
+            cellInvoiceDate.Text = FormatDateTime(Payment.PaymentDate, DateFormat.ShortDate)
         Catch
             'do nothing
         End Try

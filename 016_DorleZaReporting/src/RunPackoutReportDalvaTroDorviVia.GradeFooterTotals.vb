@@ -256,9 +256,9 @@ Partial Public Class RunPackoutReportDalvaTroDorviVia
 
         With rptSub
             ' The subreport is bound directly to the same table, with no data member or adapter.
-            CType(rptSub, DevExpress.XtraReports.UI.XtraReportBase).DataSource = CType(DataSource, DataTable)
-            CType(rptSub, DevExpress.XtraReports.UI.XtraReportBase).DataMember = ""
-            CType(rptSub, DevExpress.XtraReports.UI.XtraReportBase).DataAdapter = Nothing
+            rptSub.DataSource = CType(DataSource, DataTable)
+            rptSub.DataMember = ""
+            rptSub.DataAdapter = Nothing
 
         End With
 

@@ -115,7 +115,7 @@ Partial Public Class SELRETORPassingNotice
             Me.xrOperationalCostSubReport.Visible = True
             Dim operationalCostsReport As New SELRETORSubOperationalCosts()
             operationalCostsReport.DataSource = _operationalCostDt
-            Me.xrOperationalCostSubReport.ReportSource = TryCast(operationalCostsReport, XtraReport)
+            Me.xrOperationalCostSubReport.ReportSource = operationalCostsReport
         Else
             Me.xrOperationalCostSubReport.Visible = False
         End If

@@ -74,7 +74,7 @@ Partial Public Class SELRETORPickTicket
         subReport = xrPackagingMaterialSubReport
         ' A new subreport instance is bound to each despatch's list.
         subReport.ReportSource = New SELRETORSubPackagingMaterial
-        CType(subReport.ReportSource, XtraReport).DataSource = DetailReportDataSource
+        subReport.ReportSource.DataSource = DetailReportDataSource
     End Sub
 
     Private Sub XrTableCell55_BeforePrint(sender As Object, e As System.Drawing.Printing.PrintEventArgs) Handles XrTableCell55.BeforePrint

@@ -96,14 +96,14 @@ Public Class PdlDeliveryDocket
     End Sub
 
     Private Sub SetOrganisationDetails()
-        Dim O = New Despatch(mSysArgs)
-        Dim M As Marketer = Nothing
+        Dim despatch = New Despatch(mSysArgs)
+        Dim marketer As Marketer = Nothing
         ' The marketer stays Nothing when the despatch fails to open or has no marketer, and
         ' SetMarketerDetails receives Nothing.
-        If (O.OpenRecord(DespatchID).Result = IMethodResult.MethodResultStatus.SuccessWithResult AndAlso O.Order.MarketerId > 0) Then
-            M = O.Order.Marketer
+        If (despatch.OpenRecord(DespatchID).Result = IMethodResult.MethodResultStatus.SuccessWithResult AndAlso despatch.Order.MarketerId > 0) Then
+            marketer = despatch.Order.Marketer
         End If
-        ReportHelper.SetMarketerDetails(mSysArgs, Me, M)
+        ReportHelper.SetMarketerDetails(mSysArgs, Me, marketer)
     End Sub
 
     Private Sub ReportFooter_BeforePrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles ReportFooter.BeforePrint
@@ -171,7 +171,7 @@ Public Class PdlDeliveryDocket
 
     End Sub
 
-    Private Sub XrTableCell7_BeforePrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles LblItemNumber.BeforePrint
+    Private Sub LblItemNumber_BeforePrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles LblItemNumber.BeforePrint
 
         If TelviTixMode Then
             ' This runs for every detail row, so the old bindings are cleared first to stop them

@@ -863,7 +863,7 @@ Public Class ReportHelper
         Dim useDalrovelDocs As Boolean = appReg.UseDalrovelDocs
 
         ' The approval check uses this id to decide whether the invoice gets a draft watermark.
-        Dim invoiceTypeId = despatch.GetSalesInvoiceId
+        Dim salesInvoiceId = despatch.GetSalesInvoiceId
 
         If UseDollarPackingStationDocuments Then
             report = New PackingStationSalesInvoice(sysArgs)
@@ -872,7 +872,7 @@ Public Class ReportHelper
                 report = New DespatchInvoiceNote(sysArgs, despatch.ID, False)
                 ' The letterhead layout is returned with no data source set here, after the draft
                 ' watermark check.
-                OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, invoiceTypeId, report).ThrowIfError()
+                OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, salesInvoiceId, report).ThrowIfError()
                 Return report
             ElseIf isDorrotiaNADocs Then
                 report = New SELRETORSalesInvoice(sysArgs)
@@ -917,7 +917,7 @@ Public Class ReportHelper
                     If .PaperKind = PaperKind.A4 OrElse .PaperKind = PaperKind.Letter Then .PaperKind = Registry.AppReg(sysArgs).DefaultPaperKind
                     .DataSource = dtDespatchInvoice
                     .Name = If(dtDespatchInvoice.Rows.Count > 0, $"Sales_Invoice_{dtDespatchInvoice.Rows(0)("DespatchRef")}_{Now:ddMMyyyy}", "")
-                    OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, invoiceTypeId, report).ThrowIfError()
+                    OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, salesInvoiceId, report).ThrowIfError()
                     .CreateDocument()
                 End With
                 Return report
@@ -930,7 +930,7 @@ Public Class ReportHelper
                 report.DataSource = dtDespatchInvoice
                 report.Name = If(dtDespatchInvoice.Rows.Count > 0, $"Sales_Invoice_{dtDespatchInvoice.Rows(0)("DespatchRef")}_{Now:ddMMyyyy}", "")
 
-                OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, invoiceTypeId, report).ThrowIfError()
+                OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, salesInvoiceId, report).ThrowIfError()
                 ' This layout is returned without CreateDocument, so its pages are built only when
                 ' the caller previews, prints or exports it.
                 Return report
@@ -1021,7 +1021,7 @@ Public Class ReportHelper
         With report
             .Name = If(dtDespatchInvoice.Rows.Count > 0, $"Sales_Invoice_{dtDespatchInvoice.Rows(0)("DespatchRef")}_{Now:ddMMyyyy}", "")
             .PaperKind = Registry.AppReg(sysArgs).DefaultPaperKind
-            OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, invoiceTypeId, report).ThrowIfError()
+            OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, salesInvoiceId, report).ThrowIfError()
             .CreateDocument()
         End With
 
@@ -1036,7 +1036,7 @@ Public Class ReportHelper
                 .DataSource = dtDespatchInvoice
                 .Name = If(dtDespatchInvoice.Rows.Count > 0, $"Packing_Slip_{dtDespatchInvoice.Rows(0)("DespatchRef")}_{Now:ddMMyyyy}", "")
                 .PaperKind = Registry.AppReg(sysArgs).DefaultPaperKind
-                OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, invoiceTypeId, packingSlipReport).ThrowIfError()
+                OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, salesInvoiceId, packingSlipReport).ThrowIfError()
                 .CreateDocument()
 
             End With
@@ -1779,10 +1779,10 @@ Public Class ReportHelper
         End Try
     End Function
 
-    Public Shared Function PrintTaxInvoiceForOrder(sysARgs As Torvovia.Interfaces.ISystemArguments, orderId As Integer, invoicePrinterId As Integer, pickListPrinterId As Integer, taxInvoiceFormatId As Integer, ByRef errMsg As String) As Boolean
-        Dim order As New Order(sysARgs)
-        Dim invoicePrinter As New Printer(sysARgs)
-        Dim pickPrinter As New Printer(sysARgs)
+    Public Shared Function PrintTaxInvoiceForOrder(sysArgs As Torvovia.Interfaces.ISystemArguments, orderId As Integer, invoicePrinterId As Integer, pickListPrinterId As Integer, taxInvoiceFormatId As Integer, ByRef errMsg As String) As Boolean
+        Dim order As New Order(sysArgs)
+        Dim invoicePrinter As New Printer(sysArgs)
+        Dim pickPrinter As New Printer(sysArgs)
 
         ' Record-open failures return before the Try block and are reported through errMsg as
         ' well.
@@ -1815,16 +1815,16 @@ Public Class ReportHelper
                     ' The invoice covers the order's first despatch, or all despatches when
                     ' primary despatch mode is on and the customer wants a single invoice. Only
                     ' the per-despatch path can fill pickSlip.
-                    If Registry.AppReg(sysARgs).UsePrimaryDespatch AndAlso order.Customer.GenerateSingleSalesInvoice Then
-                        invoice = CreatePrimaryDespatchSalesInvoiceReport(sysARgs, order.Despatchs.FirstOrDefault(), taxInvoiceFormatId)
+                    If Registry.AppReg(sysArgs).UsePrimaryDespatch AndAlso order.Customer.GenerateSingleSalesInvoice Then
+                        invoice = CreatePrimaryDespatchSalesInvoiceReport(sysArgs, order.Despatchs.FirstOrDefault(), taxInvoiceFormatId)
                     Else
-                        invoice = CreateSalesInvoiceReport(sysARgs, order.Despatchs.FirstOrDefault(), pickSlip, taxInvoiceFormatId, False)
+                        invoice = CreateSalesInvoiceReport(sysArgs, order.Despatchs.FirstOrDefault(), pickSlip, taxInvoiceFormatId, False)
                     End If
 
                     ' Both printers must be cloud printers, because this format has no network
                     ' share path.
-                    If Registry.AppReg(sysARgs).EnableCloudPrinting AndAlso invoicePrinter.IsCloudPrinter AndAlso pickPrinter.IsCloudPrinter Then
-                        Dim nodeWorker = New NodePrintWorker(sysARgs)
+                    If Registry.AppReg(sysArgs).EnableCloudPrinting AndAlso invoicePrinter.IsCloudPrinter AndAlso pickPrinter.IsCloudPrinter Then
+                        Dim nodeWorker = New NodePrintWorker(sysArgs)
                         Dim result As IMethodResult
 
                         'Send to printer

@@ -90,13 +90,13 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
     ''' the first packrun id.
     ''' </summary>
     Private Sub LoadSummaryData()
-        Dim tempDataSet = New PackrunSummaryYTDSub(_sysArgs, _ytdData, _packrunIds.First())
+        Dim summaryReport = New PackrunSummaryYTDSub(_sysArgs, _ytdData, _packrunIds.First())
 
-        tempDataSet.DataSource = _ytdData
-        tempDataSet.DataMember = ""
-        tempDataSet.DataAdapter = Nothing
+        summaryReport.DataSource = _ytdData
+        summaryReport.DataMember = ""
+        summaryReport.DataAdapter = Nothing
 
-        XrSubSummaryYTD.ReportSource = tempDataSet
+        XrSubSummaryYTD.ReportSource = summaryReport
     End Sub
 
 
@@ -141,13 +141,13 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
 
 
     Private Sub SetYtdChartData()
-        Dim tempDataSet = New RunPackoutReportSizeDistSub(_sysArgs, "YTD Summary", True)
+        Dim sizeDistReport = New RunPackoutReportSizeDistSub(_sysArgs, "YTD Summary", True)
 
-        tempDataSet.DataSource = _ytdData
-        tempDataSet.DataMember = ""
-        tempDataSet.DataAdapter = Nothing
+        sizeDistReport.DataSource = _ytdData
+        sizeDistReport.DataMember = ""
+        sizeDistReport.DataAdapter = Nothing
 
-        XrSubYtdSizeData.ReportSource = tempDataSet
+        XrSubYtdSizeData.ReportSource = sizeDistReport
     End Sub
 
 
@@ -301,13 +301,13 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
                 XrPageBreak1.Visible = False
                 XrSubRejectAnalysis.Visible = False
             Else
-                Dim reportData = New RejectAnalysisReport(_sysArgs)
+                Dim rejectReport = New RejectAnalysisReport(_sysArgs)
 
-                reportData.DataSource = _rejectAnalysisReport
-                reportData.DataMember = ""
-                reportData.DataAdapter = Nothing
+                rejectReport.DataSource = _rejectAnalysisReport
+                rejectReport.DataMember = ""
+                rejectReport.DataAdapter = Nothing
 
-                XrSubRejectAnalysis.ReportSource = reportData
+                XrSubRejectAnalysis.ReportSource = rejectReport
             End If
         End If
     End Sub

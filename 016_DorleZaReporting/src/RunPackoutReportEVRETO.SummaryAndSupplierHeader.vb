@@ -33,13 +33,13 @@ Partial Public Class RunPackoutReportEVRETO
         Dim percentOfTotal = 0D
         ' This filters every row of the report's DataSource table by the Marketable flag alone, so
         ' when the table holds several pack runs, rows from all of them are counted.
-        Dim markenterResults = (From row In CType(DataSource, DataTable).AsEnumerable
+        Dim marketableResults = (From row In CType(DataSource, DataTable).AsEnumerable
                                 Where row("Marketable") = isMarketable)
 
         ' With no matching rows the footer is cancelled, so the totals worked out below are never
         ' shown.
-        If markenterResults.Count > 0 Then
-            Dim packedWeightSum = Aggregate row In markenterResults.CopyToDataTable.AsEnumerable
+        If marketableResults.Count > 0 Then
+            Dim packedWeightSum = Aggregate row In marketableResults.CopyToDataTable.AsEnumerable
                                   Into Sum(row.NzDec("PackedWeight"))
 
 
@@ -72,7 +72,7 @@ Partial Public Class RunPackoutReportEVRETO
             ' Rejects are split by FillByWeight. For fill-by-weight rows, kilograms become trays
             ' by dividing by the pack run's product weight, so 50 kg at 10 kg per tray gives 5
             ' trays. Other rows use their ProductTCEs instead.
-            For Each grade In markenterResults.GroupBy(Function(x) CBool(x("FillByWeight")))
+            For Each grade In marketableResults.GroupBy(Function(x) CBool(x("FillByWeight")))
 
                 Dim weightSum = Aggregate row In grade
                                 Into Sum(row.NzDec("PackedWeight"))

@@ -242,12 +242,12 @@ Partial Public Class RunPackoutReportEVRETOCombined
 			End If
 			' Waste grades total packed weight and other grades total TCEs.
 			If CType(GetCurrentColumnValue("IsWaste"), Boolean) = True Then
-				Dim muchingGrade = From dr In dataTable Where dr("GradeCode") = GetCurrentColumnValue("GradeCode")
-				Me.lblTETotal.Text = Format((From y In muchingGrade Select CType(y("PackedWeight"), Decimal)).Sum, "#,0.00")
+				Dim matchingGrade = From dr In dataTable Where dr("GradeCode") = GetCurrentColumnValue("GradeCode")
+				Me.lblTETotal.Text = Format((From y In matchingGrade Select CType(y("PackedWeight"), Decimal)).Sum, "#,0.00")
 
 			Else
-				Dim muchingGrade = From dr In dataTable Where dr("GradeCode") = GetCurrentColumnValue("GradeCode")
-				Me.lblTETotal.Text = Format((From y In muchingGrade Select CType(y("ProductTCEs"), Decimal)).Sum, "#,0.00")
+				Dim matchingGrade = From dr In dataTable Where dr("GradeCode") = GetCurrentColumnValue("GradeCode")
+				Me.lblTETotal.Text = Format((From y In matchingGrade Select CType(y("ProductTCEs"), Decimal)).Sum, "#,0.00")
 
 			End If
 		End If

@@ -327,7 +327,7 @@ Public Class BatchSummary
             Dim batchSummaryInwardsRpt = CType(subReportReceived.ReportSource, BatchSummaryReportReceived)
             Dim batchSummaryOutwardsRpt = CType(subReportPackout.ReportSource, BatchSummaryReportPackout)
 
-            args.RequestedWeight = CDec(batchSummaryInwardsRpt.GetBatchTotalOutwards(args.BatchId) + batchSummaryOutwardsRpt.GetPackedBatchWeight(args.BatchId))
+            args.RequestedWeight = batchSummaryInwardsRpt.GetBatchTotalOutwards(args.BatchId) + batchSummaryOutwardsRpt.GetPackedBatchWeight(args.BatchId)
         End If
 
         args.SetArgs()

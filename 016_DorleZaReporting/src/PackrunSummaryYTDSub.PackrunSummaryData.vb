@@ -140,14 +140,14 @@ Partial Public Class PackrunSummaryYTDSub
 
         If totalBins > 0 Then
             ' Only marketable TCEs count toward the overall trays per bin.
-            lblTotalTrays.Text = Format(CDec(marketableTces / totalBins), "#,0.00")
+            lblTotalTrays.Text = Format(marketableTces / totalBins, "#,0.00")
         Else
             lblTotalTrays.Text = CStr(0)
         End If
 
         ' Percentages are shares of packed weight (marketable plus reject), not of kilos received.
         ' For example, 900 kg marketable and 100 kg reject gives 90.00 and 10.00.
-        Dim GrandTotalWeight As Decimal = CDec(marketableKgs + rejectKgs)
+        Dim GrandTotalWeight As Decimal = marketableKgs + rejectKgs
 
         If GrandTotalWeight > 0 Then
             lblTotalMarketablePercentage.Text = Format((marketableKgs / GrandTotalWeight * 100), "0.00")

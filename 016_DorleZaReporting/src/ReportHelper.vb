@@ -1203,7 +1203,7 @@ Public Class ReportHelper
         End If
 
         report.PaperKind = Registry.AppReg(sysArgs).DefaultPaperKind
-        OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, CInt(despatch.GetSalesInvoiceId), report).ThrowIfError()
+        OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, despatch.GetSalesInvoiceId, report).ThrowIfError()
 
         report.CreateDocument()
         Return report

@@ -118,7 +118,7 @@ Partial Public Class RunPackoutReportASP
         Dim start As Decimal
         Dim ps As New PackrunSummary.FilterArguments()
         ps.PackrunId("=") = CType(GetCurrentColumnValue("PackrunId"), Integer)
-        Dim summary As DataTable = CType(New PackrunSummary(_sysArgs).FetchList(CType(ps, IFilterArguments)), DataTable)
+        Dim summary As DataTable = CType(New PackrunSummary(_sysArgs).FetchList(ps), DataTable)
         For Each dr As DataRow In summary.Rows
             Dim product = New Product(_sysArgs)
             Dim mr As IMethodResult = product.OpenRecord(dr("ProductId"))

@@ -125,7 +125,7 @@ Partial Public Class RunPackoutReportBRADANORCombined
         ''other footer band is added for cold storage. For this one we don't want the report
         ''to flicker between two pages if just over a page when using other footer
         ''so the top of the bin summary is linked to the top of report footer 
-        Dim dt As EnumerableRowCollection(Of DataRow) = CType(_packoutReportDt.AsEnumerable, EnumerableRowCollection(Of DataRow))
+        Dim dt As EnumerableRowCollection(Of DataRow) = _packoutReportDt.AsEnumerable
         ' Only primary packruns feed the bin summary. Other packrun types in the combined data are
         ' left out.
         Dim dtPackrun As IEnumerable(Of DataRow) = (From row As DataRow In dt Where row("PackrunTypeID") = Enumerators.PackrunTypeIndex.Packrun)

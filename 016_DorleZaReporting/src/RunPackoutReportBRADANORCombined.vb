@@ -70,7 +70,7 @@ Partial Public Class RunPackoutReportBRADANORCombined
 
         ' This keeps the id list non-empty, so the PackrunIds filter always has a value even when
         ' the incoming table has no rows.
-        _packrunIds = If(_packrunIds.Count = 0, {CInt(-99)}.ToList, _packrunIds)
+        _packrunIds = If(_packrunIds.Count = 0, {-99}.ToList, _packrunIds)
 
         If _showChildPackruns Then
             ' Check if passed packrun is a regrade packrun

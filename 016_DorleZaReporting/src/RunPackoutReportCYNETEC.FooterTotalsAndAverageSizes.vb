@@ -75,7 +75,7 @@ Partial Public Class RunPackoutReportCYNETEC
             Dim average = 0D
 
             For Each fVal In filteredVals
-                Dim percent = CDec(fVal.Sum(Function(gr) CInt(gr("PackedWeight"))) / sumPkWts)
+                Dim percent = fVal.Sum(Function(gr) CInt(gr("PackedWeight"))) / sumPkWts
                 ' Each size range counts at its midpoint, weighted by its share of the grade's
                 ' packed weight. For example, 60–70 with 300 kg and 80–90 with 100 kg gives
                 ' 65×0.75 + 85×0.25 = 70.

@@ -83,7 +83,7 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
             If packrunTotalWeight = 0 Then
                 totalTrayPercent = 0
             ElseIf packrunTotalWeight <> 0 Then
-                totalTrayPercent = CDec(grandTotalWtInGroup / packrunTotalWeight)
+                totalTrayPercent = grandTotalWtInGroup / packrunTotalWeight
             Else
                 totalTrayPercent = 0
             End If
@@ -91,7 +91,7 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
             If marketableTotals <> 0 Then
                 ' For example, 120 kg in this group against 800 kg in total gives 0.15, which
                 ' prints as 15.00%.
-                totalGradePercent = CDec(grandTotalWtInGroup / marketableTotals)
+                totalGradePercent = grandTotalWtInGroup / marketableTotals
             Else
                 totalGradePercent = 0
             End If

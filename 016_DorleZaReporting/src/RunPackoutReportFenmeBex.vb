@@ -301,7 +301,7 @@ Partial Public Class RunPackoutReportFenmeBex
             ' For example, 300 out of a grade regrade total of 600 gives 0.5, which is shown as
             ' 50.00%.
             If totalMarketableWeight <> 0 Then
-                totalPercentage = GradeOrChildMarketableWeight / CDec(totalMarketableWeight)
+                totalPercentage = GradeOrChildMarketableWeight / totalMarketableWeight
             End If
 
         End If

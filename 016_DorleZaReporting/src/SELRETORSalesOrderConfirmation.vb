@@ -225,7 +225,7 @@ Partial Public Class SELRETORSalesOrderConfirmation
         ' products of 500.00, a charge of 30.00 and a credit of 10.00, it is 520.00. It relies on
         ' every detail row having printed before this footer.
         Dim operationalCost = (From row In _operationalCostDt
-                              Select CDec(row("Total"))).Sum + CDec(_productLineTotal)
+                              Select CDec(row("Total"))).Sum + _productLineTotal
         lblInvoiceTotal.Text = operationalCost.ToString("c2")
     End Sub
 

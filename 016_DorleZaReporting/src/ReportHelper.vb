@@ -323,7 +323,6 @@ Public Class ReportHelper
     'Generate the Consignment Note report for the given despatch
     Public Shared Function CreateConsignmentNoteReport(sysArgs As Torvovia.Interfaces.ISystemArguments, dispatchId As Integer, Optional allocatedData As Boolean = False) As XtraReport
         Dim report As XtraReport
-        Dim consignmentNoteType As String = ""
         Dim args As FilterArguments
 
         Dim appReg As AppRegistryWraper = Registry.AppReg(sysArgs)
@@ -884,8 +883,7 @@ Public Class ReportHelper
                 report = New RiceSalesInvoice(sysArgs)
                 Dim newArgs As New vw_RiceSalesInvoice.FilterArguments()
                 newArgs.DespatchId = despatch.ID
-                Dim riceArgs As vw_RiceSalesInvoice.FilterArguments = newArgs
-                dtDespatchInvoice = New vw_RiceSalesInvoice(sysArgs, Nothing).ListAsDataTable(riceArgs)
+                dtDespatchInvoice = New vw_RiceSalesInvoice(sysArgs, Nothing).ListAsDataTable(newArgs)
                 dtDispatchPalletSummary = New BusinessObjects.DespatchPalletSummary(sysArgs).GetSummaryWithCostByDespatchId(despatch.ID)
                 Dim applyPackagingCost As Boolean = despatch.Order.Customer.PackagingChargesApplicable
 
@@ -925,8 +923,7 @@ Public Class ReportHelper
                 report = New DalrovelSalesInvoice(sysArgs)
                 Dim newArgs As New vw_DalrovelSalesInvoice.FilterArguments()
                 newArgs.DespatchId = despatch.ID
-                Dim dalrovelArgs As vw_DalrovelSalesInvoice.FilterArguments = newArgs
-                dtDespatchInvoice = New vw_DalrovelSalesInvoice(sysArgs, Nothing).ListAsDataTable(dalrovelArgs)
+                dtDespatchInvoice = New vw_DalrovelSalesInvoice(sysArgs, Nothing).ListAsDataTable(newArgs)
                 report.DataSource = dtDespatchInvoice
                 report.Name = If(dtDespatchInvoice.Rows.Count > 0, $"Sales_Invoice_{dtDespatchInvoice.Rows(0)("DespatchRef")}_{Now:ddMMyyyy}", "")
 
@@ -959,9 +956,8 @@ Public Class ReportHelper
         Else
             Dim newArgs As New vw_DespatchInvoicePacks.FilterArguments()
             newArgs.DespatchId = despatch.ID
-            Dim args1 As vw_DespatchInvoicePacks.FilterArguments = newArgs
 
-            dtDespatchInvoice = New vw_DespatchInvoicePacks(sysArgs, Nothing).ListAsDataTable(args1)
+            dtDespatchInvoice = New vw_DespatchInvoicePacks(sysArgs, Nothing).ListAsDataTable(newArgs)
         End If
 
         'Get packaging/pallet stuff
@@ -969,16 +965,14 @@ Public Class ReportHelper
             If despatch.Exported Then
                 Dim newArgs As New vw_DespatchSalesInvoicePackagingSummary.FilterArguments()
                 newArgs.DespatchId = despatch.ID
-                Dim args2 As vw_DespatchSalesInvoicePackagingSummary.FilterArguments = newArgs
 
-                dtDespatchInvoice.Merge(New vw_DespatchSalesInvoicePackagingSummary(sysArgs, Nothing).ListAsDataTable(args2))
+                dtDespatchInvoice.Merge(New vw_DespatchSalesInvoicePackagingSummary(sysArgs, Nothing).ListAsDataTable(newArgs))
             Else
                 ' Add Packaging Summary
                 Dim newArgs As New vw_DespatchInvoicePackagingSummary.FilterArguments()
                 newArgs.DespatchId = despatch.ID
-                Dim args3 As vw_DespatchInvoicePackagingSummary.FilterArguments = newArgs
 
-                dtDespatchInvoice.Merge(New vw_DespatchInvoicePackagingSummary(sysArgs, Nothing).ListAsDataTable(args3))
+                dtDespatchInvoice.Merge(New vw_DespatchInvoicePackagingSummary(sysArgs, Nothing).ListAsDataTable(newArgs))
             End If
         End If
 
@@ -1521,7 +1515,6 @@ Public Class ReportHelper
     'Generate the Order Shipment Summary report for the given order 
     Public Shared Function CreateOrderShipmentSummaryReport(sysArgs As Torvovia.Interfaces.ISystemArguments, orderId As Integer) As XtraReport
         Dim report As XtraReport = Nothing
-        Dim despatchList As New List(Of Integer)
 
         Dim appReg As AppRegistryWraper = Registry.AppReg(sysArgs)
         Dim useDorrotiaOnionsDocuments As Boolean = appReg.UseDorrotiaOnionsDocuments
@@ -1647,8 +1640,7 @@ Public Class ReportHelper
     End Function
 
     Public Shared Function CreateHeatTreatmentCertificateReport(sysArgs As Torvovia.Interfaces.ISystemArguments, orderId As Integer) As XtraReport
-        Dim report As New HeatTreatmentCertificate(sysArgs, orderId)
-        Return report
+        Return New HeatTreatmentCertificate(sysArgs, orderId)
     End Function
 
 

@@ -325,9 +325,7 @@ Public Class SupplierPaymentInvoiceRRVIC
             optTipped.PackrunPaymentRunId("=") = paymentRunId
         End If
 
-        Dim throughputDT = New vw_PackrunInvoiceThroughputTippedPallet(_sysArgs, Nothing).ListAsDataTable(optTipped)
-
-        Return throughputDT
+        Return New vw_PackrunInvoiceThroughputTippedPallet(_sysArgs, Nothing).ListAsDataTable(optTipped)
     End Function
 
     Private Sub xrsubProductSupplied_BeforePrint(sender As Object, e As System.Drawing.Printing.PrintEventArgs) Handles xrsubProductSupplied.BeforePrint

@@ -76,13 +76,13 @@ Public Class PdlDeliveryDocket
 
         ' Any other report type leaves the crate and pallet headers with no text.
         Select Case ReportType
-            Case 0 'Black Pallets Report
+            Case DeliveryDocketFormatIndex.PDL 'Black Pallets Report
                 Me.lblVendorNumber.Text = VendorNumber
                 Me.lblVendorNumberLabel.Visible = True
                 Me.lblVendorNumber.Visible = True
                 tblCratesHeader.Text = "Black Crates"
                 tblPalletsHeader.Text = "CHEP Red Pallets"
-            Case 1
+            Case DeliveryDocketFormatIndex.FoodStuffs
                 ' Report type 1 always takes the number from the row and ignores the registry
                 ' value.
                 lblVendorNumber.Text = CStr(d(0)("VendorNumber"))
@@ -179,11 +179,11 @@ Public Class PdlDeliveryDocket
             LblItemNumber.DataBindings.Clear()
             ' Any other report type leaves the cell with no binding.
             Select Case ReportType
-                Case 0 'Black Pallets Report
+                Case DeliveryDocketFormatIndex.PDL 'Black Pallets Report
                     LblItemNumber.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "vw_DeliveryDocketPdl.CustomLabelText")})
                     ' Text is also set from the current row, so this row prints the new column.
                     LblItemNumber.Text = CStr(GetCurrentColumnValue("CustomLabelText"))
-                Case 1
+                Case DeliveryDocketFormatIndex.FoodStuffs
                     LblItemNumber.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "vw_DeliveryDocketPdl.ExternalProductCode")})
                     LblItemNumber.Text = CStr(GetCurrentColumnValue("ExternalProductCode"))
             End Select

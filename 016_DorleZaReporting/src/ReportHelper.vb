@@ -667,7 +667,7 @@ Public Class ReportHelper
                     Case DeliveryDocketFormatIndex.PDL
                         ' PDL and Foodstuffs use the same layout class, told apart by the third
                         ' argument, 0 or 1.
-                        report = New PdlDeliveryDocket(sysArgs, despatchId, 0)
+                        report = New PdlDeliveryDocket(sysArgs, despatchId, PdlDeliveryDocket.DeliveryDocketFormatIndex.PDL)
                         report.Name = "PDL Delivery Docket"
 
                         If despatch.Order.CustomerId <= 0 Then
@@ -676,7 +676,7 @@ Public Class ReportHelper
 
 
                     Case DeliveryDocketFormatIndex.FoodStuffs
-                        report = New PdlDeliveryDocket(sysArgs, despatchId, 1)
+                        report = New PdlDeliveryDocket(sysArgs, despatchId, PdlDeliveryDocket.DeliveryDocketFormatIndex.FoodStuffs)
                         report.Name = "Foodstuffs Delivery Docket"
 
                         If despatch.Order.CustomerId <= 0 Then

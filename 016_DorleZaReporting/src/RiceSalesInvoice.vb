@@ -110,7 +110,7 @@ Public Class RiceSalesInvoice
         ' Sums every row of the data source: Weight when OrderUnitTypeID is 1, else Quantity,
         ' times PricePerUnit. E.g. weight 500 at 0.40 adds 200.00.
         Dim AmountTotal = table.AsEnumerable.
-                                Sum(Function(x) If(x.NzInt("OrderUnitTypeID") = 1, x.NzDec("Weight"), x.NzDec("Quantity")) * x.NzDec("PricePerUnit"))
+                                Sum(Function(x) If(x.NzInt("OrderUnitTypeID") = OrderUnitType.OrderUnitTypeIndex.Kg, x.NzDec("Weight"), x.NzDec("Quantity")) * x.NzDec("PricePerUnit"))
 
         If _subReportDt IsNot Nothing And _subReportDt.Rows.Count > 0 Then
             Dim chargeTotal As Decimal = 0
@@ -143,7 +143,7 @@ Public Class RiceSalesInvoice
 
         ' Rows with a nonzero IsPallet are left out of the quantity total.
         lblTotalQuantity.Text = table.AsEnumerable.Where(Function(y) y.NzInt("IsPallet") = 0).
-                Sum(Function(x) If(x.NzInt("OrderUnitTypeID") = 1, x.NzDec("Weight"), x.NzDec("Quantity"))).ToString("n0")
+                Sum(Function(x) If(x.NzInt("OrderUnitTypeID") = OrderUnitType.OrderUnitTypeIndex.Kg, x.NzDec("Weight"), x.NzDec("Quantity"))).ToString("n0")
 
     End Sub
 

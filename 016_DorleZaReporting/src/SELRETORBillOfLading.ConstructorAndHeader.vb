@@ -112,9 +112,9 @@ Partial Public Class SELRETORBillOfLading
 
                 ' Only the first communication of type 1 is shown as the phone. If there is none,
                 ' the phone prints blank.
-                Dim customerPhone = customerRecord.Entity.EntityCommunications.AsEnumerable.Where(Function(w) w.EntityCommunicationTypeId = 1)
+                Dim customerPhone = customerRecord.Entity.EntityCommunications.AsEnumerable.Where(Function(w) w.EntityCommunicationTypeId = EntityCommunicationType.EntityCommunicationTypeIndex.Phone)
                 If customerPhone.Count > 0 Then
-                    marketerPhone = customerRecord.Entity.EntityCommunications.AsEnumerable.Where(Function(w) w.EntityCommunicationTypeId = 1).First
+                    marketerPhone = customerRecord.Entity.EntityCommunications.AsEnumerable.Where(Function(w) w.EntityCommunicationTypeId = EntityCommunicationType.EntityCommunicationTypeIndex.Phone).First
                 Else
                     marketerPhone = Nothing
                 End If

@@ -46,7 +46,7 @@ Partial Public Class SELRETORCarrierConfirmation
             Dim comms As List(Of EntityCommunication) = cust.Entity.EntityCommunications
             If Not comms Is Nothing AndAlso comms.Count > 0 Then
                 ' Only the first communication with type id 1 is shown.
-                Dim comm As EntityCommunication = (From d In comms Where d.EntityCommunicationTypeId = 1).FirstOrDefault
+                Dim comm As EntityCommunication = (From d In comms Where d.EntityCommunicationTypeId = EntityCommunicationType.EntityCommunicationTypeIndex.Phone).FirstOrDefault
                 If Not comm Is Nothing Then
                     lblPhone.Text = comm.Detail
                 End If

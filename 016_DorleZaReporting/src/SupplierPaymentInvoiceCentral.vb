@@ -373,7 +373,7 @@ Public Class SupplierPaymentInvoiceCentral
             Dim uOm As String = drRef("UnitOfMeasureCode")
             Dim quantityText As String = String.Format("{0:n2}", dr("Quantity"))
 
-            If NzInt(drRef, "UnitOfMeasureId") = 2 Then
+            If NzInt(drRef, "UnitOfMeasureId") = UnitOfMeasure.UnitOfMeasureIndex.Unit Then
                 uOm = "Units"
                 quantityText = String.Format("{0:n0}", dr("Quantity"))
             End If

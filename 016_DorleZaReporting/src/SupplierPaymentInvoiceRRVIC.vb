@@ -186,7 +186,7 @@ Public Class SupplierPaymentInvoiceRRVIC
 
         For Each costRow In (From dr In costData Group By chargeMethodId = dr.NzInt("ChargeMethodId") Into g = Group)
             Select Case costRow.chargeMethodId
-                Case 2, 4
+                Case ChargeMethod.ChargeMethodIndex.PerKgPacked, ChargeMethod.ChargeMethodIndex.PerKgSold
                     For Each r In costRow.g
                         ' For charge methods 2 and 4 the quantity shows weight, except on rows
                         ' with PaymentMethodId 2.
@@ -194,7 +194,7 @@ Public Class SupplierPaymentInvoiceRRVIC
                             r("Quantity") = r.NzDec("Weight")
                         End If
                     Next
-                Case 12, 13
+                Case ChargeMethod.ChargeMethodIndex.PerCountPacked, ChargeMethod.ChargeMethodIndex.PerCountSold
                     For Each r In costRow.g
                         ' Turns a per-pack rate into a per-unit rate and scales the quantity to
                         ' match, so the total stays the same. For example, 10 packs at 12.00 with
@@ -303,7 +303,7 @@ Public Class SupplierPaymentInvoiceRRVIC
             Dim quant As String = String.Format("{0:n2}", r("Quantity"))
             ' Unit of measure 2 is shown as whole "Units". Other units keep their code and two
             ' decimals.
-            If throughputRow.NzInt("UnitOfMeasureId") = 2 Then
+            If throughputRow.NzInt("UnitOfMeasureId") = UnitOfMeasure.UnitOfMeasureIndex.Unit Then
                 uom = "Units"
                 quant = String.Format("{0:n0}", r("Quantity"))
             End If

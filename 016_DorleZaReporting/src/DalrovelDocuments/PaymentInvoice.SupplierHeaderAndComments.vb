@@ -60,7 +60,7 @@ Partial Public Class PaymentInvoice
                     ' Here the first type 1 entry is used. If there is none, the cell still reads
                     ' "Phone: " with nothing after it.
                     Dim facilityPhone = (From ec As EntityCommunication In .Entity.EntityCommunications
-                                        Where ec.EntityCommunicationTypeId = 1
+                                        Where ec.EntityCommunicationTypeId = EntityCommunicationType.EntityCommunicationTypeIndex.Phone
                                         ).FirstOrDefault
 
                     cellFacilityPhone.Text = "Phone: " & facilityPhone?.Detail

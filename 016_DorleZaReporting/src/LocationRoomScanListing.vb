@@ -32,12 +32,12 @@ Public Class LocationRoomScanListing
     Private Sub SetColumnBarcodeData(ByVal dt As DataTable)
         ' CInt throws on a DBNull value, so every row needs a RoomBarcodeType. Only type 3 rows
         ' reach the subreport.
-        Dim dv = From row In dt
+        Dim columnBarcodeRows = From row In dt
                     Where CInt(row.Item("RoomBarcodeType")) = 3
         ' CopyToDataTable throws on an empty sequence, so this check is needed. Without matching
         ' rows the subreport keeps no source.
-        If dv.Count <> 0 Then
-            Dim dtColumnBarcodes As DataTable = dv.CopyToDataTable
+        If columnBarcodeRows.Count <> 0 Then
+            Dim dtColumnBarcodes As DataTable = columnBarcodeRows.CopyToDataTable
             Dim srLocationListing As New LocationRoomScanListingSubReport
             srLocationListing.DataSource = dtColumnBarcodes
             ' A new subreport is built each time GroupHeader1 prints.

@@ -35,14 +35,14 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
         ' Exiting here leaves every label with the text it had for the previous group.
         If ds.Rows.Count = 0 Then Exit Sub
 
-        Dim dv = ds.AsEnumerable().Where(Function(dr) dr.NzStr("ProductSizeCode") = productSize And dr.NzStr("GradeCode") = gradeCode)
+        Dim sizeRows = ds.AsEnumerable().Where(Function(dr) dr.NzStr("ProductSizeCode") = productSize And dr.NzStr("GradeCode") = gradeCode)
         ' The grade share divides by packed weight summed across every size of this grade.
         Dim marketableTotals = ds.AsEnumerable().Where(Function(dr) dr.NzStr("GradeCode") = gradeCode).Sum(Function(dr) dr.NzDec("PackedWeight"))
         Dim grandTotalWtInGroup As Decimal = 0
 
-        If dv.Count = 0 Then Exit Sub
+        If sizeRows.Count = 0 Then Exit Sub
 
-        Dim dt As DataTable = dv.CopyToDataTable()
+        Dim dt As DataTable = sizeRows.CopyToDataTable()
         grandTotalWtInGroup = dt.AsEnumerable().Sum(Function(row) row.NzDec("PackedWeight"))
 
         ' The detail table is reused for every group. A bottom line drawn for a non-marketable

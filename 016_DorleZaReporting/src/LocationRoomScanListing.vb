@@ -33,7 +33,7 @@ Public Class LocationRoomScanListing
         ' CInt throws on a DBNull value, so every row needs a RoomBarcodeType. Only type 3 rows
         ' reach the subreport.
         Dim columnBarcodeRows = From row In dt
-                    Where CInt(row.Item("RoomBarcodeType")) = 3
+                    Where CInt(row.Item("RoomBarcodeType")) = LocationRoom.RoomBarcodeType.Column
         ' CopyToDataTable throws on an empty sequence, so this check is needed. Without matching
         ' rows the subreport keeps no source.
         If columnBarcodeRows.Count <> 0 Then

@@ -49,16 +49,16 @@ Partial Public Class DalvaTroConsignmentNote
 
         ' This uses the same alternate-number setting that rebinds the pallet cell in the
         ' constructor.
-        Dim pallet As String = If(_displayAltPalletNumber, "AlternatePalletNumber", "PalletNumber")
+        Dim palletNumberColumn As String = If(_displayAltPalletNumber, "AlternatePalletNumber", "PalletNumber")
 
         If dt.Rows.Count > 0 Then
             For Each dr As DataRow In dt.Rows
                 ' Recorder 1 goes to the first label and any other recorder number goes to the
                 ' second. A later row for the same label overwrites an earlier one.
                 If dr.NzInt("DespatchTempRecorder") = 1 Then
-                    lblTempRecPallet1.Text = String.Format("{0} ({1})", dr.NzStr("DespatchTempRecorderValue"), dr.NzStr(pallet))
+                    lblTempRecPallet1.Text = String.Format("{0} ({1})", dr.NzStr("DespatchTempRecorderValue"), dr.NzStr(palletNumberColumn))
                 Else
-                    lblTempRecPallet2.Text = String.Format("{0} ({1})", dr.NzStr("DespatchTempRecorderValue"), dr.NzStr(pallet))
+                    lblTempRecPallet2.Text = String.Format("{0} ({1})", dr.NzStr("DespatchTempRecorderValue"), dr.NzStr(palletNumberColumn))
                 End If
 
             Next
@@ -94,19 +94,19 @@ Partial Public Class DalvaTroConsignmentNote
         lblPalletInd2.Text = ""
         Dim p As New Pallet(_sysArgs)
         If p.OpenRecordByPalletNumber(CType(GetCurrentColumnValue("PalletNumber"), String)).Result = IMethodResult.MethodResultStatus.Success Then
-            Dim pi1 As New PalletToPalletIndicator(_sysArgs)
+            Dim palletToIndicator As New PalletToPalletIndicator(_sysArgs)
 
-            If pi1.OpenRecordByPalletId(p.ID).Result = IMethodResult.MethodResultStatus.Success Then
+            If palletToIndicator.OpenRecordByPalletId(p.ID).Result = IMethodResult.MethodResultStatus.Success Then
                 ' An indicator record has only one type, so at most one of the two cells gets a
                 ' code.
-                If pi1.PalletIndicator.PalletIndicatorType.PalletIndicatorTypeCode = "PALLETIND1" Then
-                    lblPalletInd1.Text = pi1.PalletIndicator.PalletIndicatorCode
+                If palletToIndicator.PalletIndicator.PalletIndicatorType.PalletIndicatorTypeCode = "PALLETIND1" Then
+                    lblPalletInd1.Text = palletToIndicator.PalletIndicator.PalletIndicatorCode
                 End If
-                If pi1.PalletIndicator.PalletIndicatorType.PalletIndicatorTypeCode = "PALLETIND2" Then
-                    lblPalletInd2.Text = pi1.PalletIndicator.PalletIndicatorCode
+                If palletToIndicator.PalletIndicator.PalletIndicatorType.PalletIndicatorTypeCode = "PALLETIND2" Then
+                    lblPalletInd2.Text = palletToIndicator.PalletIndicator.PalletIndicatorCode
                 End If
             End If
-            pi1 = Nothing
+            palletToIndicator = Nothing
         End If
     End Sub
 

@@ -152,10 +152,10 @@ Partial Public Class DalrovelSalesInvoice
 
     Private Sub GroupHeader2_BeforePrint(sender As Object, e As PrintEventArgs) Handles GroupHeader2.BeforePrint
         Dim trueStreetAddress = String.Format("{0} {1}", GetCurrentColumnValue("StreetNumber"), GetCurrentColumnValue("StreetRoad"))
-        Dim sep = GetSeperator(GetCurrentColumnValue("Region"), GetCurrentColumnValue("PostalCode"))
+        Dim sep = GetSeparator(GetCurrentColumnValue("Region"), GetCurrentColumnValue("PostalCode"))
         Dim postalAddress = String.Format("{0}{2}{1}", GetCurrentColumnValue("Region"), GetCurrentColumnValue("PostalCode"), sep)
 
-        sep = GetSeperator(GetCurrentColumnValue("CityTown"), GetCurrentColumnValue("Country"))
+        sep = GetSeparator(GetCurrentColumnValue("CityTown"), GetCurrentColumnValue("Country"))
         Dim cityCountry = String.Format("{0}{2}{1}", GetCurrentColumnValue("CityTown"), GetCurrentColumnValue("Country"), sep)
 
         ' Three lines: street, region/postcode, city/country.
@@ -177,10 +177,10 @@ Partial Public Class DalrovelSalesInvoice
                 ' If several addresses are flagged, only the first is used.
                 Dim invAdd = inv.FirstOrDefault
                 trueStreetAddress = String.Format("{0} {1}", invAdd.StreetNumber, invAdd.StreetRoad)
-                sep = GetSeperator(invAdd.Region, invAdd.PostalCode)
+                sep = GetSeparator(invAdd.Region, invAdd.PostalCode)
                 postalAddress = String.Format("{0}{2}{1}", invAdd.Region, invAdd.PostalCode, sep)
 
-                sep = GetSeperator(invAdd.CityTown, invAdd.Country)
+                sep = GetSeparator(invAdd.CityTown, invAdd.Country)
                 cityCountry = String.Format("{0}{2}{1}", invAdd.CityTown, invAdd.Country, sep)
 
                 lblBillToAddress.Text = String.Format("{1}{0}{2}{0}{3}", vbNewLine, trueStreetAddress, postalAddress, cityCountry)
@@ -192,7 +192,7 @@ Partial Public Class DalrovelSalesInvoice
     ''' Returns ", " only when both parts are non-blank, so a missing part leaves no dangling comma.
     ''' For example, a blank region with postal code 4000 gives just "4000".
     ''' </summary>
-    Private Function GetSeperator(value1 As String, value2 As String) As String
+    Private Function GetSeparator(value1 As String, value2 As String) As String
         If String.IsNullOrWhiteSpace(value1) OrElse String.IsNullOrWhiteSpace(value2) Then
             Return ""
         Else

@@ -66,7 +66,7 @@ Public Class PackPeriodDetail
 
     End Sub
 
-    Private Sub PackPeriodSummay_BeforePrint(sender As Object, e As PrintEventArgs) Handles Me.BeforePrint
+    Private Sub PackPeriodDetail_BeforePrint(sender As Object, e As PrintEventArgs) Handles Me.BeforePrint
         If Me.DataSource IsNot _groupedTable Then _sourceTable = DirectCast(Me.DataSource, DataTable)
         Dim dt = _sourceTable
         _totalTrays = 0

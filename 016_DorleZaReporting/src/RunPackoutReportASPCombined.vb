@@ -70,12 +70,12 @@ Public Class RunPackoutReportASPCombined
 
     Private Sub SetReportLayout()
         Dim packrunSizeDataLocation As PointF = XrSubPackrunSizeData.LocationF
-        Dim ytdSummayDataLocation As PointF = XrSubSummaryYTD.LocationF
+        Dim ytdSummaryDataLocation As PointF = XrSubSummaryYTD.LocationF
 
         ' This format swaps the positions of the packrun size-distribution subreport and the YTD
         ' summary subreport.
         If _reportFormat = PackoutReportFormat.PackoutReportFormatIndex.GaltatiaFreshPack Then
-            XrSubPackrunSizeData.LocationF = New PointF(ytdSummayDataLocation.X, ytdSummayDataLocation.Y + 0)
+            XrSubPackrunSizeData.LocationF = New PointF(ytdSummaryDataLocation.X, ytdSummaryDataLocation.Y + 0)
             XrSubSummaryYTD.LocationF = New PointF(packrunSizeDataLocation.X, packrunSizeDataLocation.Y)
         End If
 

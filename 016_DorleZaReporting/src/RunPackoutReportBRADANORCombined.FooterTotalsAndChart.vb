@@ -90,7 +90,7 @@ Partial Public Class RunPackoutReportBRADANORCombined
 
             dtGrade.Columns.Add(New DataColumn("AverageMMCount", GetType(Decimal)))
             dtGrade.Columns.Add(New DataColumn("Average", GetType(Decimal)))
-            Dim averageWeigth As Decimal = 0
+            Dim averageSize As Decimal = 0
             For Each dr As DataRow In dtGrade.Rows
                 Dim mmCount As String = dr.NzStr("MMCount")
                 Dim mmCountMin As Integer = dr.NzInt("MMCountMin")
@@ -107,9 +107,9 @@ Partial Public Class RunPackoutReportBRADANORCombined
                 ' Each row's share of the grade's packed weight is its weighting, and the shares
                 ' sum to 1. A row with 30 of 100 kg at count 22 adds 6.6 to the average.
                 average = If(gradeWeight = 0, 0D, dr.NzDec("PackedWeight") / gradeWeight)
-                averageWeigth = averageWeigth + averageMmCount * average
+                averageSize = averageSize + averageMmCount * average
             Next
-            lblAverageSizeOfGrade.Text = String.Format("{0:0.00}", averageWeigth)
+            lblAverageSizeOfGrade.Text = String.Format("{0:0.00}", averageSize)
         Else
             lblAverageSizeOfGrade.Text = String.Empty
         End If

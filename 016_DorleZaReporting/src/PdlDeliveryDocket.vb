@@ -76,13 +76,13 @@ Public Class PdlDeliveryDocket
 
         ' Any other report type leaves the crate and pallet headers with no text.
         Select Case ReportType
-            Case 0 'Black Pallets Report
+            Case DeliveryDocketFormatIndex.PDL 'Black Pallets Report
                 Me.lblVendorNumber.Text = VendorNumber
                 Me.lblVendorNumberLabel.Visible = True
                 Me.lblVendorNumber.Visible = True
                 tblCratesHeader.Text = "Black Crates"
                 tblPalletsHeader.Text = "CHEP Red Pallets"
-            Case 1
+            Case DeliveryDocketFormatIndex.FoodStuffs
                 ' Report type 1 always takes the number from the row and ignores the registry
                 ' value.
                 lblVendorNumber.Text = CStr(d(0)("VendorNumber"))
@@ -96,14 +96,14 @@ Public Class PdlDeliveryDocket
     End Sub
 
     Private Sub SetOrganisationDetails()
-        Dim O = New Despatch(mSysArgs)
-        Dim M As Marketer = Nothing
+        Dim despatch = New Despatch(mSysArgs)
+        Dim marketer As Marketer = Nothing
         ' The marketer stays Nothing when the despatch fails to open or has no marketer, and
         ' SetMarketerDetails receives Nothing.
-        If (O.OpenRecord(DespatchID).Result = IMethodResult.MethodResultStatus.SuccessWithResult AndAlso O.Order.MarketerId > 0) Then
-            M = O.Order.Marketer
+        If (despatch.OpenRecord(DespatchID).Result = IMethodResult.MethodResultStatus.SuccessWithResult AndAlso despatch.Order.MarketerId > 0) Then
+            marketer = despatch.Order.Marketer
         End If
-        ReportHelper.SetMarketerDetails(mSysArgs, Me, M)
+        ReportHelper.SetMarketerDetails(mSysArgs, Me, marketer)
     End Sub
 
     Private Sub ReportFooter_BeforePrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles ReportFooter.BeforePrint
@@ -171,7 +171,7 @@ Public Class PdlDeliveryDocket
 
     End Sub
 
-    Private Sub XrTableCell7_BeforePrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles LblItemNumber.BeforePrint
+    Private Sub LblItemNumber_BeforePrint(ByVal sender As Object, ByVal e As System.EventArgs) Handles LblItemNumber.BeforePrint
 
         If TelviTixMode Then
             ' This runs for every detail row, so the old bindings are cleared first to stop them
@@ -179,11 +179,11 @@ Public Class PdlDeliveryDocket
             LblItemNumber.DataBindings.Clear()
             ' Any other report type leaves the cell with no binding.
             Select Case ReportType
-                Case 0 'Black Pallets Report
+                Case DeliveryDocketFormatIndex.PDL 'Black Pallets Report
                     LblItemNumber.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "vw_DeliveryDocketPdl.CustomLabelText")})
                     ' Text is also set from the current row, so this row prints the new column.
                     LblItemNumber.Text = CStr(GetCurrentColumnValue("CustomLabelText"))
-                Case 1
+                Case DeliveryDocketFormatIndex.FoodStuffs
                     LblItemNumber.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "vw_DeliveryDocketPdl.ExternalProductCode")})
                     LblItemNumber.Text = CStr(GetCurrentColumnValue("ExternalProductCode"))
             End Select

@@ -323,7 +323,6 @@ Public Class ReportHelper
     'Generate the Consignment Note report for the given despatch
     Public Shared Function CreateConsignmentNoteReport(sysArgs As Torvovia.Interfaces.ISystemArguments, dispatchId As Integer, Optional allocatedData As Boolean = False) As XtraReport
         Dim report As XtraReport
-        Dim consignmentNoteType As String = ""
         Dim args As FilterArguments
 
         Dim appReg As AppRegistryWraper = Registry.AppReg(sysArgs)
@@ -668,7 +667,7 @@ Public Class ReportHelper
                     Case DeliveryDocketFormatIndex.PDL
                         ' PDL and Foodstuffs use the same layout class, told apart by the third
                         ' argument, 0 or 1.
-                        report = New PdlDeliveryDocket(sysArgs, despatchId, 0)
+                        report = New PdlDeliveryDocket(sysArgs, despatchId, PdlDeliveryDocket.DeliveryDocketFormatIndex.PDL)
                         report.Name = "PDL Delivery Docket"
 
                         If despatch.Order.CustomerId <= 0 Then
@@ -677,7 +676,7 @@ Public Class ReportHelper
 
 
                     Case DeliveryDocketFormatIndex.FoodStuffs
-                        report = New PdlDeliveryDocket(sysArgs, despatchId, 1)
+                        report = New PdlDeliveryDocket(sysArgs, despatchId, PdlDeliveryDocket.DeliveryDocketFormatIndex.FoodStuffs)
                         report.Name = "Foodstuffs Delivery Docket"
 
                         If despatch.Order.CustomerId <= 0 Then
@@ -863,7 +862,7 @@ Public Class ReportHelper
         Dim useDalrovelDocs As Boolean = appReg.UseDalrovelDocs
 
         ' The approval check uses this id to decide whether the invoice gets a draft watermark.
-        Dim invoiceTypeId = despatch.GetSalesInvoiceId
+        Dim salesInvoiceId = despatch.GetSalesInvoiceId
 
         If UseDollarPackingStationDocuments Then
             report = New PackingStationSalesInvoice(sysArgs)
@@ -872,7 +871,7 @@ Public Class ReportHelper
                 report = New DespatchInvoiceNote(sysArgs, despatch.ID, False)
                 ' The letterhead layout is returned with no data source set here, after the draft
                 ' watermark check.
-                OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, invoiceTypeId, report).ThrowIfError()
+                OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, salesInvoiceId, report).ThrowIfError()
                 Return report
             ElseIf isDorrotiaNADocs Then
                 report = New SELRETORSalesInvoice(sysArgs)
@@ -884,8 +883,7 @@ Public Class ReportHelper
                 report = New RiceSalesInvoice(sysArgs)
                 Dim newArgs As New vw_RiceSalesInvoice.FilterArguments()
                 newArgs.DespatchId = despatch.ID
-                Dim riceArgs As vw_RiceSalesInvoice.FilterArguments = newArgs
-                dtDespatchInvoice = New vw_RiceSalesInvoice(sysArgs, Nothing).ListAsDataTable(riceArgs)
+                dtDespatchInvoice = New vw_RiceSalesInvoice(sysArgs, Nothing).ListAsDataTable(newArgs)
                 dtDispatchPalletSummary = New BusinessObjects.DespatchPalletSummary(sysArgs).GetSummaryWithCostByDespatchId(despatch.ID)
                 Dim applyPackagingCost As Boolean = despatch.Order.Customer.PackagingChargesApplicable
 
@@ -917,7 +915,7 @@ Public Class ReportHelper
                     If .PaperKind = PaperKind.A4 OrElse .PaperKind = PaperKind.Letter Then .PaperKind = Registry.AppReg(sysArgs).DefaultPaperKind
                     .DataSource = dtDespatchInvoice
                     .Name = If(dtDespatchInvoice.Rows.Count > 0, $"Sales_Invoice_{dtDespatchInvoice.Rows(0)("DespatchRef")}_{Now:ddMMyyyy}", "")
-                    OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, invoiceTypeId, report).ThrowIfError()
+                    OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, salesInvoiceId, report).ThrowIfError()
                     .CreateDocument()
                 End With
                 Return report
@@ -925,12 +923,11 @@ Public Class ReportHelper
                 report = New DalrovelSalesInvoice(sysArgs)
                 Dim newArgs As New vw_DalrovelSalesInvoice.FilterArguments()
                 newArgs.DespatchId = despatch.ID
-                Dim dalrovelArgs As vw_DalrovelSalesInvoice.FilterArguments = newArgs
-                dtDespatchInvoice = New vw_DalrovelSalesInvoice(sysArgs, Nothing).ListAsDataTable(dalrovelArgs)
+                dtDespatchInvoice = New vw_DalrovelSalesInvoice(sysArgs, Nothing).ListAsDataTable(newArgs)
                 report.DataSource = dtDespatchInvoice
                 report.Name = If(dtDespatchInvoice.Rows.Count > 0, $"Sales_Invoice_{dtDespatchInvoice.Rows(0)("DespatchRef")}_{Now:ddMMyyyy}", "")
 
-                OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, invoiceTypeId, report).ThrowIfError()
+                OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, salesInvoiceId, report).ThrowIfError()
                 ' This layout is returned without CreateDocument, so its pages are built only when
                 ' the caller previews, prints or exports it.
                 Return report
@@ -959,9 +956,8 @@ Public Class ReportHelper
         Else
             Dim newArgs As New vw_DespatchInvoicePacks.FilterArguments()
             newArgs.DespatchId = despatch.ID
-            Dim args1 As vw_DespatchInvoicePacks.FilterArguments = newArgs
 
-            dtDespatchInvoice = New vw_DespatchInvoicePacks(sysArgs, Nothing).ListAsDataTable(args1)
+            dtDespatchInvoice = New vw_DespatchInvoicePacks(sysArgs, Nothing).ListAsDataTable(newArgs)
         End If
 
         'Get packaging/pallet stuff
@@ -969,16 +965,14 @@ Public Class ReportHelper
             If despatch.Exported Then
                 Dim newArgs As New vw_DespatchSalesInvoicePackagingSummary.FilterArguments()
                 newArgs.DespatchId = despatch.ID
-                Dim args2 As vw_DespatchSalesInvoicePackagingSummary.FilterArguments = newArgs
 
-                dtDespatchInvoice.Merge(New vw_DespatchSalesInvoicePackagingSummary(sysArgs, Nothing).ListAsDataTable(args2))
+                dtDespatchInvoice.Merge(New vw_DespatchSalesInvoicePackagingSummary(sysArgs, Nothing).ListAsDataTable(newArgs))
             Else
                 ' Add Packaging Summary
                 Dim newArgs As New vw_DespatchInvoicePackagingSummary.FilterArguments()
                 newArgs.DespatchId = despatch.ID
-                Dim args3 As vw_DespatchInvoicePackagingSummary.FilterArguments = newArgs
 
-                dtDespatchInvoice.Merge(New vw_DespatchInvoicePackagingSummary(sysArgs, Nothing).ListAsDataTable(args3))
+                dtDespatchInvoice.Merge(New vw_DespatchInvoicePackagingSummary(sysArgs, Nothing).ListAsDataTable(newArgs))
             End If
         End If
 
@@ -1021,7 +1015,7 @@ Public Class ReportHelper
         With report
             .Name = If(dtDespatchInvoice.Rows.Count > 0, $"Sales_Invoice_{dtDespatchInvoice.Rows(0)("DespatchRef")}_{Now:ddMMyyyy}", "")
             .PaperKind = Registry.AppReg(sysArgs).DefaultPaperKind
-            OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, invoiceTypeId, report).ThrowIfError()
+            OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, salesInvoiceId, report).ThrowIfError()
             .CreateDocument()
         End With
 
@@ -1036,7 +1030,7 @@ Public Class ReportHelper
                 .DataSource = dtDespatchInvoice
                 .Name = If(dtDespatchInvoice.Rows.Count > 0, $"Packing_Slip_{dtDespatchInvoice.Rows(0)("DespatchRef")}_{Now:ddMMyyyy}", "")
                 .PaperKind = Registry.AppReg(sysArgs).DefaultPaperKind
-                OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, invoiceTypeId, packingSlipReport).ThrowIfError()
+                OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, salesInvoiceId, packingSlipReport).ThrowIfError()
                 .CreateDocument()
 
             End With
@@ -1203,7 +1197,7 @@ Public Class ReportHelper
         End If
 
         report.PaperKind = Registry.AppReg(sysArgs).DefaultPaperKind
-        OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, CInt(despatch.GetSalesInvoiceId), report).ThrowIfError()
+        OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, despatch.GetSalesInvoiceId, report).ThrowIfError()
 
         report.CreateDocument()
         Return report
@@ -1521,7 +1515,6 @@ Public Class ReportHelper
     'Generate the Order Shipment Summary report for the given order 
     Public Shared Function CreateOrderShipmentSummaryReport(sysArgs As Torvovia.Interfaces.ISystemArguments, orderId As Integer) As XtraReport
         Dim report As XtraReport = Nothing
-        Dim despatchList As New List(Of Integer)
 
         Dim appReg As AppRegistryWraper = Registry.AppReg(sysArgs)
         Dim useDorrotiaOnionsDocuments As Boolean = appReg.UseDorrotiaOnionsDocuments
@@ -1647,8 +1640,7 @@ Public Class ReportHelper
     End Function
 
     Public Shared Function CreateHeatTreatmentCertificateReport(sysArgs As Torvovia.Interfaces.ISystemArguments, orderId As Integer) As XtraReport
-        Dim report As New HeatTreatmentCertificate(sysArgs, orderId)
-        Return report
+        Return New HeatTreatmentCertificate(sysArgs, orderId)
     End Function
 
 
@@ -1779,10 +1771,10 @@ Public Class ReportHelper
         End Try
     End Function
 
-    Public Shared Function PrintTaxInvoiceForOrder(sysARgs As Torvovia.Interfaces.ISystemArguments, orderId As Integer, invoicePrinterId As Integer, pickListPrinterId As Integer, taxInvoiceFormatId As Integer, ByRef errMsg As String) As Boolean
-        Dim order As New Order(sysARgs)
-        Dim invoicePrinter As New Printer(sysARgs)
-        Dim pickPrinter As New Printer(sysARgs)
+    Public Shared Function PrintTaxInvoiceForOrder(sysArgs As Torvovia.Interfaces.ISystemArguments, orderId As Integer, invoicePrinterId As Integer, pickListPrinterId As Integer, taxInvoiceFormatId As Integer, ByRef errMsg As String) As Boolean
+        Dim order As New Order(sysArgs)
+        Dim invoicePrinter As New Printer(sysArgs)
+        Dim pickPrinter As New Printer(sysArgs)
 
         ' Record-open failures return before the Try block and are reported through errMsg as
         ' well.
@@ -1815,16 +1807,16 @@ Public Class ReportHelper
                     ' The invoice covers the order's first despatch, or all despatches when
                     ' primary despatch mode is on and the customer wants a single invoice. Only
                     ' the per-despatch path can fill pickSlip.
-                    If Registry.AppReg(sysARgs).UsePrimaryDespatch AndAlso order.Customer.GenerateSingleSalesInvoice Then
-                        invoice = CreatePrimaryDespatchSalesInvoiceReport(sysARgs, order.Despatchs.FirstOrDefault(), taxInvoiceFormatId)
+                    If Registry.AppReg(sysArgs).UsePrimaryDespatch AndAlso order.Customer.GenerateSingleSalesInvoice Then
+                        invoice = CreatePrimaryDespatchSalesInvoiceReport(sysArgs, order.Despatchs.FirstOrDefault(), taxInvoiceFormatId)
                     Else
-                        invoice = CreateSalesInvoiceReport(sysARgs, order.Despatchs.FirstOrDefault(), pickSlip, taxInvoiceFormatId, False)
+                        invoice = CreateSalesInvoiceReport(sysArgs, order.Despatchs.FirstOrDefault(), pickSlip, taxInvoiceFormatId, False)
                     End If
 
                     ' Both printers must be cloud printers, because this format has no network
                     ' share path.
-                    If Registry.AppReg(sysARgs).EnableCloudPrinting AndAlso invoicePrinter.IsCloudPrinter AndAlso pickPrinter.IsCloudPrinter Then
-                        Dim nodeWorker = New NodePrintWorker(sysARgs)
+                    If Registry.AppReg(sysArgs).EnableCloudPrinting AndAlso invoicePrinter.IsCloudPrinter AndAlso pickPrinter.IsCloudPrinter Then
+                        Dim nodeWorker = New NodePrintWorker(sysArgs)
                         Dim result As IMethodResult
 
                         'Send to printer

@@ -70,12 +70,12 @@ Public Class RunPackoutReportASPCombined
 
     Private Sub SetReportLayout()
         Dim packrunSizeDataLocation As PointF = XrSubPackrunSizeData.LocationF
-        Dim ytdSummayDataLocation As PointF = XrSubSummaryYTD.LocationF
+        Dim ytdSummaryDataLocation As PointF = XrSubSummaryYTD.LocationF
 
         ' This format swaps the positions of the packrun size-distribution subreport and the YTD
         ' summary subreport.
         If _reportFormat = PackoutReportFormat.PackoutReportFormatIndex.GaltatiaFreshPack Then
-            XrSubPackrunSizeData.LocationF = New PointF(ytdSummayDataLocation.X, ytdSummayDataLocation.Y + 0)
+            XrSubPackrunSizeData.LocationF = New PointF(ytdSummaryDataLocation.X, ytdSummaryDataLocation.Y + 0)
             XrSubSummaryYTD.LocationF = New PointF(packrunSizeDataLocation.X, packrunSizeDataLocation.Y)
         End If
 
@@ -115,9 +115,9 @@ Public Class RunPackoutReportASPCombined
         Select Case reportMode
             Case CombinedPackoutReportFactory.ReportMode.Original
                 ' Original keeps packrun type 1 only. Final also keeps type 4.
-                filterArgs.PackrunTypeIds("=") = (From r As Integer In {1} Select CInt(r)).ToList
+                filterArgs.PackrunTypeIds("=") = (From r As Integer In {1} Select r).ToList
             Case CombinedPackoutReportFactory.ReportMode.Final
-                filterArgs.PackrunTypeIds("=") = (From r As Integer In {1, 4} Select CInt(r)).ToList
+                filterArgs.PackrunTypeIds("=") = (From r As Integer In {1, 4} Select r).ToList
         End Select
 
         ' Latest run start, moved to end of day. An empty caller's table gives the default date.

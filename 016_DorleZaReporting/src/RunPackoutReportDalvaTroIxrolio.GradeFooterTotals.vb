@@ -35,14 +35,14 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
         ' Exiting here leaves every label with the text it had for the previous group.
         If ds.Rows.Count = 0 Then Exit Sub
 
-        Dim dv = ds.AsEnumerable().Where(Function(dr) dr.NzStr("ProductSizeCode") = productSize And dr.NzStr("GradeCode") = gradeCode)
+        Dim sizeRows = ds.AsEnumerable().Where(Function(dr) dr.NzStr("ProductSizeCode") = productSize And dr.NzStr("GradeCode") = gradeCode)
         ' The grade share divides by packed weight summed across every size of this grade.
         Dim marketableTotals = ds.AsEnumerable().Where(Function(dr) dr.NzStr("GradeCode") = gradeCode).Sum(Function(dr) dr.NzDec("PackedWeight"))
         Dim grandTotalWtInGroup As Decimal = 0
 
-        If dv.Count = 0 Then Exit Sub
+        If sizeRows.Count = 0 Then Exit Sub
 
-        Dim dt As DataTable = dv.CopyToDataTable()
+        Dim dt As DataTable = sizeRows.CopyToDataTable()
         grandTotalWtInGroup = dt.AsEnumerable().Sum(Function(row) row.NzDec("PackedWeight"))
 
         ' The detail table is reused for every group. A bottom line drawn for a non-marketable
@@ -83,7 +83,7 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
             If packrunTotalWeight = 0 Then
                 totalTrayPercent = 0
             ElseIf packrunTotalWeight <> 0 Then
-                totalTrayPercent = CDec(grandTotalWtInGroup / packrunTotalWeight)
+                totalTrayPercent = grandTotalWtInGroup / packrunTotalWeight
             Else
                 totalTrayPercent = 0
             End If
@@ -91,7 +91,7 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
             If marketableTotals <> 0 Then
                 ' For example, 120 kg in this group against 800 kg in total gives 0.15, which
                 ' prints as 15.00%.
-                totalGradePercent = CDec(grandTotalWtInGroup / marketableTotals)
+                totalGradePercent = grandTotalWtInGroup / marketableTotals
             Else
                 totalGradePercent = 0
             End If

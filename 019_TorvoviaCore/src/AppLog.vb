@@ -16,7 +16,7 @@ Partial Public Class AppLog
   Inherits BaseBusinessClass
     Private mAppUser As AppUser
 #Region "Class Constants"
-  Public Const LOGTYPE_MAX_LENGHT As Integer = 50
+  Public Const LOGTYPE_MAX_LENGTH As Integer = 50
   Public Const LOGKEY_MAX_LENGTH As Integer = 255
   Private Const SQL_DeleteLog As String = "DELETE FROM [Core].[AppLog] WHERE CreatedDateTime < @OlderThanDate"
   Private Const SQL_GetAppLogAnalyseDataTable As String = "SELECT [Core].[AppLog].AppLogType, [Core].[AppLog].AppLogKey, [Core].[AppUser].AppUserName, [Core].[AppLog].CreatedDateTime, [Core].[AppLog].ExecutionTimeSeconds, [Core].[AppLog].IsFlagged FROM [Core].[AppLog] LEFT OUTER JOIN [Core].[AppUser] ON [Core].[AppLog].AppUserID = [Core].[AppUser].AppUserId"
@@ -1642,7 +1642,7 @@ Partial Public Class AppLog
   Public Shared Function WriteAppLog(sysArgs As ISystemArguments, logType As String, key As String, message As String, executionTime As Double, flagged As Boolean, sendMessageId As Integer) As IMethodResult
     ' Len returns 0 for Nothing, so a null type or key skips truncation and then fails the
     ' Required check in SaveRecord.
-    If Len(logType) > LOGTYPE_MAX_LENGHT Then logType = logType.Substring(0, LOGTYPE_MAX_LENGHT)
+    If Len(logType) > LOGTYPE_MAX_LENGTH Then logType = logType.Substring(0, LOGTYPE_MAX_LENGTH)
     If Len(key) > LOGKEY_MAX_LENGTH Then key = key.Substring(0, LOGKEY_MAX_LENGTH)
 
     ' SendMessageId is set before AddNew, and AddNew leaves it unchanged, so SaveRecord sends it
@@ -1685,10 +1685,10 @@ Partial Public Class AppLog
       ' Oversized fields are cut here, and their original lengths are appended to the message. For
       ' example, a 130-character key adds "AppLogKey(130)". The shared WriteAppLog would otherwise
       ' cut them without any note.
-      If Len(logType) > AppLog.LOGTYPE_MAX_LENGHT Then
+      If Len(logType) > AppLog.LOGTYPE_MAX_LENGTH Then
         Util.AppendStringValue(s, "LogType(" & logType.Length.ToString & ")")
         ' Left is used instead of Substring because it accepts Nothing.
-        .AppLogType = Left(logType, AppLog.LOGTYPE_MAX_LENGHT)
+        .AppLogType = Left(logType, AppLog.LOGTYPE_MAX_LENGTH)
       End If
       If Len(key) > AppLog.LOGKEY_MAX_LENGTH Then
         Util.AppendStringValue(s, "AppLogKey(" & key.Length.ToString & ")")

@@ -1482,7 +1482,7 @@ Partial Public Class Audit
 			Dim headLine As String = value.Substring(openBracketIndex, closeBracketIndex - openBracketIndex)
 			' headLine runs from "<" up to the close tag, so the version marker is searched in the
 			' opening tag. A line without "DataRowVersion=Original" counts as current.
-			sHistoryLine.IsOriginalRowVersion = IsHisotryXmlLineOrig(headLine)
+			sHistoryLine.IsOriginalRowVersion = IsHistoryXmlLineOrig(headLine)
 			openBracketIndex = value.IndexOf(">"c, openBracketIndex) + 1
 			sHistoryLine.Value = value.Substring(openBracketIndex, closeBracketIndex - openBracketIndex)
 			lHistoryLines.Add(sHistoryLine)
@@ -1537,7 +1537,7 @@ Partial Public Class Audit
 		Return Trim(value.Substring(1, x - 1))
 	End Function
 
-	Private Shared Function IsHisotryXmlLineOrig(ByVal value As String) As Boolean
+	Private Shared Function IsHistoryXmlLineOrig(ByVal value As String) As Boolean
 		If String.IsNullOrEmpty(value) Then
 			Return True
 		End If

@@ -889,7 +889,7 @@ Imports Torvovia.Interfaces
         param.Description = row.Description
         param.FieldName = row.FieldName
         param.FieldValue = Util.FromSerializeableObject(row.FieldValue)
-        param.IsNull = Util.NullabelBooleanFromString(row.IsParamNull)
+        param.IsNull = Util.NullableBooleanFromString(row.IsParamNull)
         param.ParameterName = row.ParameterName
         param.TableName = row.TableName
         param.WhereCondition = row.WhereCondition

@@ -8,7 +8,7 @@ Partial Public NotInheritable Class Data
 
 #Region " Sql Server "
 
-        Private Shared _WriteSqlUpdateStatemetnsToTraceOutput As Boolean
+        Private Shared _WriteSqlUpdateStatementsToTraceOutput As Boolean
         Public Shared Function UpdateSQLDatabaseFromScript(ConnectString As String, ScriptPath As String, UpdateDbToVersion As String) As Boolean
             ' IsNumeric rejects "8.1.1" and an empty string, so this entry always passes a target
             ' such as "8.2".
@@ -424,18 +424,18 @@ Partial Public NotInheritable Class Data
                 End If
             End Try
         End Function
-        Public Shared Property WriteSqlUpdateStatemetnsToTraceOutput() As Boolean
+        Public Shared Property WriteSqlUpdateStatementsToTraceOutput() As Boolean
             Get
-                Return _WriteSqlUpdateStatemetnsToTraceOutput
+                Return _WriteSqlUpdateStatementsToTraceOutput
             End Get
             Set(value As Boolean)
-                _WriteSqlUpdateStatemetnsToTraceOutput = value
+                _WriteSqlUpdateStatementsToTraceOutput = value
             End Set
         End Property
         Private Shared Sub WriteSqlTrace(message As String)
             ' The flag is Shared, so it applies to every update in the process. Only script
             ' batches are traced, not the registry writes.
-            If WriteSqlUpdateStatemetnsToTraceOutput Then
+            If WriteSqlUpdateStatementsToTraceOutput Then
                 Trace.WriteLine(message)
             End If
         End Sub

@@ -411,7 +411,7 @@ Public NotInheritable Class Util
 		Return Nz(Of T)(sysArgs.Db.ExecuteScalar(command, transaction), ifNull)
 	End Function
 
-	Public Shared Function ConcantString(values() As String, seperator As String, excludeBlanks As Boolean) As String
+	Public Shared Function ConcatString(values() As String, seperator As String, excludeBlanks As Boolean) As String
 		If values Is Nothing Then
 			Return ""
 		End If
@@ -432,7 +432,7 @@ Public NotInheritable Class Util
 
 	Public Shared Function FormatAddress(addressLines() As String, postCode As String) As String
 
-		Return ConcantString(addressLines, vbCrLf, True) & " " & postCode
+		Return ConcatString(addressLines, vbCrLf, True) & " " & postCode
 
 	End Function
 
@@ -894,7 +894,7 @@ Public NotInheritable Class Util
 		Return value.Value.ToString
 	End Function
 
-	Public Shared Function NullabelBooleanFromString(ByVal value As String) As Boolean?
+	Public Shared Function NullableBooleanFromString(ByVal value As String) As Boolean?
 		If value = "" Then
 			Return Nothing ' Null
 		End If

@@ -87,8 +87,8 @@ Namespace Translation
             Dim cultureName As String = String.Empty
 
             If translationTypeId > 0 Then
-                Dim transaltion = New TranslationType(sysArgs)
-                Dim openResult = transaltion.OpenRecord(translationTypeId)
+                Dim translation = New TranslationType(sysArgs)
+                Dim openResult = translation.OpenRecord(translationTypeId)
                 ' A translation that no longer exists falls back to id 0 with no culture. Any
                 ' other failed lookup throws.
                 If openResult.Result = IMethodResult.MethodResultStatus.NotFound Then
@@ -100,7 +100,7 @@ Namespace Translation
                         SetCurrentUserTranslation(sysArgs, 0, Nothing)
                     End If
                 ElseIf openResult.Result = IMethodResult.MethodResultStatus.OK Then
-                    cultureName = transaltion.CultureName
+                    cultureName = translation.CultureName
                 Else
                     Throw New ApplicationException("Invalid translationId " & translationTypeId.ToString & " : " & openResult.ErrorMessage)
                 End If
@@ -116,18 +116,18 @@ Namespace Translation
             sysArgs.CoreApp.ObjectWalker.RefreshCache()
             'manually set thread calture info
             If Not String.IsNullOrEmpty(cultureName) Then
-                SetThreadCulutre(cultureName)
+                SetThreadCulture(cultureName)
             End If
         End Sub
 
 #End Region
 #Region "SetThreadCulture"
-        Private Shared Sub SetThreadCulutre(cultureName As String)
+        Private Shared Sub SetThreadCulture(cultureName As String)
             If String.IsNullOrEmpty(cultureName) Then Exit Sub
             ' An unknown culture name makes the CultureInfo constructor throw.
-            SetThreadCulutre(New System.Globalization.CultureInfo(cultureName))
+            SetThreadCulture(New System.Globalization.CultureInfo(cultureName))
         End Sub
-        Private Shared Sub SetThreadCulutre(ci As System.Globalization.CultureInfo)
+        Private Shared Sub SetThreadCulture(ci As System.Globalization.CultureInfo)
             ' Only the calling thread changes. Other threads keep their own culture.
             System.Threading.Thread.CurrentThread.CurrentCulture = ci
             System.Threading.Thread.CurrentThread.CurrentUICulture = ci
@@ -255,11 +255,11 @@ Namespace Translation
             If englishWords Is Nothing OrElse englishWords.Count = 0 Then Return t
 
             'load existing translation text
-            Dim existingTranlations = GetTranslationTextTable(sysArgs, translationID, False)
+            Dim existingTranslations = GetTranslationTextTable(sysArgs, translationID, False)
 
-            LoadTranslationTextTableFromExistingData(translationID, translationTypeDescription, translatePivotReports, t, englishWords, existingTranlations)
-            existingTranlations.Dispose()
-            existingTranlations = Nothing
+            LoadTranslationTextTableFromExistingData(translationID, translationTypeDescription, translatePivotReports, t, englishWords, existingTranslations)
+            existingTranslations.Dispose()
+            existingTranslations = Nothing
 
             Return t
 
@@ -428,10 +428,10 @@ Namespace Translation
         Public Shared Function GetRegisteredMessageEnumsAsTranslationTableByTranslationTypeId(sysArgs As ISystemArguments, translationTypeId As Integer) As UITranslationDataSet.EnumMessagesDataTable
             Dim t = GetRegisteredMessageEnumsAsTranslationTable()
             Dim existingTranslations = GetTranslationTextTable(sysArgs, translationTypeId, True)
-            LoadEnumMessageTableFromTransaltionTextMessages(translationTypeId, t, existingTranslations)
+            LoadEnumMessageTableFromTranslationTextMessages(translationTypeId, t, existingTranslations)
             Return t
         End Function
-        Private Shared Sub LoadEnumMessageTableFromTransaltionTextMessages(
+        Private Shared Sub LoadEnumMessageTableFromTranslationTextMessages(
                     ByVal translationID As Integer,
                     ByVal t As UITranslationDataSet.EnumMessagesDataTable,
                     ByVal existingTranslations As UITranslationDataSet.TranslationTextDataTable)

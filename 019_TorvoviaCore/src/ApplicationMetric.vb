@@ -820,7 +820,7 @@ Partial Public Class ApplicationMetric
     Dim lastForm As Guid = Guid.NewGuid
     Dim dDated As DateTime
 
-    Dim user As Guid
+    Dim session As Guid
     Dim form As Guid
     Dim dateForm As DateTime
 
@@ -832,11 +832,11 @@ Partial Public Class ApplicationMetric
       ' "Dated", "Session" and "Form" are the column aliases from preSQL. Renaming an alias there
       ' breaks these lookups at run time.
       dDated = dr("Dated")
-      user = CType(dr("Session"), Guid)
+      session = CType(dr("Session"), Guid)
       ' A change of session restarts the timing even when the FormId matches the last row of the
       ' previous session.
-      If lastSession <> user Then
-        lastSession = user
+      If lastSession <> session Then
+        lastSession = session
         dateForm = dDated
       End If
 

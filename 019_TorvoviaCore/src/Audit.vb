@@ -1530,11 +1530,11 @@ Partial Public Class Audit
 		If value.StartsWith("<") = False Then
 			Return Nothing
 		End If
-		Dim x As Integer = value.IndexOf(" ")
-		If x <= 0 Then
+		Dim spacePos As Integer = value.IndexOf(" ")
+		If spacePos <= 0 Then
 			Return Nothing
 		End If
-		Return Trim(value.Substring(1, x - 1))
+		Return Trim(value.Substring(1, spacePos - 1))
 	End Function
 
 	Private Shared Function IsHistoryXmlLineOrig(ByVal value As String) As Boolean

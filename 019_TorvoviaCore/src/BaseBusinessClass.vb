@@ -508,12 +508,12 @@ Partial Public MustInherit Class BaseBusinessClass
         ' clients query the database directly, using mDb.
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.ApplicationLocal, ISystemArguments.ClientTypeIndex.ApplicationRemote
-                Dim thing As System.Collections.Generic.Dictionary(Of Object, Object)
-                thing = mSysArgs.DalvaVanProvider.GetRecordData(Me, filterArgs)
-                If thing Is Nothing Then
+                Dim providerRecordData As System.Collections.Generic.Dictionary(Of Object, Object)
+                providerRecordData = mSysArgs.DalvaVanProvider.GetRecordData(Me, filterArgs)
+                If providerRecordData Is Nothing Then
                     Return New MethodResult(IMethodResult.MethodResultStatus.Bad) With {.ErrorMessage = "Unable to get " & Me.GetType.Name & " record data for given filter parameters."}
                 Else
-                    RecordData = thing
+                    RecordData = providerRecordData
                     ' Changes are accepted before OldId and mbIsNew are set, so the provider's
                     ' values become the Original version.
                     mDataRow.AcceptChanges()

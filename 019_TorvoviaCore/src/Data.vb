@@ -316,12 +316,12 @@ Partial Public NotInheritable Class Data
         Dim iNumOfFieldsInIndex As Integer = szFields.GetUpperBound(0) + 1
         Dim iNumMatchesInRecord As Integer
         Dim iFieldMatchCount, intMatchCount As Integer
-        Dim iRowInitiallyDetached As Integer
+        Dim iRowInitiallyAttached As Integer
 
         If row.RowState = DataRowState.Detached Then
-            iRowInitiallyDetached = 0
+            iRowInitiallyAttached = 0
         Else
-            iRowInitiallyDetached = 1
+            iRowInitiallyAttached = 1
         End If
 
         If iNumOfFieldsInIndex <> 0 Then
@@ -352,7 +352,7 @@ Partial Public NotInheritable Class Data
 
             ' Example: an attached row with one other row sharing all key values gives
             ' intMatchCount = 2 > 1, so it is not unique.
-            If intMatchCount > iRowInitiallyDetached Then
+            If intMatchCount > iRowInitiallyAttached Then
                 IsRecordUniqueInDataTable = False
             Else
                 IsRecordUniqueInDataTable = True

@@ -627,7 +627,7 @@ Partial Public NotInheritable Class Data
         Public Shared Sub QueryToCSV(ConnectionString As String, CommandText As String, Filename As String)
             ' An existing file is overwritten.
             Dim MyStreamWriter As New StreamWriter(Filename, False)
-            Dim MySql As SqlCommand = Nothing
+            Dim MyCommand As SqlCommand = Nothing
             Dim MyReader As SqlDataReader = Nothing
             Dim LineString As New Text.StringBuilder
             Dim RowNumber As Integer = 0
@@ -638,10 +638,10 @@ Partial Public NotInheritable Class Data
 
             Try
 
-                MySql = New SqlCommand(CommandText)
-                MySql.Connection = New SqlConnection(ConnectionString)
-                MySql.Connection.Open()
-                MyReader = MySql.ExecuteReader
+                MyCommand = New SqlCommand(CommandText)
+                MyCommand.Connection = New SqlConnection(ConnectionString)
+                MyCommand.Connection.Open()
+                MyReader = MyCommand.ExecuteReader
 
                 If MyReader.HasRows Then
                     While MyReader.Read
@@ -726,8 +726,8 @@ Partial Public NotInheritable Class Data
                 End If
 
                 MyReader.Close()
-                MySql.Connection.Dispose()
-                MySql.Dispose()
+                MyCommand.Connection.Dispose()
+                MyCommand.Dispose()
 
                 MyStreamWriter.Flush()
                 MyStreamWriter.Close()
@@ -736,7 +736,7 @@ Partial Public NotInheritable Class Data
                 ' The partly written file stays on disk.
                 MyStreamWriter.Close()
                 If MyReader IsNot Nothing Then MyReader.Close()
-                If MySql IsNot Nothing AndAlso MySql.Connection IsNot Nothing Then MySql.Connection.Dispose()
+                If MyCommand IsNot Nothing AndAlso MyCommand.Connection IsNot Nothing Then MyCommand.Connection.Dispose()
 
                 Throw New SystemException("RowRef: " & RowInfo & vbCrLf & E.Message)
             End Try

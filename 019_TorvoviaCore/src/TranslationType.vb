@@ -855,8 +855,8 @@ Partial Public Class TranslationType
     ''' </summary>
     Protected Overrides Function DeleteChildren(ByVal value As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult
         Try
-            Dim s2 As New TranslationText(mSysArgs, mDbTransaction)
-            Dim result As IMethodResult = s2.DeleteRecordsByTranslationTypeId(CInt(value), broadCastEvents, ignoreWarnings)
+            Dim translationTexts As New TranslationText(mSysArgs, mDbTransaction)
+            Dim result As IMethodResult = translationTexts.DeleteRecordsByTranslationTypeId(CInt(value), broadCastEvents, ignoreWarnings)
             If result.Result <> IMethodResult.MethodResultStatus.OK Then
                 Return result
             End If

@@ -1066,9 +1066,9 @@ Public NotInheritable Class Util
 		Return sb.ToString
 	End Function
 
-	Public Shared Function ConvertCommaDelimitedToList(cFiles As String) As List(Of Integer)
+	Public Shared Function ConvertCommaDelimitedToList(commaDelimitedValues As String) As List(Of Integer)
 		Dim values As New List(Of Integer)
-		Dim strings() As String = cFiles.Split(","c)
+		Dim strings() As String = commaDelimitedValues.Split(","c)
 		For Each s As String In strings
 			If Not String.IsNullOrWhiteSpace(s) Then
 				values.Add(CInt(s))

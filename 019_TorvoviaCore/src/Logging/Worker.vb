@@ -173,7 +173,7 @@ Public Class Worker
 
     End Sub
 
-    Private Sub mJob_LogSubStep1(stepName As String, starting As Boolean, optionalMessage As String) Handles mJob.LogSubStep
+    Private Sub mJob_LogSubStep(stepName As String, starting As Boolean, optionalMessage As String) Handles mJob.LogSubStep
         If Not LoggingMode.Equals(LoggingModeIndex.Off) Then
             LogSubStep(stepName, starting, optionalMessage)
         End If

@@ -848,8 +848,7 @@ Partial Public Class ApplicationMetric
       End If
 
       ' For the first row of a run dDated equals dateForm, so its Duration is always zero.
-      Dim dur As TimeSpan = dDated - dateForm
-      dr("Duration") = dur
+      dr("Duration") = dDated - dateForm
     Next
 
     ' Accepting changes here keeps the computed Duration values from showing up as pending edits

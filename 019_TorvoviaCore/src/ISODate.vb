@@ -378,8 +378,7 @@ Public Class ISODate
         If IsIsoDate(s) Then
 
             Try
-                Dim temp As ISODate = New ISODate(s)
-                result = temp
+                result = New ISODate(s)
                 Return True
             Catch ex As Exception
                 result = Nothing

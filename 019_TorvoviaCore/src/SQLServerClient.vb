@@ -807,9 +807,7 @@ Partial Public NotInheritable Class Data
         Public Shared Function GetSqlServerVersionName(db As Microsoft.Practices.EnterpriseLibrary.Data.Database) As String
             Dim szSql As String = "SELECT @@Version AS SqlVersion"
 
-            Dim sqlVersion As String = Data.ExecuteScalar(Of String)(db, Nothing, szSql, "")
-
-            Return sqlVersion
+            Return Data.ExecuteScalar(Of String)(db, Nothing, szSql, "")
         End Function
 
         Public Shared Sub DoBulkCopy(db As Microsoft.Practices.EnterpriseLibrary.Data.Database, datTable As DataTable, destinationTableName As String)

@@ -54,8 +54,7 @@ Partial Public Class ScheduleFactory
 
   Public Function GetScheduleProcessesDue() As List(Of IRadScheduleProcess) Implements IRadScheduleFactory.GetScheduleProcessesDue
     ' Built from the system arguments alone, not with this factory's transaction.
-    Dim tmpScheduleProcess As New ScheduleProcess(mSysArgs)
-    Return tmpScheduleProcess.ListAsScheduleProcesssByNextDue()
+    Return New ScheduleProcess(mSysArgs).ListAsScheduleProcesssByNextDue()
   End Function
 
   Public Sub AddLogItem(ByVal schedProcess As IRadScheduleProcess, ByVal ex As Exception) Implements IRadScheduleFactory.AddLogItem

@@ -251,8 +251,7 @@ Public NotInheritable Class Util
 		End If
 
 		Dim buffer As Byte() = Convert.FromBase64String(imageEncodedString)
-		Dim ms As New MemoryStream(buffer) With {.Position = 0}
-		Return ms
+		Return New MemoryStream(buffer) With {.Position = 0}
 	End Function
 
 	Public Shared Function ConvertToValidFileName(value As String) As String
@@ -1179,9 +1178,7 @@ Public NotInheritable Class Util
 			End If
 		End If
 
-		Dim p As SqlClient.SqlParameter = New SqlClient.SqlParameter(String.Empty, Activator.CreateInstance(type))
-
-		Return p.DbType
+		Return New SqlClient.SqlParameter(String.Empty, Activator.CreateInstance(type)).DbType
 	End Function
 
 End Class

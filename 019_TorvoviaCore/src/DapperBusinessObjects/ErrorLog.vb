@@ -276,8 +276,7 @@ Namespace DapperBusinessObjects
         ''' entity.
         ''' </summary>
         Public Shadows Function FetchList(Optional args As IDapperFilterArguments = Nothing) As IEnumerable(Of DapperQueries.ErrorLog.FetchListQuery.Model)
-            Dim tmp As IEnumerable(Of DapperQueries.ErrorLog.FetchListQuery.Model) = CType(DoFetchList(args), IEnumerable(Of DapperQueries.ErrorLog.FetchListQuery.Model))
-            Return tmp
+            Return CType(DoFetchList(args), IEnumerable(Of DapperQueries.ErrorLog.FetchListQuery.Model))
         End Function
 
         Public Function DoFetchList(Optional args As IDapperFilterArguments = Nothing) As Object

@@ -463,8 +463,7 @@ Namespace Translation
         Private Shared Sub AddEnumValuesToEnumTable(ByVal enumType As Type, ByVal enumTable As UITranslationDataSet.EnumMessagesDataTable)
             Dim existingValues As Array = [Enum].GetValues(enumType)
             For Each existingEnumValue In existingValues
-                Dim interfaceEnumValue = existingEnumValue
-                Dim enumValue = CType(interfaceEnumValue, [Enum])
+                Dim enumValue = CType(existingEnumValue, [Enum])
                 ' A key looks like "Color:2" for value 2 of an enum named Color. CInt overflows
                 ' for Long-based values outside the Integer range.
                 enumTable.AddEnumMessagesRow(GetEnumMessageKey(enumType.Name, CInt(existingEnumValue)), Util.GetEnumDescription(enumValue), String.Empty)

@@ -213,7 +213,7 @@ Public Class DeliveryMethodMode
     ''' </summary>
     Public Overrides Sub AddNew()
         mbIsNew = True
-        OldId = CInt(0)
+        OldId = 0
         RecordIsDeleted = False
         mDataRow = CreateDataRow()
         mDataRow("CreatedDateTime") = Date.Now
@@ -226,8 +226,8 @@ Public Class DeliveryMethodMode
     ''' </summary>
     Public Overrides Sub Clone()
         mbIsNew = True
-        OldId = CInt(0)
-        mDataRow("DeliveryMethodModeId") = CInt(0)
+        OldId = 0
+        mDataRow("DeliveryMethodModeId") = 0
     End Sub
 
     Public Overrides Function RecordExists(ByVal filterArgs As IFilterArguments) As Boolean

@@ -257,7 +257,7 @@ Private Const LIST_SQL_ORDER_BY As String = " ORDER BY EmailBacklogId"
         ' The flags are reset before the row is replaced. The new row is stamped with the local
         ' time and EmptyDateValue, so it starts as not deleted.
         mbIsNew = True
-        OldId = CInt(0)
+        OldId = 0
         Me.RecordIsDeleted = False
         mDataRow = CreateDataRow()
         mDataRow("CreatedDateTime") = DateTime.Now
@@ -270,7 +270,7 @@ Private Const LIST_SQL_ORDER_BY As String = " ORDER BY EmailBacklogId"
     ''' </summary>
     Public Overrides Sub Clone()
         mbIsNew = True
-        OldId = CInt(0)
+        OldId = 0
         mDataRow(FieldNames.EmailBacklogAttachmentId) = 0
     End Sub
 
@@ -1212,7 +1212,7 @@ Private Const LIST_SQL_ORDER_BY As String = " ORDER BY EmailBacklogId"
             ' As the data row does not have a method reporting its newness state, need to set it here.
             mbIsNew = CInt(mDataRow("EmailBacklogAttachmentId")) = 0
             ' Set the record delete state, as this is a flag set when record is marked as deleted.
-            RecordIsDeleted = CDate(DeletedDate) <> Torvovia.Interfaces.Constants.EmptyDateValue
+            RecordIsDeleted = DeletedDate <> Torvovia.Interfaces.Constants.EmptyDateValue
         End Set
     End Property
 
@@ -1222,11 +1222,11 @@ Private Const LIST_SQL_ORDER_BY As String = " ORDER BY EmailBacklogId"
             Dim col As DataColumn
             col = New DataColumn("EmailBacklogAttachmentId", GetType(Integer))
             ' Id 0 is the value the code treats as not yet saved.
-            col.DefaultValue = CInt(0)
+            col.DefaultValue = 0
             .Columns.Add(col)
 
             col = New DataColumn(DISPLAY_FIELDNAME, GetType(Integer))
-            col.DefaultValue = CInt(0)
+            col.DefaultValue = 0
             .Columns.Add(col)
 
             col = New DataColumn("AttachmentPath", GetType(String))

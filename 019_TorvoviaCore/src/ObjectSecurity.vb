@@ -1185,7 +1185,7 @@ Partial Public Class ObjectSecurity
         With Me.mDataTable
             Dim col As DataColumn
             col = New DataColumn("ObjectSecurityId", GetType(System.Int32))
-            col.DefaultValue = CInt(0)
+            col.DefaultValue = 0
             .Columns.Add(col)
             col = New DataColumn(DISPLAY_FIELDNAME, GetType(System.String))
             col.DefaultValue = ""
@@ -1209,7 +1209,7 @@ Partial Public Class ObjectSecurity
             col.DefaultValue = System.DBNull.Value
             .Columns.Add(col)
             col = New DataColumn("IsProtected", GetType(System.Boolean))
-            col.DefaultValue = CBool(False)
+            col.DefaultValue = False
             .Columns.Add(col)
             col = New DataColumn("CreatedDateTime", GetType(System.DateTime))
             .Columns.Add(col)

@@ -1092,7 +1092,7 @@ End Function
             End Using
             For Each row As DataRow In dt.Rows
                 myScheduleMonthsOfYear = New ScheduleMonthsOfYear(mSysArgs, mDbTransaction)
-                myScheduleMonthsOfYear.OpenRecordByDataRow(CType(row, DataRow))
+                myScheduleMonthsOfYear.OpenRecordByDataRow(row)
                 datas.Add(myScheduleMonthsOfYear)
             Next
             Return datas

@@ -1288,7 +1288,7 @@ Partial Public Class Statistic
             command.Parameters.Add("@StatisticId", SqlDbType.Int)
             command.Parameters("@StatisticId").Value = CInt(Me.ID)
             command.Parameters.Add("@AppUserId", SqlDbType.Int)
-            command.Parameters("@AppUserId").Value = CInt(appUserId)
+            command.Parameters("@AppUserId").Value = appUserId
             command.Parameters.Add("@DeletedDate", SqlDbType.DateTime)
             command.Parameters("@DeletedDate").Value = EmptyDateValue
             reader = command.ExecuteReader()

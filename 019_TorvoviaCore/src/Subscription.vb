@@ -1348,12 +1348,12 @@ Partial Public Class Subscription
                 If recordCount > 0 Then
                     ' Warnings for both child types are appended into one message, one line
                     ' per type.
-                    mMethodResult.WarningMessage &= parentName & " is currently assigned to " & CType(recordCount, Integer) & " " & childObject1.ClassNameAsWords & " record(s)" & vbCrLf
+                    mMethodResult.WarningMessage &= parentName & " is currently assigned to " & recordCount & " " & childObject1.ClassNameAsWords & " record(s)" & vbCrLf
                 End If
                 Dim childObject2 As New ScheduleProcess(Me.mSysArgs, mDbTransaction)
                 recordCount = childObject2.RecordCountBySubscriptionId(CInt(value), Date.Now())
                 If recordCount > 0 Then
-                    mMethodResult.WarningMessage &= parentName & " is currently assigned to " & CType(recordCount, Integer) & " " & childObject2.ClassNameAsWords & " record(s)" & vbCrLf
+                    mMethodResult.WarningMessage &= parentName & " is currently assigned to " & recordCount & " " & childObject2.ClassNameAsWords & " record(s)" & vbCrLf
                 End If
 
                 If Len(mMethodResult.ErrorMessage) > 0 Then

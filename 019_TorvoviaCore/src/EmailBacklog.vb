@@ -1755,8 +1755,7 @@ Partial Public Class EmailBacklog
 
                     ' DateEmailed holds EmptyDateValue while the mail waits to be sent.
                     .DateEmailed = EmptyDateValue
-                    ' 1 is the value the list query labels Pending.
-                    .EmailBacklogStatus = 1
+                    .EmailBacklogStatus = Status.Pending
 
                     ' A failed save is turned into an exception so the loop stops. The catch
                     ' below returns it as a failed MethodResult rather than rethrowing.

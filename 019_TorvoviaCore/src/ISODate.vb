@@ -409,7 +409,7 @@ Public Class ISODate
         Dim isoWeekRange As New List(Of Tuple(Of Int32, Int32))
 
         ' ignore errors
-        If endDate = #12/31/2099# Or startDate = #12/31/2099# Then Return isoWeekRange
+        If endDate = Torvovia.Interfaces.Constants.EmptyDateValue Or startDate = Torvovia.Interfaces.Constants.EmptyDateValue Then Return isoWeekRange
         If endDate < startDate Then Return isoWeekRange
 
         Dim isoWeekOfYr As Int32, isoYr As Int32

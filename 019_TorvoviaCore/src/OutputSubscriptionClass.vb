@@ -607,8 +607,8 @@ Partial Public Class OutputSubscription
 		mDataRow("CreatedDateTime") = Date.Now
 		mDataRow("DeletedDate") = Constants.EmptyDateValue
 		DeliveryMethodId = Constants.DeliveryMethodIndex.Email
-		DeliveryFormatId = 1
-		DeliveryStatusId = 1
+		DeliveryFormatId = Constants.DeliveryFormatIndex.PDF
+		DeliveryStatusId = Constants.DeliveryStatusIndex.NotDelivered
 		ReportCriteriaControlFilterArgumentID = Guid.Empty
 	End Sub
 

@@ -645,12 +645,12 @@ Partial Public Class Audit
 
 		' On insert the stamp is only read back. On update it is sent in for the WHERE clause,
 		' then overwritten by the trailing SELECT with the new value.
-		Dim concurParamter As SqlClient.SqlParameter = CType(myDbCommand, SqlCommand).Parameters.Add("@ConcurTimeStamp", SqlDbType.Binary, 14)
+		Dim concurParameter As SqlClient.SqlParameter = CType(myDbCommand, SqlCommand).Parameters.Add("@ConcurTimeStamp", SqlDbType.Binary, 14)
 		If bIsInsert Then
-			concurParamter.Direction = ParameterDirection.Output
+			concurParameter.Direction = ParameterDirection.Output
 		Else
-			concurParamter.Direction = ParameterDirection.InputOutput
-			concurParamter.Value = ConcurTimeStamp
+			concurParameter.Direction = ParameterDirection.InputOutput
+			concurParameter.Value = ConcurTimeStamp
 		End If
 		' ReturnId is an output parameter on both paths. On update the batch sets it to WhereId.
 		myDb.AddOutParameter(myDbCommand, "ReturnId", DbType.Int32, 4)
@@ -1503,25 +1503,25 @@ Partial Public Class Audit
 		Return value
 	End Function
 
-	Private Shared Sub InsertFieldValueLine(ByVal fieldName As String, ByVal isOrigValue As Boolean, ByVal dataValue As String, ByVal tCompre As DataTable)
-		Dim myDataTow As DataRow = Nothing
+	Private Shared Sub InsertFieldValueLine(ByVal fieldName As String, ByVal isOrigValue As Boolean, ByVal dataValue As String, ByVal tCompare As DataTable)
+		Dim myDataRow As DataRow = Nothing
 		' Rows are matched by exact field name. A second line for the same field and version
 		' overwrites the first.
-		For Each r As DataRow In tCompre.Rows
+		For Each r As DataRow In tCompare.Rows
 			If CType(r.Item(COMPARE_TABLE_FIELD_FieldName), String) = fieldName Then
-				myDataTow = r
+				myDataRow = r
 				Exit For
 			End If
 		Next
-		If myDataTow Is Nothing Then
-			myDataTow = tCompre.NewRow
-			myDataTow.Item(COMPARE_TABLE_FIELD_FieldName) = fieldName
-			tCompre.Rows.Add(myDataTow)
+		If myDataRow Is Nothing Then
+			myDataRow = tCompare.NewRow
+			myDataRow.Item(COMPARE_TABLE_FIELD_FieldName) = fieldName
+			tCompare.Rows.Add(myDataRow)
 		End If
 		If isOrigValue Then
-			myDataTow.Item(COMPARE_TABLE_FIELD_OrigValue) = dataValue
+			myDataRow.Item(COMPARE_TABLE_FIELD_OrigValue) = dataValue
 		Else
-			myDataTow.Item(COMPARE_TABLE_FIELD_NewValue) = dataValue
+			myDataRow.Item(COMPARE_TABLE_FIELD_NewValue) = dataValue
 		End If
 	End Sub
 

@@ -455,9 +455,9 @@ Public Overrides Function GetModuleTableData() As Interfaces.ModuleTableDataValu
                 ' One business object is reused for every row. A failed row adds its message and
                 ' the loop carries on, so earlier rows stay saved even when the method returns
                 ' False.
-                Dim methodReslt As IMethodResult = business.SaveRecord(broadCastEvents)
-                If methodReslt.Result <> IMethodResult.MethodResultStatus.Successful Then
-                    sbErrors.AppendLine(methodReslt.ErrorMessage)
+                Dim saveResult As IMethodResult = business.SaveRecord(broadCastEvents)
+                If saveResult.Result <> IMethodResult.MethodResultStatus.Successful Then
+                    sbErrors.AppendLine(saveResult.ErrorMessage)
                 End If
             Next
         Else

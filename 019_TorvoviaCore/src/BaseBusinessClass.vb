@@ -864,8 +864,8 @@ Partial Public MustInherit Class BaseBusinessClass
 
         ' Returns True when at least one row matches filterArgs. The filter decides what
         ' counts as current.
-        Dim selectCongur As String = "SELECT COUNT(*) AS RecordCount FROM " & tableName
-        Using cmd = Data.CreateCommand(mSysArgs, mDbTransaction, filterArgs, selectCongur, String.Empty)
+        Dim selectCount As String = "SELECT COUNT(*) AS RecordCount FROM " & tableName
+        Using cmd = Data.CreateCommand(mSysArgs, mDbTransaction, filterArgs, selectCount, String.Empty)
             Return Data.ExecuteScalar(Of Integer)(mSysArgs, mDbTransaction, cmd, 0) > 0
         End Using
     End Function

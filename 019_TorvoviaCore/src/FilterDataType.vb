@@ -943,27 +943,27 @@ Partial Public Class FilterDataType
     Public Overrides Function FetchListForComboControl(filterArgs As IFilterArguments) As DataTable
 
         Const q As String = ""
-        Dim qw As String
-        Dim qgb As String
+        Dim orderBySql As String
+        Dim whereSql As String
         Dim select_list As String = ""
 
         Select Case filterArgs.OptionalStringArgument
             Case ""
-                qgb = ""
-                qw = ""
+                whereSql = ""
+                orderBySql = ""
                 select_list = "SELECT  [Core].[FilterDataType].FilterDataTypeId As [ID], [Core].[FilterDataType].FilterDataTypeName AS [Name] FROM [Core].[FilterDataType]"
-                qw = " ORDER BY .[Core].[FilterDataType].FilterDataTypeName ASC"
+                orderBySql = " ORDER BY .[Core].[FilterDataType].FilterDataTypeName ASC"
 
             Case Else
                 Throw New System.SystemException("filterArgs.OptionalStringArgument not supported.")
 
         End Select
 
-        ' qgb carries the WHERE clause and qw carries the ORDER BY; they are passed to the
+        ' whereSql carries the WHERE clause and orderBySql carries the ORDER BY; they are passed to the
         ' base overload in that order.
-        qgb = CreateWhereFromArrayList(filterArgs)
+        whereSql = CreateWhereFromArrayList(filterArgs)
 
-        Return FetchListForComboControl(filterArgs, select_list, qgb, qw, q)
+        Return FetchListForComboControl(filterArgs, select_list, whereSql, orderBySql, q)
     End Function
 
     Public Overridable Function FetchListTestUnique(ByVal datTable As DataTable, ByVal row As DataRow) As Boolean

@@ -221,11 +221,11 @@ Public Class ISODate
     ''' <remarks></remarks>
     Public Shared Function ToISOWeek(ByVal Value As DateTime, ByVal autoRound As Boolean) As Integer
         Dim Week As Integer = 1
-        Dim GregorianCalenderUSEnglish As New GregorianCalendar(GregorianCalendarTypes.USEnglish)
+        Dim GregorianCalendarUSEnglish As New GregorianCalendar(GregorianCalendarTypes.USEnglish)
         If Value.DayOfWeek >= DayOfWeek.Monday AndAlso Value.DayOfWeek <= DayOfWeek.Wednesday Then
             Value = Value.AddDays(3)
         End If
-        Week = GregorianCalenderUSEnglish.GetWeekOfYear(Value, System.Globalization.CalendarWeekRule.FirstFourDayWeek, DayOfWeek.Monday)
+        Week = GregorianCalendarUSEnglish.GetWeekOfYear(Value, System.Globalization.CalendarWeekRule.FirstFourDayWeek, DayOfWeek.Monday)
 
         If autoRound AndAlso (Week > 52) Then
             Week = 1

@@ -143,7 +143,7 @@ Public Class ObjectWalkerTranslator
             Dim strippedText As String = controlText
             If IgnoreMnemonics AndAlso Not String.IsNullOrEmpty(strippedText) Then
                 strippedText = RemoveAmpersand(strippedText)
-                If RemoveTrailingSemiColin(strippedText) Then strippedText &= ":"
+                If RemoveTrailingColon(strippedText) Then strippedText &= ":"
             End If
             If translation = strippedText Then translation = controlText
 
@@ -247,7 +247,7 @@ Public Class ObjectWalkerTranslator
         Dim hasColon As Boolean = False
         If IgnoreMnemonics Then
             text = RemoveAmpersand(text)
-            hasColon = RemoveTrailingSemiColin(text)
+            hasColon = RemoveTrailingColon(text)
         End If
 
         If RaiseTextTranslationCalls Then
@@ -272,17 +272,17 @@ Public Class ObjectWalkerTranslator
     Public Shared Function GetTextTranslation(ByVal searchText As String, translationTypeId As Integer, ByVal transTable As UITranslationDataSet.TranslationTextDataTable, ByVal ignoreMnemonics As Boolean) As String
         If translationTypeId <= 0 Then Return searchText
 
-        Dim hasSemiColin As Boolean = False
+        Dim hasColon As Boolean = False
         If ignoreMnemonics Then
             searchText = RemoveAmpersand(searchText)
-            hasSemiColin = RemoveTrailingSemiColin(searchText)
+            hasColon = RemoveTrailingColon(searchText)
         End If
 
         Dim textOut As String = searchText
         Dim trans = transTable.FindByFindTextTranslationTypeID(searchText, translationTypeId)
         If trans IsNot Nothing AndAlso Not String.IsNullOrEmpty(trans.ReplaceText) Then textOut = trans.ReplaceText
 
-        If hasSemiColin Then
+        If hasColon Then
             textOut &= ":"
         End If
 
@@ -292,7 +292,7 @@ Public Class ObjectWalkerTranslator
     ''' Only a final ":" is removed, and the rest is trimmed, e.g. "Name :" becomes "Name" and
     ''' returns True. "Name: " does not end with ":" and stays unchanged.
     ''' </summary>
-    Public Shared Function RemoveTrailingSemiColin(ByRef value As String) As Boolean
+    Public Shared Function RemoveTrailingColon(ByRef value As String) As Boolean
         ' Remove trailing ":" to get the Propertyname.
         If String.IsNullOrEmpty(value) Then Return False
         If value.EndsWith(":") Then

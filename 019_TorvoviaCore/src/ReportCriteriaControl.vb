@@ -970,14 +970,14 @@ Partial Public Class ReportCriteriaControl
 
     If mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.WindowsClient OrElse mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.WebClient Then Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
 
-    Dim select_Renamed As String
+    Dim selectSql As String
     Dim groupBy As String
     Dim orderBy As String
 
     ' Only an empty OptionalStringArgument is supported; any other value throws SystemException.
     Select Case filterArgs.OptionalStringArgument
       Case ""
-        select_Renamed = LIST_SQL
+        selectSql = LIST_SQL
         orderBy = LIST_SQL_ORDER_BY
         groupBy = ""
       Case Else
@@ -987,7 +987,7 @@ Partial Public Class ReportCriteriaControl
     'Create where clause
     Dim where As String = Data.CreateWhereFromArrayList(filterArgs)
 
-    Using cmd As DbCommand = Data.CreateCommand(mDb, mDbTransaction, filterArgs, select_Renamed, where, orderBy, groupBy)
+    Using cmd As DbCommand = Data.CreateCommand(mDb, mDbTransaction, filterArgs, selectSql, where, orderBy, groupBy)
       Return Data.ExecuteDataTable(mSysArgs, mDbTransaction, cmd)
     End Using
   End Function

@@ -1361,22 +1361,22 @@ Partial Public Class Statistic
         'Replace the WhereCondition into the query and return the full query
         Dim query As String = Me.Query
         Dim filterStr = Me.GetFilterExpressionByUserId(mSysArgs.CoreApp.DefaultConnectionString, appUserId)
-        Dim whereCondtion As String
+        Dim fullWhereCondition As String
         If filterStr.Length > 0 Then
             If Me.WhereCondition.Length > 0 Then
-                whereCondtion = String.Concat(Me.WhereCondition, " AND ", filterStr)
+                fullWhereCondition = String.Concat(Me.WhereCondition, " AND ", filterStr)
             Else
-                whereCondtion = String.Concat(" WHERE ", filterStr)
+                fullWhereCondition = String.Concat(" WHERE ", filterStr)
             End If
         Else
-            whereCondtion = Me.WhereCondition
+            fullWhereCondition = Me.WhereCondition
         End If
-        If whereCondtion.Length > 0 Then
+        If fullWhereCondition.Length > 0 Then
             If InStr(query, "{0}") = 0 Then
                 errMsg = String.Concat("{0}", " missing from Statistic record's query.")
                 Return String.Empty
             End If
-            Return String.Format(query, whereCondtion)
+            Return String.Format(query, fullWhereCondition)
         End If
         Return String.Format(query, String.Empty)
     End Function

@@ -418,11 +418,11 @@ Partial Public Class TranslationType
                 Try
 
                     Dim myDbCommand As DbCommand = Me.SaveRecordDbCommandCreate(mDb, mbIsNew)
-                    Dim rowsEffected As Integer = Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand)
+                    Dim rowsAffected As Integer = Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand)
 
                     ' Zero rows means the update's key and timestamp match found no row.
                     ' ReOpenRequired tells the caller to reload before trying again.
-                    If rowsEffected = 0 Then
+                    If rowsAffected = 0 Then
                         ReOpenRequired = True
                         Return New MethodResult(IMethodResult.MethodResultStatus.Missing)
                     End If

@@ -112,10 +112,10 @@ INNER JOIN [Core].[AppUser] ON [Core].[AppUser].AppUserId = Core.vw_AppLog.AppUs
 "
 
 			Dim whereText As String = fargs.AsWhereText
-			Dim qe = String.Empty
-			Dim tbins = String.Empty
+			Dim orderByText = String.Empty
+			Dim groupByText = String.Empty
 
-			Dim list = Dap.ExecuteToArray(Of Model)(qb, fargs, whereText, tbins, qe)
+			Dim list = Dap.ExecuteToArray(Of Model)(qb, fargs, whereText, groupByText, orderByText)
 			Return New BindingList(Of Model)(list.AsList)
 
 		End Function

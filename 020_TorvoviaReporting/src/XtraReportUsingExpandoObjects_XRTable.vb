@@ -5,12 +5,12 @@ Public Class XtraReportUsingExpandoObjects_XRTable
     End Sub
 
     Private Sub XrTableDetailRow_BeforePrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles XrTableDetailRow.BeforePrint
-        Dim drv As IDictionary(Of String, Object) = GetCurrentRow()
-        Dim currentBand = CType(sender, DevExpress.XtraReports.UI.XRTableRow)
-        For Each cell As DevExpress.XtraReports.UI.XRTableCell In currentBand.Cells
+        Dim expando As IDictionary(Of String, Object) = GetCurrentRow()
+        Dim currentRow = CType(sender, DevExpress.XtraReports.UI.XRTableRow)
+        For Each cell As DevExpress.XtraReports.UI.XRTableCell In currentRow.Cells
             ' Each cell's Tag must be a key of the current row; a missing key or a Nothing value
             ' throws.
-            cell.Text = drv(cell.Tag).ToString()
+            cell.Text = expando(cell.Tag).ToString()
         Next
     End Sub
 

@@ -87,8 +87,7 @@ Partial Public NotInheritable Class Data
         If value Is Nothing OrElse IsDBNull(value) Then
             Return ifNull
         Else
-            Dim myValue As T = CType(value, T)
-            Return myValue
+            Return CType(value, T)
         End If
 
     End Function

@@ -189,9 +189,7 @@ Partial Public NotInheritable Class Data
             Return GetDynamicLinqTable(sysArgs, fullTableName, excludeFieldNames)
         End Function
         Public Shared Function GetDynamicLinqTable(sysArgs As ISystemArguments, fullTableName As String, excludeFieldNames As List(Of String)) As Object
-            Dim dynamicLinqTable As Object = Activator.CreateInstance(DynamicFactory.GetDynamicType("MyDynamicType", sysArgs.Db.ConnectionString, fullTableName, excludeFieldNames))
-
-            Return dynamicLinqTable
+            Return Activator.CreateInstance(DynamicFactory.GetDynamicType("MyDynamicType", sysArgs.Db.ConnectionString, fullTableName, excludeFieldNames))
         End Function
 
     End Class

@@ -189,13 +189,11 @@ Partial Public Class FtpAccessDirection
 	End Function
 
 	Public Overrides Function GetFetchListUISchema() As List(Of Interfaces.WelteLix.ControlProperties)
-		Dim list = New List(Of Interfaces.WelteLix.ControlProperties)()
-		Return list
+		Return New List(Of Interfaces.WelteLix.ControlProperties)()
 	End Function
 
 	Public Overrides Function GetReportCriteriaUISchema() As List(Of Interfaces.WelteLix.ControlProperties)
-		Dim list = New List(Of Interfaces.WelteLix.ControlProperties)()
-		Return list
+		Return New List(Of Interfaces.WelteLix.ControlProperties)()
 	End Function
 
 	Public Overrides Function ClassNameAsWords() As String

@@ -151,8 +151,7 @@ Namespace DapperBusinessObjects
         ''' </summary>
         Public Overrides Function IsTimeStampCurrent() As Boolean
             ' Error Log doesn't use TimeStamp
-            Dim retVal As Boolean = True
-            Return retVal
+            Return True
         End Function
 #End Region
 

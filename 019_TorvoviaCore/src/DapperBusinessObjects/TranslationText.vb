@@ -171,8 +171,7 @@ Namespace DapperBusinessObjects
         End Sub
 
         Public Overrides Function FetchListForListControl(Optional ByVal args As IDapperFilterArguments = Nothing) As ComponentModel.IBindingList
-            Dim result = (New FetchListQuery(SysArgs, DbTransaction)).Execute(args)
-            Return result
+            Return (New FetchListQuery(SysArgs, DbTransaction)).Execute(args)
         End Function
 
         ''' <summary>

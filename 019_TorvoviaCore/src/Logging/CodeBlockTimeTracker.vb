@@ -74,8 +74,7 @@ Namespace Logging
 
         Public ReadOnly Property TotalExecutionTime() As TimeSpan
             Get
-                Dim dur As TimeSpan = mTotalEnd.Subtract(mTotalStart)
-                Return dur
+                Return mTotalEnd.Subtract(mTotalStart)
             End Get
         End Property
 

@@ -126,8 +126,7 @@ Public Class AppRegistryWrapper
 
   Public Property UseDatabaseReportIcons As Boolean
     Get
-      Dim rslt As Boolean = GetBoolean(SECTION_TORVOVIA_CORE, KEY_UseDatabaseReportIcons, False)
-      Return rslt
+      Return GetBoolean(SECTION_TORVOVIA_CORE, KEY_UseDatabaseReportIcons, False)
     End Get
     Set(ByVal value As Boolean)
       SetBoolean(SECTION_TORVOVIA_CORE, KEY_UseDatabaseReportIcons, value)

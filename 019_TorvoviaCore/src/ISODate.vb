@@ -221,11 +221,11 @@ Public Class ISODate
     ''' <remarks></remarks>
     Public Shared Function ToISOWeek(ByVal Value As DateTime, ByVal autoRound As Boolean) As Integer
         Dim Week As Integer = 1
-        Dim GregorianCalenderUSEnglish As New GregorianCalendar(GregorianCalendarTypes.USEnglish)
+        Dim GregorianCalendarUSEnglish As New GregorianCalendar(GregorianCalendarTypes.USEnglish)
         If Value.DayOfWeek >= DayOfWeek.Monday AndAlso Value.DayOfWeek <= DayOfWeek.Wednesday Then
             Value = Value.AddDays(3)
         End If
-        Week = GregorianCalenderUSEnglish.GetWeekOfYear(Value, System.Globalization.CalendarWeekRule.FirstFourDayWeek, DayOfWeek.Monday)
+        Week = GregorianCalendarUSEnglish.GetWeekOfYear(Value, System.Globalization.CalendarWeekRule.FirstFourDayWeek, DayOfWeek.Monday)
 
         If autoRound AndAlso (Week > 52) Then
             Week = 1
@@ -378,8 +378,7 @@ Public Class ISODate
         If IsIsoDate(s) Then
 
             Try
-                Dim temp As ISODate = New ISODate(s)
-                result = temp
+                result = New ISODate(s)
                 Return True
             Catch ex As Exception
                 result = Nothing
@@ -410,7 +409,7 @@ Public Class ISODate
         Dim isoWeekRange As New List(Of Tuple(Of Int32, Int32))
 
         ' ignore errors
-        If endDate = #12/31/2099# Or startDate = #12/31/2099# Then Return isoWeekRange
+        If endDate = Torvovia.Interfaces.Constants.EmptyDateValue Or startDate = Torvovia.Interfaces.Constants.EmptyDateValue Then Return isoWeekRange
         If endDate < startDate Then Return isoWeekRange
 
         Dim isoWeekOfYr As Int32, isoYr As Int32

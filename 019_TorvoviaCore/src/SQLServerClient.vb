@@ -8,7 +8,7 @@ Partial Public NotInheritable Class Data
 
 #Region " Sql Server "
 
-        Private Shared _WriteSqlUpdateStatemetnsToTraceOutput As Boolean
+        Private Shared _WriteSqlUpdateStatementsToTraceOutput As Boolean
         Public Shared Function UpdateSQLDatabaseFromScript(ConnectString As String, ScriptPath As String, UpdateDbToVersion As String) As Boolean
             ' IsNumeric rejects "8.1.1" and an empty string, so this entry always passes a target
             ' such as "8.2".
@@ -424,18 +424,18 @@ Partial Public NotInheritable Class Data
                 End If
             End Try
         End Function
-        Public Shared Property WriteSqlUpdateStatemetnsToTraceOutput() As Boolean
+        Public Shared Property WriteSqlUpdateStatementsToTraceOutput() As Boolean
             Get
-                Return _WriteSqlUpdateStatemetnsToTraceOutput
+                Return _WriteSqlUpdateStatementsToTraceOutput
             End Get
             Set(value As Boolean)
-                _WriteSqlUpdateStatemetnsToTraceOutput = value
+                _WriteSqlUpdateStatementsToTraceOutput = value
             End Set
         End Property
         Private Shared Sub WriteSqlTrace(message As String)
             ' The flag is Shared, so it applies to every update in the process. Only script
             ' batches are traced, not the registry writes.
-            If WriteSqlUpdateStatemetnsToTraceOutput Then
+            If WriteSqlUpdateStatementsToTraceOutput Then
                 Trace.WriteLine(message)
             End If
         End Sub
@@ -627,7 +627,7 @@ Partial Public NotInheritable Class Data
         Public Shared Sub QueryToCSV(ConnectionString As String, CommandText As String, Filename As String)
             ' An existing file is overwritten.
             Dim MyStreamWriter As New StreamWriter(Filename, False)
-            Dim MySql As SqlCommand = Nothing
+            Dim MyCommand As SqlCommand = Nothing
             Dim MyReader As SqlDataReader = Nothing
             Dim LineString As New Text.StringBuilder
             Dim RowNumber As Integer = 0
@@ -638,10 +638,10 @@ Partial Public NotInheritable Class Data
 
             Try
 
-                MySql = New SqlCommand(CommandText)
-                MySql.Connection = New SqlConnection(ConnectionString)
-                MySql.Connection.Open()
-                MyReader = MySql.ExecuteReader
+                MyCommand = New SqlCommand(CommandText)
+                MyCommand.Connection = New SqlConnection(ConnectionString)
+                MyCommand.Connection.Open()
+                MyReader = MyCommand.ExecuteReader
 
                 If MyReader.HasRows Then
                     While MyReader.Read
@@ -726,8 +726,8 @@ Partial Public NotInheritable Class Data
                 End If
 
                 MyReader.Close()
-                MySql.Connection.Dispose()
-                MySql.Dispose()
+                MyCommand.Connection.Dispose()
+                MyCommand.Dispose()
 
                 MyStreamWriter.Flush()
                 MyStreamWriter.Close()
@@ -736,7 +736,7 @@ Partial Public NotInheritable Class Data
                 ' The partly written file stays on disk.
                 MyStreamWriter.Close()
                 If MyReader IsNot Nothing Then MyReader.Close()
-                If MySql IsNot Nothing AndAlso MySql.Connection IsNot Nothing Then MySql.Connection.Dispose()
+                If MyCommand IsNot Nothing AndAlso MyCommand.Connection IsNot Nothing Then MyCommand.Connection.Dispose()
 
                 Throw New SystemException("RowRef: " & RowInfo & vbCrLf & E.Message)
             End Try
@@ -807,9 +807,7 @@ Partial Public NotInheritable Class Data
         Public Shared Function GetSqlServerVersionName(db As Microsoft.Practices.EnterpriseLibrary.Data.Database) As String
             Dim szSql As String = "SELECT @@Version AS SqlVersion"
 
-            Dim sqlVersion As String = Data.ExecuteScalar(Of String)(db, Nothing, szSql, "")
-
-            Return sqlVersion
+            Return Data.ExecuteScalar(Of String)(db, Nothing, szSql, "")
         End Function
 
         Public Shared Sub DoBulkCopy(db As Microsoft.Practices.EnterpriseLibrary.Data.Database, datTable As DataTable, destinationTableName As String)

@@ -418,11 +418,11 @@ Partial Public Class TranslationType
                 Try
 
                     Dim myDbCommand As DbCommand = Me.SaveRecordDbCommandCreate(mDb, mbIsNew)
-                    Dim rowsEffected As Integer = Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand)
+                    Dim rowsAffected As Integer = Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand)
 
                     ' Zero rows means the update's key and timestamp match found no row.
                     ' ReOpenRequired tells the caller to reload before trying again.
-                    If rowsEffected = 0 Then
+                    If rowsAffected = 0 Then
                         ReOpenRequired = True
                         Return New MethodResult(IMethodResult.MethodResultStatus.Missing)
                     End If
@@ -855,8 +855,8 @@ Partial Public Class TranslationType
     ''' </summary>
     Protected Overrides Function DeleteChildren(ByVal value As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult
         Try
-            Dim s2 As New TranslationText(mSysArgs, mDbTransaction)
-            Dim result As IMethodResult = s2.DeleteRecordsByTranslationTypeId(CInt(value), broadCastEvents, ignoreWarnings)
+            Dim translationTexts As New TranslationText(mSysArgs, mDbTransaction)
+            Dim result As IMethodResult = translationTexts.DeleteRecordsByTranslationTypeId(CInt(value), broadCastEvents, ignoreWarnings)
             If result.Result <> IMethodResult.MethodResultStatus.OK Then
                 Return result
             End If

@@ -251,8 +251,7 @@ Public NotInheritable Class Util
 		End If
 
 		Dim buffer As Byte() = Convert.FromBase64String(imageEncodedString)
-		Dim ms As New MemoryStream(buffer) With {.Position = 0}
-		Return ms
+		Return New MemoryStream(buffer) With {.Position = 0}
 	End Function
 
 	Public Shared Function ConvertToValidFileName(value As String) As String
@@ -411,7 +410,7 @@ Public NotInheritable Class Util
 		Return Nz(Of T)(sysArgs.Db.ExecuteScalar(command, transaction), ifNull)
 	End Function
 
-	Public Shared Function ConcantString(values() As String, seperator As String, excludeBlanks As Boolean) As String
+	Public Shared Function ConcatString(values() As String, seperator As String, excludeBlanks As Boolean) As String
 		If values Is Nothing Then
 			Return ""
 		End If
@@ -432,7 +431,7 @@ Public NotInheritable Class Util
 
 	Public Shared Function FormatAddress(addressLines() As String, postCode As String) As String
 
-		Return ConcantString(addressLines, vbCrLf, True) & " " & postCode
+		Return ConcatString(addressLines, vbCrLf, True) & " " & postCode
 
 	End Function
 
@@ -894,7 +893,7 @@ Public NotInheritable Class Util
 		Return value.Value.ToString
 	End Function
 
-	Public Shared Function NullabelBooleanFromString(ByVal value As String) As Boolean?
+	Public Shared Function NullableBooleanFromString(ByVal value As String) As Boolean?
 		If value = "" Then
 			Return Nothing ' Null
 		End If
@@ -1066,9 +1065,9 @@ Public NotInheritable Class Util
 		Return sb.ToString
 	End Function
 
-	Public Shared Function ConvertCommaDelimitedToList(cFiles As String) As List(Of Integer)
+	Public Shared Function ConvertCommaDelimitedToList(commaDelimitedValues As String) As List(Of Integer)
 		Dim values As New List(Of Integer)
-		Dim strings() As String = cFiles.Split(","c)
+		Dim strings() As String = commaDelimitedValues.Split(","c)
 		For Each s As String In strings
 			If Not String.IsNullOrWhiteSpace(s) Then
 				values.Add(CInt(s))
@@ -1179,9 +1178,7 @@ Public NotInheritable Class Util
 			End If
 		End If
 
-		Dim p As SqlClient.SqlParameter = New SqlClient.SqlParameter(String.Empty, Activator.CreateInstance(type))
-
-		Return p.DbType
+		Return New SqlClient.SqlParameter(String.Empty, Activator.CreateInstance(type)).DbType
 	End Function
 
 End Class

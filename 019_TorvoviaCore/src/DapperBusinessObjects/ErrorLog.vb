@@ -151,8 +151,7 @@ Namespace DapperBusinessObjects
         ''' </summary>
         Public Overrides Function IsTimeStampCurrent() As Boolean
             ' Error Log doesn't use TimeStamp
-            Dim retVal As Boolean = True
-            Return retVal
+            Return True
         End Function
 #End Region
 
@@ -276,8 +275,7 @@ Namespace DapperBusinessObjects
         ''' entity.
         ''' </summary>
         Public Shadows Function FetchList(Optional args As IDapperFilterArguments = Nothing) As IEnumerable(Of DapperQueries.ErrorLog.FetchListQuery.Model)
-            Dim tmp As IEnumerable(Of DapperQueries.ErrorLog.FetchListQuery.Model) = CType(DoFetchList(args), IEnumerable(Of DapperQueries.ErrorLog.FetchListQuery.Model))
-            Return tmp
+            Return CType(DoFetchList(args), IEnumerable(Of DapperQueries.ErrorLog.FetchListQuery.Model))
         End Function
 
         Public Function DoFetchList(Optional args As IDapperFilterArguments = Nothing) As Object

@@ -3,9 +3,9 @@ Imports DorleZaDataService
 Imports Xunit
 
 ''' <summary>
-''' Faults seen by use of the hosted data service (issue 37): a refused login and the next device's write, the tablet's
+''' Faults seen by use of the hosted data service: a refused login and the next device's write, the tablet's
 ''' error text, a mixed pallet, a second product wasted, and a bin whose bin type has no packaging material and whose product
-''' has no brand, size or grade (issue 41); each over
+''' has no brand, size or grade; each over
 ''' SOAP on rows made for it in the hosted service's catalog.
 ''' </summary>
 Partial Public Class HostedServiceTests

@@ -31,7 +31,7 @@ Public Module PeriodExportExamples
     ''' </summary>
     Public Function MakePackrunInvoicePeriod(ByVal sysArgs As ISystemArguments) As Integer
         Dim stamp As String = NextStamp()
-        If CDec(GSTRate.GetGSTRate(Today, sysArgs)) = 0 Then
+        If GSTRate.GetGSTRate(Today, sysArgs) = 0 Then
             PackingLine.Insert(sysArgs, "GSTRate", "StartDate", "20000101", "EndDate", "20991231", "Rate", 15D)
         End If
         Dim branchId As Integer = PackingLine.Insert(sysArgs, "AccountingBranch", "AccountingBranchCode", "B" & stamp, "AccountingBranchDescription", "Branch " & stamp)

@@ -297,11 +297,11 @@ Public Module WebApi
     Public Function ExampleDespatch(ByVal sysArgs As ISystemArguments, ByVal dataFolder As String, ByVal facilityCode As String) As Integer
         Dim stamp As String = Now.ToString("MMddHHmmss")
         Dim pallet = ExampleStock(sysArgs, dataFolder, "88" & stamp.Substring(4), facilityCode)
-        Dim facilityId = CInt(pallet.FacilityId)
+        Dim facilityId = pallet.FacilityId
         Dim today = Date.Today.ToString("yyyyMMdd")
         Dim packrunId = PackingLine.Insert(sysArgs, "Packrun", "PackrunCode", "PR" & stamp, "FacilityId", facilityId, "StartDateTime", today,
             "PackrunTypeID", CodeId(sysArgs, "PackrunType", "PackrunTypeDescription", "Standard"), "PackingAttributeId", CodeId(sysArgs, "PackingAttribute", "PackingAttributeCode", "STD"))
-        Dim packJobId = PackingLine.Insert(sysArgs, "PackJob", "PackrunID", packrunId, "ProductID", CInt(pallet.ProductId))
+        Dim packJobId = PackingLine.Insert(sysArgs, "PackJob", "PackrunID", packrunId, "ProductID", pallet.ProductId)
         Dim orderId = PackingLine.Insert(sysArgs, "Order", "CustomerID", CodeId(sysArgs, "Customer", "CustomerCode", "FRESHCO"), "OrderTypeID", 1, "OrderNumber", "SO" & stamp,
             "PONumber", "PO" & stamp, "FacilityId", facilityId, "MarketId", CodeId(sysArgs, "Market", "MarketCode", "EU"), "MarketerId", CodeId(sysArgs, "Marketer", "MarketerCode", "MKT1"))
         Dim addressId = CInt(sysArgs.Db.ExecuteScalar(sysArgs.Db.GetSqlStringCommand("SELECT MIN(a.EntityAddressId) FROM EntityAddress a INNER JOIN Customer c ON c.EntityID = a.EntityId WHERE c.CustomerCode = 'FRESHCO'")))
@@ -310,12 +310,12 @@ Public Module WebApi
             "SourceFacilityId", facilityId, "LocalTransportCompanyID", CodeId(sysArgs, "TransportCompany", "TransportCompanyCode", "FRT1"),
             "ContainerTypeId", CodeId(sysArgs, "ContainerType", "ContainerTypeCode", "40RF"), "ContainerNumber", "MSKU" & stamp.Substring(3), "SealNumber", "S" & stamp,
             "TempRecorder1", "TR" & stamp, "EstDepartureDate", today, "EstimatedArrivalDate", Date.Today.AddDays(30).ToString("yyyyMMdd"))
-        Dim lineId = PackingLine.Insert(sysArgs, "OrderLine", "OrderID", orderId, "ProductID", CInt(pallet.ProductId), "Quantity", 2D, "OrderUnitTypeID", 1, "PricePerUnit", 24D, "DespatchId", despatchId)
+        Dim lineId = PackingLine.Insert(sysArgs, "OrderLine", "OrderID", orderId, "ProductID", pallet.ProductId, "Quantity", 2D, "OrderUnitTypeID", 1, "PricePerUnit", 24D, "DespatchId", despatchId)
         PackingLine.Insert(sysArgs, "DespatchPallet", "DespatchId", despatchId, "PalletId", CInt(pallet.ID))
         Using cmd = sysArgs.Db.GetSqlStringCommand("SELECT PackID FROM Pack WHERE PalletID = " & CInt(pallet.ID))
             For Each packId In sysArgs.Db.ExecuteDataSet(cmd).Tables(0).AsEnumerable().Select(Function(r) CInt(r(0))).ToList()
                 sysArgs.Db.ExecuteNonQuery(sysArgs.Db.GetSqlStringCommand($"UPDATE Pack SET PackJobID = {packJobId}, PackStatusID = {CInt(PackStatus.PackStatusIndex.Despatched)} WHERE PackID = {packId}"))
-                PackingLine.Insert(sysArgs, "DespatchPack", "DespatchId", despatchId, "PackId", packId, "PalletId", CInt(pallet.ID), "DispatchedOrderLineId", lineId, "ProductId", CInt(pallet.ProductId))
+                PackingLine.Insert(sysArgs, "DespatchPack", "DespatchId", despatchId, "PackId", packId, "PalletId", CInt(pallet.ID), "DispatchedOrderLineId", lineId, "ProductId", pallet.ProductId)
             Next
         End Using
         sysArgs.Db.ExecuteNonQuery(sysArgs.Db.GetSqlStringCommand($"UPDATE Pallet SET PalletStatusId = {CInt(PalletStatus.PalletStatusIndex.Despatched)} WHERE PalletId = {CInt(pallet.ID)}"))
@@ -335,14 +335,14 @@ Public Module WebApi
         Dim typeId = CodeId(sysArgs, "PackrunType", "PackrunTypeDescription", "Standard")
         Dim packrunIds As New List(Of Integer)
         For Each code In {"PR" & stamp, "RT" & stamp}
-            packrunIds.Add(PackingLine.Insert(sysArgs, "Packrun", "PackrunCode", code, "FacilityId", CInt(pallet.FacilityId), "PlantingId", plantingId,
+            packrunIds.Add(PackingLine.Insert(sysArgs, "Packrun", "PackrunCode", code, "FacilityId", pallet.FacilityId, "PlantingId", plantingId,
                 "StartDateTime", Date.Today.ToString("yyyyMMdd"), "PackrunTypeID", typeId, "PackrunStatusID", CInt(PackrunStatus.PackrunStatusIndex.Completed),
                 "PackingAttributeId", CodeId(sysArgs, "PackingAttribute", "PackingAttributeCode", "STD")))
         Next
-        Dim packJobId = PackingLine.Insert(sysArgs, "PackJob", "PackrunID", packrunIds(0), "ProductID", CInt(pallet.ProductId), "PackedOnDate", Date.Today.ToString("yyyyMMdd"),
+        Dim packJobId = PackingLine.Insert(sysArgs, "PackJob", "PackrunID", packrunIds(0), "ProductID", pallet.ProductId, "PackedOnDate", Date.Today.ToString("yyyyMMdd"),
             "HarvestDate", Date.Today.AddDays(-2).ToString("yyyyMMdd"), "BestBeforeDate", Date.Today.AddDays(60).ToString("yyyyMMdd"))
         sysArgs.Db.ExecuteNonQuery(sysArgs.Db.GetSqlStringCommand($"UPDATE Pack SET PackJobID = {packJobId} WHERE PalletID = {CInt(pallet.ID)}"))
-        PackingLine.Insert(sysArgs, "PackrunSummary", "PackrunID", packrunIds(0), "ProductID", CInt(pallet.ProductId), "Quantity", 2, "Weight", 37D)
+        PackingLine.Insert(sysArgs, "PackrunSummary", "PackrunID", packrunIds(0), "ProductID", pallet.ProductId, "Quantity", 2, "Weight", 37D)
         Dim lotId = PackingLine.Insert(sysArgs, "PackrunQCLot", "PackrunId", packrunIds(0), "LotNumber", "L" & stamp.Substring(4))
         PackingLine.Insert(sysArgs, "PackrunQCLotMarket", "PackrunQCLotId", lotId, "MarketId", CodeId(sysArgs, "Market", "MarketCode", "EU"))
         sysArgs.Db.ExecuteNonQuery(sysArgs.Db.GetSqlStringCommand($"UPDATE Pallet SET TippedPackrunId = {packrunIds(1)}, PalletStatusId = {CInt(PalletStatus.PalletStatusIndex.Tipped)} WHERE PalletId = {CInt(pallet.ID)}"))

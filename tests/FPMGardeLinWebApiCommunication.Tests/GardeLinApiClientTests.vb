@@ -58,7 +58,7 @@ Public Class GardeLinApiClientTests
         Assert.Equal({"POST /api/security/token", "POST /api/soh/SohPallet", "POST /api/dispatch/Dispatch"}, Sent())
         Dim apiKey = CStr(_key("ApiKeyId"))
         Assert.Equal(apiKey, CStr(JObject.Parse(_requests(0)(2))("ApiKeyUserId")))
-        Dim token = CStr(_requests(1)(1)).Substring("Basic ".Length)
+        Dim token = _requests(1)(1).Substring("Basic ".Length)
         Assert.StartsWith(apiKey & ":", Encoding.UTF8.GetString(Convert.FromBase64String(token)))
         Assert.Equal(_requests(1)(1), _requests(2)(1))
         ' The stand-in keeps what was posted and serves it back.

@@ -133,7 +133,7 @@ namespace DevExpress.XtraTreeList.Nodes
         public TreeListNode LastNode => items.LastOrDefault();
         public int IndexOf(TreeListNode node) => items.IndexOf(node);
         internal void AddNode(TreeListNode node) { items.Add(node); (owner?.View.Nodes ?? TreeList.View.Nodes).Add(node.View); }
-        public TreeListNode Add(object[] values) { var n = TreeList.AppendNode(values, owner); return n; }
+        public TreeListNode Add(object[] values) { return TreeList.AppendNode(values, owner); }
         public void Remove(TreeListNode node) { items.Remove(node); node.View.Remove(); }
         public void Clear() { items.Clear(); (owner?.View.Nodes ?? TreeList.View.Nodes).Clear(); }
         public IEnumerator<TreeListNode> GetEnumerator() => items.GetEnumerator();

@@ -65,7 +65,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of String)(ViewTableName, "PackagingMaterialCode", String.Empty)
             End Get
             Set(ByVal value As String)
-                ' CStr of a Nothing string gives Nothing, and concatenating Nothing adds
+                ' Concatenating a Nothing string adds
                 ' nothing. A Nothing value therefore leaves the description ending after the
                 ' operator.
                 SetFilter(ViewTableName, "PackagingMaterialCode", DbType.String, value, arithOperator, "Packaging Material Code" & arithOperator & " " & value, "PackagingMaterialCode")

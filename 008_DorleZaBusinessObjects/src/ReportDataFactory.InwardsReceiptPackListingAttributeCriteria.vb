@@ -197,7 +197,7 @@ Partial Public Class ReportDataFactory
                 ProduceCode = GetFilterValue(ViewTableName, "ProduceCode", String.Empty)
             End Get
             Set(value As String)
-                ' CStr of Nothing stays Nothing, which & treats as empty, so a Nothing value gives
+                ' & treats Nothing as empty, so a Nothing value gives
                 ' a caption ending after the operator, such as "Produce Code = ".
                 SetFilter(ViewTableName, "ProduceCode", DbType.String, value, arithOperator,
                     "Produce Code " & arithOperator & " " & value, "ProduceCode")

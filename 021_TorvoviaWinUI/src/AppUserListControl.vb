@@ -273,13 +273,13 @@ Public Class AppUserListControl
         End If
 
         ' Allow the user to cancel the operation.  If the user clicks on Yes the system will delete the records.
-        Dim permanantString As String = ""
+        Dim permanentString As String = ""
         ' The permanent wording appears only when enforced delete is allowed and deleted rows are
         ' shown; the same condition is passed as the last argument of DeleteRecordsByIds below.
-        If Me.AllowEnforcedDelete AndAlso Me.HideDeleted = False Then permanantString = "Do you want to PERMANENTLY "
+        If Me.AllowEnforcedDelete AndAlso Me.HideDeleted = False Then permanentString = "Do you want to PERMANENTLY "
 
         ' No is the default button, so pressing Enter cancels the delete.
-        Dim retBut As DialogResult = Me.MessageBoxShow(permanantString & "Delete the " & aId.Count.ToString & " selected App User record(s)?", "Delete App User Records", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
+        Dim retBut As DialogResult = Me.MessageBoxShow(permanentString & "Delete the " & aId.Count.ToString & " selected App User record(s)?", "Delete App User Records", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
         If retBut = DialogResult.No Then Exit Sub
 
         Dim result As IMethodResult

@@ -140,10 +140,10 @@ Public Class BackupDatabaseForm
             ' stamp in yyyy-MM-dd-HHmm form and .bak, in the same folder.
             If existingFileInfo.Exists Then
                 'Move the original file with a .DATE suffixed filename
-                Dim archymedeFileName As String = Path.GetFileNameWithoutExtension(fileName) + "_" + existingFileInfo.LastWriteTime.ToString("yyyy-MM-dd-HHmm") + ".bak"
-                archymedeFileName = Path.Combine(backupPath, archymedeFileName)
+                Dim archiveFileName As String = Path.GetFileNameWithoutExtension(fileName) + "_" + existingFileInfo.LastWriteTime.ToString("yyyy-MM-dd-HHmm") + ".bak"
+                archiveFileName = Path.Combine(backupPath, archiveFileName)
                 ' Overwrite is on, so an archive that already carries the same stamp is replaced.
-                My.Computer.FileSystem.MoveFile(fileName, archymedeFileName, True)
+                My.Computer.FileSystem.MoveFile(fileName, archiveFileName, True)
             End If
             existingFileInfo = Nothing
         End If

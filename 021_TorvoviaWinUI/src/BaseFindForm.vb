@@ -149,9 +149,9 @@ Public Class BaseFindForm
     ' Only leaf controls are collected, so a container's own Text, such as a tab caption, is never
     ' matched.
     For i = 0 To controls.Count - 1
-      Dim childColeection = controls(i).Controls
-      If childColeection.Count > 0 Then
-        RecursivelyFindControls(childColeection)
+      Dim childCollection = controls(i).Controls
+      If childCollection.Count > 0 Then
+        RecursivelyFindControls(childCollection)
       Else
         AddToControlCollection(controls(i))
       End If

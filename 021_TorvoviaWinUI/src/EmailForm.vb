@@ -213,8 +213,8 @@ Public Class EmailForm
         ' List entries are kept untrimmed and blank entries are kept, so "a; b" gives "a" and "
         ' b".
         If value.Contains(";") Then
-            Dim emailadresses() As String = value.Split(";"c)
-            items.AddRange(emailadresses)
+            Dim emailAddresses() As String = value.Split(";"c)
+            items.AddRange(emailAddresses)
         Else
             items.Add(Trim(value))
         End If

@@ -94,8 +94,8 @@ Public Class ImportTranslationForm
     ''' <param name="sysargs">System Arguments form form Inheritance</param>
     Public Shared Sub OpenForm(ByVal sysargs As ISystemArguments)
         ' A new instance is created only when no open ImportTranslationForm is found.
-        Dim existingFrom = UIHelper.GetExistingForm(Of ImportTranslationForm)(True)
-        If existingFrom Is Nothing Then
+        Dim existingForm = UIHelper.GetExistingForm(Of ImportTranslationForm)(True)
+        If existingForm Is Nothing Then
             Dim f = New ImportTranslationForm(sysargs)
             f.OpenFormCommon()
         End If

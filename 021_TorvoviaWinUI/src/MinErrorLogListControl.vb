@@ -771,14 +771,14 @@ Public Class MinErrorLogListControl
          ' print is used.
          If Me.GridShowPreview Then
             'Set report datasource and print
-            Dim erroProjectListReport As New Torvovia.Reporting.ErrorLogReport(mSysArgs, "Error Log List")
-            erroProjectListReport.DataSource = Me.GetFilteredData
+            Dim errorLogListReport As New Torvovia.Reporting.ErrorLogReport(mSysArgs, "Error Log List")
+            errorLogListReport.DataSource = Me.GetFilteredData
             ' Only a null data source is reported as empty, so an empty list still goes to the
             ' print tool.
-            If erroProjectListReport.DataSource Is Nothing Then
+            If errorLogListReport.DataSource Is Nothing Then
                MessageBoxShow("Nothing to print, datasource is empty", "Print Error Log List", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
-               Dim printTool As New DevExpress.XtraReports.UI.ReportPrintTool(erroProjectListReport, False)
+               Dim printTool As New DevExpress.XtraReports.UI.ReportPrintTool(errorLogListReport, False)
                If previewFirst Then
                   printTool.ShowPreviewDialog(Me.LookAndFeel)
                Else

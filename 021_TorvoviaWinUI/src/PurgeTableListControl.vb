@@ -245,11 +245,11 @@ System.ComponentModel.DesignerSerializationVisibility(Global.System.ComponentMod
             recordIDs.Add(e.KeyValues)
         End If
 
-        Dim permantDeleteString As String = ""
+        Dim permanentDeleteString As String = ""
         ' The prompt wording and the enforced-delete flag passed below use the same condition.
         ' Change them together so the question matches the action.
-        If Me.AllowEnforcedDelete AndAlso Not Me.HideDeleted Then permantDeleteString = "Do you want to PERMANTLY "
-        If Me.MessageBoxShow(permantDeleteString & "Delete the " & recordIDs.Count.ToString & " selected Purge Table record(s)?", _
+        If Me.AllowEnforcedDelete AndAlso Not Me.HideDeleted Then permanentDeleteString = "Do you want to PERMANTLY "
+        If Me.MessageBoxShow(permanentDeleteString & "Delete the " & recordIDs.Count.ToString & " selected Purge Table record(s)?", _
            "Delete Purge Table Records", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.No Then Exit Sub
 
         'Is this record busy? If so display warning and return 

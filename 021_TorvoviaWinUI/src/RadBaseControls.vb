@@ -294,35 +294,35 @@ Public Class BaseReportCriteriaControlV2
         Dim reportData, subData As DataTable
         Dim report As XtraReport
         Dim deliveries As New List(Of IRadDeliveryArguments)
-        Dim dliveryType As Constants.DeliveryMethodIndex
+        Dim deliveryType As Constants.DeliveryMethodIndex
         Dim msg As String
         Dim deliveryArgs As IRadDeliveryArguments
         Dim ext As String
-        Dim outputSubscritpion As New OutputSubscription(mSysArgs)
+        Dim subscription As New OutputSubscription(mSysArgs)
 
         ' A subscription that fails to open is returned without a log entry.
-        result = outputSubscritpion.OpenRecordBySubscriptionId(process.SubscriptionId)
+        result = subscription.OpenRecordBySubscriptionId(process.SubscriptionId)
         If Not result.Result = IMethodResult.MethodResultStatus.Ok Then
             Return result
         End If
-        dliveryType = CType(outputSubscritpion.DeliveryMethodId, Constants.DeliveryMethodIndex)
-        reportData = outputSubscritpion.SubscriberQueryDataTable
-        subData = OutputSubscription.GetSubscriberFilterMatchDataTable(outputSubscritpion.SubscriberFilterMatchData)
+        deliveryType = CType(subscription.DeliveryMethodId, Constants.DeliveryMethodIndex)
+        reportData = subscription.SubscriberQueryDataTable
+        subData = OutputSubscription.GetSubscriberFilterMatchDataTable(subscription.SubscriberFilterMatchData)
         ' The format code becomes the file extension in lower case, for example "PDF" becomes
         ' "pdf".
-        ext = outputSubscritpion.DeliveryFormat.DeliveryFormatCode.ToLower
+        ext = subscription.DeliveryFormat.DeliveryFormatCode.ToLower
         ' Delivery settings are checked before any report is built, so a bad path, FTP setting or
         ' file name never produces a report. E-mail has no checks here.
-        Select Case dliveryType
+        Select Case deliveryType
             Case Constants.DeliveryMethodIndex.FileSystem
-                If Not Directory.Exists(outputSubscritpion.DeliveryPath) Then
-                    msg = method & " Error: Delivery Path of [" & outputSubscritpion.DeliveryPath & "] does not exist"
+                If Not Directory.Exists(subscription.DeliveryPath) Then
+                    msg = method & " Error: Delivery Path of [" & subscription.DeliveryPath & "] does not exist"
                     renreLorSchedule.ScheduleFactory.AddLogItem(process, msg, Constants.ScheduleLogImportanceIndex.Exception)
                     result = New MethodResult
                     result.Exception = New ArgumentException(msg)
                     Return result
                 End If
-                If outputSubscritpion.FilenameFormat.Length = 0 Then
+                If subscription.FilenameFormat.Length = 0 Then
                     msg = method & " Error: Filename must not be blank"
                     renreLorSchedule.ScheduleFactory.AddLogItem(process, msg, Constants.ScheduleLogImportanceIndex.Exception)
                     result = New MethodResult
@@ -331,14 +331,14 @@ Public Class BaseReportCriteriaControlV2
                 End If
             Case Constants.DeliveryMethodIndex.FTP_SFTP
                 ' An FTPAccessId of zero or less means no FTP access record is linked.
-                If outputSubscritpion.FTPAccessId <= 0 Then
+                If subscription.FTPAccessId <= 0 Then
                     msg = method & " Error: FTP Access details not set."
                     renreLorSchedule.ScheduleFactory.AddLogItem(process, msg, Constants.ScheduleLogImportanceIndex.Exception)
                     result = New MethodResult
                     result.Exception = New ArgumentException(msg)
                     Return result
                 End If
-                If outputSubscritpion.FilenameFormat.Length = 0 Then
+                If subscription.FilenameFormat.Length = 0 Then
                     msg = method & " Error: Filename must not be blank"
                     renreLorSchedule.ScheduleFactory.AddLogItem(process, msg, Constants.ScheduleLogImportanceIndex.Exception)
                     result = New MethodResult
@@ -356,32 +356,32 @@ Public Class BaseReportCriteriaControlV2
             For Each row As DataRow In reportData.Rows
                 Dim delivery As New RadDeliveryArguments
                 delivery.SubscriberQueryDataRow = row
-                delivery.DeliveryMethodId = dliveryType
+                delivery.DeliveryMethodId = deliveryType
                 delivery.Process = process
                 ' When an e-mail column is named, each subscriber gets the address from their row.
                 ' A DBNull cell gives an empty address.
-                If outputSubscritpion.SubscriberColumnEmailAddress.Length > 0 Then
-                    delivery.EmailAddress = Convert.ToString(row(outputSubscritpion.SubscriberColumnEmailAddress))
+                If subscription.SubscriberColumnEmailAddress.Length > 0 Then
+                    delivery.EmailAddress = Convert.ToString(row(subscription.SubscriberColumnEmailAddress))
                 Else
-                    delivery.EmailAddress = outputSubscritpion.EmailAddress
+                    delivery.EmailAddress = subscription.EmailAddress
                 End If
-                delivery.DeliveryFormatId = CType(outputSubscritpion.DeliveryFormatId, Torvovia.Interfaces.Constants.DeliveryFormatIndex)
+                delivery.DeliveryFormatId = CType(subscription.DeliveryFormatId, Torvovia.Interfaces.Constants.DeliveryFormatIndex)
                 ' The row is passed so the file name format can use subscriber values. The
                 ' single-delivery branch passes Nothing.
-                delivery.SetFileName(outputSubscritpion.FilenameFormat, row, ext)
-                delivery.FTPAccessId = outputSubscritpion.FTPAccessId
-                delivery.DeliveryPath = outputSubscritpion.DeliveryPath
+                delivery.SetFileName(subscription.FilenameFormat, row, ext)
+                delivery.FTPAccessId = subscription.FTPAccessId
+                delivery.DeliveryPath = subscription.DeliveryPath
                 deliveries.Add(delivery)
             Next
         Else
             Dim delivery As New RadDeliveryArguments
-            delivery.DeliveryMethodId = dliveryType
+            delivery.DeliveryMethodId = deliveryType
             delivery.Process = process
-            delivery.EmailAddress = outputSubscritpion.EmailAddress
-            delivery.DeliveryFormatId = CType(outputSubscritpion.DeliveryFormatId, Torvovia.Interfaces.Constants.DeliveryFormatIndex)
-            delivery.SetFileName(outputSubscritpion.FilenameFormat, Nothing, ext)
-            delivery.FTPAccessId = outputSubscritpion.FTPAccessId
-            delivery.DeliveryPath = outputSubscritpion.DeliveryPath
+            delivery.EmailAddress = subscription.EmailAddress
+            delivery.DeliveryFormatId = CType(subscription.DeliveryFormatId, Torvovia.Interfaces.Constants.DeliveryFormatIndex)
+            delivery.SetFileName(subscription.FilenameFormat, Nothing, ext)
+            delivery.FTPAccessId = subscription.FTPAccessId
+            delivery.DeliveryPath = subscription.DeliveryPath
             deliveries.Add(delivery)
         End If
 
@@ -392,12 +392,12 @@ Public Class BaseReportCriteriaControlV2
             ' Custom criteria replace the filter and dynamic parameters of the arguments from
             ' GetCriteriaArguments. That method must return a FilterArguments, because the base
             ' returns Nothing and args would then be Nothing here.
-            If outputSubscritpion.CustomCriteria.Length > 0 Then
+            If subscription.CustomCriteria.Length > 0 Then
                 Dim args As FilterArguments
                 Dim args2 As FilterArguments
                 Dim subRow As DataRow
                 args = CType(Me.GetCriteriaArguments, FilterArguments)
-                args2 = FilterArguments.LoadFromXML(outputSubscritpion.CustomCriteria)
+                args2 = FilterArguments.LoadFromXML(subscription.CustomCriteria)
                 args.FilterParameters = args2.FilterParameters
                 args.DynamicParameters = args2.DynamicParameters
                 ' Dynamic parameters are recalculated only when the loaded XML contains some.
@@ -417,12 +417,12 @@ Public Class BaseReportCriteriaControlV2
             Else
                 ' Only Guid.Empty selects the default report here. Constants.EmptyGuidValue is
                 ' passed on to LoadCriteriaByID.
-                If outputSubscritpion.ReportCriteriaControlFilterArgumentID = Guid.Empty Then
+                If subscription.ReportCriteriaControlFilterArgumentID = Guid.Empty Then
                     report = Me.CreateReport() ' Create a default Report from the Criteria Control
                 Else ' Load Criteria View and create the Report using it.
                     ' The base LoadCriteriaByID returns Nothing, so scheduling with a saved
                     ' criteria needs an override that returns a result before Result is read.
-                    result = LoadCriteriaByID(outputSubscritpion.ReportCriteriaControlFilterArgumentID)
+                    result = LoadCriteriaByID(subscription.ReportCriteriaControlFilterArgumentID)
                     If Not result.Result = IMethodResult.MethodResultStatus.Ok Then
                         Return result
                     End If
@@ -446,7 +446,7 @@ Public Class BaseReportCriteriaControlV2
                 Return New MethodResult(IMethodResult.MethodResultStatus.Error_, "Report failed to create.")
             End If
         Next
-        outputSubscritpion = Nothing
+        subscription = Nothing
 
         ' The next due time is calculated only after every delivery has been sent.
         Return ScheduleProcess.CalcNextDueAndUpdateLastRun(mSysArgs, process, broadcastEvents)

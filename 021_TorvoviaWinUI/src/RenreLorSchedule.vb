@@ -429,7 +429,7 @@ Public Class RenreLorSchedule
     Public Shared Function GetRadProcessObjectsAsDataTable(ByVal addItemText As String, Optional ByVal subscriptionTypeId As SubscriptionTypeIndex = SubscriptionTypeIndex.Undefined) As DataTable
         Dim dtControls As DataTable = CreateRadProcessObjectsDataTable()
         Dim dr As DataRow
-        Dim useThisProcessOjbect As Boolean
+        Dim useThisProcessObject As Boolean
 
         ' An optional first row with Guid.Empty gives lists a choice that selects no process.
         If addItemText.Length > 0 Then
@@ -450,12 +450,12 @@ Public Class RenreLorSchedule
                 ' filter is applied unless the type is Undefined.
                 If (robject.RadProcessName.Length > 0) And robject.CanSchedule Then
                     If subscriptionTypeId = SubscriptionTypeIndex.Undefined Then
-                        useThisProcessOjbect = True
+                        useThisProcessObject = True
                     Else
-                        useThisProcessOjbect = (robject.SubscriptionTypeId = subscriptionTypeId)
+                        useThisProcessObject = (robject.SubscriptionTypeId = subscriptionTypeId)
                     End If
 
-                    If useThisProcessOjbect Then
+                    If useThisProcessObject Then
                         dr = dtControls.NewRow
                         ' Item 0 is the ID column and item 1 is the Name column, in the order
                         ' CreateRadProcessObjectsDataTable adds them.

@@ -298,11 +298,11 @@ Public Class ScheduleLogListControl
             keys.Add(e.KeyValues)
         End If
 
-        Dim enforcePermanentelyHelpText As String = ""
+        Dim enforcePermanentlyHelpText As String = ""
         ' A delete becomes permanent only when the user is allowed enforced delete and deleted
         ' rows are shown. The same condition is passed to DeleteRecordsByIds below.
-        If AllowEnforcedDelete AndAlso Not HideDeleted Then enforcePermanentelyHelpText = "Do you want to PERMANENTLY "
-        Dim response = MessageBoxShow(String.Format("{0} Delete the {1} selected Schedule Log record(s)?", enforcePermanentelyHelpText, keys.Count.ToString), "Delete Schedule Log Records", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
+        If AllowEnforcedDelete AndAlso Not HideDeleted Then enforcePermanentlyHelpText = "Do you want to PERMANENTLY "
+        Dim response = MessageBoxShow(String.Format("{0} Delete the {1} selected Schedule Log record(s)?", enforcePermanentlyHelpText, keys.Count.ToString), "Delete Schedule Log Records", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
         If response = Windows.Forms.DialogResult.No Then Exit Sub
 
         ' Every key is checked before anything is deleted. Any failure, or a warning that carries

@@ -527,13 +527,13 @@ Public Class ScheduleProcessListControl
                             Dim view = Me.gvList
 
                             ' Remember the focused row as it may be changed by the row remove(s)
-                            Dim focusedRowHandel As Integer = view.FocusedRowHandle
+                            Dim focusedRowHandle As Integer = view.FocusedRowHandle
 
                             BaseRowRemoveById(Values)
 
                             ' Need to reset the focused row after update 
-                            If focusedRowHandel > view.RowCount - 1 Then focusedRowHandel = view.RowCount - 1
-                            view.SelectRow(focusedRowHandel)
+                            If focusedRowHandle > view.RowCount - 1 Then focusedRowHandle = view.RowCount - 1
+                            view.SelectRow(focusedRowHandle)
 
                         Case Interfaces.IObjectEvents.zalbeRexAction.ReloadAll
 

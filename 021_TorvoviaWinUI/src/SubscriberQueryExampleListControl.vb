@@ -170,13 +170,13 @@ Public Class SubscriberQueryExampleListControl
         ' The delete is permanent only for users allowed enforced deletes, and only while
         ' deleted rows are shown. The same condition is passed as the last argument of
         ' DeleteRecordsByIds.
-        Dim bPermananet As String = ""
+        Dim permanentText As String = ""
         If Me.AllowEnforcedDelete AndAlso Not Me.HideDeleted Then _
-            bPermananet = "Do you want to PERMANENTLY "
+            permanentText = "Do you want to PERMANENTLY "
         ' No is the default button. Only an explicit Yes goes on to delete.
         If Me.MessageBoxShow(
             String.Format("{0} Delete the {1} selected Subscriber Query Example record(s)?",
-                            bPermananet, deleteKeys.Count.ToString),
+                            permanentText, deleteKeys.Count.ToString),
             "Delete Subscriber Query Example Records",
             MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2
             ) <> Windows.Forms.DialogResult.No Then

@@ -248,9 +248,9 @@ Public Class SubscriptionDataDrivenControl
     ''' </summary>
     Private Function GetFilterPropertyNamesLookUpDataTable() As DataTable
         Dim dtfpn As New DataTable("dtFilterPropertyNames")
-        Dim columnFIlterName As New DataColumn("Filter Name", GetType(System.String))
-        columnFIlterName.DefaultValue = String.Empty
-        dtfpn.Columns.Add(columnFIlterName)
+        Dim columnFilterName As New DataColumn("Filter Name", GetType(System.String))
+        columnFilterName.DefaultValue = String.Empty
+        dtfpn.Columns.Add(columnFilterName)
         Dim rowItem As DataRow = dtfpn.NewRow()
         rowItem.Item(0) = String.Empty
         dtfpn.Rows.Add(rowItem)
@@ -293,10 +293,10 @@ Public Class SubscriptionDataDrivenControl
         'Set the grid 
         Dim dtlvSubscrQryDat As DataTable = SubscriberQueryColumnsToDataTable(Nothing, False)
         ' Rows start with an empty filter name, which the saved-data filter treats as unmapped.
-        Dim columnFIlterName As New DataColumn("Filter Name", GetType(System.String))
-        columnFIlterName.DefaultValue = String.Empty
+        Dim columnFilterName As New DataColumn("Filter Name", GetType(System.String))
+        columnFilterName.DefaultValue = String.Empty
 
-        dtlvSubscrQryDat.Columns.Add(columnFIlterName)
+        dtlvSubscrQryDat.Columns.Add(columnFilterName)
         ' Replacing the data source discards every mapping already chosen. After a query edit the
         ' mappings must be applied again through SubscriberFilterMatchData.
         GridControlSubscrQryMatch.DataSource = dtlvSubscrQryDat

@@ -1004,17 +1004,17 @@ Public Class SubscriptionEdit
   End Sub
   Private Sub DataTabPageControlsRefresh()
     Dim showRadProcess As Boolean
-    Dim shoeReportCriteraControl As Boolean
+    Dim showReportCriteriaControl As Boolean
     ' Method 1 (Custom Criteria) shows the criteria panel. Any other value shows the pre-saved
     ' criteria lookup.
     Select Case CType(DataFormatId, CriteriaMethod.CriteriaMethodIndex)
       Case CriteriaMethod.CriteriaMethodIndex.CustomCriteria
         showRadProcess = True
       Case Else
-        shoeReportCriteraControl = True
+        showReportCriteriaControl = True
     End Select
     PanelControlDataCustomCriteria.Visible = showRadProcess
-    CmbReportCriteriaControlFilterArgumentID.Visible = shoeReportCriteraControl
+    CmbReportCriteriaControlFilterArgumentID.Visible = showReportCriteriaControl
   End Sub
   Dim mScheduleProcessListControlInitialized As Boolean
   Private Sub TabPageScheduleProcessRefresh()

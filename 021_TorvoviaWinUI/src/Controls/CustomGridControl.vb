@@ -214,11 +214,11 @@ Public Class CustomGridControl
       End If
 
       If .VisibleColumns.Count > 0 Then
-        Dim enummerator As System.Collections.IEnumerator = Nothing
+        Dim enumerator As System.Collections.IEnumerator = Nothing
         Try
-          enummerator = .VisibleColumns.GetEnumerator
-          Do While enummerator.MoveNext
-            Dim col As DevExpress.XtraGrid.Columns.GridColumn = DirectCast(enummerator.Current, DevExpress.XtraGrid.Columns.GridColumn)
+          enumerator = .VisibleColumns.GetEnumerator
+          Do While enumerator.MoveNext
+            Dim col As DevExpress.XtraGrid.Columns.GridColumn = DirectCast(enumerator.Current, DevExpress.XtraGrid.Columns.GridColumn)
             Select Case col.ColumnType.FullName
               Case "System.String"
                 ' Columns that already carry a filter keep their condition, so an applied filter
@@ -230,8 +230,8 @@ Public Class CustomGridControl
             col = Nothing
           Loop
         Finally
-          If TypeOf enummerator Is IDisposable Then
-            TryCast(enummerator, IDisposable).Dispose()
+          If TypeOf enumerator Is IDisposable Then
+            TryCast(enumerator, IDisposable).Dispose()
           End If
         End Try
       End If

@@ -1056,7 +1056,7 @@ Partial Public Class CustomPivotWithChartControl
     Private ColumnFormatMenuItems As New Microsoft.VisualBasic.Collection
 
     Private Sub PivotGrid_PopupMenuShowing(sender As Object, e As DevExpress.XtraPivotGrid.PopupMenuShowingEventArgs) Handles PivotGrid.PopupMenuShowing
-        Dim addSeperatorToFirstMenuItem As Boolean = False
+        Dim addSeparatorToFirstMenuItem As Boolean = False
         ' This detaches the handlers from the previous popup's items before these fields are
         ' overwritten with new ones. Otherwise the old items would stay wired with no reference
         ' left to unhook them.
@@ -1080,7 +1080,7 @@ Partial Public Class CustomPivotWithChartControl
                     ' When the menu already has more than one item, the first summary items start
                     ' a separator group.
                     If e.Menu.Items.Count > 1 Then
-                        addSeperatorToFirstMenuItem = True
+                        addSeparatorToFirstMenuItem = True
                     End If
 
                     If e.Field IsNot Nothing Then
@@ -1091,7 +1091,7 @@ Partial Public Class CustomPivotWithChartControl
                         If e.Field.IsAreaAllowed(PivotArea.DataArea) Then
                             Me.PivotGridPopupMenu_Count = New DevExpress.Utils.Menu.DXMenuCheckItem
                             With PivotGridPopupMenu_Count
-                                .BeginGroup = addSeperatorToFirstMenuItem
+                                .BeginGroup = addSeparatorToFirstMenuItem
                                 .Tag = e.Field
                                 .Caption = COLUMN_SUMMARY_TYPE_Count
                                 .Checked = (e.Field.SummaryType = PivotSummaryType.Count)
@@ -1102,7 +1102,7 @@ Partial Public Class CustomPivotWithChartControl
 
                             Me.PivotGridPopupMenu_DistinctCount = New DevExpress.Utils.Menu.DXMenuCheckItem
                             With PivotGridPopupMenu_DistinctCount
-                                .BeginGroup = addSeperatorToFirstMenuItem
+                                .BeginGroup = addSeparatorToFirstMenuItem
                                 .Tag = e.Field
                                 .Caption = COLUMN_SUMMARY_TYPE_DCount
                                 ' Distinct Count shows as checked whenever the summary type is

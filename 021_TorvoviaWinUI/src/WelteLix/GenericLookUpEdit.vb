@@ -232,7 +232,7 @@ Public Class GenericLookUpEdit
     End Sub
 
     Private Sub RecordDelete()
-        Dim szCriterea As String = String.Empty
+        Dim szCriteria As String = String.Empty
         Dim szRecordName As String
         Dim param As Object
         Dim permanentText As String = String.Empty

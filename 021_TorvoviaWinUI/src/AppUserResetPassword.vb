@@ -165,8 +165,8 @@ Public Class AppUserResetPassword
         ' the label goes from 13 to 26 pixels, the form grows by 13.
         Dim origheight As Integer = Me.lblError.Height
         Me.lblError.Text = ex
-        Dim thebit As Integer = Me.lblError.Height - origheight
-        Me.Height += thebit
+        Dim heightChange As Integer = Me.lblError.Height - origheight
+        Me.Height += heightChange
         Me.lblError.Visible = True
 
     End Sub

@@ -72,9 +72,9 @@ Public Class AuditActionListControl
 
         ' Filter-control setup goes between these lines, so setting filter values does not trigger
         ' a refresh. The caller's setting is restored afterwards.
-        Dim tmpAutoResh As Boolean = Me.AutoRefreshOnFilterChanged
+        Dim savedAutoRefresh As Boolean = Me.AutoRefreshOnFilterChanged
         Me.AutoRefreshOnFilterChanged = False
-        Me.AutoRefreshOnFilterChanged = tmpAutoResh
+        Me.AutoRefreshOnFilterChanged = savedAutoRefresh
 
     End Sub
 

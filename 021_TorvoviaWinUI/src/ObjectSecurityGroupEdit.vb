@@ -651,10 +651,10 @@ Public Class ObjectSecurityGroupEdit
         GetUIData()
         ' An empty result list means the record is valid. AddErrorsToUI marks each failing field
         ' on the form.
-        Dim vrrs As List(Of IValidateRecordResult) = BusinessObject.ValidateRecord()
-        AddErrorsToUI(vrrs)
-        If vrrs.Count > 0 Then
-            Return New MethodResult(vrrs)
+        Dim validateResults As List(Of IValidateRecordResult) = BusinessObject.ValidateRecord()
+        AddErrorsToUI(validateResults)
+        If validateResults.Count > 0 Then
+            Return New MethodResult(validateResults)
         End If
         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 

@@ -869,13 +869,13 @@ Public Class ScheduleProcessListControl
 
         If Cancel Then Exit Sub
 
-        Dim rwsb As New RenreLorSchedule(mSysArgs)
+        Dim scheduler As New RenreLorSchedule(mSysArgs)
 
 
         ' The list allows several rows to be selected; then the key is a list, and each runs.
         Dim keys As IList = If(TypeOf Me.SelectedKeyValue Is IList, CType(Me.SelectedKeyValue, IList), {Me.SelectedKeyValue})
         For Each key As Object In keys
-            result = rwsb.RunScheduledProcess(CInt(key), True)
+            result = scheduler.RunScheduledProcess(CInt(key), True)
             If result.Result = Interfaces.IMethodResult.MethodResultStatus.OK Then
                 ' Raised only when the run returns OK.
                 RaiseEvent RunNowCompleted()

@@ -536,11 +536,11 @@ Partial Public Class StatisticCanvasLayoutToPanelEdit
         ' Control values are copied into the business object before validation. Every Validated
         ' event therefore updates the object as well.
         GetUIData()
-        Dim rgRR As List(Of Interfaces.IValidateRecordResult) = BusinessObject.ValidateRecord
-        AddErrorsToUI(rgRR)
+        Dim validateResults As List(Of Interfaces.IValidateRecordResult) = BusinessObject.ValidateRecord
+        AddErrorsToUI(validateResults)
         ' Any validation result, whatever its kind, makes the whole result a failure.
-        If rgRR.Count > 0 Then
-            Return New MethodResult(rgRR)
+        If validateResults.Count > 0 Then
+            Return New MethodResult(validateResults)
         Else
             Return New MethodResult(Interfaces.IMethodResult.MethodResultStatus.Passed)
         End If

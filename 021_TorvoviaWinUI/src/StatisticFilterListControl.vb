@@ -395,8 +395,8 @@ Public Class StatisticFilterListControl
                             MessageBoxShowErr(objResult.ErrorMessage, conMethodName)
                             Return
                         End If
-                        Dim themsg1 As String = String.Format("Warning: {0}{1}{2}Continue ?", vbCrLf, objResult.WarningMessage, vbCrLf)
-                        If MessageBoxShow(themsg1, "Remove Statistic Filter Record", System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.No Then
+                        Dim warningText As String = String.Format("Warning: {0}{1}{2}Continue ?", vbCrLf, objResult.WarningMessage, vbCrLf)
+                        If MessageBoxShow(warningText, "Remove Statistic Filter Record", System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.No Then
                             Return
                         End If
                     Case Else

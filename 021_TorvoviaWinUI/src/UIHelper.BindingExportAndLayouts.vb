@@ -1649,8 +1649,8 @@ Partial Public Class UIHelper
         ElseIf TypeOf (grid.DataSource) Is BindingSource And TypeOf (grid.DefaultView) Is GridView Then
             Dim bs As BindingSource = CType(grid.DataSource, BindingSource)
             If TypeOf bs.DataSource Is PivotListDrillDownDataSource Then
-                Dim ddds As PivotListDrillDownDataSource = CType(bs.DataSource, PivotListDrillDownDataSource)
-                Dim dt As DataTable = PivotListDrillDownDataSourceToDataTable(CType(grid.DefaultView, GridView), ddds)
+                Dim drillDownDataSource As PivotListDrillDownDataSource = CType(bs.DataSource, PivotListDrillDownDataSource)
+                Dim dt As DataTable = PivotListDrillDownDataSourceToDataTable(CType(grid.DefaultView, GridView), drillDownDataSource)
                 dt.WriteXml(fileName, XmlWriteMode.WriteSchema)
             End If
         End If

@@ -25,10 +25,10 @@ Public Class UIToFilterArgsControlLookupEditor
             AddHandler dropDownControl.Click, AddressOf DropDownControl_Click
 
             ' The edited instance must be an rsUIToFilterArgsControl, otherwise CType throws.
-            Dim uizc As rsUIToFilterArgsControl = CType(context.Instance, rsUIToFilterArgsControl)
+            Dim filterArgsControl As rsUIToFilterArgsControl = CType(context.Instance, rsUIToFilterArgsControl)
             ' Only a ContainerControl parent is searched. Under a plain Panel the list stays
             ' empty.
-            Dim containerControl As ContainerControl = TryCast(uizc.Parent, ContainerControl)
+            Dim containerControl As ContainerControl = TryCast(filterArgsControl.Parent, ContainerControl)
             If containerControl IsNot Nothing Then
 
                 'Collect the containing control's controls

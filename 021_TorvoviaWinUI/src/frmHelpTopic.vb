@@ -165,7 +165,7 @@ Public Class frmHelpTopic
 
     Private Sub BtnTestHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnTestHelp.Click
         ' Test goes through the same path as F1, passing the current mouse position.
-        Dim ehta As New HelpEventArgs(System.Windows.Forms.Control.MousePosition)
-        Me.OnHelpRequested(ehta)
+        Dim helpArgs As New HelpEventArgs(System.Windows.Forms.Control.MousePosition)
+        Me.OnHelpRequested(helpArgs)
     End Sub
 End Class

@@ -675,7 +675,7 @@ Partial Public Class riMultiSelectLookupControl
     End Sub
 
     Private Sub UserClickedItem(oColumnClicked As GridColumn, nRowClicked As Integer)
-        Dim OurColumn As GridColumn = GridVwMultiSelectLookUp.Columns(SelectedColumnName)
+        Dim selectedColumn As GridColumn = GridVwMultiSelectLookUp.Columns(SelectedColumnName)
 
         ' Row handles follow the grid's sorting and filtering. The handle is turned into a
         ' DataTable index before DataSource.Rows is touched.
@@ -684,9 +684,9 @@ Partial Public Class riMultiSelectLookupControl
         ' Clicking the Any row, or any cell outside the tick column, makes that row the only
         ' selection and closes the popup. A click in the tick column toggles just that row.
         If ((_useAnyItem) And (dataSourceRowIndex = AnyItemRowIndex)) Or
-           (oColumnClicked IsNot OurColumn) Then
+           (oColumnClicked IsNot selectedColumn) Then
             UnselectAll()
-            GridVwMultiSelectLookUp.SetRowCellValue(nRowClicked, OurColumn, True)
+            GridVwMultiSelectLookUp.SetRowCellValue(nRowClicked, selectedColumn, True)
             DataSource.Rows(dataSourceRowIndex).Item(SelectedColumnName) = True
             PopupContainerEdit1.ClosePopup()
 

@@ -554,18 +554,18 @@ Public Class WinAppUserSecurityService
 	Private Sub SecurityApplyTo(ByRef MyForm As Object, ByVal ObjectName As String, ByVal PropertyState As String, ByVal childTypeName As String, ByVal KeyName As String, ByVal inheritingName As String)
 		'This sub applies the necessary security instructions to the 
 		'given object on the given Form
-		Dim Property2Change As String
-		Property2Change = ""
+		Dim propertyToChange As String
+		propertyToChange = ""
 		' When security is off, nothing is changed.
 		If mRadApp.Security.Enabled = True Then
-			' Any PropertyState other than these leaves Property2Change empty. Branches that test
+			' Any PropertyState other than these leaves propertyToChange empty. Branches that test
 			' for "Visible" then take their disable path, and the reflection calls on an empty
 			' property name throw and are traced.
 			Select Case PropertyState
 				Case "Disabled"
-					Property2Change = "Enabled"
+					propertyToChange = "Enabled"
 				Case "Hidden"
-					Property2Change = "Visible"
+					propertyToChange = "Visible"
 			End Select
 
 			Try
@@ -632,7 +632,7 @@ Public Class WinAppUserSecurityService
 									Dim myLayoutControlGroup As DevExpress.XtraLayout.LayoutControlGroup
 									myLayoutControlGroup = CType(CType(myFormControl, DevExpress.XtraLayout.LayoutControl).Items.FindByName(KeyName), DevExpress.XtraLayout.LayoutControlGroup)
 									With myLayoutControlGroup
-										If Property2Change = "Visible" Then
+										If propertyToChange = "Visible" Then
 											.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
 										Else
 											.Enabled = False
@@ -643,7 +643,7 @@ Public Class WinAppUserSecurityService
 									Dim myLayoutControlItem As DevExpress.XtraLayout.LayoutControlItem
 									myLayoutControlItem = CType(CType(myFormControl, DevExpress.XtraLayout.LayoutControl).Items.FindByName(KeyName), DevExpress.XtraLayout.LayoutControlItem)
 									With myLayoutControlItem
-										If Property2Change = "Visible" Then
+										If propertyToChange = "Visible" Then
 											.ContentVisible = False
 										' Disabling a layout item only affects a GridControl
 										' inside it. Other controls are left as they are.
@@ -668,7 +668,7 @@ Public Class WinAppUserSecurityService
 									myLayoutControlItem = Nothing
 								Case "DevExpress.XtraTab.XtraTabPage"
 									With CType(myFormControl, DevExpress.XtraTab.XtraTabPage)
-										If Property2Change = "Visible" Then
+										If propertyToChange = "Visible" Then
 											.PageVisible = False
 										Else
 											.PageEnabled = False
@@ -676,7 +676,7 @@ Public Class WinAppUserSecurityService
 									End With
 								Case "DevExpress.XtraNavBar.NavBarControl"
 									With CType(myFormControl, DevExpress.XtraNavBar.NavBarControl)
-										If Property2Change = "Visible" Then
+										If propertyToChange = "Visible" Then
 											.Visible = False
 										Else
 											.Enabled = False
@@ -691,7 +691,7 @@ Public Class WinAppUserSecurityService
 
 								Case "DevExpress.XtraNavBar.NavBarItem"
 									With CType(myFormControl, DevExpress.XtraNavBar.NavBarControl).Items(KeyName)
-										If Property2Change = "Visible" Then
+										If propertyToChange = "Visible" Then
 											.Visible = False
 										Else
 											.Enabled = False
@@ -703,7 +703,7 @@ Public Class WinAppUserSecurityService
 									tlCntrl = CType(myFormControl, DevExpress.XtraTreeList.TreeList)
 									If Len(KeyName) = 0 Then
 										'Assume that whole control is being enabled/disabled/made invisible/visible
-										myFormControl.GetType.GetProperty(Property2Change).SetValue(myFormControl, False, Nothing)
+										myFormControl.GetType.GetProperty(propertyToChange).SetValue(myFormControl, False, Nothing)
 									Else
 										Dim tn As TreeListNode
 										' Without a KeyFieldName, only top-level nodes are
@@ -730,7 +730,7 @@ Public Class WinAppUserSecurityService
 										End If
 									End If
 								Case Else
-									If Property2Change = "Visible" Then
+									If propertyToChange = "Visible" Then
 										myFormControl.Visible = False
 									Else
 										myFormControl.Enabled = False
@@ -754,7 +754,7 @@ Public Class WinAppUserSecurityService
 									myScrollableCntrl = CType(fiValue, DevExpress.XtraEditors.XtraScrollableControl)
 									_scrollCntrl = myScrollableCntrl
 									With _scrollCntrl
-										If Property2Change = "Visible" Then
+										If propertyToChange = "Visible" Then
 											.Visible = False
 										Else
 											myObj = myScrollableCntrl
@@ -766,7 +766,7 @@ Public Class WinAppUserSecurityService
 									myGbox = CType(fiValue, System.Windows.Forms.GroupBox)
 									_groupBox = myGbox
 									With _groupBox
-										If Property2Change = "Visible" Then
+										If propertyToChange = "Visible" Then
 											.Visible = False
 										Else
 											myObj = myGbox
@@ -778,7 +778,7 @@ Public Class WinAppUserSecurityService
 									myPanel = CType(fiValue, System.Windows.Forms.Panel)
 									_PanelControl = myPanel
 									With _PanelControl
-										If Property2Change = "Visible" Then
+										If propertyToChange = "Visible" Then
 											.Visible = False
 										Else
 											myObj = myPanel
@@ -790,7 +790,7 @@ Public Class WinAppUserSecurityService
 										Dim keyInt As Integer
 										If KeyName.Length > 0 Then
 											keyInt = CInt(KeyName)
-											If Property2Change = "Visible" Then
+											If propertyToChange = "Visible" Then
 												.Controls.Item(keyInt).Visible = False
 											Else
 												myObj = .Controls.Item(keyInt)
@@ -798,7 +798,7 @@ Public Class WinAppUserSecurityService
 											End If
 										Else 'child is not specified so set all child and parent child
 											'and property to specified value
-											If Property2Change = "Visible" Then
+											If propertyToChange = "Visible" Then
 												.Visible = False
 											Else
 												myObj = fiValue
@@ -820,7 +820,7 @@ Public Class WinAppUserSecurityService
 											'NOTE that here the VB6 version used to have a BarItem type specified
 											'this does not work in .NET 2005 - therefore removed
 											With myBarMgr.Items(KeyName)
-												If Property2Change = "Visible" Then
+												If propertyToChange = "Visible" Then
 													If TypeOf myBarMgr.Items(KeyName) Is BarItem Then
 														Dim b2 As BarItemLink
 														' Hiding goes through every link, so each place the
@@ -850,7 +850,7 @@ Public Class WinAppUserSecurityService
 									For Each dp As DevExpress.XtraBars.Docking.DockPanel In .Panels
 										Try
 											With dp
-												If Property2Change = "Visible" Then
+												If propertyToChange = "Visible" Then
 													' Dock panels are hidden through Visibility rather
 													' than Visible.
 													.Visibility = DevExpress.XtraBars.Docking.DockVisibility.Hidden
@@ -864,7 +864,7 @@ Public Class WinAppUserSecurityService
 								Else
 									Try
 										With .Panels(KeyName)
-											If Property2Change = "Visible" Then
+											If propertyToChange = "Visible" Then
 												.Visibility = DevExpress.XtraBars.Docking.DockVisibility.Hidden
 											Else
 												.Enabled = False
@@ -892,14 +892,14 @@ Public Class WinAppUserSecurityService
 										.Groups(KeyName).Visible = False
 									Case "DevExpress.XtraNavBar.NavBarItemLink"
 										With .Items(KeyName)
-											If Property2Change = "Visible" Then
+											If propertyToChange = "Visible" Then
 												.Visible = False
 											Else
 												.Enabled = False
 											End If
 										End With
 									Case Else
-										If Property2Change = "Visible" Then
+										If propertyToChange = "Visible" Then
 											.Visible = False
 										Else
 											.Enabled = False
@@ -912,7 +912,7 @@ Public Class WinAppUserSecurityService
 							Dim cntrlType As DevExpress.XtraNavBar.NavBarItem
 							cntrlType = CType(fiValue, DevExpress.XtraNavBar.NavBarItem)
 							With cntrlType
-								If Property2Change = "Visible" Then
+								If propertyToChange = "Visible" Then
 									.Visible = False
 								Else
 									.Enabled = False
@@ -922,7 +922,7 @@ Public Class WinAppUserSecurityService
 							Dim cntrlType As DevExpress.XtraTab.XtraTabPage
 							cntrlType = CType(fiValue, DevExpress.XtraTab.XtraTabPage)
 							With cntrlType
-								If Property2Change = "Visible" Then
+								If propertyToChange = "Visible" Then
 									.PageVisible = False
 								Else
 									.PageEnabled = False
@@ -932,7 +932,7 @@ Public Class WinAppUserSecurityService
 							Dim tvCntrl As System.Windows.Forms.TreeView
 							tvCntrl = CType(fiValue, System.Windows.Forms.TreeView)
 							If Len(KeyName) = 0 Then
-								fiValue.GetType.GetProperty(Property2Change).SetValue(fiValue, False, Nothing)
+								fiValue.GetType.GetProperty(propertyToChange).SetValue(fiValue, False, Nothing)
 							Else
 								Dim tn As TreeNode
 								Dim ndCollection As System.Windows.Forms.TreeNodeCollection
@@ -951,7 +951,7 @@ Public Class WinAppUserSecurityService
 							Dim tlCntrl As DevExpress.XtraTreeList.TreeList
 							tlCntrl = CType(fiValue, DevExpress.XtraTreeList.TreeList)
 							If Len(KeyName) = 0 Then
-								fiValue.GetType.GetProperty(Property2Change).SetValue(fiValue, False, Nothing)
+								fiValue.GetType.GetProperty(propertyToChange).SetValue(fiValue, False, Nothing)
 							Else
 								Dim tn As TreeListNode
 								With tlCntrl
@@ -978,7 +978,7 @@ Public Class WinAppUserSecurityService
 							If cntrlBaseType = "Torvovia.WinUI.BaseListControl" Then
 								CType(fiValue, Torvovia.WinUI.BaseListControl).ReadOnly = True
 							Else
-								Select Case Property2Change
+								Select Case propertyToChange
 									Case "Enabled"
 										' Disabled prefers ReadOnly = True so the value stays
 										' readable. A type with no ReadOnly property throws here
@@ -986,10 +986,10 @@ Public Class WinAppUserSecurityService
 										Try
 											fiValue.GetType.GetProperty("ReadOnly").SetValue(fiValue, True, Nothing)
 										Catch ex As Exception
-											fiValue.GetType.GetProperty(Property2Change).SetValue(fiValue, False, Nothing)
+											fiValue.GetType.GetProperty(propertyToChange).SetValue(fiValue, False, Nothing)
 										End Try
 									Case Else
-										fiValue.GetType.GetProperty(Property2Change).SetValue(fiValue, False, Nothing)
+										fiValue.GetType.GetProperty(propertyToChange).SetValue(fiValue, False, Nothing)
 								End Select
 							End If
 					End Select

@@ -219,15 +219,15 @@ Public Class GenericEditControl : Inherits GenericBaseUserControl : Implements I
     ''' </summary>
     Public Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim results As New List(Of IValidateRecordResult)
-        Dim nothings As String = String.Empty
+        Dim noPropertyName As String = String.Empty
         If DataObject Is Nothing Then
-            results.Add(New ValidateRecordResult(nothings, "Data object not set."))
+            results.Add(New ValidateRecordResult(noPropertyName, "Data object not set."))
             Return results
         End If
         Dim sMsg As String = String.Empty
         With DataObject
             If .PopulateRecordValues(Me.GricSurface.GetPropertyControlValues(), sMsg) = False Then
-                results.Add(New ValidateRecordResult(nothings, sMsg))
+                results.Add(New ValidateRecordResult(noPropertyName, sMsg))
                 Return results
             End If
             Return .ValidateRecord()

@@ -1753,12 +1753,12 @@ Public Class GenericListControl
         pi = datObject.GetType.GetProperty("IsProtected", BindingFlags.Instance Or BindingFlags.Public)
         If pi Is Nothing Then Return False ' No
         ' Open record and check  if it is protected
-        Dim iAIR As IMethodResult = datObject.OpenRecord(id)
+        Dim openResult As IMethodResult = datObject.OpenRecord(id)
         ' When the open fails, errMsg is filled and False is returned. Callers must check errMsg,
         ' not only the result.
-        If iAIR.Result <> IMethodResult.MethodResultStatus.SuccessVerbose Then
+        If openResult.Result <> IMethodResult.MethodResultStatus.SuccessVerbose Then
             errMsg = String.Format("Unable to {0} record. {1}",
-        datObject.ClassNameAsWords, iAIR.ErrorMessage)
+        datObject.ClassNameAsWords, openResult.ErrorMessage)
             Return False
         End If
         Return CBool(pi.GetValue(datObject, Nothing))
@@ -2009,10 +2009,10 @@ Public Class GenericListControl
 
                 ' DeleteRecordOK only checks whether the delete is allowed. Anything but
                 ' SuccessVerbose shows its message, if any, and drops the cache.
-                Dim iaMRdel = .DeleteRecordOK(id, False)
-                If iaMRdel.Result <> IMethodResult.MethodResultStatus.SuccessVerbose Then
-                    If iaMRdel.ErrorMessage.Length > 0 Then
-                        MsgBox(iaMRdel.ErrorMessage, MsgBoxStyle.OkOnly, String.Format("Remove {0} Record", datClassNameAsWords))
+                Dim deleteResult = .DeleteRecordOK(id, False)
+                If deleteResult.Result <> IMethodResult.MethodResultStatus.SuccessVerbose Then
+                    If deleteResult.ErrorMessage.Length > 0 Then
+                        MsgBox(deleteResult.ErrorMessage, MsgBoxStyle.OkOnly, String.Format("Remove {0} Record", datClassNameAsWords))
                     End If
 
                     objObjectEvents.CacheDrop()
@@ -2020,11 +2020,11 @@ Public Class GenericListControl
                 Else
                     ' A warning from the check replaces the normal Yes/No prompt with an OK/Cancel
                     ' prompt that shows the warning.
-                    If iaMRdel.WarningMessage.Length > 0 Then
-                        If MsgBox("Warning: " & vbCrLf & iaMRdel.WarningMessage & vbCrLf & "Continue ?", MsgBoxStyle.OkCancel, String.Format("Remove {0} record {1}", datClassNameAsWords, permanentText)) = MsgBoxResult.Ok Then
-                            iaMRdel = .DeleteRecord(id, True, True)
-                            If iaMRdel.Result <> IMethodResult.MethodResultStatus.SuccessVerbose Then
-                                Throw New Exception(iaMRdel.ErrorMessage)
+                    If deleteResult.WarningMessage.Length > 0 Then
+                        If MsgBox("Warning: " & vbCrLf & deleteResult.WarningMessage & vbCrLf & "Continue ?", MsgBoxStyle.OkCancel, String.Format("Remove {0} record {1}", datClassNameAsWords, permanentText)) = MsgBoxResult.Ok Then
+                            deleteResult = .DeleteRecord(id, True, True)
+                            If deleteResult.Result <> IMethodResult.MethodResultStatus.SuccessVerbose Then
+                                Throw New Exception(deleteResult.ErrorMessage)
                             End If
 
                             ' Rows.Remove takes the row out of the table without leaving a pending
@@ -2032,9 +2032,9 @@ Public Class GenericListControl
                             dataRow.Table.Rows.Remove(dataRow)
                         End If
                     ElseIf UserSaysYesToRecordDelete(.UniqueDescription, String.Format("Remove {0} record {1}", datClassNameAsWords, permanentText), permanentText) Then
-                        iaMRdel = .DeleteRecord(id, True, True)
-                        If iaMRdel.Result <> IMethodResult.MethodResultStatus.SuccessVerbose Then
-                            Throw New Exception(iaMRdel.ErrorMessage)
+                        deleteResult = .DeleteRecord(id, True, True)
+                        If deleteResult.Result <> IMethodResult.MethodResultStatus.SuccessVerbose Then
+                            Throw New Exception(deleteResult.ErrorMessage)
                         End If
 
                         dataRow.Table.Rows.Remove(dataRow)

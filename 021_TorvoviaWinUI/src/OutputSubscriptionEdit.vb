@@ -865,7 +865,7 @@ Public Class OutputSubscriptionEdit
             With Me.SubscriptionEditControl1
                 .DirtyReset()
                 .AddNew()
-                .SubscriptionTypeId = 1
+                .SubscriptionTypeId = Constants.SubscriptionTypeIndex.Report
                 .DirtyReset()
             End With
         Else

@@ -245,7 +245,7 @@ Public Class UserLoginDialog
     Private mSQLServerLogin As SQLServerLogin
     Private szMirrorConfigs As String
     Private _app As ISeltaRenApplication
-    Private _ClientType As ISystemArguments.ClientTypeIndex = 0
+    Private _ClientType As ISystemArguments.ClientTypeIndex = ISystemArguments.ClientTypeIndex.Windows
 #End Region
 
 #Region " Code "

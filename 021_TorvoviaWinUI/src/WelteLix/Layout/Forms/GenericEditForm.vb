@@ -239,7 +239,7 @@ Public Class GenericEditForm
             ' value puts an error on the control itself.
             Select Case ctrlProp.ValidationMethod
 
-                Case 1
+                Case ControlProperties.ValidationMethodIndex.Required
                     'Check Required
                     If GricSurface.GetControlValue(ctrlProp.Control).Equals(ctrlProp.IgnoreValue) Then
                         msg = String.Format("{0} is required", ctrlProp.Caption)
@@ -249,7 +249,7 @@ Public Class GenericEditForm
                     SetControlError(ctrlProp.Control, msg)
 
 
-                Case 2
+                Case ControlProperties.ValidationMethodIndex.Range
                     'Check acceptable range of input
                     If Not TypeOf ctrlProp.Control Is rsLookupControl Then
 
@@ -296,7 +296,7 @@ Public Class GenericEditForm
 
                     SetControlError(ctrlProp.Control, msg)
 
-                Case 0
+                Case ControlProperties.ValidationMethodIndex.None
                     'No Validation
                 Case Else
                     SetControlError(ctrlProp.Control, String.Format("Validation Method Index of {0} is not recognised.", ctrlProp.ValidationMethod))

@@ -115,8 +115,7 @@ Public Class AuditActionListControl
 
     Public Function SaveChanges() As Boolean
 
-        Dim ok As Boolean = Me.HandleGridSave()
-        Return ok
+        Return Me.HandleGridSave()
 
     End Function
 

@@ -57,10 +57,7 @@ Public Class BaseFormManager
   Public Function GetValue(branchName As String, keyName As String, defaultValue As String) As String Implements IRadBaseFormManager.GetValue
     ' With no user defaultValue is returned, and SetValue saves nothing.
     If _appUserId = 0 Then Return defaultValue
-    Dim value As String
-
-    value = AppUser.UserRegistry.GetValue(_appUserId, branchName, keyName, defaultValue)
-    Return value
+    Return AppUser.UserRegistry.GetValue(_appUserId, branchName, keyName, defaultValue)
   End Function
 
   ''' <summary>

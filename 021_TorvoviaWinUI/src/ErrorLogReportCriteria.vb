@@ -221,8 +221,7 @@ Public Class ErrorLogReportCriteria
     End Function
 
     Public Overrides Function GetSupportedReportGenerationMethods() As IReportCriteriaControl.ReportGenerationMethodIndex()
-        Dim ary As IReportCriteriaControl.ReportGenerationMethodIndex() = New IReportCriteriaControl.ReportGenerationMethodIndex() {IReportCriteriaControl.ReportGenerationMethodIndex.PivotReport_Linq, IReportCriteriaControl.ReportGenerationMethodIndex.Default}
-        Return ary
+        Return New IReportCriteriaControl.ReportGenerationMethodIndex() {IReportCriteriaControl.ReportGenerationMethodIndex.PivotReport_Linq, IReportCriteriaControl.ReportGenerationMethodIndex.Default}
     End Function
 
     Public Overrides Function SupportsReportGenerationOnly() As Boolean

@@ -533,8 +533,7 @@ Partial Public Class InstallRequirementListControl
     End Sub
 
     Private Function GetReportCriteria() As String
-        Dim filterCriteria As String = ""
-        Return filterCriteria
+        Return ""
     End Function
 
     Public Overrides Sub PrintGrid(ByVal previewFirst As Boolean)

@@ -570,9 +570,7 @@ Public Class ObjectSecurityListControl
 #Region "Printing"
 
     Private Function GetReportCriteria() As String
-        Dim reportCriteria As String = ""
-
-        Return reportCriteria
+        Return ""
     End Function
 
     Public Overrides Sub PrintGrid(ByVal previewFirst As Boolean)

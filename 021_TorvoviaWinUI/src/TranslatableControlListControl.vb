@@ -475,8 +475,7 @@ Public Class TranslatableControlListControl
 #Region "Printing"
 
     Private Function GetReportCriteria() As String
-        Dim result As String = ""
-        Return result
+        Return ""
     End Function
 
     Public Overrides Sub PrintGrid(ByVal previewFirst As Boolean)

@@ -45,8 +45,7 @@ Public Class TranslationTypeListControl
     Public Overloads Property BusinessObject As TranslationType
         Get
             ' Returns Nothing when DataObject holds any other type.
-            Dim tmp = TryCast(DataObject, TranslationType)
-            Return tmp
+            Return TryCast(DataObject, TranslationType)
         End Get
         Set(value As TranslationType)
             DataObject = value

@@ -347,8 +347,7 @@ Public Class BaseDapperEditForm
 
    Protected Overridable Function GetBoundControl(fieldName As String) As Control
       If DataBoundControls.Contains(fieldName) Then
-         Dim ctrl As Control = DirectCast(DataBoundControls(fieldName), Control)
-         Return ctrl
+         Return DirectCast(DataBoundControls(fieldName), Control)
       Else
          Return Nothing
       End If

@@ -329,8 +329,7 @@ Namespace Dapper.ReportControls
 		Public Function GetDataSource(ByVal displayType As PivotReportingTemplate.DisplayTypeIndex) As Object Implements IReportCriteriaControlExtended.GetDataSource
 			' displayType is not used. The data always comes from the default method and the
 			' current control values.
-			Dim ds As Object = CreateReportDataSource(IReportCriteriaControl.ReportGenerationMethodIndex.Default)
-			Return ds
+			Return CreateReportDataSource(IReportCriteriaControl.ReportGenerationMethodIndex.Default)
 		End Function
 
 		Public Function GetSqlQueryString() As String Implements IReportCriteriaControlExtended.GetSqlQueryString

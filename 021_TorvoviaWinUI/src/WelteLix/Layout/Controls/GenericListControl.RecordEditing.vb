@@ -30,8 +30,7 @@ Partial Public Class GenericListControl
     Public Overridable Function ExistingEditFormActivated(ByVal formName As String, ByVal id As Object) As Boolean
         If Not Initialised Then Return False
 
-        Dim bRet As Boolean = False
-        Return bRet
+        Return False
     End Function
 
     Private Sub BtnRefresh_Click(sender As Object, e As EventArgs) Handles BtnRefresh.Click

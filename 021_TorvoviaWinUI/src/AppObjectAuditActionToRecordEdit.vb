@@ -525,7 +525,7 @@ Public Class AppObjectAuditActionToRecordEdit
     End Function
 
     Private Sub DataBoundControlsInit()
-        AddDataBoundCountrol(Me.CmbAppObjectName, "AppObjectName")
+        AddDataBoundControl(Me.CmbAppObjectName, "AppObjectName")
     End Sub
 
     Private Sub CmbAppObjectName_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbAppObjectName.Validated

@@ -504,10 +504,10 @@ Public Class AppRegistryEdit
 
     Private Sub DataBoundControlsInit()
 
-        AddDataBoundCountrol(TxtAppRegistryBranchName, "AppRegistryBranchName")
-        AddDataBoundCountrol(TxtKeyName, "KeyName")
-        AddDataBoundCountrol(TxtKeyValue, "KeyValue")
-        AddDataBoundCountrol(MEdtXMLValue, "XMLValue")
+        AddDataBoundControl(TxtAppRegistryBranchName, "AppRegistryBranchName")
+        AddDataBoundControl(TxtKeyName, "KeyName")
+        AddDataBoundControl(TxtKeyValue, "KeyValue")
+        AddDataBoundControl(MEdtXMLValue, "XMLValue")
     End Sub
 
     Private Sub TxtAppRegistryBranchName_EditValueChanged(sender As Object, e As EventArgs) Handles TxtAppRegistryBranchName.EditValueChanged

@@ -628,16 +628,16 @@ Public Class AppUserEdit
 
     Private Sub DataBoundControlsInit()
 
-        AddDataBoundCountrol(TxtAppUserName, "AppUserName")
-        AddDataBoundCountrol(TxtLogonName, "LogonName")
-        AddDataBoundCountrol(TxtPassword, "Password")
-        AddDataBoundCountrol(CmbAppUserTypeId, "AppUserTypeId")
-        AddDataBoundCountrol(ChkIsProtected, "IsProtected")
-        AddDataBoundCountrol(TxtEmailAddress, "EmailAddress")
-        AddDataBoundCountrol(ChkIsLDAPUser, "IsLdapUser")
-        AddDataBoundCountrol(ChkAllowStatisticsAccess, "AllowStatisticsAccess")
-        AddDataBoundCountrol(ChkActivated, "Activated")
-        AddDataBoundCountrol(ChkSupervisor, "Supervisor")
+        AddDataBoundControl(TxtAppUserName, "AppUserName")
+        AddDataBoundControl(TxtLogonName, "LogonName")
+        AddDataBoundControl(TxtPassword, "Password")
+        AddDataBoundControl(CmbAppUserTypeId, "AppUserTypeId")
+        AddDataBoundControl(ChkIsProtected, "IsProtected")
+        AddDataBoundControl(TxtEmailAddress, "EmailAddress")
+        AddDataBoundControl(ChkIsLDAPUser, "IsLdapUser")
+        AddDataBoundControl(ChkAllowStatisticsAccess, "AllowStatisticsAccess")
+        AddDataBoundControl(ChkActivated, "Activated")
+        AddDataBoundControl(ChkSupervisor, "Supervisor")
 
 
     End Sub

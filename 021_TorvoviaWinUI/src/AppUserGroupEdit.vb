@@ -469,8 +469,8 @@ NoChanges:  If ShowBaseTabControl Then
 
 #Region "Databound Controls"
     Private Sub DataBoundControlsInit()
-        Me.AddDataBoundCountrol(Me.TxtAppUserGroupName, "AppUserGroupName")
-        Me.AddDataBoundCountrol(Me.DtpDeletedDate, "DeletedDate")
+        Me.AddDataBoundControl(Me.TxtAppUserGroupName, "AppUserGroupName")
+        Me.AddDataBoundControl(Me.DtpDeletedDate, "DeletedDate")
     End Sub
 
 #End Region

@@ -441,8 +441,8 @@ Public Class AppUserGroupToObjectSecurityGroupEdit
 #Region "   Data Bound Controls           "
     Private Sub DataBoundControlsInit()
 
-        Me.AddDataBoundCountrol(Me.CmbAppUserGroupId, "AppUserGroupId")
-        Me.AddDataBoundCountrol(Me.CmbObjectSecurityGroupId, "ObjectSecurityGroupId")
+        Me.AddDataBoundControl(Me.CmbAppUserGroupId, "AppUserGroupId")
+        Me.AddDataBoundControl(Me.CmbObjectSecurityGroupId, "ObjectSecurityGroupId")
     End Sub
     Private Sub CmbAppUserGroupId_EditValueChanged(sender As Object, e As EventArgs) Handles CmbAppUserGroupId.EditValueChanged
         Try

@@ -675,11 +675,11 @@ Partial Public Class AppUserRegistryEdit
 #Region "Data Bound Controls"
 
     Private Sub DataBoundControlsInit()
-        AddDataBoundCountrol(Me.CmbAppUserId, "AppUserId")
-        AddDataBoundCountrol(Me.TxtBranchName, "BranchName")
-        AddDataBoundCountrol(Me.TxtKeyName, "KeyName")
-        AddDataBoundCountrol(Me.TxtKeyValue, "KeyValue")
-        AddDataBoundCountrol(Me.MEdtXMLValue, "XMLValue")
+        AddDataBoundControl(Me.CmbAppUserId, "AppUserId")
+        AddDataBoundControl(Me.TxtBranchName, "BranchName")
+        AddDataBoundControl(Me.TxtKeyName, "KeyName")
+        AddDataBoundControl(Me.TxtKeyValue, "KeyValue")
+        AddDataBoundControl(Me.MEdtXMLValue, "XMLValue")
     End Sub
 
     Private Sub CmbAppUserId_EditValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbAppUserId.EditValueChanged

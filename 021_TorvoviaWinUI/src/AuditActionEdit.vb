@@ -420,7 +420,7 @@ Partial Public Class AuditActionEdit
     End Function
 
     Private Sub DataBoundControlsInit()
-        AddDataBoundCountrol(TxtAuditActionName, "AuditActionName")
+        AddDataBoundControl(TxtAuditActionName, "AuditActionName")
     End Sub
 
     Private Sub TxtAuditActionName_EditValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtAuditActionName.EditValueChanged

@@ -169,7 +169,7 @@ Public Class BaseEditUserControl
         End Set
     End Property
     Protected mDataBoundControls As New Collection
-    Public Overridable Sub AddDataBoundCountrol(ByVal ctrl As Control, ByVal fieldName As String)
+    Public Overridable Sub AddDataBoundControl(ByVal ctrl As Control, ByVal fieldName As String)
         ' The field name is the Collection key, so adding the same field twice throws. Keys in a
         ' VB Collection match without regard to case.
         DataBoundControls.Add(ctrl, fieldName, Nothing, Nothing)

@@ -92,7 +92,7 @@ Public Class BaseUserControl
     ''' Keys of a VB Collection are case-insensitive. Adding a fieldName that is already there
     ''' throws ArgumentException.
     ''' </summary>
-    Public Overridable Sub AddDataBoundCountrol(ctrl As Control, fieldName As String)
+    Public Overridable Sub AddDataBoundControl(ctrl As Control, fieldName As String)
         Me.DataBoundControls.Add(ctrl, fieldName)
     End Sub
     Protected Overridable Function GetBoundControl(fieldName As String) As Control

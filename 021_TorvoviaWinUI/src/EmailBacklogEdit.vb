@@ -498,12 +498,12 @@ Public Class EmailBacklogEdit : Inherits BaseForms.BaseEditForm
 #Region "Data Control Initialization"
     Private Sub DataBoundControlsInit()
         'BaseEdit field name in the database
-        Me.AddDataBoundCountrol(Me.DtpDateEmailed, "DateEmailed")
-        Me.AddDataBoundCountrol(Me.MEdtFromAddress, "FromAddress")
-        Me.AddDataBoundCountrol(Me.MEdtToAddress, "ToAddress")
-        Me.AddDataBoundCountrol(Me.MEdtSubject, "Subject")
-        Me.AddDataBoundCountrol(Me.MEdtBody, "Body")
-        Me.AddDataBoundCountrol(Me.TxtEmailBacklogStatus, "EmailBacklogStatus")
+        Me.AddDataBoundControl(Me.DtpDateEmailed, "DateEmailed")
+        Me.AddDataBoundControl(Me.MEdtFromAddress, "FromAddress")
+        Me.AddDataBoundControl(Me.MEdtToAddress, "ToAddress")
+        Me.AddDataBoundControl(Me.MEdtSubject, "Subject")
+        Me.AddDataBoundControl(Me.MEdtBody, "Body")
+        Me.AddDataBoundControl(Me.TxtEmailBacklogStatus, "EmailBacklogStatus")
     End Sub
 #End Region
 

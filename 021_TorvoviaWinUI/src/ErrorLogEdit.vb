@@ -635,15 +635,15 @@ Partial Public Class ErrorLogEdit
 
 	Private Sub DataBoundControlsInit()
 
-		AddDataBoundCountrol(DtpErrorTime, "ErrorTime")
-		AddDataBoundCountrol(CmbAppUserId, "AppUserId")
-		AddDataBoundCountrol(TxtUserName, "UserName")
-		AddDataBoundCountrol(TxtMachineName, "MachineName")
-		AddDataBoundCountrol(TxtApplicationVersion, "ApplicationVersion")
-		AddDataBoundCountrol(TxtExceptionType, "ExceptionType")
-		AddDataBoundCountrol(MEdtErrorMessage, "ErrorMessage")
-		AddDataBoundCountrol(MEdtStackTraceText, "StackTraceText")
-		AddDataBoundCountrol(ChkSubmitted, "Submitted")
+		AddDataBoundControl(DtpErrorTime, "ErrorTime")
+		AddDataBoundControl(CmbAppUserId, "AppUserId")
+		AddDataBoundControl(TxtUserName, "UserName")
+		AddDataBoundControl(TxtMachineName, "MachineName")
+		AddDataBoundControl(TxtApplicationVersion, "ApplicationVersion")
+		AddDataBoundControl(TxtExceptionType, "ExceptionType")
+		AddDataBoundControl(MEdtErrorMessage, "ErrorMessage")
+		AddDataBoundControl(MEdtStackTraceText, "StackTraceText")
+		AddDataBoundControl(ChkSubmitted, "Submitted")
 
 	End Sub
 

@@ -643,11 +643,11 @@ Public Class InstallRequirementEdit
     '       then we map the controls to their PropertyNames of the business object (XXXData) :
     Private Sub DataBoundControlsInit()
 
-        Me.AddDataBoundCountrol(TxtInstallRequirementName, "InstallRequirementName")
-        Me.AddDataBoundCountrol(MEdtInstallRequirementDescription, "InstallRequirementDescription")
-        Me.AddDataBoundCountrol(TxtInstallRequirementStep, "InstallRequirementStep")
-        Me.AddDataBoundCountrol(MEdtInstallRequirementSQLCheck, "InstallRequirementSQLCheck")
-        Me.AddDataBoundCountrol(TxtInstallRequirementNavigation, "InstallRequirementNavigation")
+        Me.AddDataBoundControl(TxtInstallRequirementName, "InstallRequirementName")
+        Me.AddDataBoundControl(MEdtInstallRequirementDescription, "InstallRequirementDescription")
+        Me.AddDataBoundControl(TxtInstallRequirementStep, "InstallRequirementStep")
+        Me.AddDataBoundControl(MEdtInstallRequirementSQLCheck, "InstallRequirementSQLCheck")
+        Me.AddDataBoundControl(TxtInstallRequirementNavigation, "InstallRequirementNavigation")
 
     End Sub
 

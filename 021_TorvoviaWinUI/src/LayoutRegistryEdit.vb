@@ -584,12 +584,12 @@ Public Function UIHasErrors() As Interfaces.IMethodResult
     Private Sub DataBoundControlsInit()
         '  setup the databound controls for this form
         With Me
-            AddDataBoundCountrol(.CmbAppUserID, "AppUserID")
-            AddDataBoundCountrol(.TxtLayoutBranchName, "LayoutBranchName")
-            AddDataBoundCountrol(.TxtLayoutKey, "LayoutKey")
-            AddDataBoundCountrol(.TxtLayoutName, "LayoutName")
-            AddDataBoundCountrol(.ChkIsPrivate, "IsPrivate")
-            AddDataBoundCountrol(.ChkIsLockedToUser, "IsLockedToUser")
+            AddDataBoundControl(.CmbAppUserID, "AppUserID")
+            AddDataBoundControl(.TxtLayoutBranchName, "LayoutBranchName")
+            AddDataBoundControl(.TxtLayoutKey, "LayoutKey")
+            AddDataBoundControl(.TxtLayoutName, "LayoutName")
+            AddDataBoundControl(.ChkIsPrivate, "IsPrivate")
+            AddDataBoundControl(.ChkIsLockedToUser, "IsLockedToUser")
         End With
     End Sub
 

@@ -534,15 +534,15 @@ Public Class MinErrorLogEdit
     Private Sub DataBoundControlsInit()
         ' Each name matches the form property and model field of the same name copied in GetUIData
         ' and SetUIData.
-        AddDataBoundCountrol(DtpErrorTime, "ErrorTime")
-        AddDataBoundCountrol(CmbAppUserId, "AppUserId")
-        AddDataBoundCountrol(TxtUserName, "UserName")
-        AddDataBoundCountrol(TxtMachineName, "MachineName")
-        AddDataBoundCountrol(TxtApplicationVersion, "ApplicationVersion")
-        AddDataBoundCountrol(TxtExceptionType, "ExceptionType")
-        AddDataBoundCountrol(MEdtErrorMessage, "ErrorMessage")
-        AddDataBoundCountrol(MEdtStackTraceText, "StackTraceText")
-        AddDataBoundCountrol(ChkSubmitted, "Submitted")
+        AddDataBoundControl(DtpErrorTime, "ErrorTime")
+        AddDataBoundControl(CmbAppUserId, "AppUserId")
+        AddDataBoundControl(TxtUserName, "UserName")
+        AddDataBoundControl(TxtMachineName, "MachineName")
+        AddDataBoundControl(TxtApplicationVersion, "ApplicationVersion")
+        AddDataBoundControl(TxtExceptionType, "ExceptionType")
+        AddDataBoundControl(MEdtErrorMessage, "ErrorMessage")
+        AddDataBoundControl(MEdtStackTraceText, "StackTraceText")
+        AddDataBoundControl(ChkSubmitted, "Submitted")
     End Sub
 #End Region
 #Region " Form Control Events "

@@ -587,12 +587,12 @@ Public Class ModuleLicenseEdit
     Private Sub DataBoundControlsInit()
         'Type in your datasources here
 
-        AddDataBoundCountrol(TxtModuleKey, NameOf(ModuleLicense.ModuleKey))
+        AddDataBoundControl(TxtModuleKey, NameOf(ModuleLicense.ModuleKey))
         ' Each control is bound to the ModuleLicense property of the same name through NameOf.
         ' Renaming a property keeps these bindings in step.
-        AddDataBoundCountrol(TxtModuleName, NameOf(ModuleLicense.ModuleName))
-        AddDataBoundCountrol(TxtValidationKey, NameOf(ModuleLicense.ValidationKey))
-        AddDataBoundCountrol(MEdtLicenseInfo, NameOf(ModuleLicense.LicenseInfo))
+        AddDataBoundControl(TxtModuleName, NameOf(ModuleLicense.ModuleName))
+        AddDataBoundControl(TxtValidationKey, NameOf(ModuleLicense.ValidationKey))
+        AddDataBoundControl(MEdtLicenseInfo, NameOf(ModuleLicense.LicenseInfo))
     End Sub
 
 

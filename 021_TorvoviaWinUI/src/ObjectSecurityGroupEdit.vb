@@ -665,7 +665,7 @@ Public Class ObjectSecurityGroupEdit
 #Region " Private Methods "
     Private Sub DataBoundControlsInit()
 
-        Me.AddDataBoundCountrol(Me.TxtObjectSecurityGroupName, "ObjectSecurityGroupName")
+        Me.AddDataBoundControl(Me.TxtObjectSecurityGroupName, "ObjectSecurityGroupName")
 
     End Sub
     Private Sub TxtObjectSecurityGroupName_EditValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TxtObjectSecurityGroupName.EditValueChanged

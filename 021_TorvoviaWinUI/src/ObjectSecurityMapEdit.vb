@@ -887,11 +887,11 @@ Public Class ObjectSecurityMapEdit
 #Region "Bind UI to DataObject "
 
   Private Sub DataBoundControlsInit()
-    Me.AddDataBoundCountrol(CmbObjectSecurityGroupId, "ObjectSecurityGroupId")
+    Me.AddDataBoundControl(CmbObjectSecurityGroupId, "ObjectSecurityGroupId")
 
-    Me.AddDataBoundCountrol(rsLookupCtlObjectSecurityId, "ObjectSecurityId")
+    Me.AddDataBoundControl(rsLookupCtlObjectSecurityId, "ObjectSecurityId")
 
-    Me.AddDataBoundCountrol(CmbPropertyName, "PropertyName")
+    Me.AddDataBoundControl(CmbPropertyName, "PropertyName")
 
 
   End Sub

@@ -1095,18 +1095,18 @@ Public Class OutputSubscriptionEdit
 #Region " DataBoundControlsInit "
     Private Sub DataBoundControlsInit()
 
-        Me.AddDataBoundCountrol(Me.RadioGroupDataMethod, "DataFormatId")
-        Me.AddDataBoundCountrol(Me.RadioGroupDeliveryMethodId, "DeliveryMethodId")
-        Me.AddDataBoundCountrol(Me.CmbDeliveryFormatId, "DeliveryFormatId")
-        Me.AddDataBoundCountrol(Me.TxtFilenameFormat, "FilenameFormat")
+        Me.AddDataBoundControl(Me.RadioGroupDataMethod, "DataFormatId")
+        Me.AddDataBoundControl(Me.RadioGroupDeliveryMethodId, "DeliveryMethodId")
+        Me.AddDataBoundControl(Me.CmbDeliveryFormatId, "DeliveryFormatId")
+        Me.AddDataBoundControl(Me.TxtFilenameFormat, "FilenameFormat")
 
-        Me.AddDataBoundCountrol(Me.rsDirLookUpDeliveryPath, "DeliveryPath")
-        Me.AddDataBoundCountrol(Me.TxtEmailAddress, "EmailAddress")
-        Me.AddDataBoundCountrol(Me.CmbSubscriberColumnEmailAddress, "SubscriberColumnEmailAddress")
+        Me.AddDataBoundControl(Me.rsDirLookUpDeliveryPath, "DeliveryPath")
+        Me.AddDataBoundControl(Me.TxtEmailAddress, "EmailAddress")
+        Me.AddDataBoundControl(Me.CmbSubscriberColumnEmailAddress, "SubscriberColumnEmailAddress")
 
-        Me.AddDataBoundCountrol(Me.MemoEditSubscriberQuery, "SubscriberQuery")
-        Me.AddDataBoundCountrol(Me.CmbDeliveryStatusId, "DeliveryStatusId")
-        Me.AddDataBoundCountrol(Me.CmbReportCriteriaControlFilterArgumentID, "ReportCriteriaControlFilterArgumentID")
+        Me.AddDataBoundControl(Me.MemoEditSubscriberQuery, "SubscriberQuery")
+        Me.AddDataBoundControl(Me.CmbDeliveryStatusId, "DeliveryStatusId")
+        Me.AddDataBoundControl(Me.CmbReportCriteriaControlFilterArgumentID, "ReportCriteriaControlFilterArgumentID")
     End Sub
 #End Region
 

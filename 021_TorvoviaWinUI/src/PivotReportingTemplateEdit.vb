@@ -1024,20 +1024,20 @@ Public Class PivotReportingTemplateEdit
     End Sub
 
     Private Sub DataBoundControlsInit()
-        AddDataBoundCountrol(Me.TxtTitle, "Title") '1
+        AddDataBoundControl(Me.TxtTitle, "Title") '1
         ' Description is bound to the report control, because it is stored in the control's
         ' Comments.
-        AddDataBoundCountrol(Me.ReportTemplateControl, "Description") '3
-        AddDataBoundCountrol(Me.MEdtSqlQueryString, "SqlQueryString") '4 
-        AddDataBoundCountrol(Me.ChkIsCustomQuery, "IsCustomQuery") '6
-        AddDataBoundCountrol(Me.CmbAppUserId, "AppUserId") '7
-        AddDataBoundCountrol(Me.CmbDisplayTypeId, "DisplayTypeId")
-        AddDataBoundCountrol(Me.CmbMasterTemplateId, "MasterTemplateId")
-        AddDataBoundCountrol(Me.CmbPivotReportingTemplateGroupId, "PivotReportingTemplateGroupId")
-        AddDataBoundCountrol(Me.rsSqlTableListTableOrViewName, "TableOrViewName")
-        AddDataBoundCountrol(Me.ChkUseLinqDataSource, "UseLinqDataSource")
-        AddDataBoundCountrol(Me.ChkUseCurrentConnection, "UseCurrentConnection")
-        AddDataBoundCountrol(Me.SqlConnAlternativeConnectionString, "AlternativeConnectionString")
+        AddDataBoundControl(Me.ReportTemplateControl, "Description") '3
+        AddDataBoundControl(Me.MEdtSqlQueryString, "SqlQueryString") '4 
+        AddDataBoundControl(Me.ChkIsCustomQuery, "IsCustomQuery") '6
+        AddDataBoundControl(Me.CmbAppUserId, "AppUserId") '7
+        AddDataBoundControl(Me.CmbDisplayTypeId, "DisplayTypeId")
+        AddDataBoundControl(Me.CmbMasterTemplateId, "MasterTemplateId")
+        AddDataBoundControl(Me.CmbPivotReportingTemplateGroupId, "PivotReportingTemplateGroupId")
+        AddDataBoundControl(Me.rsSqlTableListTableOrViewName, "TableOrViewName")
+        AddDataBoundControl(Me.ChkUseLinqDataSource, "UseLinqDataSource")
+        AddDataBoundControl(Me.ChkUseCurrentConnection, "UseCurrentConnection")
+        AddDataBoundControl(Me.SqlConnAlternativeConnectionString, "AlternativeConnectionString")
     End Sub
 
     Public Property Description() As String

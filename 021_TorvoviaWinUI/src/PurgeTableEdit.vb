@@ -546,10 +546,10 @@ Partial Public Class PurgeTableEdit
     Private Sub DataBoundControlsInit()
         ' The field names match this form's properties of the same name. Keep them in step when a
         ' property is renamed.
-        Me.AddDataBoundCountrol(TxtPurgeTableName, "PurgeTableName")
-        Me.AddDataBoundCountrol(TxtPurgeTablePrimaryKey, "PurgeTablePrimaryKey")
-        Me.AddDataBoundCountrol(CmbPurgeTableTypeID, "PurgeTableTypeID")
-        Me.AddDataBoundCountrol(TxtSortOrder, "SortOrder")
+        Me.AddDataBoundControl(TxtPurgeTableName, "PurgeTableName")
+        Me.AddDataBoundControl(TxtPurgeTablePrimaryKey, "PurgeTablePrimaryKey")
+        Me.AddDataBoundControl(CmbPurgeTableTypeID, "PurgeTableTypeID")
+        Me.AddDataBoundControl(TxtSortOrder, "SortOrder")
     End Sub
 
     Private Sub TxtPurgeTableName_EditValueChanged(sender As Object, e As EventArgs) _

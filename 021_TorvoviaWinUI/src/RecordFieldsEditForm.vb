@@ -28,7 +28,7 @@ Public Class RecordFieldsEditForm
             mEditors.Add(fieldName, editor)
             mFields.Controls.Add(New Label With {.Text = fieldName, .AutoSize = True, .Anchor = AnchorStyles.Left})
             mFields.Controls.Add(editor)
-            AddDataBoundCountrol(editor, fieldName)
+            AddDataBoundControl(editor, fieldName)
         Next
         Controls.Add(mFields)
         mFields.BringToFront()

@@ -524,10 +524,10 @@ Partial Public Class ReportCriteriaControlEdit
 #Region "Control Events"
 
     Private Sub DataBoundControlsInit()
-        ' AddDataBoundCountrol() links a databound control to its datasource property
+        ' AddDataBoundControl() links a databound control to its datasource property
         ' and also marks as a dirtyvalue when the control value changes.
 
-        AddDataBoundCountrol(TxtReportTitle, "ReportTitle")
+        AddDataBoundControl(TxtReportTitle, "ReportTitle")
 
     End Sub
 

@@ -609,12 +609,12 @@ Public Class ReportCriteriaControlFilterArgumentEdit
 #Region " Common Edit Form Code "
 
     Private Sub DataBoundControlsInit()
-        AddDataBoundCountrol(CmbAppUserID, "AppUserID")
-        AddDataBoundCountrol(CmbAppUserGroupID, "AppUserGroupID")
-        AddDataBoundCountrol(TxtCriteriaName, "CriteriaName")
-        AddDataBoundCountrol(MEdtCriteriaDescription, "CriteriaDescription")
-        AddDataBoundCountrol(cmbAppUserOwnerID, "AppUserOwnerID")
-        AddDataBoundCountrol(chkLocked, "Locked")
+        AddDataBoundControl(CmbAppUserID, "AppUserID")
+        AddDataBoundControl(CmbAppUserGroupID, "AppUserGroupID")
+        AddDataBoundControl(TxtCriteriaName, "CriteriaName")
+        AddDataBoundControl(MEdtCriteriaDescription, "CriteriaDescription")
+        AddDataBoundControl(cmbAppUserOwnerID, "AppUserOwnerID")
+        AddDataBoundControl(chkLocked, "Locked")
 
     End Sub
 

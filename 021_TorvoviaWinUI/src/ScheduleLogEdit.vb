@@ -767,12 +767,12 @@ Public Class ScheduleLogEdit
 #Region "Data Bound Control Setup Functions"
 
     Private Sub DataBoundControlsInit()
-        AddDataBoundCountrol(DtpDated, "Dated")
-        AddDataBoundCountrol(TxtSubscriptionName, "SubscriptionName")
-        AddDataBoundCountrol(CmbScheduleProcessId, "ScheduleProcessId")
-        AddDataBoundCountrol(CmbScheduleLogImportanceId, "ScheduleLogImportanceId")
-        AddDataBoundCountrol(TxtWorkStationName, "WorkStationName")
-        AddDataBoundCountrol(TxtApplicationName, "ApplicationName")
+        AddDataBoundControl(DtpDated, "Dated")
+        AddDataBoundControl(TxtSubscriptionName, "SubscriptionName")
+        AddDataBoundControl(CmbScheduleProcessId, "ScheduleProcessId")
+        AddDataBoundControl(CmbScheduleLogImportanceId, "ScheduleLogImportanceId")
+        AddDataBoundControl(TxtWorkStationName, "WorkStationName")
+        AddDataBoundControl(TxtApplicationName, "ApplicationName")
     End Sub
 #End Region
 

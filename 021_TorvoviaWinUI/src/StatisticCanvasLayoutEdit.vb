@@ -447,8 +447,8 @@ Public Class StatisticCanvasLayoutEdit
     Private Sub DataBoundControlsInit()
         ' The field names tie each control to the business object property its errors are shown
         ' against.
-        AddDataBoundCountrol(CmbAppUserId, "AppUserId")
-        AddDataBoundCountrol(MEdtLayout, "Layout")
+        AddDataBoundControl(CmbAppUserId, "AppUserId")
+        AddDataBoundControl(MEdtLayout, "Layout")
     End Sub
 
     Private mbFirstFocusSet As Boolean

@@ -547,10 +547,10 @@ Partial Public Class StatisticCanvasLayoutToPanelEdit
     End Function
 
     Private Sub DataBoundControlsInit()
-        AddDataBoundCountrol(TxtPanelName, "PanelName")
-        AddDataBoundCountrol(CmbStatisticId, "StatisticId")
-        AddDataBoundCountrol(CmbStatisticCanvasLayoutId, "StatisticCanvasLayoutId")
-        AddDataBoundCountrol(ChkPinned, "Pinned")
+        AddDataBoundControl(TxtPanelName, "PanelName")
+        AddDataBoundControl(CmbStatisticId, "StatisticId")
+        AddDataBoundControl(CmbStatisticCanvasLayoutId, "StatisticCanvasLayoutId")
+        AddDataBoundControl(ChkPinned, "Pinned")
     End Sub
 
     Private Sub TxtPanelName_EditValueChanged(sender As Object, e As EventArgs) Handles TxtPanelName.EditValueChanged

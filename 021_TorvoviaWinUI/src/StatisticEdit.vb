@@ -919,15 +919,15 @@ Public Class StatisticEdit
     ''' The second argument names the Statistic property each control shows.
     ''' </summary>
     Private Sub DataBoundControlsInit()
-        Me.AddDataBoundCountrol(TxtTitle, "Title")
-        Me.AddDataBoundCountrol(TxtDescription, "Description")
-        Me.AddDataBoundCountrol(TxtVersion, "Version")
-        Me.AddDataBoundCountrol(lkpType, "StatisticType")
+        Me.AddDataBoundControl(TxtTitle, "Title")
+        Me.AddDataBoundControl(TxtDescription, "Description")
+        Me.AddDataBoundControl(TxtVersion, "Version")
+        Me.AddDataBoundControl(lkpType, "StatisticType")
 
-        Me.AddDataBoundCountrol(MEdtQuery, "Query")
-        Me.AddDataBoundCountrol(CmbDrillDownStatisticId, "DrillDownStatisticId")
-        Me.AddDataBoundCountrol(SpnEdtExpiresAfterNMinutes, "ExpiresAfterNMinutes")
-        Me.AddDataBoundCountrol(MEdtWhereCondition, "WhereCondition")
+        Me.AddDataBoundControl(MEdtQuery, "Query")
+        Me.AddDataBoundControl(CmbDrillDownStatisticId, "DrillDownStatisticId")
+        Me.AddDataBoundControl(SpnEdtExpiresAfterNMinutes, "ExpiresAfterNMinutes")
+        Me.AddDataBoundControl(MEdtWhereCondition, "WhereCondition")
     End Sub
     Public Property StatisticType As Integer
         Get

@@ -485,11 +485,11 @@ Public Class StatisticFilterEdit
             Else
                 _DateEditValueEnabled = value
                 ' Because we are using different Data connectors we need to remove one and add the other
-                Call RemoveDataBoundCountrol("Value")
+                Call RemoveDataBoundControl("Value")
                 If value Then
-                    Call AddDataBoundCountrol(DateEditValue, "Value")
+                    Call AddDataBoundControl(DateEditValue, "Value")
                 Else
-                    Call AddDataBoundCountrol(CmbEdValue, "Value")
+                    Call AddDataBoundControl(CmbEdValue, "Value")
                 End If
                 DateEditValue.Visible = value
                 CmbEdValue.Visible = Not value
@@ -924,11 +924,11 @@ Public Class StatisticFilterEdit
 #Region " Form Control Methods"
 
     Private Sub DataBoundControlsInit()
-        Call AddDataBoundCountrol(CmbStatisticBaseFilterId, "StatisticBaseFilterId")
-        Call AddDataBoundCountrol(CmbFilterOperatorId, "FilterOperatorId")
+        Call AddDataBoundControl(CmbStatisticBaseFilterId, "StatisticBaseFilterId")
+        Call AddDataBoundControl(CmbFilterOperatorId, "FilterOperatorId")
         ' The combo starts out bound to "Value", which matches _DateEditValueEnabled starting as
         ' False.
-        Call AddDataBoundCountrol(CmbEdValue, "Value")
+        Call AddDataBoundControl(CmbEdValue, "Value")
     End Sub
 
     Private Sub CmbStatisticBaseFilterId_EditValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbStatisticBaseFilterId.EditValueChanged

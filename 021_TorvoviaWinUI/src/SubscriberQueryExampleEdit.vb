@@ -536,8 +536,8 @@ Public Class SubscriberQueryExampleEdit
 #Region "SubscriberQueryExampleEdit Form Private Methods"
 
     Private Sub DataBoundControlsInit()
-        AddDataBoundCountrol(TxtSubscriberQueryExampleName, "SubscriberQueryExampleName")
-        AddDataBoundCountrol(MEdtSubscriberQuery, "SubscriberQuery")
+        AddDataBoundControl(TxtSubscriberQueryExampleName, "SubscriberQueryExampleName")
+        AddDataBoundControl(MEdtSubscriberQuery, "SubscriberQuery")
 
 
     End Sub

@@ -532,13 +532,13 @@ Public Class SubscriptionEdit
   ''' Each control is bound by the name of the output subscription field it edits.
   ''' </summary>
   Private Sub DataBoundControlsInit()
-    AddDataBoundCountrol(RadioGroupDataMethod, "DataFormatId")
-    AddDataBoundCountrol(FileFormatControl1, "FilenameFormat")
-    AddDataBoundCountrol(Me.rsDirLookUpDeliveryPath, "DeliveryPath")
-    AddDataBoundCountrol(TxtEmailAddress, "EmailAddress")
-    AddDataBoundCountrol(CmbSubscriberColumnEmailAddress, "SubscriberColumnEmailAddress")
-    AddDataBoundCountrol(CmbReportCriteriaControlFilterArgumentID, "ReportCriteriaControlFilterArgumentID")
-    AddDataBoundCountrol(CmbFTPAccessId, "FTPAccessId")
+    AddDataBoundControl(RadioGroupDataMethod, "DataFormatId")
+    AddDataBoundControl(FileFormatControl1, "FilenameFormat")
+    AddDataBoundControl(Me.rsDirLookUpDeliveryPath, "DeliveryPath")
+    AddDataBoundControl(TxtEmailAddress, "EmailAddress")
+    AddDataBoundControl(CmbSubscriberColumnEmailAddress, "SubscriberColumnEmailAddress")
+    AddDataBoundControl(CmbReportCriteriaControlFilterArgumentID, "ReportCriteriaControlFilterArgumentID")
+    AddDataBoundControl(CmbFTPAccessId, "FTPAccessId")
   End Sub
 
   Private mDataFormat As CriteriaMethod

@@ -555,12 +555,12 @@ Public Class SubscriptionEditControl
 
     Private Sub DataBoundControlsInit()
         ' Each editor is registered under the name of the matching property of this control.
-        AddDataBoundCountrol(Me.TxtSubscriptionName, "SubscriptionName")
-        AddDataBoundCountrol(Me.CmbSubscriptionTypeId, "SubscriptionTypeId")
-        AddDataBoundCountrol(Me.ChkLogEnabled, "LogEnabled")
-        AddDataBoundCountrol(Me.MEdtInformation, "Information")
+        AddDataBoundControl(Me.TxtSubscriptionName, "SubscriptionName")
+        AddDataBoundControl(Me.CmbSubscriptionTypeId, "SubscriptionTypeId")
+        AddDataBoundControl(Me.ChkLogEnabled, "LogEnabled")
+        AddDataBoundControl(Me.MEdtInformation, "Information")
 
-        AddDataBoundCountrol(Me.CmbRadProcessID, "RadProcessID")
+        AddDataBoundControl(Me.CmbRadProcessID, "RadProcessID")
 
     End Sub
 

@@ -39,16 +39,16 @@ Public Class SubscriptionWizard
     ''' so this must run only once.
     ''' </summary>
     Private Sub DataBoundControlsInit()
-        AddDataBoundCountrol(TxtSubscriptionName, "SubscriptionName")
-        AddDataBoundCountrol(MEdtInformation, "Information")
-        AddDataBoundCountrol(RadioGroupDataMethod, "DataFormatId")
-        AddDataBoundCountrol(RadioGroupDeliveryMethodId, "DeliveryMethodId")
-        AddDataBoundCountrol(FileFormatControl1, "FilenameFormat")
-        AddDataBoundCountrol(rsDirLookUpDeliveryPath, "DeliveryPath")
-        AddDataBoundCountrol(TxtEmailAddress, "EmailAddress")
-        AddDataBoundCountrol(CmbSubscriberColumnEmailAddress, "SubscriberColumnEmailAddress")
-        AddDataBoundCountrol(CmbReportCriteriaControlFilterArgumentID, "ReportCriteriaControlFilterArgumentID")
-        AddDataBoundCountrol(CmbFTPAccessId, "FTPAccessId")
+        AddDataBoundControl(TxtSubscriptionName, "SubscriptionName")
+        AddDataBoundControl(MEdtInformation, "Information")
+        AddDataBoundControl(RadioGroupDataMethod, "DataFormatId")
+        AddDataBoundControl(RadioGroupDeliveryMethodId, "DeliveryMethodId")
+        AddDataBoundControl(FileFormatControl1, "FilenameFormat")
+        AddDataBoundControl(rsDirLookUpDeliveryPath, "DeliveryPath")
+        AddDataBoundControl(TxtEmailAddress, "EmailAddress")
+        AddDataBoundControl(CmbSubscriberColumnEmailAddress, "SubscriberColumnEmailAddress")
+        AddDataBoundControl(CmbReportCriteriaControlFilterArgumentID, "ReportCriteriaControlFilterArgumentID")
+        AddDataBoundControl(CmbFTPAccessId, "FTPAccessId")
     End Sub
 
 #End Region
@@ -521,7 +521,7 @@ Public Class SubscriptionWizard
     ''' <summary>
     ''' This allows one control per field name.
     ''' </summary>
-    Public Overridable Sub AddDataBoundCountrol(ByVal ctrl As System.Windows.Forms.Control, ByVal fieldName As String)
+    Public Overridable Sub AddDataBoundControl(ByVal ctrl As System.Windows.Forms.Control, ByVal fieldName As String)
         DataBoundControls.Add(ctrl, fieldName)
     End Sub
 

@@ -541,11 +541,11 @@ Public Class TranslationTypeEdit : Inherits BaseForms.BaseEditForm
         'creating an unbound, detached, not connected, not related to the BusinessObject database record that requires saving.
         'Detail controls to a master detail form can sit on the maintainance screen and can have their own DataBoundControlsInit() to setup thier own unbound controls.
 
-        AddDataBoundCountrol(TxtTranslationTypeDescription, "TranslationTypeDescription")
+        AddDataBoundControl(TxtTranslationTypeDescription, "TranslationTypeDescription")
 
-        AddDataBoundCountrol(TxtCultureName, "CultureName")
+        AddDataBoundControl(TxtCultureName, "CultureName")
 
-        AddDataBoundCountrol(ChkTranslatePivotReports, "TranslatePivotReports")
+        AddDataBoundControl(ChkTranslatePivotReports, "TranslatePivotReports")
 
     End Sub
 #End Region

@@ -332,12 +332,12 @@ Public Class BaseDapperEditForm
       End Set
    End Property
 
-   Public Overridable Sub AddDataBoundCountrol(ctrl As Control, fieldName As String)
+   Public Overridable Sub AddDataBoundControl(ctrl As Control, fieldName As String)
       ' Collection keys are case-insensitive, and adding a field name twice throws.
       Me.DataBoundControls.Add(ctrl, fieldName)
    End Sub
 
-   Public Overridable Sub RemoveDataBoundCountrol(fieldName As String)
+   Public Overridable Sub RemoveDataBoundControl(fieldName As String)
       Try
          ' Removing a field name that was never added throws, and the exception is swallowed.
          DataBoundControls.Remove(fieldName)

@@ -410,13 +410,13 @@ Public Class BaseEditForm
         End Set
     End Property
 
-    Public Overridable Sub AddDataBoundCountrol(ByVal ctrl As Control, ByVal fieldName As String)
+    Public Overridable Sub AddDataBoundControl(ByVal ctrl As Control, ByVal fieldName As String)
         ' Keys are field names. VB Collection keys ignore case, and adding a field name that is
         ' already present throws.
         DataBoundControls.Add(ctrl, fieldName)
     End Sub
 
-    Public Overridable Sub RemoveDataBoundCountrol(ByVal fieldName As String)
+    Public Overridable Sub RemoveDataBoundControl(ByVal fieldName As String)
         Try
             ' A field name that is not present is ignored.
             DataBoundControls.Remove(fieldName)

@@ -377,13 +377,13 @@ Public Partial Class BaseLayoutEditForm : Inherits BaseForm
     End Set
   End Property
 
-  Public Overridable Sub AddDataBoundCountrol(ByVal ctrl As Control, ByVal fieldName As String)
+  Public Overridable Sub AddDataBoundControl(ByVal ctrl As Control, ByVal fieldName As String)
     ' The field name is the Collection key. VB Collection keys compare case-insensitively, and
     ' adding a key that already exists throws.
     Me.DataBoundControls.Add(ctrl, fieldName)
   End Sub
 
-  Public Overridable Sub RemoveDataBoundCountrol(ByVal fieldName As String)
+  Public Overridable Sub RemoveDataBoundControl(ByVal fieldName As String)
     Try
       ' Removing a field that was never bound throws inside Remove, and that is swallowed here, so
       ' the call does nothing.

@@ -569,12 +569,12 @@ Namespace Exporting
         ''' <param name="bodyMsg">Content for the email body field</param>
         ''' <param name="filepaths">List of full file paths to add as attachments</param>
         Public Shared Function CreateMailMessage(szMailFrom As String, szMailTo As String, subject As String, bodyMsg As String, filepaths As List(Of String)) As MailMessage
-            Dim ee As New MailMessage
-            With ee
+            Dim message As New MailMessage
+            With message
                 ' The display name on the From address is the product name, and szMailFrom must be
                 ' a valid address or MailAddress throws.
                 .From = New MailAddress(szMailFrom, My.Application.Info.ProductName)
-                Dim mailTos As List(Of String) = ExporterFactory.SplitEmailAddressesFromSingeField(szMailTo)
+                Dim mailTos As List(Of String) = ExporterFactory.SplitEmailAddressesFromSingleField(szMailTo)
                 For Each szMailTo In mailTos
                     .To.Add(szMailTo)
                 Next
@@ -590,11 +590,11 @@ Namespace Exporting
                     .Attachments.Add(New System.Net.Mail.Attachment(ms, System.IO.Path.GetFileName(szFile)))
                 Next
             End With
-            Return ee
+            Return message
         End Function
 
 
-        Public Shared Function SplitEmailAddressesFromSingeField(emailAddresses As String) As List(Of String)
+        Public Shared Function SplitEmailAddressesFromSingleField(emailAddresses As String) As List(Of String)
             Dim retVal As New List(Of String)
             If String.IsNullOrEmpty(emailAddresses) Then
                 Return retVal

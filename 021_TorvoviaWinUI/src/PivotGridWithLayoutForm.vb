@@ -323,7 +323,7 @@ Public Class PivotGridWithLayoutForm
         mPivotChartControl.SysArgs = mSysArgs
         mGridControl.SysArgs = mSysArgs
         InitCustomControls()
-        LoadLayoutListContorl(False)
+        LoadLayoutListControl(False)
         objObjectEvents = mSysArgs.ObjectEvents
     End Sub
 
@@ -538,9 +538,9 @@ Public Class PivotGridWithLayoutForm
     ''' Boolean only reloads the list. Updates are suspended while the ID is set, so
     ''' EditValueChanged does not load it as well; the layout is then loaded once here.
     ''' </summary>
-    Private Sub LoadLayoutListContorl(ByVal selectNewID As Integer)
+    Private Sub LoadLayoutListControl(ByVal selectNewID As Integer)
         BeginUIUpdate()
-        LoadLayoutListContorl(False)
+        LoadLayoutListControl(False)
         SelectedLayoutID = selectNewID
         EndUIUpdate()
         LoadLayout(selectNewID)
@@ -551,7 +551,7 @@ Public Class PivotGridWithLayoutForm
     ''' unsuspended, which through EditValueChanged restores the default layout unless
     ''' IsInitializing is set.
     ''' </summary>
-    Private Sub LoadLayoutListContorl(ByVal preserveSelection As Boolean)
+    Private Sub LoadLayoutListControl(ByVal preserveSelection As Boolean)
         Dim preSelectedID As Integer = SelectedLayoutID
         ControlLoadsModule.CmbLayoutRegistryIdLoad(mSysArgs, RiLayoutLookup, LayoutBranch, LayoutKey, addItemIndex.Blank)
         If preserveSelection Then
@@ -844,18 +844,18 @@ Public Class PivotGridWithLayoutForm
                     ' case reloads the list and keeps the selection.
                     If Action = Torvovia.Interfaces.IObjectEvents.zalbeRexAction.raAdded Then
                         If TypeOf Values Is Integer Then
-                            LoadLayoutListContorl(CType(Values, Integer))
+                            LoadLayoutListControl(CType(Values, Integer))
                         Else
-                            LoadLayoutListContorl(True)
+                            LoadLayoutListControl(True)
                         End If
                     ElseIf Action = Torvovia.Interfaces.IObjectEvents.zalbeRexAction.raUpdated Then
                         If TypeOf Values Is Integer Then
-                            If CType(Values, Integer) = SelectedLayoutID Then LoadLayoutListContorl(CType(Values, Integer))
+                            If CType(Values, Integer) = SelectedLayoutID Then LoadLayoutListControl(CType(Values, Integer))
                         Else
-                            LoadLayoutListContorl(True)
+                            LoadLayoutListControl(True)
                         End If
                     Else
-                        LoadLayoutListContorl(True)
+                        LoadLayoutListControl(True)
                     End If
             End Select
 

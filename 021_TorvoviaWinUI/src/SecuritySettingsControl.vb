@@ -37,7 +37,7 @@ Public Class SecuritySettingsControl
         ' LoadSettings and SaveSettings index this array, so it must be filled before either runs.
         ReDim _criteriaControls(System.Enum.GetValues(GetType(PasswordValidationCriteria)).Length - 1)
 
-        AddCriteraControls()
+        AddCriteriaControls()
     End Sub
 
     Public Overrides Function LoadSettings() As Boolean
@@ -171,7 +171,7 @@ Public Class SecuritySettingsControl
 
     Private _criteriaControls() As PasswordCriterionControl
 
-    Private Sub AddCriteraControls()
+    Private Sub AddCriteriaControls()
         Dim enumType As System.Type = GetType(PasswordValidationCriteria)
         Dim height As Integer = 20
         For Each enumvalue As PasswordValidationCriteria In System.Enum.GetValues(enumType)

@@ -9,7 +9,7 @@ Imports DevExpress.Utils.Html
 Public Class StartupLoadingScreen
     Implements IStartupLoadingScreen
 
-    Private _initalized As Boolean = False
+    Private _initialized As Boolean = False
     Public Class DataContext
         Public Property LoadingText As String
         Public Property Percentage As Decimal
@@ -97,10 +97,10 @@ Public Class StartupLoadingScreen
     Private Sub HtmlContentControl1_Paint(sender As Object, e As PaintEventArgs) Handles HtmlContentControl1.Paint
         ' Runs only on the first paint, so later repaints don't reset progress set through
         ' SetProgress.
-        If _initalized = False Then
+        If _initialized = False Then
             Me.UpdateDataContext(New DataContext With {.LoadingText = "Loading...", .Percentage = 0})
             If LogoHeightInPixels > 0 Or LogoWidthInPixels > 0 Then SetLogoSize()
-            _initalized = True
+            _initialized = True
         End If
 
     End Sub

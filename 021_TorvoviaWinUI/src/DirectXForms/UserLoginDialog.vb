@@ -547,7 +547,7 @@ Public Class UserLoginDialog
     Private _translatedTextMap As New Dictionary(Of String, String)
     Private _userNameFont As Font
     Private _passwordFont As Font
-    Private _initalized As Boolean
+    Private _initialized As Boolean
 
 
     Private Sub UserLoginDialog_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
@@ -561,7 +561,7 @@ Public Class UserLoginDialog
     End Sub
 
     Private Sub HtmlContentControl1_Paint(sender As Object, e As PaintEventArgs) Handles HtmlContentControl1.Paint
-        If Not _initalized Then
+        If Not _initialized Then
             SetLogo(SvgImageCollection(LogoImageKeyName))
             If ShowTranslationSelectionOnLogOnForm Then
                 TranslateForm()
@@ -574,7 +574,7 @@ Public Class UserLoginDialog
                     MaximumSize = Size
                 End If
             End If
-            _initalized = True
+            _initialized = True
         End If
     End Sub
 

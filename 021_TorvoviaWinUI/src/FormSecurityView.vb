@@ -1119,7 +1119,7 @@ Public Class FormSecurityView
                         ' example, a node "ButtonSave" on form type "FormOrders" gives
                         ' "FormOrders-ButtonSave". If the node text already carries a "*" prefix,
                         ' that prefix is kept in the name.
-                        .ObjectSecurityName = mszParentName & "-" & CStr(e.Node.GetValue(1))
+                        .ObjectSecurityName = mszParentName & "-" & CStr(e.Node.GetValue(CInt(TreeNodeColumnIndex.Text)))
                         .ChildName = objObjSec.ChildName
                         .ChildTypeName = objObjSec.ChildTypeName
                         .ParentName = objObjSec.ParentName
@@ -1472,11 +1472,11 @@ Public Class FormSecurityView
 
                     'Reload the security group combobox
                     'Keep any existing group id
-                    Dim x As Integer = ObjectSecurityGroupId
+                    Dim existingGroupId As Integer = ObjectSecurityGroupId
                     ' Reloading the combo resets the selection to None, so the previous group id
                     ' is restored afterwards.
                     CmbObjectSecurityGroupIdLoad()
-                    ObjectSecurityGroupId = x
+                    ObjectSecurityGroupId = existingGroupId
 
                 Case "ObjectSecurity"
                     'Update the security for the object

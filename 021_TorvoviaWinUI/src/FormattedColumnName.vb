@@ -127,7 +127,7 @@ Public Class FormattedColumnName
     Public Shared Function GetColumnNameFromFieldName(ByVal dataFieldName As String) As String
         'Hidden in the DataFieldName is the original column name followed by the desired format i.e. MYCOL_format_x
         'where x is the identifier of a formatting requirement. (n = 2 dec places, d =dateMonths)
-        Dim formatAt As Integer = dataFieldName.IndexOf(CStr("_format_"))
+        Dim formatAt As Integer = dataFieldName.IndexOf("_format_")
         ' The check is greater than zero, so a name starting with "_format_" is kept whole
         ' rather than giving an empty column name. For example, "AMOUNT_format_n" has formatAt
         ' 6 and gives "AMOUNT".
@@ -141,11 +141,11 @@ Public Class FormattedColumnName
     Public Shared Function GetFormatStringFromFieldName(ByVal dataFieldName As String, ByVal dataType As System.Type) As String
         'Hidden in the DataFieldName is the original column name followed by the desired format i.e. MYCOL_format_x
         'where x is the identifier of a formatting requirement. (n = 2 dec places, d =dateMonths)
-        Dim formatAt As Integer = dataFieldName.IndexOf(CStr("_format_"))
+        Dim formatAt As Integer = dataFieldName.IndexOf("_format_")
         If formatAt > 0 Then
             ' Skips the 8 characters of "_format_". For example, "AMOUNT_format_n" gives 6 + 8
             ' = 14, so the result is "n". Case is kept here.
-            formatAt = formatAt + Len(CStr("_format_"))
+            formatAt = formatAt + Len("_format_")
             Return Trim(dataFieldName.Substring(formatAt))
         Else
             ' Without a suffix, Decimal gives "n" and Date gives "d". Any other type, or no
@@ -166,9 +166,9 @@ Public Class FormattedColumnName
     Public Shared Function GetFormatTypeFromFieldName(ByVal dataFieldName As String, ByVal dataType As System.Type) As FormatType
         'Hidden in the DataFieldName is the original column name followed by the desired format i.e. MYCOL_format_x
         'where x is the identifier of a formatting requirement. (n = 2 dec places, d =dateMonths)
-        Dim formatAt As Integer = dataFieldName.IndexOf(CStr("_format_"))
+        Dim formatAt As Integer = dataFieldName.IndexOf("_format_")
         If formatAt > 0 Then
-            formatAt = formatAt + Len(CStr("_format_"))
+            formatAt = formatAt + Len("_format_")
             ' Only the first character of the suffix decides, ignoring case, so "n2" is
             ' Numeric and "dd/MM" is DateTime. The suffix needs at least one non-space
             ' character, or Substring(0, 1) throws.

@@ -113,7 +113,7 @@ Public Class rsFileLookUpControl
     End Property
 
     Private mAllowLookup As Boolean = True
-    <DefaultValue(CBool(True))> _
+    <DefaultValue(True)> _
     Public Property AllowLookUp() As Boolean
         Get
             Return mAllowLookup
@@ -125,7 +125,7 @@ Public Class rsFileLookUpControl
     End Property
 
     Private mAllowOpenFile As Boolean = True
-    <DefaultValue(CBool(True))> _
+    <DefaultValue(True)> _
     Public Property AllowExploreFolder() As Boolean
         Get
             AllowExploreFolder = mAllowOpenFile
@@ -193,7 +193,7 @@ Public Class rsFileLookUpControl
     End Property
 
     Private mReadOnly As Boolean = False
-    <DefaultValue(CBool(False))> _
+    <DefaultValue(False)> _
     Public Overrides Property [ReadOnly]() As Boolean
         Get
             Return mReadOnly

@@ -232,7 +232,7 @@ Public Class AppLogListControl
 
     Catch ex As Exception
       'NOTE: can get circular error here if no permission set
-      mSysArgs.ShowErr(DirectCast(Me, Object), Me.GetType.Name + " ." + System.Reflection.MethodBase.GetCurrentMethod().Name, ex)
+      mSysArgs.ShowErr(Me, Me.GetType.Name + " ." + System.Reflection.MethodBase.GetCurrentMethod().Name, ex)
     End Try
   End Sub
 #End Region
@@ -277,7 +277,7 @@ Public Class AppLogListControl
               End If
             End If
           Case Else
-            mSysArgs.ShowErr(DirectCast(Me, Object), methodResult)
+            mSysArgs.ShowErr(Me, methodResult)
             Exit Sub
         End Select
       End If
@@ -293,7 +293,7 @@ Public Class AppLogListControl
       methodResult = BusinessObject.DeleteRecordsByIds(DeleteIdList.ToArray(), False, True, AllowEnforcedDelete And Not HideDeleted)
       If methodResult.Result <> IMethodResult.MethodResultStatus.OK Then
         objObjectEvents.CacheDrop()
-        mSysArgs.ShowErr(DirectCast(Me, Object), methodResult)
+        mSysArgs.ShowErr(Me, methodResult)
         Exit Sub
       End If
 
@@ -312,7 +312,7 @@ Public Class AppLogListControl
 
     Catch ex As Exception
       objObjectEvents.CacheDrop()
-      mSysArgs.ShowErr(DirectCast(Me, Object), Me.GetType.Name + " ." + System.Reflection.MethodBase.GetCurrentMethod().Name, ex)
+      mSysArgs.ShowErr(Me, Me.GetType.Name + " ." + System.Reflection.MethodBase.GetCurrentMethod().Name, ex)
     End Try
   End Sub
 #End Region
@@ -328,7 +328,7 @@ Public Class AppLogListControl
       ' A new row takes the filtered user when one is selected.
       If AppUserID <> 0 Then row("AppUserID") = AppUserID
     Catch ex As Exception
-      mSysArgs.ShowErr(DirectCast(Me, Object), ex)
+      mSysArgs.ShowErr(Me, ex)
     End Try
   End Sub
 
@@ -381,7 +381,7 @@ Public Class AppLogListControl
       End If
     Catch ex As Exception
       e.Valid = False
-      mSysArgs.ShowErr(DirectCast(Me, Object), ex)
+      mSysArgs.ShowErr(Me, ex)
     End Try
   End Sub
 #End Region
@@ -407,7 +407,7 @@ Public Class AppLogListControl
         Case "DataView"
           gridData = DirectCast(Grid.DataSource, DataView).Table
         Case Else
-          mSysArgs.ShowErr(DirectCast(Me, Object), "Grid Datasource is not able to be saved! (non Datatable)")
+          mSysArgs.ShowErr(Me, "Grid Datasource is not able to be saved! (non Datatable)")
           Return False
       End Select
       ' An empty table returns True without starting the event cache.
@@ -422,7 +422,7 @@ Public Class AppLogListControl
           methodResult = BusinessObject.OpenDataRow(row)
           If methodResult.Result <> IMethodResult.MethodResultStatus.OK Then
             objObjectEvents.CacheDrop()
-            mSysArgs.ShowErr(DirectCast(Me, Object), methodResult)
+            mSysArgs.ShowErr(Me, methodResult)
             Return False
           End If
           Dim validateArgs As New DevExpress.XtraGrid.Views.Base.ValidateRowEventArgs(0, row)
@@ -430,7 +430,7 @@ Public Class AppLogListControl
           If Not validateArgs.Valid Then
             objObjectEvents.CacheDrop()
             If Len(validateArgs.ErrorText) > 0 Then
-              mSysArgs.ShowErr(DirectCast(Me, Object), validateArgs.ErrorText)
+              mSysArgs.ShowErr(Me, validateArgs.ErrorText)
             End If
             Return False
           End If
@@ -447,7 +447,7 @@ Public Class AppLogListControl
               row.AcceptChanges()
             Case Else
               objObjectEvents.CacheDrop()
-              mSysArgs.ShowErr(DirectCast(Me, Object), methodResult)
+              mSysArgs.ShowErr(Me, methodResult)
               Return False
           End Select
         Next
@@ -457,7 +457,7 @@ Public Class AppLogListControl
       Return True
     Catch ex As Exception
       objObjectEvents.CacheDrop()
-      mSysArgs.ShowErr(DirectCast(Me, Object), ex)
+      mSysArgs.ShowErr(Me, ex)
     Finally
       GridUpdateInProgress = False
     End Try
@@ -539,7 +539,7 @@ Public Class AppLogListControl
           End If
         End With
       Catch ex As Exception
-        mSysArgs.ShowErr(DirectCast(Me, Object), Me.GetType.Name + " ." + System.Reflection.MethodBase.GetCurrentMethod().Name, ex)
+        mSysArgs.ShowErr(Me, Me.GetType.Name + " ." + System.Reflection.MethodBase.GetCurrentMethod().Name, ex)
       Finally
         ' This pairs with BeginUpdate even when the setup above throws.
         GridView.EndUpdate()
@@ -580,7 +580,7 @@ Public Class AppLogListControl
           End Select
       End Select
     Catch ex As Exception
-      mSysArgs.ShowErr(DirectCast(Me, Object), Me.GetType.Name + " ." + System.Reflection.MethodBase.GetCurrentMethod().Name, ex)
+      mSysArgs.ShowErr(Me, Me.GetType.Name + " ." + System.Reflection.MethodBase.GetCurrentMethod().Name, ex)
     End Try
   End Sub
 
@@ -618,7 +618,7 @@ Public Class AppLogListControl
 
       BasePrintGrid(previewFirst, printArgs)
     Catch ex As Exception
-      mSysArgs.ShowErr(DirectCast(Me, Object), Me.GetType.Name + " ." + System.Reflection.MethodBase.GetCurrentMethod().Name, ex)
+      mSysArgs.ShowErr(Me, Me.GetType.Name + " ." + System.Reflection.MethodBase.GetCurrentMethod().Name, ex)
     End Try
   End Sub
 #End Region
@@ -634,7 +634,7 @@ Public Class AppLogListControl
         End If
       End With
     Catch ex As Exception
-      mSysArgs.ShowErr(DirectCast(Me, Object), Me.GetType.Name + " ." + System.Reflection.MethodBase.GetCurrentMethod().Name, ex)
+      mSysArgs.ShowErr(Me, Me.GetType.Name + " ." + System.Reflection.MethodBase.GetCurrentMethod().Name, ex)
     End Try
   End Sub
 
@@ -642,7 +642,7 @@ Public Class AppLogListControl
     Try
       If AutoRefreshOnFilterChanged Then RefreshData()
     Catch ex As Exception
-      mSysArgs.ShowErr(DirectCast(Me, Object), ex)
+      mSysArgs.ShowErr(Me, ex)
     End Try
   End Sub
 
@@ -653,7 +653,7 @@ Public Class AppLogListControl
     Try
       If AutoRefreshOnFilterChanged Then RefreshData()
     Catch ex As Exception
-      mSysArgs.ShowErr(DirectCast(Me, Object), ex)
+      mSysArgs.ShowErr(Me, ex)
     End Try
   End Sub
 #End Region

@@ -26,7 +26,7 @@ Public Class PivotGridWithLayoutForm
     Private Const EXPORT_FORMAT_EXCEL As String = "Excel (*.xls)|*.xls"
 
     Private PivotOptions As PivotFormOptions
-    Private mInitilizing As Boolean
+    Private mInitializing As Boolean
 
     Public Sub New()
         MyBase.New()
@@ -445,9 +445,9 @@ Public Class PivotGridWithLayoutForm
         End Get
         Set(ByVal newDisplayType As PivotReportingTemplate.DisplayTypeIndex)
             mDisplayType = newDisplayType
-            ' While mInitilizing is True only the value is stored and the controls are left as
+            ' While mInitializing is True only the value is stored and the controls are left as
             ' they are.
-            If Not mInitilizing Then
+            If Not mInitializing Then
                 SetDisplayType(newDisplayType)
             End If
         End Set

@@ -76,7 +76,7 @@ Public Class ReportTemplateDisplayControl : Implements IHostGridViewControls : I
     Private mDisplayType As PivotReportingTemplate.DisplayTypeIndex = Nothing
     Private mSysArgs As ISystemArguments
     Private mActiveControl As IDisplayGrid
-    Private mInitilizing As Boolean
+    Private mInitializing As Boolean
     Private mBusinessObject As PivotReportingTemplate
     Private mAllowPropertyGridEdit As Boolean = False
 
@@ -870,7 +870,7 @@ Public Class ReportTemplateDisplayControl : Implements IHostGridViewControls : I
             ' apply it.
             Me.mDisplayType = value
 
-            If Not mInitilizing Then
+            If Not mInitializing Then
                 SetDisplayType(value)
             End If
 
@@ -1080,11 +1080,11 @@ Public Class ReportTemplateDisplayControl : Implements IHostGridViewControls : I
     End Sub
 
     Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
-        mInitilizing = True
+        mInitializing = True
     End Sub
 
     Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
-        mInitilizing = False
+        mInitializing = False
     End Sub
 
     Private Sub BbiPrint_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles BbiPrint.ItemClick
@@ -1321,13 +1321,13 @@ Public Class ReportTemplateDisplayControl : Implements IHostGridViewControls : I
     Private Sub BciShowComments_CheckedChanged(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles BciShowComments.CheckedChanged
         ' Ignored during designer initialization and while the ShowComments setter itself is
         ' updating the check item.
-        If Not mInitilizing AndAlso Not IsUIUpdateSuspended Then
+        If Not mInitializing AndAlso Not IsUIUpdateSuspended Then
             Me.ShowComments = Me.BciShowComments.Checked
         End If
     End Sub
 
     Private Sub BciShowPropertyGrid_CheckedChanged(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles BciShowPropertyGrid.CheckedChanged
-        If Not mInitilizing AndAlso Not IsUIUpdateSuspended Then
+        If Not mInitializing AndAlso Not IsUIUpdateSuspended Then
             Me.ShowPropertyGrid = Me.BciShowPropertyGrid.Checked
         End If
     End Sub

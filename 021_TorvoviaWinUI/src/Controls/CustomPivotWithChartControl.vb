@@ -24,7 +24,7 @@ Partial Public Class CustomPivotWithChartControl
 
     Private WithEvents mChartContainer As BaseChartDisplayControl
 
-    Private mInitilizing As Boolean
+    Private mInitializing As Boolean
 
     Private mSysArgs As ISystemArguments
 
@@ -730,16 +730,16 @@ Partial Public Class CustomPivotWithChartControl
             Next
 
             'Convert Nullable Types which Linq Pivot does not handle so well.
-            Dim t2 As Type = cp.PropertyType
+            Dim columnType As Type = cp.PropertyType
             ' DataColumn does not accept Nullable types, so any constructed generic type is
             ' replaced by its first type argument. For example, Nullable(Of Integer) becomes
             ' Integer.
-            If t2.IsConstructedGenericType Then
-                t2 = t2.GenericTypeArguments.First
+            If columnType.IsConstructedGenericType Then
+                columnType = columnType.GenericTypeArguments.First
             End If
 
 
-            dt.Columns.Add(New DataColumn(cp.Name, t2) With {.Caption = fieldName})
+            dt.Columns.Add(New DataColumn(cp.Name, columnType) With {.Caption = fieldName})
         Next
 
         Return dt
@@ -988,13 +988,13 @@ Partial Public Class CustomPivotWithChartControl
 
     Public Sub BeginInit() Implements ComponentModel.ISupportInitialize.BeginInit
         'Inform any other Components they can disable any event handlers whilst we are performing our initialization
-        mInitilizing = True
+        mInitializing = True
 
     End Sub
 
     Public Sub EndInit() Implements ComponentModel.ISupportInitialize.EndInit
         'Initialization has completed, allow common components to be re-enabled
-        mInitilizing = False
+        mInitializing = False
 
     End Sub
 

@@ -1524,7 +1524,6 @@ Partial Public Class CustomPivotWithChartControl
             ' While the flag is set, PivotGridOnLayoutChangedRefresh ignores layout events, so
             ' unhiding fields raises no LayoutChanged.
             Me._UpdatingFieldProperties = True
-            Dim q = New List(Of PivotGridField)
 
             For Each pgf As PivotGridField In Me.PivotGrid.Fields
                 If Not pgf.Options.ShowInCustomizationForm Then

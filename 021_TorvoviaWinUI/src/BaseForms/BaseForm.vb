@@ -601,24 +601,24 @@ Public Class BaseForm
             Try
                 S = Split(MySettings, ";")
                 Try
-                    iX = S(0)
+                    iX = S(SizeArrayIndex.Width)
                     ' Saved width and height are applied only when larger than the current size. A
                     ' stored width of 300 against a current 400 leaves the form at 400, so a form
                     ' never shrinks on restore.
                     If iX > Me.Width Then Me.Width = iX
-                    iX = S(1)
+                    iX = S(SizeArrayIndex.Height)
                     If iX > Me.Height Then Me.Height = iX
                     ' The position parts are converted implicitly. A part that is not numeric
                     ' throws into the catch below, which leaves the remaining steps unapplied
                     ' while width and height are already set.
-                    Me.Location = New System.Drawing.Point(S(2), S(3))
+                    Me.Location = New System.Drawing.Point(S(SizeArrayIndex.LocationX), S(SizeArrayIndex.LocationY))
                     ' Records the restored normal bounds before any maximize, so closing while
                     ' maximized or minimized has normal bounds to save.
                     SettingsCompile(mNormalFormProperties)
 
                     ' Important on restore to only show once/maximize once otherwise ends up
                     ' maximized but sometimes has 2 restore buttons at top.
-                    Dim actSetting As FormWindowState = CInt(S(4))
+                    Dim actSetting As FormWindowState = CInt(S(SizeArrayIndex.WindowState))
                     Select Case actSetting
                         Case FormWindowState.Normal, FormWindowState.Minimized
                             Me.WindowState = FormWindowState.Normal

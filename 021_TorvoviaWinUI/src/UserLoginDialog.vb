@@ -391,7 +391,7 @@ Public Class UserLoginDialog
         If uiTrans IsNot Nothing AndAlso Me.formTranslationCache IsNot Nothing Then
             Try
                 If newTranslationId = 0 Then
-                    UITranslationHelper.RestoreUITextFromCahce(Me, uiTrans, Me.formTranslationCache)
+                    UITranslationHelper.RestoreUITextFromCache(Me, uiTrans, Me.formTranslationCache)
                     LciLoginName.Text = "&Login Name"
                     LciPassword.Text = "&Password"
                 Else

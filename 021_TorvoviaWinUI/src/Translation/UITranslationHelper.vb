@@ -19,7 +19,7 @@ Namespace Translation
         ''' <summary>
         ''' Puts back the text each control had when the cache was loaded.
         ''' </summary>
-        Public Shared Sub RestoreUITextFromCahce(uiObject As Windows.Forms.Control, translationCache As Torvovia.Core.Translation.UITranslationDataSet, cache As UITranslationCache)
+        Public Shared Sub RestoreUITextFromCache(uiObject As Windows.Forms.Control, translationCache As Torvovia.Core.Translation.UITranslationDataSet, cache As UITranslationCache)
             SetUITextFromCache(uiObject, translationCache, cache, Function(oCacheItem As UITranslationCacheItem) oCacheItem.OriginalControlText)
         End Sub
 

@@ -132,7 +132,7 @@ Public Class AppUserGroupList
         End Get
     End Property
 
-    Private Sub AppUserGroupListControl1_RecordChanged(ByVal sender As Object, ByVal rowHandle As Integer, ByVal previousRowHandel As Integer, ByVal keyValue As Object) Handles AppUserGroupListControl1.RecordChanged
+    Private Sub AppUserGroupListControl1_RecordChanged(ByVal sender As Object, ByVal rowHandle As Integer, ByVal previousRowHandle As Integer, ByVal keyValue As Object) Handles AppUserGroupListControl1.RecordChanged
         Try
             XtraTabControlMainTabRefresh()
 

@@ -41,7 +41,7 @@ Public Class AuditBusinessObjectHistoryViewForm
             ' This is turned off before binding so focusing the first history row does not replace
             ' the details taken from oAudit.ObjectState. No shown code turns it back on, so later
             ' row changes leave the details unchanged.
-            UpdateChangeGridOnHisotryRowChanged = False
+            UpdateChangeGridOnHistoryRowChanged = False
             Me.GridHistory.DataSource = oAudit.GetRecordDataTable
             Me.GridChanges.DataSource = Core.Audit.ConvertRecordOjbectStateToRecordComparisonTable(oAudit.ObjectState)
             ColFieldName.BestFit()
@@ -108,14 +108,14 @@ Public Class AuditBusinessObjectHistoryViewForm
         Me.GridHistory.DataSource = dt
     End Sub
 
-    Private Property UpdateChangeGridOnHisotryRowChanged As Boolean = True
+    Private Property UpdateChangeGridOnHistoryRowChanged As Boolean = True
 
 #End Region
 
 #Region "History Grid Event Handlers"
 
     Private Sub GvHistory_FocusedRowChanged(ByVal sender As Object, ByVal e As FocusedRowChangedEventArgs) Handles GvHistory.FocusedRowChanged
-        If UpdateChangeGridOnHisotryRowChanged Then
+        If UpdateChangeGridOnHistoryRowChanged Then
             Try
                 With Me.GvHistory
                     If .IsDataRow(e.FocusedRowHandle) Then

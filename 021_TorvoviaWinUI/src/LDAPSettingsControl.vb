@@ -152,7 +152,7 @@ Public Class LDAPSettingsControl
     End Property
 
     Private Sub ActiveDirControlsLoad()
-        Dim datAD As DataTable = GetActiveDirectoryAsDataTableForTreelList()
+        Dim datAD As DataTable = GetActiveDirectoryAsDataTableForTreeList()
 
         ' Each lookup gets its own copy of the table rather than sharing one.
         ActiveDirTreeListLoad(TrLstLookUpADUsers, datAD.Copy)
@@ -342,7 +342,7 @@ Public Class LDAPSettingsControl
         End With
     End Sub
 
-    Private Function GetActiveDirectoryAsDataTableForTreelList() As DataTable
+    Private Function GetActiveDirectoryAsDataTableForTreeList() As DataTable
         ' Create new DataTable instance.
         Dim datTable As New DataTable
         With datTable

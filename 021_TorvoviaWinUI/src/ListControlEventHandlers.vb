@@ -3,7 +3,7 @@ Imports DevExpress.XtraGrid.Views.Grid
 
 ' Delegates of the events that BaseListControl and BaseDapperListControl raise.
 
-Public Delegate Sub RecordChangedEventHandler(ByVal sender As Object, ByVal rowHandle As Integer, ByVal previousRowHandel As Integer, ByVal keyValue As Object)
+Public Delegate Sub RecordChangedEventHandler(ByVal sender As Object, ByVal rowHandle As Integer, ByVal previousRowHandle As Integer, ByVal keyValue As Object)
 Public Delegate Sub RecordClickedEventHandler(ByVal sender As Object, ByVal rowHandle As Integer, ByVal keyValue As Object)
 Public Delegate Sub RecordDoubleClickedEventHandler(ByVal sender As Object, ByVal rowHandle As Integer, ByVal keyValue As Object)
 Public Delegate Sub EditRecordEventHandler(ByVal sender As Object, ByVal e As EditRecordArguments)

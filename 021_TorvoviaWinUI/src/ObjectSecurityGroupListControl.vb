@@ -699,7 +699,7 @@ Public Class ObjectSecurityGroupListControl
         End Try
     End Sub
 
-    Private Sub ObjectSecurityGroupListControl_RecordChanged(sender As Object, rowHandle As Integer, previousRowHandel As Integer, keyValue As Object) Handles Me.RecordChanged
+    Private Sub ObjectSecurityGroupListControl_RecordChanged(sender As Object, rowHandle As Integer, previousRowHandle As Integer, keyValue As Object) Handles Me.RecordChanged
         ' Hidden when this control is itself the destination picker.
         BtnCopyItemsToAnotherGroup.Visible = (ExcludeSecurityGroupId = 0)
         ' Integer.MinValue means no row is focused.

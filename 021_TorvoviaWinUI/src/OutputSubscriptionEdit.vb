@@ -1897,7 +1897,7 @@ Public Class OutputSubscriptionEdit
 #End Region
 
 #Region " ScheduleProcessListControl1_RecordChanged "
-    Private Sub ScheduleProcessListControl1_RecordChanged(sender As Object, rowHandle As Integer, previousRowHandel As Integer, keyValue As Object) Handles ScheduleProcessListControl1.RecordChanged
+    Private Sub ScheduleProcessListControl1_RecordChanged(sender As Object, rowHandle As Integer, previousRowHandle As Integer, keyValue As Object) Handles ScheduleProcessListControl1.RecordChanged
         Try
             Me.ScheduleLogListControlRefresh(CInt(keyValue))
         Catch ex As Exception

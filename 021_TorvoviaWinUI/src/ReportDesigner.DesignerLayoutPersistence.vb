@@ -9,7 +9,7 @@ Partial Public Class ReportDesigner
     Inherits Torvovia.WinUI.BaseForms.BaseForm
 
     Private Const REPORT_DESIGNER_LAYOUTBRANCH As String = "Torvovia.WinUI.ReportDesignerUI"
-    Private Const REPORT_DESIGHER_DOCKLAYOUT As String = "DockManagerLayout"
+    Private Const REPORT_DESIGNER_DOCKLAYOUT As String = "DockManagerLayout"
 
 
     ''' <summary>
@@ -19,7 +19,7 @@ Partial Public Class ReportDesigner
     ''' </summary>
     Private Function GetLayoutRegObject() As AppUserRegistry
         Dim reg As New AppUserRegistry(mSysArgs)
-        Select Case reg.OpenRecordByAppUserIdBranchNameKeyName(mSysArgs.AppUserId, REPORT_DESIGNER_LAYOUTBRANCH, REPORT_DESIGHER_DOCKLAYOUT).Result
+        Select Case reg.OpenRecordByAppUserIdBranchNameKeyName(mSysArgs.AppUserId, REPORT_DESIGNER_LAYOUTBRANCH, REPORT_DESIGNER_DOCKLAYOUT).Result
             Case IMethodResult.MethodResultStatus.Successful
                 Return reg
             Case IMethodResult.MethodResultStatus.NotFound
@@ -28,7 +28,7 @@ Partial Public Class ReportDesigner
                     .AddNew()
                     .AppUserId = mSysArgs.AppUserId
                     .BranchName = REPORT_DESIGNER_LAYOUTBRANCH
-                    .KeyName = REPORT_DESIGHER_DOCKLAYOUT
+                    .KeyName = REPORT_DESIGNER_DOCKLAYOUT
                     ' An empty XMLValue means no layout has been saved yet, and the loader skips
                     ' restoring it.
                     .XMLValue = String.Empty

@@ -174,10 +174,10 @@ Partial Public Class ReportDesigner
         End If
 
         savePanel.AddCommandHandler(_saveHandler)
-        InitilizeDesignPanel(e.DesignerHost)
+        InitializeDesignPanel(e.DesignerHost)
     End Sub
 
-    Private Sub InitilizeDesignPanel(ByVal designerHost As IDesignerHost)
+    Private Sub InitializeDesignPanel(ByVal designerHost As IDesignerHost)
         ' Advanced toolbox items stay available only when the application settings enable them.
         ' Otherwise the listed control types are taken out of this panel's toolbox.
         If Not Core.CoreRegistry.AppReg(Me.mSysArgs).AdditionalToolsForReportDesigner Then

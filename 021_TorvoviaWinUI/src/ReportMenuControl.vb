@@ -614,7 +614,7 @@ Public Class ReportMenuControl
             e.Appearance.BackColor = Me.HotTrackNodeBackColor
         End If
     End Sub
-    Private Const TREE_FORAMT_CONDITION_INDEX_GROUP_HEADER As Integer = 0
+    Private Const TREE_FORMAT_CONDITION_INDEX_GROUP_HEADER As Integer = 0
     Private Const GROUP_ICON_INDEX As Integer = 0
     Private Const DEFAULT_REPORT_ICON_INDEX As Integer = 1
     Private Property HotTrackNodeBackColor() As Color = Color.LightBlue

@@ -884,7 +884,7 @@ Public Class ScheduleProcessListControl
 
     End Sub
 
-    Private Sub ScheduleProcessListControl_RecordChanged(sender As Object, rowHandle As Integer, previousRowHandel As Integer, keyValue As Object) Handles Me.RecordChanged
+    Private Sub ScheduleProcessListControl_RecordChanged(sender As Object, rowHandle As Integer, previousRowHandle As Integer, keyValue As Object) Handles Me.RecordChanged
         Try
             Me.RunNowButtonStateRefresh()
         Catch ex As Exception

@@ -464,7 +464,7 @@ Public Class StatisticFilterEdit
 
     End Sub
 
-    Private Function AddSquareBracketsIfNecesssary(ByVal fieldName As String) As String
+    Private Function AddSquareBracketsIfNecessary(ByVal fieldName As String) As String
         If InStr(fieldName, " ") > 0 Then
             fieldName = "[" & fieldName & "]"
         End If

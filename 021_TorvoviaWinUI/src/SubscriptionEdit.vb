@@ -899,7 +899,7 @@ Public Class SubscriptionEdit
     ' Filename tokens are offered only when a subscriber query exists.
     FileFormatControl1.ShowTokenList = SubscriptionDataDrivenControl1.SubscriberQuery.Length > 0
   End Sub
-  Private Sub ScheduleProcessListControl1_RecordChanged(sender As Object, rowHandle As Integer, previousRowHandel As Integer, keyValue As Object) Handles ScheduleProcessListControl1.RecordChanged
+  Private Sub ScheduleProcessListControl1_RecordChanged(sender As Object, rowHandle As Integer, previousRowHandle As Integer, keyValue As Object) Handles ScheduleProcessListControl1.RecordChanged
     Try
       ScheduleLogListControlRefresh(CInt(keyValue))
     Catch ex As Exception

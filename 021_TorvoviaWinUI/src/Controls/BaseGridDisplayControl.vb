@@ -19,7 +19,7 @@ Namespace Controls
         Implements IHostGridViewControls
 
 
-        Private mGridDispay As IDisplayGrid
+        Private mGridDisplay As IDisplayGrid
         Private mSysArgs As Torvovia.Interfaces.ISystemArguments
 
         Public Property SysArgs() As Torvovia.Interfaces.ISystemArguments
@@ -30,7 +30,7 @@ Namespace Controls
                 mSysArgs = value
                 ' Forwards the arguments to the display, so InitDisplay must run before this is
                 ' set.
-                mGridDispay.SysArgs = value
+                mGridDisplay.SysArgs = value
             End Set
         End Property
 
@@ -45,18 +45,18 @@ Namespace Controls
             InitializeComponent()
         End Sub
 
-        Sub New(ByVal gridDispay As IDisplayGrid)
+        Sub New(ByVal gridDisplay As IDisplayGrid)
             MyBase.New()
             'This call is required by the Windows Form Designer.
             InitializeComponent()
-            InitDisplay(gridDispay)
+            InitDisplay(gridDisplay)
         End Sub
-        Public Sub InitDisplay(ByVal gridDispay As IDisplayGrid)
-            mGridDispay = gridDispay
+        Public Sub InitDisplay(ByVal gridDisplay As IDisplayGrid)
+            mGridDisplay = gridDisplay
             ' The title comes from the display before Init runs, so Init receives a host that
             ' already carries its title.
-            Me.GridTitleName = gridDispay.TitleName
-            mGridDispay.Init(Me)
+            Me.GridTitleName = gridDisplay.TitleName
+            mGridDisplay.Init(Me)
         End Sub
 
         Private Sub bbiPrint_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles bbiPrint.ItemClick
@@ -74,7 +74,7 @@ Namespace Controls
 
         Public Sub PrintGrid(ByVal showPreview As Boolean)
             Dim ctl As Control
-            ctl = mGridDispay.GridControl
+            ctl = mGridDisplay.GridControl
             ' Only pivot grids and XtraGrid grids can be printed. Any other control gets an info
             ' message.
             If TypeOf ctl Is PivotGridControl Then
@@ -128,7 +128,7 @@ Namespace Controls
 
         Public Sub ExportGrid()
             Try
-                mGridDispay.ExportToFile()
+                mGridDisplay.ExportToFile()
             Catch ex As Exception
                 ' Errors are reported through SysArgs rather than rethrown, so SysArgs must be
                 ' set.
@@ -173,7 +173,7 @@ Namespace Controls
 
         Private Sub BbiFieldChooser_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles BbiFieldChooser.ItemClick
             Try
-                mGridDispay.ShowFieldChooser()
+                mGridDisplay.ShowFieldChooser()
             Catch ex As Exception
                 mSysArgs.ShowErr(Me, ex)
             End Try

@@ -368,7 +368,7 @@ Partial Public Class CustomPivotWithChartControl
 
     End Sub
 
-    Private Sub OnBiColumnsAsSerices_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles biColumnsAsSeries.ItemClick
+    Private Sub OnBiColumnsAsSeries_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles biColumnsAsSeries.ItemClick
         Dim be As DevExpress.XtraBars.BarCheckItem = TryCast(e.Item, DevExpress.XtraBars.BarCheckItem)
         If be IsNot Nothing Then
             With Me.PivotGrid.OptionsChartDataSource

@@ -43,7 +43,7 @@ Namespace Translation
                     If Not cacheItem Is Nothing Then
                         UITranslationHelper.SetUIObjectsText(uiObject, rControlTranslateable.TextProperty, getTextAction.Invoke(cacheItem))
                     End If
-                    SetUIChildrentTextFromCache(uiObject, rControlTranslateable.ChildControlsProperty, translationCache, cache, getTextAction)
+                    SetUIChildrenTextFromCache(uiObject, rControlTranslateable.ChildControlsProperty, translationCache, cache, getTextAction)
                 End If
             End If
         End Sub
@@ -142,7 +142,7 @@ Namespace Translation
         Private Shared Sub LoadUIChildrenTextCache(uiObject As Windows.Forms.Control, childControlsProperty As String, translationCache As Torvovia.Core.Translation.UITranslationDataSet, cache As UITranslationCache)
             WalkChildControls(uiObject, childControlsProperty, Sub(foundItem As Windows.Forms.Control) LoadUITextCache(foundItem, translationCache, cache))
         End Sub
-        Private Shared Sub SetUIChildrentTextFromCache(uiObject As Windows.Forms.Control, childControlsProperty As String, translationCache As Torvovia.Core.Translation.UITranslationDataSet, cache As UITranslationCache, getTextAction As Func(Of UITranslationCacheItem, String))
+        Private Shared Sub SetUIChildrenTextFromCache(uiObject As Windows.Forms.Control, childControlsProperty As String, translationCache As Torvovia.Core.Translation.UITranslationDataSet, cache As UITranslationCache, getTextAction As Func(Of UITranslationCacheItem, String))
             WalkChildControls(uiObject, childControlsProperty, Sub(foundItem As Windows.Forms.Control) SetUITextFromCache(foundItem, translationCache, cache, getTextAction))
         End Sub
 

@@ -86,7 +86,7 @@ Public Class AuditBusinessObjectHistoryViewForm
         LoadListControls()
     End Sub
 
-    Public WriteOnly Property EnableDiffHilighting() As Boolean
+    Public WriteOnly Property EnableDiffHighlighting() As Boolean
         Set(ByVal value As Boolean)
             Dim formatCondition1 As DevExpress.XtraGrid.StyleFormatCondition = Me.GvChanges.FormatConditions.Item(0)
             formatCondition1.Enabled = value

@@ -24,7 +24,7 @@ Public Class DesktopCanvas
   Private mnMinutesToRefresh As Integer
   Private mbIsTorvoviaUser As Boolean = False
   Private mTorvoviaUserId As Integer
-  Public Event StasticControlAdded(sender As Object, statControl As IDockingControlsInterface)
+  Public Event StatisticControlAdded(sender As Object, statControl As IDockingControlsInterface)
   Private mStatisticsMessageId As Long
 
   Public Property MinutesToRefresh As Integer
@@ -142,7 +142,7 @@ Public Class DesktopCanvas
             DockManager1.Panels(New System.Guid(item.PanelName)).Visibility = DockVisibility.AutoHide
           End If
 
-          RaiseEvent StasticControlAdded(Me, stat)
+          RaiseEvent StatisticControlAdded(Me, stat)
         End If
       Next
 
@@ -295,7 +295,7 @@ Public Class DesktopCanvas
       ' "FLOATING" matches the caption DockChangedMethod gives floating panels.
       newPanel.Text = "FLOATING"
       newPanel.TabText = oStat.Title
-      RaiseEvent StasticControlAdded(Me, oStat)
+      RaiseEvent StatisticControlAdded(Me, oStat)
 
     End If
 

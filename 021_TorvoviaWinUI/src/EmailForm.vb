@@ -68,7 +68,7 @@ Public Class EmailForm
 
             ' The setter shows the From row only when the value is empty, as it is for a user with
             ' no email address. Otherwise the row stays hidden until validation rejects the address.
-            Me.FromEmailAddres = If(Me.mMessage.From Is Nothing, "", Me.mMessage.From.ToString)
+            Me.FromEmailAddress = If(Me.mMessage.From Is Nothing, "", Me.mMessage.From.ToString)
             Me.ToEmailAddress = String.Join("; ", Me.mMessage.To.Select(Function(a) a.ToString).ToArray)
             Me.Subject = Me.mMessage.Subject
             Me.EmailBody = Me.mMessage.Body
@@ -150,7 +150,7 @@ Public Class EmailForm
             Return False
         End If
 
-        If Not Torvovia.Core.Util.ValidateEmailAddress(Me.FromEmailAddres) Then
+        If Not Torvovia.Core.Util.ValidateEmailAddress(Me.FromEmailAddress) Then
             Me.MessageBoxShow("From email address is invalid", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             Me.ShowFromEmailAddress = True
             Me.TxtFromEmail.Focus()
@@ -286,7 +286,7 @@ Public Class EmailForm
         End Set
     End Property
 
-    Public Property FromEmailAddres() As String
+    Public Property FromEmailAddress() As String
         Get
             Return TxtFromEmail.Text
         End Get
@@ -351,7 +351,7 @@ Public Class EmailForm
 
         Try
             With Me.mMessage
-                .From = New MailAddress(Me.FromEmailAddres)
+                .From = New MailAddress(Me.FromEmailAddress)
                 .To.Clear()
 
                 If Not Me.LoadRecipents(.To) Then
@@ -365,17 +365,17 @@ Public Class EmailForm
                 If Me.SendBccCopyToSender Then
                     If .Bcc.Count = 0 Then
                         'If sending a copy to the sender (current user) then add the sender email address to the Bcc email addresses
-                        .Bcc.Add(Me.FromEmailAddres)
+                        .Bcc.Add(Me.FromEmailAddress)
                     Else
-                        Dim senderAddress As IEnumerable(Of MailAddress) = From addr As MailAddress In .Bcc Where addr.Address = Me.FromEmailAddres Select addr
+                        Dim senderAddress As IEnumerable(Of MailAddress) = From addr As MailAddress In .Bcc Where addr.Address = Me.FromEmailAddress Select addr
                         If senderAddress.Count = 0 Then
                             'Add the current users email address to the bcc list if it does not exist
-                            .Bcc.Add(Me.FromEmailAddres)
+                            .Bcc.Add(Me.FromEmailAddress)
                         End If
                     End If
                 Else
                     ' Only the first matching sender entry is removed.
-                    Dim senderAddress As IEnumerable(Of MailAddress) = From addr As MailAddress In .Bcc Where addr.Address = Me.FromEmailAddres Select addr
+                    Dim senderAddress As IEnumerable(Of MailAddress) = From addr As MailAddress In .Bcc Where addr.Address = Me.FromEmailAddress Select addr
                     If senderAddress.Count > 0 Then
                         'Remove the sender email address from the Bcc list
                         .Bcc.Remove(senderAddress.First)

@@ -133,7 +133,7 @@ Public Class FileImportExportControl
         End Set
     End Property
 
-    Public Property ProgressVisilble() As Boolean
+    Public Property ProgressVisible() As Boolean
         Get
             Return pbProgress.Visible
         End Get
@@ -333,11 +333,11 @@ Public Class FileImportExportControl
     End Sub
 
     Public Sub ShowProgressBar()
-        ProgressVisilble = True
+        ProgressVisible = True
     End Sub
 
     Public Sub HideProgressBar()
-        ProgressVisilble = False
+        ProgressVisible = False
     End Sub
     ''' <summary>
     ''' Fills the bar and re-enables Ok, and can be called from a worker thread. The progress bar is

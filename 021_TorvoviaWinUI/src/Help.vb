@@ -57,7 +57,7 @@ Public Class Help
     End Sub
 
     Public Shared Sub MakeTopicEntry(ByVal entry As HelpTopic)
-        MakeTopicEntry(entry.PageName, entry.FullyQuailiedFormName)
+        MakeTopicEntry(entry.PageName, entry.FullyQualifiedFormName)
     End Sub
 
     Public Shared Sub MakeHelpFileEntry(ByVal entry As HelpFile)
@@ -166,7 +166,7 @@ Public Class Help
         ' HelpTopic with both fields Nothing, not a null reference.
         If xmlNode IsNot Nothing Then
             Return New HelpTopic With {.PageName = xmlNode.SelectSingleNode("@page").Value,
-                                        .FullyQuailiedFormName = xmlNode.SelectSingleNode("@FQFN").Value}
+                                        .FullyQualifiedFormName = xmlNode.SelectSingleNode("@FQFN").Value}
         End If
 
     End Function
@@ -206,11 +206,11 @@ End Class
 
 Public Structure HelpTopic
     Public PageName As String
-    Public FullyQuailiedFormName As String
+    Public FullyQualifiedFormName As String
 
-    Public Sub New(ByVal szPageName As String, ByVal szFullyQuailiedFormName As String)
+    Public Sub New(ByVal szPageName As String, ByVal szFullyQualifiedFormName As String)
         PageName = szPageName
-        FullyQuailiedFormName = szFullyQuailiedFormName
+        FullyQualifiedFormName = szFullyQualifiedFormName
     End Sub
 End Structure
 

@@ -191,8 +191,8 @@ Partial Public Class RsBaseLayoutEditControl
                      Reflection.BindingFlags.Instance
         Dim properties() As System.Reflection.PropertyInfo = Me.GetType.GetProperties(bindingFlags)
 
-        For Each Propertyy As Reflection.PropertyInfo In properties
-            Dim att = Attribute.GetCustomAttribute(Propertyy, GetType(Interfaces.RadPropertyKey))
+        For Each prop As Reflection.PropertyInfo In properties
+            Dim att = Attribute.GetCustomAttribute(prop, GetType(Interfaces.RadPropertyKey))
             If TypeOf (att) Is Interfaces.RadPropertyKey Then
                 RadPropertyKeys.Add(att)
             End If

@@ -231,11 +231,11 @@ Partial Public Class ComputerRegistryListControl
 
             ' The row is loaded into the business object before ValidateRecord runs. If the load
             ' fails, the row is invalid and shows that message.
-            Dim plexResult As Torvovia.Interfaces.IMethodResult = BusinessObject.OpenDataRow(row)
+            Dim openResult As Torvovia.Interfaces.IMethodResult = BusinessObject.OpenDataRow(row)
 
-            If plexResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK Then
+            If openResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK Then
                 e.Valid = False
-                e.ErrorText = plexResult.ErrorMessage
+                e.ErrorText = openResult.ErrorMessage
             Else
                 Dim colValidateRes As List(Of IValidateRecordResult) = BusinessObject.ValidateRecord
                 ' Uniqueness is tested against the rows already in the grid's DataTable.

@@ -443,11 +443,11 @@ Public Class SubscriberQueryExampleEdit
                     ' On OK a second form opens on the same Id. OK and Cancel both return False
                     ' and leave the form unchanged.
                     Case IMethodResult.MethodResultStatus.OpenAgain
-                        Dim mreditbox As DialogResult
+                        Dim reopenAnswer As DialogResult
                         Dim fNew As SubscriberQueryExampleEdit
 
-                        mreditbox = MessageBoxShow(methodResult.ErrorMessage & vbCrLf & "Re-open this record now?", Me.Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
-                        If mreditbox = Windows.Forms.DialogResult.OK Then
+                        reopenAnswer = MessageBoxShow(methodResult.ErrorMessage & vbCrLf & "Re-open this record now?", Me.Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
+                        If reopenAnswer = Windows.Forms.DialogResult.OK Then
                             fNew = New SubscriberQueryExampleEdit(mSysArgs)
                             ' OpenForm disposes the new form itself if the record cannot be
                             ' opened.

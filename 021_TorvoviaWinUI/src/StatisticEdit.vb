@@ -548,7 +548,6 @@ Public Class StatisticEdit
             ' Filter rows are saved after the parent so PopulateParentKeyColumnData can give them
             ' the parent's Id. A new statistic has no Id until its own save.
             If ShowBaseTabControl Then
-                Dim strERO As String = String.Empty
                 With Me.StatisticBaseFilterListControl1
                     If .GridEditable And .HasChanges Then
                         .PopulateParentKeyColumnData(Id)

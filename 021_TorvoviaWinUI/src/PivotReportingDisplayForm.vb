@@ -245,7 +245,7 @@ Partial Public Class PivotReportingDisplayForm
         If dataSourceGetMethod = IReportCriteriaControlExtended.DataSourceGetMethodIndex.SQLStringSupplied Then
           Me.RefreshData_LoadWorkerArgs = New PivotReporting.PivotLoadDataWorkerArgs()
           Me.RefreshData_LoadWorkerArgs.SqlQuery = reportCriteriaCtrlEx.GetSqlQueryString
-          ' SYS-4613 Added missing IsCustomQuery().  It is crucial that the Worker Args
+          ' It is crucial that the Worker Args
           ' always reflect whether the report is using custom Linq or standard SQL
           Me.RefreshData_LoadWorkerArgs.IsCustomQuery = reportCriteriaCtrlEx.IsCustomQuery
           ' Replaces the refresh method chosen above whenever a SQL string is supplied, so later

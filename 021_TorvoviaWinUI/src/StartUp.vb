@@ -119,11 +119,11 @@ Public Class StartUp
                 End If
                 startUpArgs.RadApp = New CoreApplication(ConfigFileName, NamedConnection, startUpArgs.EncryptConnectionString)
 
-                ' 4/29/2014 R6 VBN-2162 Add code to auto-convert older tables to latest data structure.
+                ' 4/29/2014 R6 Add code to auto-convert older tables to latest data structure.
                 startUpArgs.RadApp.InstallCoreDataStructureIfNoneExists()
 
                 ' Set up default provider.
-                startUpArgs.RadApp.SysArgs.DalvaVanProvider = New RadDbDataProvider(startUpArgs.RadApp.SysArgs) ' VBN-2988
+                startUpArgs.RadApp.SysArgs.DalvaVanProvider = New RadDbDataProvider(startUpArgs.RadApp.SysArgs)
 
                 ' R3 20150211v632 Toolstrip icon did not show. Moved from RadApp.run
                 InitErrorProvider(startUpArgs)
@@ -208,7 +208,6 @@ Public Class StartUp
             Ok = .Ok
             startUpArgs.UserPreLoginSettings = .UserPreLoginSettings
             ' 20090629 app without database connection does not assign AppUserId, even after login.
-            ' Fixed: VBN-3029
             If Ok = True Then
                 startUpArgs.RadApp.AppUserId = .UserId
             End If
@@ -272,7 +271,7 @@ Public Class StartUp
             Else
                 Dim cls As New Torvovia.Core.AppRegistry(startUpArgs.RadApp.SysArgs)
                 BackupFileName = Torvovia.Core.AppRegistry.DefaultBackupFileName
-                If Len(cls.DatabaseBackupPath) = 0 Then 'VBN-3058 Backup all file to current directory if db dir has no backup path.
+                If Len(cls.DatabaseBackupPath) = 0 Then 'Backup all file to current directory if db dir has no backup path.
                     BackupFileName = Path.Combine(Path.GetDirectoryName(Assembly.GetEntryAssembly().Location), BackupFileName)
                 Else
                     BackupFileName = Path.Combine(cls.DatabaseBackupPath, BackupFileName)
@@ -282,7 +281,7 @@ Public Class StartUp
 
             Dim result As String
             result = ""
-            ' VBN-3061 Remove protection of database password.
+            ' Remove protection of database password.
             If Torvovia.Core.Data.SQLServerClient.BackupDatabaseToDisk(CType(startUpArgs.RadApp.SysArgs, Interfaces.IDalvaVanbase).Db.CreateConnection.ConnectionString, BackupFileName, False, True, result) = False Then
                 Util.WriteToEventLog("Backup to disk failed. " & result, EventLogEntryType.Error)
             Else
@@ -392,9 +391,9 @@ Public Class StartUp
     Public Property NewDatabaseEnabled() As Boolean
     Public Property NewCatalogName() As String
     Public Property DefaultNewCatalogName() As String 'VR6.22 Default new catalog name in p.l. login form
-    Public Property ConnectionStringWithoutCatalog() As String 'VBN-2954  connection string that does not have a Catalog=  value.
+    Public Property ConnectionStringWithoutCatalog() As String 'connection string that does not have a Catalog=  value.
     Public Property ClientType() As Interfaces.ISystemArguments.ClientTypeIndex = Interfaces.ISystemArguments.ClientTypeIndex.Windows ' V5.0.0.6 ' V5.0.0.4
-    Public Property EncryptConnectionString() As Boolean = True ' VBN-2957
+    Public Property EncryptConnectionString() As Boolean = True
     Public Property ShowTranslationSelectionOnLogOnForm() As Boolean = False 'Show translation language select on log on form
     Public Property DefaultTranslationName() As String = "Default" 'Translation language name when blank or Default
     Public Property AuthenticateAppExeName() As String = String.Empty

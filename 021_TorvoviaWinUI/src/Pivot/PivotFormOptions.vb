@@ -131,7 +131,6 @@ Namespace Pivot
             'If UseCurrentConnection = false, use the AlternativeConnectionString connection instead. 
             Dim connString = If(template.UseCurrentConnection, sysArgs.Db.ConnectionString, template.AlternativeConnectionString)
 
-            'Fix for REGS-1898.
             'Get proper linq source from database and use SQL if not set.
             Dim useLINQ = (New AppRegistry(sysArgs)).UseLinqAsSource
 

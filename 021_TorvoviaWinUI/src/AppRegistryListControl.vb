@@ -355,7 +355,7 @@ Public Class AppRegistryListControl
             If tabData IsNot Nothing AndAlso tabData.Rows.Count > 0 Then
                 objObjectEvents.CacheStart()
                 For Each tmpRow As DataRow In tabData.Rows
-                    Select Case CType(tmpRow, System.Data.DataRow).RowState
+                    Select Case tmpRow.RowState
                         Case System.Data.DataRowState.Added, System.Data.DataRowState.Modified
                             rowSaveResult = BusinessObject.OpenDataRow(tmpRow)
                             If rowSaveResult.Result <> IMethodResult.MethodResultStatus.Successful Then

@@ -223,7 +223,7 @@ Public Class AuditListControl
 
             ' The date filter applies only when the from date is set. The to date alone does not
             ' trigger it.
-            If CDate(Me.FromEventDate) <> Torvovia.Interfaces.Constants.EmptyDateValue Then
+            If Me.FromEventDate <> Torvovia.Interfaces.Constants.EmptyDateValue Then
                 .EventDateRangeSet(Me.FromEventDate, Me.ToEventDate)
             End If
 

@@ -441,7 +441,7 @@ Public Class FormSecurityView
                         'Check for child controls within this control.
                         'This is done for all controls except those which need
                         'custom add.
-                        ChildControlsAdd(CType(ctrlX, Control), MyNode)
+                        ChildControlsAdd(ctrlX, MyNode)
 
                         ' Controls derived directly from BaseListControl also contribute the bar
                         ' managers, popup menus and menu items declared on their base type. The

@@ -371,16 +371,16 @@ Partial Public Class InstallRequirementListControl
                                     ' Item(0) is taken as the key column. After an insert it gets
                                     ' the ID the business object now holds, and the stamp below is
                                     ' refreshed the same way.
-                                    If Not CType(row, DataRow).Item(0).Equals(BusinessObject.ID) Then
-                                        CType(row, DataRow).Item(0) = BusinessObject.ID
+                                    If Not row.Item(0).Equals(BusinessObject.ID) Then
+                                        row.Item(0) = BusinessObject.ID
                                     End If
-                                    If Not CType(row, DataRow).Item("Concur Time Stamp").Equals(BusinessObject.ConcurTimeStamp) Then
-                                        CType(row, DataRow).Item("Concur Time Stamp") = BusinessObject.ConcurTimeStamp
+                                    If Not row.Item("Concur Time Stamp").Equals(BusinessObject.ConcurTimeStamp) Then
+                                        row.Item("Concur Time Stamp") = BusinessObject.ConcurTimeStamp
                                     End If
                                     ' Accepting each row as it is saved means a later failure
                                     ' leaves earlier rows unchanged, so they are not written again
                                     ' on the next save.
-                                    CType(row, DataRow).AcceptChanges()
+                                    row.AcceptChanges()
                                 Case Else
                                     objObjectEvents.CacheDrop()
                                     mSysArgs.ShowErr(Me, result)

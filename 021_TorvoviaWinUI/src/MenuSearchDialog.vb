@@ -211,7 +211,7 @@ Public Class MenuSearchDialog
             sTreeNodes = CStr(curTreeNode.GetValue(treeList.Columns("ReportName")))
 
             If System.Text.RegularExpressions.Regex.IsMatch(sTreeNodes.ToLower, srchStr) Then
-                If curTreeNode.Level > 0 Then sTreeNodes = CStr(curTreeNode.ParentNode.GetValue(treeList.Columns("ReportName"))) & ": " & CStr(sTreeNodes)
+                If curTreeNode.Level > 0 Then sTreeNodes = CStr(curTreeNode.ParentNode.GetValue(treeList.Columns("ReportName"))) & ": " & sTreeNodes
 
                 ' The tag is the node info that the click handler casts back to
                 ' ReportMenuControl.ReportNodeInfo.

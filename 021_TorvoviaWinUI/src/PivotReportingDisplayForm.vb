@@ -253,7 +253,7 @@ Partial Public Class PivotReportingDisplayForm
           TemplateDisplayControl.RefreshDataMethod = Function() TemplateDisplayControl.GetDataSourceFromSql(RefreshData_LoadWorkerArgs)
         End If
 
-        Text = CType(reportCriteriaCtrl, IReportCriteriaControl).ReportTitle
+        Text = reportCriteriaCtrl.ReportTitle
 
         With TemplateDisplayControl
           .CommandTimeout = PivotReport.CommandTimeoutDefault
@@ -285,7 +285,7 @@ Partial Public Class PivotReportingDisplayForm
           .ReportFiltersDescription = ReportFiltersDescription
           .PrinterName = PrinterName
           ' set form title to the template grid title
-          .GridTitleName = CType(reportCriteriaCtrl, IReportCriteriaControl).ReportTitle
+          .GridTitleName = reportCriteriaCtrl.ReportTitle
           Text = .GridTitleName
           Await .RefreshDataAsync(Nothing)
         End With

@@ -339,7 +339,7 @@ Public Class ReportForm
         Me.Cursor = Cursors.WaitCursor
         If preview Then
             form = New ReportPreviewForm(mSysArgs, Me.Icon)
-            CType(form, ReportPreviewForm).OpenForm(rpt, ReportCriteriaControlUI.ReportTitle, printerName, False)
+            form.OpenForm(rpt, ReportCriteriaControlUI.ReportTitle, printerName, False)
 
         Else
             Try

@@ -368,7 +368,7 @@ Public Class WinAppUserSecurityService
 						If TypeOf MyChildControl Is DevExpress.XtraGrid.GridControl Then
 							Dim _GridCntrl As DevExpress.XtraGrid.GridControl, mygridctrlType As DevExpress.XtraGrid.GridControl
 							mygridctrlType = MyChildControl
-							_GridCntrl = CType(mygridctrlType, DevExpress.XtraGrid.GridControl)
+							_GridCntrl = mygridctrlType
 							DevExpressGridEdit(_GridCntrl)
 							Continue For
 						ElseIf TypeOf MyChildControl Is BaseListControl Then
@@ -440,7 +440,7 @@ Public Class WinAppUserSecurityService
 						If TypeOf MyChildControl Is DevExpress.XtraGrid.GridControl Then
 							Dim _GridCntrl As DevExpress.XtraGrid.GridControl, mygridctrlType As DevExpress.XtraGrid.GridControl
 							mygridctrlType = MyChildControl
-							_GridCntrl = CType(mygridctrlType, DevExpress.XtraGrid.GridControl)
+							_GridCntrl = mygridctrlType
 							DevExpressGridNoEdit(_GridCntrl)
 							Continue For
 						ElseIf TypeOf MyChildControl Is BaseListControl Then

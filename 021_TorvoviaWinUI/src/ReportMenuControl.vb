@@ -67,12 +67,12 @@ Public Class ReportMenuControl
             BciAdminShowAllCriteria.Visibility = BarItemVisibility.Never
         End If
 
-        InitSkining()
+        InitSkinning()
         RefreshReportList()
 
     End Sub
 
-    Private Sub InitSkining()
+    Private Sub InitSkinning()
         ' With no format conditions there is nothing to restyle, and Item(0) would fail.
         If ReportTreeList.FormatConditions.Count = 0 Then
             Exit Sub

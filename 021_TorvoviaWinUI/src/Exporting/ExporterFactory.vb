@@ -780,7 +780,7 @@ Namespace Exporting
                     rowMaxFlushGroup = rowCount + 1
                 End If
                 Dim reader As SqlClient.SqlDataReader = sqlCmd.ExecuteReader
-                headerLine = GetColumNamesFromSchemaDataTable(reader.GetSchemaTable, separator)
+                headerLine = GetColumnNamesFromSchemaDataTable(reader.GetSchemaTable, separator)
                 currentFilename = fileOut
                 wtr = New StreamWriter(currentFilename, False, encoding)
                 If firstRowIsColumnNames Then
@@ -852,7 +852,7 @@ Namespace Exporting
             Return exportedFiles
         End Function
 
-        Private Shared Function GetColumNamesFromSchemaDataTable(dtSchema As DataTable, separator As String) As String
+        Private Shared Function GetColumnNamesFromSchemaDataTable(dtSchema As DataTable, separator As String) As String
             Dim sb As New StringBuilder
             For Each row As DataRow In dtSchema.Rows
                 If sb.Length > 0 Then sb.Append(separator)

@@ -227,7 +227,7 @@ Public Class EmailForm
     ''' </summary>
     ''' <param name="toAddresses">The Collection to updaeted with recipient mail addresses</param>
     ''' <returns>True if the collection updated successfully</returns>
-    Private Function LoadRecipents(ByVal toAddresses As System.Net.Mail.MailAddressCollection) As Boolean
+    Private Function LoadRecipients(ByVal toAddresses As System.Net.Mail.MailAddressCollection) As Boolean
         If toAddresses Is Nothing Then
             Return False
         End If
@@ -354,7 +354,7 @@ Public Class EmailForm
                 .From = New MailAddress(Me.FromEmailAddress)
                 .To.Clear()
 
-                If Not Me.LoadRecipents(.To) Then
+                If Not Me.LoadRecipients(.To) Then
                     Me.MessageBoxShow("Invalid To Email address", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                     Return False
                 End If

@@ -370,13 +370,13 @@ Public Class StatisticFilterListControl
             keys.Add(e.KeyValues)
         End If
 
-        Dim themsg = ""
+        Dim permanentText = ""
         ' The "PERMANENTLY" wording appears only when enforced delete is allowed and deleted rows
         ' are shown. The delete call below is the same in both cases.
         If AllowEnforcedDelete AndAlso Not HideDeleted Then
-            themsg = "Do you want to PERMANENTLY "
+            permanentText = "Do you want to PERMANENTLY "
         End If
-        Dim answer As System.Windows.Forms.DialogResult = MessageBoxShow(String.Format("{0} Delete the {1} selected Statistic Filter record(s)?", themsg, keys.Count.ToString), "Delete Statistic Filter Records", System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Question, System.Windows.Forms.MessageBoxDefaultButton.Button2)
+        Dim answer As System.Windows.Forms.DialogResult = MessageBoxShow(String.Format("{0} Delete the {1} selected Statistic Filter record(s)?", permanentText, keys.Count.ToString), "Delete Statistic Filter Records", System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Question, System.Windows.Forms.MessageBoxDefaultButton.Button2)
         If answer = System.Windows.Forms.DialogResult.No Then
             Return
         End If

@@ -511,7 +511,6 @@ Public Class FormSecurityViewV2
     Private Sub NodeStateRefresh(ByRef myNode As TreeListNode)
         Dim mySecurityId As Integer
         Dim mySecurityName As String
-        Dim mySecurityObjectName As String
         Dim mySecurityGroupId As Integer
         Dim swDisabled As Boolean
         Dim swHidden As Boolean

@@ -245,7 +245,7 @@ Partial Public Class PivotReportingDisplayForm
         If dataSourceGetMethod = IReportCriteriaControlExtended.DataSourceGetMethodIndex.SQLStringSupplied Then
           Me.RefreshData_LoadWorkerArgs = New PivotReporting.PivotLoadDataWorkerArgs()
           Me.RefreshData_LoadWorkerArgs.SqlQuery = reportCriteriaCtrlEx.GetSqlQueryString
-          ' SYS-4613 Added missing IsCustomQuery().  It is crucial that the Worker Args
+          ' It is crucial that the Worker Args
           ' always reflect whether the report is using custom Linq or standard SQL
           Me.RefreshData_LoadWorkerArgs.IsCustomQuery = reportCriteriaCtrlEx.IsCustomQuery
           ' Replaces the refresh method chosen above whenever a SQL string is supplied, so later
@@ -253,7 +253,7 @@ Partial Public Class PivotReportingDisplayForm
           TemplateDisplayControl.RefreshDataMethod = Function() TemplateDisplayControl.GetDataSourceFromSql(RefreshData_LoadWorkerArgs)
         End If
 
-        Text = CType(reportCriteriaCtrl, IReportCriteriaControl).ReportTitle
+        Text = reportCriteriaCtrl.ReportTitle
 
         With TemplateDisplayControl
           .CommandTimeout = PivotReport.CommandTimeoutDefault
@@ -285,7 +285,7 @@ Partial Public Class PivotReportingDisplayForm
           .ReportFiltersDescription = ReportFiltersDescription
           .PrinterName = PrinterName
           ' set form title to the template grid title
-          .GridTitleName = CType(reportCriteriaCtrl, IReportCriteriaControl).ReportTitle
+          .GridTitleName = reportCriteriaCtrl.ReportTitle
           Text = .GridTitleName
           Await .RefreshDataAsync(Nothing)
         End With

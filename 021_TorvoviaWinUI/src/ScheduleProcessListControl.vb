@@ -527,13 +527,13 @@ Public Class ScheduleProcessListControl
                             Dim view = Me.gvList
 
                             ' Remember the focused row as it may be changed by the row remove(s)
-                            Dim focusedRowHandel As Integer = view.FocusedRowHandle
+                            Dim focusedRowHandle As Integer = view.FocusedRowHandle
 
                             BaseRowRemoveById(Values)
 
                             ' Need to reset the focused row after update 
-                            If focusedRowHandel > view.RowCount - 1 Then focusedRowHandel = view.RowCount - 1
-                            view.SelectRow(focusedRowHandel)
+                            If focusedRowHandle > view.RowCount - 1 Then focusedRowHandle = view.RowCount - 1
+                            view.SelectRow(focusedRowHandle)
 
                         Case Interfaces.IObjectEvents.zalbeRexAction.ReloadAll
 
@@ -869,13 +869,13 @@ Public Class ScheduleProcessListControl
 
         If Cancel Then Exit Sub
 
-        Dim rwsb As New RenreLorSchedule(mSysArgs)
+        Dim scheduler As New RenreLorSchedule(mSysArgs)
 
 
         ' The list allows several rows to be selected; then the key is a list, and each runs.
         Dim keys As IList = If(TypeOf Me.SelectedKeyValue Is IList, CType(Me.SelectedKeyValue, IList), {Me.SelectedKeyValue})
         For Each key As Object In keys
-            result = rwsb.RunScheduledProcess(CInt(key), True)
+            result = scheduler.RunScheduledProcess(CInt(key), True)
             If result.Result = Interfaces.IMethodResult.MethodResultStatus.OK Then
                 ' Raised only when the run returns OK.
                 RaiseEvent RunNowCompleted()
@@ -884,7 +884,7 @@ Public Class ScheduleProcessListControl
 
     End Sub
 
-    Private Sub ScheduleProcessListControl_RecordChanged(sender As Object, rowHandle As Integer, previousRowHandel As Integer, keyValue As Object) Handles Me.RecordChanged
+    Private Sub ScheduleProcessListControl_RecordChanged(sender As Object, rowHandle As Integer, previousRowHandle As Integer, keyValue As Object) Handles Me.RecordChanged
         Try
             Me.RunNowButtonStateRefresh()
         Catch ex As Exception

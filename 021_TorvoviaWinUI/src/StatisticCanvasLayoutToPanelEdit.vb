@@ -536,21 +536,21 @@ Partial Public Class StatisticCanvasLayoutToPanelEdit
         ' Control values are copied into the business object before validation. Every Validated
         ' event therefore updates the object as well.
         GetUIData()
-        Dim rgRR As List(Of Interfaces.IValidateRecordResult) = BusinessObject.ValidateRecord
-        AddErrorsToUI(rgRR)
+        Dim validateResults As List(Of Interfaces.IValidateRecordResult) = BusinessObject.ValidateRecord
+        AddErrorsToUI(validateResults)
         ' Any validation result, whatever its kind, makes the whole result a failure.
-        If rgRR.Count > 0 Then
-            Return New MethodResult(rgRR)
+        If validateResults.Count > 0 Then
+            Return New MethodResult(validateResults)
         Else
             Return New MethodResult(Interfaces.IMethodResult.MethodResultStatus.Passed)
         End If
     End Function
 
     Private Sub DataBoundControlsInit()
-        AddDataBoundCountrol(TxtPanelName, "PanelName")
-        AddDataBoundCountrol(CmbStatisticId, "StatisticId")
-        AddDataBoundCountrol(CmbStatisticCanvasLayoutId, "StatisticCanvasLayoutId")
-        AddDataBoundCountrol(ChkPinned, "Pinned")
+        AddDataBoundControl(TxtPanelName, "PanelName")
+        AddDataBoundControl(CmbStatisticId, "StatisticId")
+        AddDataBoundControl(CmbStatisticCanvasLayoutId, "StatisticCanvasLayoutId")
+        AddDataBoundControl(ChkPinned, "Pinned")
     End Sub
 
     Private Sub TxtPanelName_EditValueChanged(sender As Object, e As EventArgs) Handles TxtPanelName.EditValueChanged

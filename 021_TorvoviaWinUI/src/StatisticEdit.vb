@@ -548,7 +548,6 @@ Public Class StatisticEdit
             ' Filter rows are saved after the parent so PopulateParentKeyColumnData can give them
             ' the parent's Id. A new statistic has no Id until its own save.
             If ShowBaseTabControl Then
-                Dim strERO As String = String.Empty
                 With Me.StatisticBaseFilterListControl1
                     If .GridEditable And .HasChanges Then
                         .PopulateParentKeyColumnData(Id)
@@ -919,15 +918,15 @@ Public Class StatisticEdit
     ''' The second argument names the Statistic property each control shows.
     ''' </summary>
     Private Sub DataBoundControlsInit()
-        Me.AddDataBoundCountrol(TxtTitle, "Title")
-        Me.AddDataBoundCountrol(TxtDescription, "Description")
-        Me.AddDataBoundCountrol(TxtVersion, "Version")
-        Me.AddDataBoundCountrol(lkpType, "StatisticType")
+        Me.AddDataBoundControl(TxtTitle, "Title")
+        Me.AddDataBoundControl(TxtDescription, "Description")
+        Me.AddDataBoundControl(TxtVersion, "Version")
+        Me.AddDataBoundControl(lkpType, "StatisticType")
 
-        Me.AddDataBoundCountrol(MEdtQuery, "Query")
-        Me.AddDataBoundCountrol(CmbDrillDownStatisticId, "DrillDownStatisticId")
-        Me.AddDataBoundCountrol(SpnEdtExpiresAfterNMinutes, "ExpiresAfterNMinutes")
-        Me.AddDataBoundCountrol(MEdtWhereCondition, "WhereCondition")
+        Me.AddDataBoundControl(MEdtQuery, "Query")
+        Me.AddDataBoundControl(CmbDrillDownStatisticId, "DrillDownStatisticId")
+        Me.AddDataBoundControl(SpnEdtExpiresAfterNMinutes, "ExpiresAfterNMinutes")
+        Me.AddDataBoundControl(MEdtWhereCondition, "WhereCondition")
     End Sub
     Public Property StatisticType As Integer
         Get

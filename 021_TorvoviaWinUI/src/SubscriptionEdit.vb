@@ -532,13 +532,13 @@ Public Class SubscriptionEdit
   ''' Each control is bound by the name of the output subscription field it edits.
   ''' </summary>
   Private Sub DataBoundControlsInit()
-    AddDataBoundCountrol(RadioGroupDataMethod, "DataFormatId")
-    AddDataBoundCountrol(FileFormatControl1, "FilenameFormat")
-    AddDataBoundCountrol(Me.rsDirLookUpDeliveryPath, "DeliveryPath")
-    AddDataBoundCountrol(TxtEmailAddress, "EmailAddress")
-    AddDataBoundCountrol(CmbSubscriberColumnEmailAddress, "SubscriberColumnEmailAddress")
-    AddDataBoundCountrol(CmbReportCriteriaControlFilterArgumentID, "ReportCriteriaControlFilterArgumentID")
-    AddDataBoundCountrol(CmbFTPAccessId, "FTPAccessId")
+    AddDataBoundControl(RadioGroupDataMethod, "DataFormatId")
+    AddDataBoundControl(FileFormatControl1, "FilenameFormat")
+    AddDataBoundControl(Me.rsDirLookUpDeliveryPath, "DeliveryPath")
+    AddDataBoundControl(TxtEmailAddress, "EmailAddress")
+    AddDataBoundControl(CmbSubscriberColumnEmailAddress, "SubscriberColumnEmailAddress")
+    AddDataBoundControl(CmbReportCriteriaControlFilterArgumentID, "ReportCriteriaControlFilterArgumentID")
+    AddDataBoundControl(CmbFTPAccessId, "FTPAccessId")
   End Sub
 
   Private mDataFormat As CriteriaMethod
@@ -899,7 +899,7 @@ Public Class SubscriptionEdit
     ' Filename tokens are offered only when a subscriber query exists.
     FileFormatControl1.ShowTokenList = SubscriptionDataDrivenControl1.SubscriberQuery.Length > 0
   End Sub
-  Private Sub ScheduleProcessListControl1_RecordChanged(sender As Object, rowHandle As Integer, previousRowHandel As Integer, keyValue As Object) Handles ScheduleProcessListControl1.RecordChanged
+  Private Sub ScheduleProcessListControl1_RecordChanged(sender As Object, rowHandle As Integer, previousRowHandle As Integer, keyValue As Object) Handles ScheduleProcessListControl1.RecordChanged
     Try
       ScheduleLogListControlRefresh(CInt(keyValue))
     Catch ex As Exception
@@ -1004,17 +1004,17 @@ Public Class SubscriptionEdit
   End Sub
   Private Sub DataTabPageControlsRefresh()
     Dim showRadProcess As Boolean
-    Dim shoeReportCriteraControl As Boolean
+    Dim showReportCriteriaControl As Boolean
     ' Method 1 (Custom Criteria) shows the criteria panel. Any other value shows the pre-saved
     ' criteria lookup.
     Select Case CType(DataFormatId, CriteriaMethod.CriteriaMethodIndex)
       Case CriteriaMethod.CriteriaMethodIndex.CustomCriteria
         showRadProcess = True
       Case Else
-        shoeReportCriteraControl = True
+        showReportCriteriaControl = True
     End Select
     PanelControlDataCustomCriteria.Visible = showRadProcess
-    CmbReportCriteriaControlFilterArgumentID.Visible = shoeReportCriteraControl
+    CmbReportCriteriaControlFilterArgumentID.Visible = showReportCriteriaControl
   End Sub
   Dim mScheduleProcessListControlInitialized As Boolean
   Private Sub TabPageScheduleProcessRefresh()

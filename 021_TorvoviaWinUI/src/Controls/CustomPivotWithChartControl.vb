@@ -24,7 +24,7 @@ Partial Public Class CustomPivotWithChartControl
 
     Private WithEvents mChartContainer As BaseChartDisplayControl
 
-    Private mInitilizing As Boolean
+    Private mInitializing As Boolean
 
     Private mSysArgs As ISystemArguments
 
@@ -368,7 +368,7 @@ Partial Public Class CustomPivotWithChartControl
 
     End Sub
 
-    Private Sub OnBiColumnsAsSerices_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles biColumnsAsSeries.ItemClick
+    Private Sub OnBiColumnsAsSeries_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles biColumnsAsSeries.ItemClick
         Dim be As DevExpress.XtraBars.BarCheckItem = TryCast(e.Item, DevExpress.XtraBars.BarCheckItem)
         If be IsNot Nothing Then
             With Me.PivotGrid.OptionsChartDataSource
@@ -730,16 +730,16 @@ Partial Public Class CustomPivotWithChartControl
             Next
 
             'Convert Nullable Types which Linq Pivot does not handle so well.
-            Dim t2 As Type = cp.PropertyType
+            Dim columnType As Type = cp.PropertyType
             ' DataColumn does not accept Nullable types, so any constructed generic type is
             ' replaced by its first type argument. For example, Nullable(Of Integer) becomes
             ' Integer.
-            If t2.IsConstructedGenericType Then
-                t2 = t2.GenericTypeArguments.First
+            If columnType.IsConstructedGenericType Then
+                columnType = columnType.GenericTypeArguments.First
             End If
 
 
-            dt.Columns.Add(New DataColumn(cp.Name, t2) With {.Caption = fieldName})
+            dt.Columns.Add(New DataColumn(cp.Name, columnType) With {.Caption = fieldName})
         Next
 
         Return dt
@@ -988,13 +988,13 @@ Partial Public Class CustomPivotWithChartControl
 
     Public Sub BeginInit() Implements ComponentModel.ISupportInitialize.BeginInit
         'Inform any other Components they can disable any event handlers whilst we are performing our initialization
-        mInitilizing = True
+        mInitializing = True
 
     End Sub
 
     Public Sub EndInit() Implements ComponentModel.ISupportInitialize.EndInit
         'Initialization has completed, allow common components to be re-enabled
-        mInitilizing = False
+        mInitializing = False
 
     End Sub
 
@@ -1056,7 +1056,7 @@ Partial Public Class CustomPivotWithChartControl
     Private ColumnFormatMenuItems As New Microsoft.VisualBasic.Collection
 
     Private Sub PivotGrid_PopupMenuShowing(sender As Object, e As DevExpress.XtraPivotGrid.PopupMenuShowingEventArgs) Handles PivotGrid.PopupMenuShowing
-        Dim addSeperatorToFirstMenuItem As Boolean = False
+        Dim addSeparatorToFirstMenuItem As Boolean = False
         ' This detaches the handlers from the previous popup's items before these fields are
         ' overwritten with new ones. Otherwise the old items would stay wired with no reference
         ' left to unhook them.
@@ -1080,7 +1080,7 @@ Partial Public Class CustomPivotWithChartControl
                     ' When the menu already has more than one item, the first summary items start
                     ' a separator group.
                     If e.Menu.Items.Count > 1 Then
-                        addSeperatorToFirstMenuItem = True
+                        addSeparatorToFirstMenuItem = True
                     End If
 
                     If e.Field IsNot Nothing Then
@@ -1091,7 +1091,7 @@ Partial Public Class CustomPivotWithChartControl
                         If e.Field.IsAreaAllowed(PivotArea.DataArea) Then
                             Me.PivotGridPopupMenu_Count = New DevExpress.Utils.Menu.DXMenuCheckItem
                             With PivotGridPopupMenu_Count
-                                .BeginGroup = addSeperatorToFirstMenuItem
+                                .BeginGroup = addSeparatorToFirstMenuItem
                                 .Tag = e.Field
                                 .Caption = COLUMN_SUMMARY_TYPE_Count
                                 .Checked = (e.Field.SummaryType = PivotSummaryType.Count)
@@ -1102,7 +1102,7 @@ Partial Public Class CustomPivotWithChartControl
 
                             Me.PivotGridPopupMenu_DistinctCount = New DevExpress.Utils.Menu.DXMenuCheckItem
                             With PivotGridPopupMenu_DistinctCount
-                                .BeginGroup = addSeperatorToFirstMenuItem
+                                .BeginGroup = addSeparatorToFirstMenuItem
                                 .Tag = e.Field
                                 .Caption = COLUMN_SUMMARY_TYPE_DCount
                                 ' Distinct Count shows as checked whenever the summary type is
@@ -1524,7 +1524,6 @@ Partial Public Class CustomPivotWithChartControl
             ' While the flag is set, PivotGridOnLayoutChangedRefresh ignores layout events, so
             ' unhiding fields raises no LayoutChanged.
             Me._UpdatingFieldProperties = True
-            Dim q = New List(Of PivotGridField)
 
             For Each pgf As PivotGridField In Me.PivotGrid.Fields
                 If Not pgf.Options.ShowInCustomizationForm Then

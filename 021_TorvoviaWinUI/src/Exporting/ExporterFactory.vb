@@ -569,12 +569,12 @@ Namespace Exporting
         ''' <param name="bodyMsg">Content for the email body field</param>
         ''' <param name="filepaths">List of full file paths to add as attachments</param>
         Public Shared Function CreateMailMessage(szMailFrom As String, szMailTo As String, subject As String, bodyMsg As String, filepaths As List(Of String)) As MailMessage
-            Dim ee As New MailMessage
-            With ee
+            Dim message As New MailMessage
+            With message
                 ' The display name on the From address is the product name, and szMailFrom must be
                 ' a valid address or MailAddress throws.
                 .From = New MailAddress(szMailFrom, My.Application.Info.ProductName)
-                Dim mailTos As List(Of String) = ExporterFactory.SplitEmailAddressesFromSingeField(szMailTo)
+                Dim mailTos As List(Of String) = ExporterFactory.SplitEmailAddressesFromSingleField(szMailTo)
                 For Each szMailTo In mailTos
                     .To.Add(szMailTo)
                 Next
@@ -590,11 +590,11 @@ Namespace Exporting
                     .Attachments.Add(New System.Net.Mail.Attachment(ms, System.IO.Path.GetFileName(szFile)))
                 Next
             End With
-            Return ee
+            Return message
         End Function
 
 
-        Public Shared Function SplitEmailAddressesFromSingeField(emailAddresses As String) As List(Of String)
+        Public Shared Function SplitEmailAddressesFromSingleField(emailAddresses As String) As List(Of String)
             Dim retVal As New List(Of String)
             If String.IsNullOrEmpty(emailAddresses) Then
                 Return retVal
@@ -780,7 +780,7 @@ Namespace Exporting
                     rowMaxFlushGroup = rowCount + 1
                 End If
                 Dim reader As SqlClient.SqlDataReader = sqlCmd.ExecuteReader
-                headerLine = GetColumNamesFromSchemaDataTable(reader.GetSchemaTable, separator)
+                headerLine = GetColumnNamesFromSchemaDataTable(reader.GetSchemaTable, separator)
                 currentFilename = fileOut
                 wtr = New StreamWriter(currentFilename, False, encoding)
                 If firstRowIsColumnNames Then
@@ -852,7 +852,7 @@ Namespace Exporting
             Return exportedFiles
         End Function
 
-        Private Shared Function GetColumNamesFromSchemaDataTable(dtSchema As DataTable, separator As String) As String
+        Private Shared Function GetColumnNamesFromSchemaDataTable(dtSchema As DataTable, separator As String) As String
             Dim sb As New StringBuilder
             For Each row As DataRow In dtSchema.Rows
                 If sb.Length > 0 Then sb.Append(separator)

@@ -169,7 +169,7 @@ Public Class BaseForm
 
                 hdc = Help.GetHelpTopicEntry(HelpTopicEntryKey)
 
-                '00032064                Failed invocation of ShowHelp causes unhandled exception when two or more fields have focus
+                ' Failed invocation of ShowHelp causes unhandled exception when two or more fields have focus
                 If Not hdc.PageName Is Nothing AndAlso Not hdc.PageName = "" Then
                     'NB:      html files for windows help need to be 7 bit ascii char.
                     'NB2:     use programs->accessories->notepad in WIN98 to save as 7 bit ascii before registering

@@ -18,7 +18,7 @@ Public Interface IObjectWalker
   Sub Init(ByVal sysArgs As ISystemArguments)
   Sub Init(ByVal sysArgs As ISystemArguments, ByVal translator As IObjectWalkerTranslator)
 
-  ReadOnly Property IsInitilized As Boolean
+  ReadOnly Property IsInitialized As Boolean
 
   Function CreateTranslator() As IObjectWalkerTranslator
   Function CreateTranslator(ByVal translationId As Integer) As IObjectWalkerTranslator
@@ -40,7 +40,7 @@ Public Interface IObjectWalker
   ''' </summary>
   Sub Walk(ByVal parentTypeName As String, ByVal obj As Object)
 
-  Sub WalkTransaltion(ByVal obj As Object)
+  Sub WalkTranslation(ByVal obj As Object)
 
   Sub Walk(ByVal uiObject As Object, inheritingName As String)
 

@@ -189,7 +189,7 @@ Partial Public Class Despatch
     ''' <summary>
     ''' Opens a record or creates a new record ready to be saved
     ''' </summary>
-    Friend Function OpenAutoTrasferDespatch(myOrder As Order, pallet As Pallet, ByRef errMsg As String) As IMethodResult
+    Friend Function OpenAutoTransferDespatch(myOrder As Order, pallet As Pallet, ByRef errMsg As String) As IMethodResult
 
         'See if a record exists for this order and SourceFacility combination if not, create it
         Dim rtnResult As IMethodResult = OpenRecordByFilterArguments(New Despatch.FilterArguments With {.SourceFacilityId = pallet.FacilityId, .OrderId = myOrder.ID})

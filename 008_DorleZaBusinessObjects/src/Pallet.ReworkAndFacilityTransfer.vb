@@ -547,7 +547,7 @@ Partial Public Class Pallet
                 Throw New ApplicationException(errMsg)
             End If
 
-            errRes = transferDespatch.OpenAutoTrasferDespatch(transferOrder, pallets.First, errMsg)
+            errRes = transferDespatch.OpenAutoTransferDespatch(transferOrder, pallets.First, errMsg)
             LogAutoTransferMessage("OpenAutoTransferDespatch", errRes.Result = IMethodResult.MethodResultStatus.Success, MethodBase.GetCurrentMethod.Name)
             If errRes.Result <> IMethodResult.MethodResultStatus.Success Then
                 Throw New ApplicationException(errMsg)

@@ -7,7 +7,7 @@ Imports System.Threading
 Public Class StarNetClient
     Inherits TcpClientBase
 
-    Private Property IncommingBuffer As String
+    Private Property IncomingBuffer As String
     Private Shared Property TextEncoding As Encoding = System.Text.Encoding.ASCII
 
     Private Const STARNET_CMD_LIST_PRINTERS As String = "*|9"
@@ -17,12 +17,12 @@ Public Class StarNetClient
 
     End Sub
     ''' <summary>
-    ''' Only complete messages reach the base handler. A partial tail waits in IncommingBuffer for
+    ''' Only complete messages reach the base handler. A partial tail waits in IncomingBuffer for
     ''' the next receive.
     ''' </summary>
     Protected Overrides Sub OnRecievedData(ByVal szData As String)
-        ' IncommingBuffer holds any data from previous incomming partial message
-        Dim msgs = BuildDataMessageIncBuffer(IncommingBuffer, szData)
+        ' IncomingBuffer holds any data from previous incoming partial message
+        Dim msgs = BuildDataMessageIncBuffer(IncomingBuffer, szData)
         If msgs Is Nothing OrElse msgs.Count = 0 Then Exit Sub
 
         ' Each message from this point should be a full message (End To end)

@@ -1411,7 +1411,7 @@ Partial Public Class Audit
 
 	End Function
 
-	Public Shared Function ConvertRecordOjbectStateToRecordComparisonTable(ByVal recordHistoryXml As String) As DataTable
+	Public Shared Function ConvertRecordObjectStateToRecordComparisonTable(ByVal recordHistoryXml As String) As DataTable
 		' Empty input, or input not starting with "<", returns Nothing. Input that yields no field
 		' lines returns an empty table that still has the three columns.
 		If String.IsNullOrEmpty(recordHistoryXml) Then Return Nothing

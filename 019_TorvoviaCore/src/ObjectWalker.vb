@@ -47,7 +47,7 @@ Public Class ObjectWalker
     ''' <summary>
     ''' This depends only on the cache. Walk and WalkNode return silently while it is False.
     ''' </summary>
-    Public ReadOnly Property IsInitilized As Boolean Implements IObjectWalker.IsInitilized
+    Public ReadOnly Property IsInitialized As Boolean Implements IObjectWalker.IsInitialized
         Get
             Return mCache IsNot Nothing
         End Get
@@ -154,7 +154,7 @@ Public Class ObjectWalker
     ''' Translation is forced on and security off, regardless of the object's own flags or the
     ''' translator's Enabled setting.
     ''' </summary>
-    Public Sub WalkTransaltion(obj As Object) Implements IObjectWalker.WalkTransaltion
+    Public Sub WalkTranslation(obj As Object) Implements IObjectWalker.WalkTranslation
         _thisTranslationEnabled = True
         _thisSecurityEnabled = False
         Walk(obj, String.Empty)
@@ -197,7 +197,7 @@ Public Class ObjectWalker
 
 
         If uiObject Is Nothing Then Return
-        If Not IsInitilized Then Return
+        If Not IsInitialized Then Return
 
         uiTranslateableControl = GetWalkableControlRow(uiObject)
         If uiTranslateableControl Is Nothing Then Return
@@ -419,7 +419,7 @@ Public Class ObjectWalker
     ''' </summary>
     Public Sub WalkNode(rootObject As Object, uiObject As Object, ByRef inheritingName As String) Implements IObjectWalker.WalkNode
         If uiObject Is Nothing Then Return
-        If Not IsInitilized Then Return
+        If Not IsInitialized Then Return
 
         Dim uiTranslateableControl As UITranslationDataSet.TranslateableControlRow
         uiTranslateableControl = GetWalkableControlRow(uiObject)
@@ -508,7 +508,7 @@ Public Class ObjectWalker
     Public Sub RefreshCache() Implements IObjectWalker.RefreshCache
         Me.IntCommon()
         ' This replaces the dataset built by IntCommon. If GetTranslationCache throws, the empty
-        ' dataset stays, so IsInitilized is True but no control type matches.
+        ' dataset stays, so IsInitialized is True but no control type matches.
         Cache = TranslationUtil.GetTranslationCache(Me.mSysArgs, Me.Translator.TranslationId)
     End Sub
     Public Function GetCache() As Object Implements IObjectWalker.GetCache

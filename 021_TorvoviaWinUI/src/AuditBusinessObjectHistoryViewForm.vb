@@ -43,7 +43,7 @@ Public Class AuditBusinessObjectHistoryViewForm
             ' row changes leave the details unchanged.
             UpdateChangeGridOnHistoryRowChanged = False
             Me.GridHistory.DataSource = oAudit.GetRecordDataTable
-            Me.GridChanges.DataSource = Core.Audit.ConvertRecordOjbectStateToRecordComparisonTable(oAudit.ObjectState)
+            Me.GridChanges.DataSource = Core.Audit.ConvertRecordObjectStateToRecordComparisonTable(oAudit.ObjectState)
             ColFieldName.BestFit()
         Catch ex As Exception
             mSysArgs.ShowErr(Me, ex)
@@ -136,7 +136,7 @@ Public Class AuditBusinessObjectHistoryViewForm
     End Sub
 
     Private Sub ShowAuditChanges(ByVal changeData As String)
-        Me.GridChanges.DataSource = Core.Audit.ConvertRecordOjbectStateToRecordComparisonTable(changeData)
+        Me.GridChanges.DataSource = Core.Audit.ConvertRecordObjectStateToRecordComparisonTable(changeData)
         Me.ColFieldName.BestFit()
     End Sub
 

@@ -10,7 +10,7 @@ Public Class RsBaseControl
     Public Sub WalkObject(sender As Object)
         If BaseControlSysArgs Is Nothing Then Exit Sub
 
-        BaseControlSysArgs.CoreApp.ObjectWalker.WalkTransaltion(sender)
+        BaseControlSysArgs.CoreApp.ObjectWalker.WalkTranslation(sender)
     End Sub
 
     ''' <summary>

@@ -400,7 +400,7 @@ Public Class UserLoginDialog
                     LciPassword.Text = "&Password"
                     UITranslationHelper.TranslateUIFromCache(Me, uiTrans, Me.formTranslationCache, newTranslationId)
 
-                    mApp.SysArgs.CoreApp.ObjectWalker.WalkTransaltion(Root)
+                    mApp.SysArgs.CoreApp.ObjectWalker.WalkTranslation(Root)
                 End If
             Catch ex As Exception
                 MessageBoxShowErr(ex, Me)

@@ -633,7 +633,7 @@ Public Class rsLookupControl
     End Property
 
     <Browsable(False)> _
-    Public ReadOnly Property IsInitilized() As Boolean
+    Public ReadOnly Property IsInitialized() As Boolean
         Get
             Return ValidateRequiredSettings()
         End Get
@@ -819,7 +819,7 @@ Public Class rsLookupControl
                 ByRef ReturnValue2 As String) As String
 
 
-        If IsInitilized = False Then
+        If IsInitialized = False Then
             Return ""
         End If
         If msysArgs Is Nothing Then

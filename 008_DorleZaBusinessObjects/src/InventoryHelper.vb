@@ -218,8 +218,8 @@ Public Class InventoryHelper
 				Dim quantity = selection.Item2
 
 				Dim newPalletId = CreatePalletFromExistingPallet(sysArgs, tran, currentPalletId)
-				Dim blah = MovePacksToNewPallet(sysArgs, tran, currentPalletId, newPalletId, quantity)
-				If blah.IsSuccessful = False Then Return blah
+				Dim moveResult = MovePacksToNewPallet(sysArgs, tran, currentPalletId, newPalletId, quantity)
+				If moveResult.IsSuccessful = False Then Return moveResult
 				orderValidator.AllocatePallet(newPalletId)
 				' Keys are new pallet ids and values are source ids. The same source pallet may
 				' appear in several tuples, and each occurrence gets its own new pallet.

@@ -1241,8 +1241,8 @@ WHERE LocationRoom.FacilityId = {0} AND LocationRoom.DeletedDate > GetDate()
             Case Else
 
                 Dim selfName As String = ClassNameAsWords
-                Dim errObject As Integer = 0
-                Dim otherObject As Integer
+                Dim roomAreaId As Integer = 0
+                Dim assignedCount As Integer
 
 
                 '1-M (LocationRow)
@@ -1252,25 +1252,25 @@ WHERE LocationRoom.FacilityId = {0} AND LocationRoom.DeletedDate > GetDate()
                 With roomArea
                     Dim filterArgs As New LocationRoomArea.FilterArguments
                     filterArgs.LocationRoomId("=") = CInt(value)
-                    ' Only the first area of the room is checked. With no area, errObject
+                    ' Only the first area of the room is checked. With no area, roomAreaId
                     ' stays 0 and rows are counted for area 0.
                     If .OpenRecordWithProperties(filterArgs, {"LocationRoomAreaId"}).IsSuccessful = True Then
-                        errObject = CInt(.ID)
+                        roomAreaId = CInt(.ID)
                     End If
                 End With
 
                 Dim rowHelper As LocationRow = New LocationRow(mSysArgs, mDbTransaction) 'child table
                 ' Rows and pallets are counted with the current local time as the deleted-date
                 ' argument.
-                otherObject = rowHelper.RecordCountByLocationRoomAreaId(CInt(errObject), System.DateTime.Now)
-                If otherObject > 0 Then returnMethodResult.ErrorMessage &= selfName & " is currently assigned to " & otherObject & " " & rowHelper.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
+                assignedCount = rowHelper.RecordCountByLocationRoomAreaId(CInt(roomAreaId), System.DateTime.Now)
+                If assignedCount > 0 Then returnMethodResult.ErrorMessage &= selfName & " is currently assigned to " & assignedCount & " " & rowHelper.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
 
 
                 '1-M (Pallet)
 
                 Dim palletHelper As Pallet = New Pallet(mSysArgs, mDbTransaction) 'child table
-                otherObject = palletHelper.RecordCountByLocationRoomId(CType(value, Integer), System.DateTime.Now)
-                If otherObject > 0 Then returnMethodResult.ErrorMessage &= selfName & " is currently assigned to " & otherObject & " " & palletHelper.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
+                assignedCount = palletHelper.RecordCountByLocationRoomId(CType(value, Integer), System.DateTime.Now)
+                If assignedCount > 0 Then returnMethodResult.ErrorMessage &= selfName & " is currently assigned to " & assignedCount & " " & palletHelper.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
 
 
                 ' Errors always block. ignoreWarnings only skips the warning step and never

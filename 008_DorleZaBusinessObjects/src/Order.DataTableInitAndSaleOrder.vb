@@ -484,7 +484,7 @@ Partial Public Class Order
                 .FacilityId = -1
                 .CustomerId = customerId
                 .OrderDate = despatchDate
-                .OrderTypeId = 1 'sale order
+                .OrderTypeId = OrderType.OrderTypeIndex.Sale
                 .CurrencyId = Registry.AppReg(sysargs).DefaultCurrencyId
                 .PaymentMethodId = .Customer.CustomerPaymentMethodId
                 .Priced = True

@@ -20,7 +20,7 @@ Partial Public Class Order
         Dim results As New List(Of IValidateRecordResult)
 
         'N.B. Order type specific validation can be found in OrderLineValidation. 
-        If CustomerId = 0 OrElse (CustomerId < 0 AndAlso OrderTypeId = 1) Then
+        If CustomerId = 0 OrElse (CustomerId < 0 AndAlso OrderTypeId = OrderType.OrderTypeIndex.Sale) Then
             results.Add(New ValidateRecordResult("CustomerID", "Customer must be specified."))
         End If
         If OrderTypeId = 0 Then
@@ -35,8 +35,8 @@ Partial Public Class Order
         If OrderDate = Constants.EmptyDateValue Then
             results.Add(New ValidateRecordResult("OrderDate", "Order Date must be specified."))
         End If
-        ' Zero always fails. A negative facility fails only for order types 2 and 3.
-        If FacilityId = 0 OrElse (FacilityId < 0 AndAlso (OrderTypeId = 2 OrElse OrderTypeId = 3)) Then
+        ' Zero always fails. A negative facility fails only for Transfer and SaleAndTransfer orders.
+        If FacilityId = 0 OrElse (FacilityId < 0 AndAlso (OrderTypeId = OrderType.OrderTypeIndex.Transfer OrElse OrderTypeId = OrderType.OrderTypeIndex.SaleAndTransfer)) Then
             results.Add(New ValidateRecordResult("FacilityId", "Facility must be specified."))
         End If
 
@@ -46,12 +46,12 @@ Partial Public Class Order
 
         Dim appRegWrapper As AppRegistryWraper = Registry.AppReg(mSysArgs)
         If appRegWrapper.UseMarketRequirements Then
-            If OrderTypeId = 1 OrElse OrderTypeId = 3 Then
+            If OrderTypeId = OrderType.OrderTypeIndex.Sale OrElse OrderTypeId = OrderType.OrderTypeIndex.SaleAndTransfer Then
                 If MarketId <= 0 Then
                     results.Add(New ValidateRecordResult("MarketId", "Market must be specified."))
                 End If
             Else
-                ' For order types other than 1 and 3 the market is forced to -1, so any market
+                ' For order types other than Sale and SaleAndTransfer the market is forced to -1, so any market
                 ' the user picked is discarded.
                 MarketId = -1
             End If
@@ -62,10 +62,10 @@ Partial Public Class Order
                 results.Add(New ValidateRecordResult("MarketId", "Market must be specified."))
             End If
         End If
-        ' Either setting turns the check on, but it still applies only to order types 1 and 3.
+        ' Either setting turns the check on, but it still applies only to Sale and SaleAndTransfer orders.
         ' With both off, any marketer is replaced by -1.
         If appRegWrapper.UseMarketer OrElse appRegWrapper.EnableMarketerOnTransfers Then
-            If (OrderTypeId = 1 OrElse OrderTypeId = 3) AndAlso MarketerId = 0 Then
+            If (OrderTypeId = OrderType.OrderTypeIndex.Sale OrElse OrderTypeId = OrderType.OrderTypeIndex.SaleAndTransfer) AndAlso MarketerId = 0 Then
                 results.Add(New ValidateRecordResult("MarketerId", "Marketer must be specified."))
             End If
         Else
@@ -113,9 +113,9 @@ Partial Public Class Order
             results.Add(New ValidateRecordResult("ExchangeRate", "Exchange Rate must be specified."))
         End If
 
-        ' An unpriced type 1 or 3 order is rejected as soon as any of its despatches is
+        ' An unpriced Sale or SaleAndTransfer order is rejected as soon as any of its despatches is
         ' exported.
-        If (Not Priced) And (OrderTypeId = 1 OrElse OrderTypeId = 3) Then
+        If (Not Priced) And (OrderTypeId = OrderType.OrderTypeIndex.Sale OrElse OrderTypeId = OrderType.OrderTypeIndex.SaleAndTransfer) Then
 
             Dim args As New Order.FilterArguments
             If Me.Despatches.Any(Function(d) d.Exported) Then
@@ -490,13 +490,13 @@ Partial Public Class Order
 
         Dim res As IMethodResult = OpenRecordByFilterArguments(New Order.FilterArguments() With {.FacilityId = receivingFacilityId,
                                                                                                  .OrderNumber = newOrderNumber,
-                                                                                                 .OrderTypeId = 2})
+                                                                                                 .OrderTypeId = OrderType.OrderTypeIndex.Transfer})
         If res.Result <> IMethodResult.MethodResultStatus.Successful Then
             ' AddNew runs before the fields are set so that nothing from the failed open
             ' carries into the new order.
             AddNew()
             OrderNumber = newOrderNumber
-            OrderTypeId = 2
+            OrderTypeId = OrderType.OrderTypeIndex.Transfer
             FacilityId = receivingFacilityId
             AutoTransfer = True
             MarketId = -1

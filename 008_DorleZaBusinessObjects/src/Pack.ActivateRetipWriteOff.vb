@@ -400,7 +400,7 @@ Partial Public Class Pack
         .BestBeforeDate = Pack.BestBeforeDate
         .ProductId = Pack.ProductId
         .PalletId = Pack.PalletId
-        .PackStatusId = 2
+        .PackStatusId = PackStatus.PackStatusIndex.Instore
         .PackedOrderLineId = Pack.PackedOrderLineId
         .DespatchDate = Torvovia.Interfaces.Constants.EmptyDateValue
         .PackJobId = Pack.PackJobId
@@ -493,7 +493,7 @@ Partial Public Class Pack
         .PalletId = p.PalletId
         ' PackrunId keeps the original run, and ReTippedPackrunId records the run the pack is
         ' re-tipped into.
-        .PackStatusId = 5 'Re-Tipped
+        .PackStatusId = PackStatus.PackStatusIndex.ReTipped
         .PackedOrderLineId = p.PackedOrderLineId
         .ReTippedPackrunId = nNewPackrunId
         .DespatchDate = Torvovia.Interfaces.Constants.EmptyDateValue
@@ -616,9 +616,8 @@ Partial Public Class Pack
           .BestBeforeDate = p.BestBeforeDate
           .ProductId = p.ProductId
           .PalletId = p.PalletId
-          ' Status 6 is the write-off status. The write-off value and reason apply to every pack
-          ' in the call.
-          .PackStatusId = 6 'write off
+          ' The write-off value and reason apply to every pack in the call.
+          .PackStatusId = PackStatus.PackStatusIndex.WriteOff
           .PackedOrderLineId = p.PackedOrderLineId
           .DespatchDate = Torvovia.Interfaces.Constants.EmptyDateValue
           .PackJobId = p.PackJobId
@@ -724,7 +723,7 @@ Partial Public Class Pack
           .BestBeforeDate = objPack.BestBeforeDate
           .ProductId = objPack.ProductId
           .PalletId = objPack.PalletId
-          .PackStatusId = 6 'write off
+          .PackStatusId = PackStatus.PackStatusIndex.WriteOff
           .PackedOrderLineId = objPack.PackedOrderLineId
           .DespatchDate = Torvovia.Interfaces.Constants.EmptyDateValue
           .PackJobId = objPack.PackJobId

@@ -170,7 +170,7 @@ Partial Public Class Packrun
 			validateRetValue.Add(New ValidateRecordResult("OrderId", "Order must be set for Return To Supplier run."))
 		End If
 		Dim reg As AppRegistryWraper = Registry.AppReg(mSysArgs)
-		If (reg.PackoutReportPortalApprovalRequired AndAlso Me.ApprovedForWebPortal AndAlso Me.PackrunStatusId <> 2) Then
+		If (reg.PackoutReportPortalApprovalRequired AndAlso Me.ApprovedForWebPortal AndAlso Me.PackrunStatusId <> PackrunStatus.PackrunStatusIndex.Completed) Then
 			validateRetValue.Add(New ValidateRecordResult("ApprovedForWebPortal", "Only completed runs can be approved for the web portal."))
 		End If
 		' Only saved runs are checked. Only the dates are compared, so a harvest on the start

@@ -186,9 +186,9 @@ Partial Public Class Packrun
 		DescriptionField = "<AUTO>"
 		StartDateTime = DateAndTime.Now
 		If Registry.AppReg(mSysArgs).EnablePendingStatus Then
-			PackrunStatusId=3
+			PackrunStatusId=PackrunStatus.PackrunStatusIndex.Pending
 		Else
-			PackrunStatusId=1
+			PackrunStatusId=PackrunStatus.PackrunStatusIndex.Current
 		End If
 
 		PackrunTypeId = Registry.AppReg(mSysArgs).DefaultPackrunTypeId	

@@ -1586,8 +1586,8 @@ Public Class PackrunQcLot
                     rslt = Nothing
                 End If
 
-                ' Lot creation is refused for any PackrunStatusId other than 1.
-                If run.PackrunStatusId <> 1 Then
+                ' Lot creation is refused for any PackrunStatusId other than Current.
+                If run.PackrunStatusId <> PackrunStatus.PackrunStatusIndex.Current Then
                     Throw New Exception("Cannot create a new QC Lot: Packrun is completed.")
                 End If
 

@@ -226,13 +226,13 @@ Partial Public Class Pallet
                     errmsg = methodResult.ErrorMessage
                     Throw New Exception(String.Concat("Could not open Pallet where Id = ", nPalletID, ". ", errmsg))
                 End If
-                ' The required status id depends on the session setting: 7 when pallets are
-                ' created in packed status, otherwise 1.
+                ' The required status depends on the session setting: Packed when pallets are
+                ' created in packed status, otherwise Instore.
                 If Application.SessionCache.PalletsCreatedInPackedStatus Then
-                    If .PalletStatusId <> 7 Then
+                    If .PalletStatusId <> PalletStatus.PalletStatusIndex.Packed Then
                         Throw New Exception("Can not delete a pallet that is not in packed status.")
                     End If
-                ElseIf .PalletStatusId <> 1 Then
+                ElseIf .PalletStatusId <> PalletStatus.PalletStatusIndex.Instore Then
                     Throw New Exception("Can not delete a pallet that is not instore.")
                 End If
                 For Each packItem As Pack In palletObj.Packs
@@ -245,8 +245,8 @@ Partial Public Class Pallet
                 transPalletObj.PalletId = nPalletID
                 transPalletObj.LookupField = palletObj.LookupField
                 transPalletObj.PalletTypeId = palletObj.PalletTypeId
-                ' The transaction pallet is recorded with status id 3.
-                transPalletObj.PalletStatusId = 3
+                ' The transaction pallet is recorded with status Deleted.
+                transPalletObj.PalletStatusId = PalletStatus.PalletStatusIndex.Deleted
                 transPalletObj.DespatchId = -1
                 transPalletObj.InwardsReceiptId = -1
                 transPalletObj.FullPalletNumber = palletObj.FullPalletNumber

@@ -62,7 +62,7 @@ Partial Public Class Pallet
 			Dim CustomerId As Integer = dt.Rows(0).NzInt("CustomerID")
 			Dim OrderId As Integer = dt.Rows(0).NzInt("OrderID")
 			Dim debitTypeID As Integer = dt.Rows(0).NzInt("DebitTypeID")
-			If OrderTypeId = 2 Then
+			If OrderTypeId = OrderType.OrderTypeIndex.Transfer Then
 				errMsg = "Unable to create debit note for a transfer"
 				Throw New ApplicationException(errMsg)
 			End If

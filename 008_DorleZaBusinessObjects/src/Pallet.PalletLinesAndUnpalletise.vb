@@ -307,7 +307,7 @@ Partial Public Class Pallet
                 ' # 20110106
                 If Not Registry.AppReg(mSysArgs).PreventPalletisationOnCompletedPackruns Then
                 Else
-                    If packToUnpalletise.PackJob.Packrun.PackrunStatusId = 2 Then
+                    If packToUnpalletise.PackJob.Packrun.PackrunStatusId = PackrunStatus.PackrunStatusIndex.Completed Then
                         ' Completed.
                         errmsg = "Packrun is completed and pack cannot be unpalletised. Re-open packrun first"
                         Throw New Exception(errmsg)
@@ -507,7 +507,7 @@ Partial Public Class Pallet
                     ' # 20110106
                     If Not Registry.AppReg(mSysArgs, myDbTransaction).PreventPalletisationOnCompletedPackruns Then
                     Else
-                        If packToUnpalletise.PackJob.Packrun.PackrunStatusId = 2 Then
+                        If packToUnpalletise.PackJob.Packrun.PackrunStatusId = PackrunStatus.PackrunStatusIndex.Completed Then
                             ' Completed.
                             errmsg = "Packrun is completed and pack cannot be unpalletised. Re-open packrun first"
                             Throw New Exception(errmsg)

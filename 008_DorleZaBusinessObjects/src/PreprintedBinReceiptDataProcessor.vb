@@ -25,9 +25,9 @@ Public Class PreprintedBinReceiptDataProcessor
 
         Try
             Dim filter As New OfflineReceiptSyncStaging.FilterArguments()
-            ' Only pending stagings (status 1) created before this run starts are picked up.
+            ' Only pending stagings (SyncUnprocessed) created before this run starts are picked up.
             filter.CreatedDateTime("<") = Now
-            filter.OfflineReceiptSyncStatusId("=") = 1
+            filter.OfflineReceiptSyncStatusId("=") = OfflineReceiptSyncStatus.OfflineReceiptSyncStatusIndex.SyncUnprocessed
 
             Dim syncStagingObjs As List(Of OfflineReceiptSyncStaging) = New OfflineReceiptSyncStaging(sysArgs).ListAsOfflineReceiptSyncStagings(filter)
             For Each staging In syncStagingObjs
@@ -91,24 +91,24 @@ Public Class PreprintedBinReceiptDataProcessor
                     ' instead.
                     syncErr = SyncPickerBins(sysArgs, receiptDt2, packDt, receiptDate, palletDt, tempDt).ErrorMessage
                     If Not String.IsNullOrEmpty(syncErr) Then
-                        'create error record, update sync record ID to 3
+                        'create error record, update sync record status to SyncError
                         CreateErrorRecord(sysArgs, staging.ID, receiptDt2.Rows(0).nzStr("Number"), "", syncErr)
-                        staging.OfflineReceiptSyncStatusId = 3
+                        staging.OfflineReceiptSyncStatusId = OfflineReceiptSyncStatus.OfflineReceiptSyncStatusIndex.SyncError
                         staging.SaveRecord()
                     Else
-                        'update sync record ID to 2
+                        'update sync record status to SyncProcessed
                         Dim errorPallets = palletDt.AsEnumerable().Where(Function(row) Not CBool(row("Success")))
-                        ' Status 3 is set when any pallet failed, with one error record per failed
-                        ' pallet. Status 2 means every pallet synced.
+                        ' SyncError is set when any pallet failed, with one error record per failed
+                        ' pallet. SyncProcessed means every pallet synced.
                         If errorPallets.Count > 0 Then
                             'create error record for each pallet/receipt combination
                             For Each row In errorPallets
                                 CreateErrorRecord(sysArgs, staging.ID, receiptDt2.Rows(0).nzStr("Number"), row.nzStr("PalletNumber"), row.nzStr("ErrorMsg"))
                             Next
-                            staging.OfflineReceiptSyncStatusId = 3
+                            staging.OfflineReceiptSyncStatusId = OfflineReceiptSyncStatus.OfflineReceiptSyncStatusIndex.SyncError
                             staging.SaveRecord()
                         Else
-                            If staging.OfflineReceiptSyncStatusId <> 3 Then staging.OfflineReceiptSyncStatusId = 2
+                            If staging.OfflineReceiptSyncStatusId <> OfflineReceiptSyncStatus.OfflineReceiptSyncStatusIndex.SyncError Then staging.OfflineReceiptSyncStatusId = OfflineReceiptSyncStatus.OfflineReceiptSyncStatusIndex.SyncProcessed
                             staging.SaveRecord()
                         End If
                     End If

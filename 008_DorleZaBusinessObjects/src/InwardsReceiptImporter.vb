@@ -1246,7 +1246,7 @@ Public Class InwardsReceiptImporter
                 ' receipt transaction header.
                 packs.CreateReceiptedPacks(plantingId, GetBCBatchId(plantingId, inwardsreceipt), product.ID, Now(), _
                                                         inwardsreceipt.DestinationFacilityId, auditGroup, _
-                                                        createdPackIds, CType(palletqty, Integer), palletWeight, _
+                                                        createdPackIds, palletqty, palletWeight, _
                                                         -1, inwardsreceipt.ReceiptedDate, -1, _
                                                        PackStatus.PackStatusIndex.Instore, _dbTrans)
 

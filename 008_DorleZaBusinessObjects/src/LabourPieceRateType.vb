@@ -1082,7 +1082,7 @@ Finished:
                 If Len(methodResult.ErrorMessage) > 0 Then
                     Return methodResult
 
-                ElseIf CBool(ignoreWarnings) = True Then
+                ElseIf ignoreWarnings = True Then
 
                     Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                 ElseIf Len(methodResult.WarningMessage) > 0 Then

@@ -1262,7 +1262,7 @@ WHERE LocationRoom.FacilityId = {0} AND LocationRoom.DeletedDate > GetDate()
                 Dim rowHelper As LocationRow = New LocationRow(mSysArgs, mDbTransaction) 'child table
                 ' Rows and pallets are counted with the current local time as the deleted-date
                 ' argument.
-                assignedCount = rowHelper.RecordCountByLocationRoomAreaId(CInt(roomAreaId), System.DateTime.Now)
+                assignedCount = rowHelper.RecordCountByLocationRoomAreaId(roomAreaId, System.DateTime.Now)
                 If assignedCount > 0 Then returnMethodResult.ErrorMessage &= selfName & " is currently assigned to " & assignedCount & " " & rowHelper.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
 
 

@@ -331,7 +331,7 @@ Partial Public Class Order
     ''' </summary>
     Public Function RecordCountByOrderNumber(ByVal value As String, ByVal deletedDate As DateTime) As Integer
         Dim fa As New FilterArguments
-        fa.DeletedDate(">=") = CDate(deletedDate)
+        fa.DeletedDate(">=") = deletedDate
         fa.OrderNumber("=") = value
 
         Return RecordCount(fa)
@@ -442,7 +442,7 @@ Partial Public Class Order
                 Dim cmd = .GetSqlStringCommand(sql)
 
                 ' The order ID is passed as a parameter rather than joined into the SQL text.
-                .AddInParameter(cmd, "OrderId", DbType.Int32, CInt(orderId))
+                .AddInParameter(cmd, "OrderId", DbType.Int32, orderId)
 
                 Return Data.ExecuteDataTable(mSysArgs, mDbTransaction, cmd)
             Catch ex As Exception

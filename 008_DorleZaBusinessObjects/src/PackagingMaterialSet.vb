@@ -195,7 +195,7 @@ Public Class PackagingMaterialSet
             If Value = Nothing Then Value = EmptyDateValue
             ' Any DeletedDate other than EmptyDateValue marks the record deleted. Setting
             ' EmptyDateValue is how reactivation undeletes it.
-            RecordIsDeleted = CDate(Value) <> EmptyDateValue
+            RecordIsDeleted = Value <> EmptyDateValue
             mDataRow(FieldNames.DeletedDate) = Value
         End Set
     End Property

@@ -211,7 +211,7 @@ Public Class PackrunSummary
             Return CInt(mDataRow.Item(DISPLAY_FIELDNAME))
         End Get
         Set(ByVal Value As Integer)
-            mDataRow.Item(DISPLAY_FIELDNAME) = CType(Value, Integer)
+            mDataRow.Item(DISPLAY_FIELDNAME) = Value
         End Set
     End Property
     Public ReadOnly Property Packrun() As Packrun

@@ -998,7 +998,7 @@ Imports DorleZa.Utils
             .SupplierModuleId = supplierModuleId
             .ProduceId = produceId
             .VarietyId = varietyId
-            .PlantingCode = CType(plantingCode, String)
+            .PlantingCode = plantingCode
             .SeasonId = seasonId
         End With
         'perform the open record here
@@ -1013,7 +1013,7 @@ Imports DorleZa.Utils
             .SupplierModuleId = supplierModuleId
             .ProduceId = produceId
             .VarietyId = varietyId
-            .PlantingCode = CType(plantingCode, String)
+            .PlantingCode = plantingCode
             .SeasonId = seasonId
         End With
         Return Me.RecordExists(oFilterArgs)

@@ -61,7 +61,7 @@ Partial Public Class Product
                         ' delete" followed by a newline. With two blocking types there are two
                         ' such lines, and the message always ends in a line break. A count of 0 or
                         ' below adds nothing.
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New CustomerGroupProductDefinition(mSysArgs, mDbTransaction)
@@ -70,31 +70,31 @@ Partial Public Class Product
                     ' positive count appends a line, so the order of the blocks decides the order
                     ' of the lines in the message.
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New CustomerProductPricing(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New DespatchAllocatePack(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New DespatchAllocatePartPallet(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New DespatchPack(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New DespatchProductSummary(mSysArgs, mDbTransaction)
@@ -103,37 +103,37 @@ Partial Public Class Product
                     ' blocks deletion.
                     lCount = .RecordCountByInwardsReceiptProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New GrowerPaymentDeductionLine(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New GrowerPaymentIncomeLine(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New HarvestEvent(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New ImportProductMapping(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New InwardsBinLine(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New InwardsTrans(mSysArgs, mDbTransaction)
@@ -142,229 +142,229 @@ Partial Public Class Product
                     ' call shape must keep this difference.
                     lCount = .RecordCountByProductId(CInt(value))
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New OrderLine(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New OrderTemplateLine(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New Pack(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New PackJob(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New PackrunGroupProductRate(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New PackrunInvoicePackagingLine(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New PackrunInvoiceThroughputLine(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New PackrunProductRate(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New PackrunSummary(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New PackrunTransferRate(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New PackToSubProduct(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New Pallet(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New PalletLine(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New PaymentInvoiceCostLine(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New PaymentInvoiceLine(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New PaymentPoolCost(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New PaymentPoolSupplierPaymentLine(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New PaymentRunClosingBalance(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New PaymentRunInternalSales(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New ProductBreakdown(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New ProductExternalMapping(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New ProductionPlanRequestLine(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New ProductionPlanTemplateLine(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New ProductionPlanToOrderLine(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New ProductToCustomer(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New ProductToOrderProduct(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New ProductToPalletType(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New ProductToSubProduct(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New PurchaseOrderLine(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New PurchaseOrderSundryCostProduct(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New ReworkRunPack(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New SalesInvoiceFileProductMapping(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New SalesInvoiceLine(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New ServiceInvoiceTemplateLineProduct(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New SupplierProductDeductionDefault(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New TemplatePackJob(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New TransPack(mSysArgs, mDbTransaction)
                     lCount = .RecordCountByProductId(CInt(value))
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 With New Variety(mSysArgs, mDbTransaction)
@@ -372,7 +372,7 @@ Partial Public Class Product
                     ' waste product blocks deletion.
                     lCount = .RecordCountByWasteProductId(CInt(value), Now)
                     If lCount > 0 Then
-                        lMethodResult.ErrorMessage &= CStr(productLabel) & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
+                        lMethodResult.ErrorMessage &= productLabel & " is currently assigned to " & lCount & " " & .ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
                     End If
                 End With
                 ' Errors win over ignoreWarnings. Any blocking reference returns the result with

@@ -584,7 +584,7 @@ Public Class ProductCodeAttribute
         ' Errors block even when warnings are ignored. Warnings block only when ignoreWarnings
         ' is False. With no messages set, the result becomes Success.
         If Len(rvo.ErrorMessage) > 0 Then Return rvo
-        If CBool(ignoreWarnings) Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+        If ignoreWarnings Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         If Len(rvo.WarningMessage) > 0 Then Return rvo
         rvo.Result = IMethodResult.MethodResultStatus.Success
         Return rvo

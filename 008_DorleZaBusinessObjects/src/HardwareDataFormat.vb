@@ -579,8 +579,8 @@ Public Class HardwareDataFormat
 
     Protected Overrides Sub SaveRecordDbCommandCreateAddParameters(ByRef myDb As Microsoft.Practices.EnterpriseLibrary.Data.Database, ByVal myDbCommand As System.Data.Common.DbCommand, ByVal bIsInsert As Boolean)
         'Sets the fields to be inserted or updated from the properties
-        myDb.AddInParameter(myDbCommand, DISPLAY_FIELDNAME, DbType.String, CStr(Me.HardwareDataFormatCode))
-        myDb.AddInParameter(myDbCommand, FieldNames.DeletedDate, DbType.DateTime, CDate(Me.DeletedDate))
+        myDb.AddInParameter(myDbCommand, DISPLAY_FIELDNAME, DbType.String, Me.HardwareDataFormatCode)
+        myDb.AddInParameter(myDbCommand, FieldNames.DeletedDate, DbType.DateTime, Me.DeletedDate)
 
         ' The cast to SqlCommand means this only works with the SQL Server client. Another
         ' provider's command would throw InvalidCastException.

@@ -136,7 +136,7 @@ Public Class LBLDataEvdania
     ''' The array order must match ItemDataIndex: printer, operation type, label format, output.
     ''' </summary>
     Public Shared Function BuildItemData(ByVal printerNumber As Integer, ByVal operationType As Integer, ByVal labelFormat As Integer, ByVal outputNumber As String, ByVal userParam As String) As List(Of String)
-        Return {printerNumber.ToString, operationType.ToString, labelFormat.ToString, outputNumber.ToString, userParam}.ToList
+        Return {printerNumber.ToString, operationType.ToString, labelFormat.ToString, outputNumber, userParam}.ToList
     End Function
 
     Public Shared Function BuildItemData(ByVal printerNumber As Integer, ByVal operationType As Integer, ByVal labelFormat As Integer, ByVal outputNumber As String) As List(Of String)

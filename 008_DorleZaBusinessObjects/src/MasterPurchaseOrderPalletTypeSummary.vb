@@ -580,12 +580,12 @@ Public Class MasterPurchaseOrderPalletTypeSummary
         Dim myParam As SqlClient.SqlParameter
         ' The parameter name comes from DISPLAY_FIELDNAME and must match
         ' @MasterPurchaseOrderId in the INSERT text.
-        myDb.AddInParameter(myDbCommand, DISPLAY_FIELDNAME, DbType.Int32, CInt(Me.MasterPurchaseOrderId))
-        myDb.AddInParameter(myDbCommand, "PalletTypeID", DbType.Int32, CInt(Me.PalletTypeId))
-        myDb.AddInParameter(myDbCommand, "Quantity", DbType.Int32, CInt(Me.Quantity))
-        myDb.AddInParameter(myDbCommand, "GSTApplicable", DbType.Boolean, CBool(Me.GstApplicable))
-        myDb.AddInParameter(myDbCommand, "ChargeRate", DbType.Decimal, CDec(Me.ChargeRate))
-        myDb.AddInParameter(myDbCommand, "DeletedDate", DbType.DateTime, CDate(Me.DeletedDate))
+        myDb.AddInParameter(myDbCommand, DISPLAY_FIELDNAME, DbType.Int32, Me.MasterPurchaseOrderId)
+        myDb.AddInParameter(myDbCommand, "PalletTypeID", DbType.Int32, Me.PalletTypeId)
+        myDb.AddInParameter(myDbCommand, "Quantity", DbType.Int32, Me.Quantity)
+        myDb.AddInParameter(myDbCommand, "GSTApplicable", DbType.Boolean, Me.GstApplicable)
+        myDb.AddInParameter(myDbCommand, "ChargeRate", DbType.Decimal, Me.ChargeRate)
+        myDb.AddInParameter(myDbCommand, "DeletedDate", DbType.DateTime, Me.DeletedDate)
         ' The timestamp parameter is added through SqlCommand directly, so the Database must
         ' produce SqlClient commands or this cast throws InvalidCastException. On insert it is
         ' output only. On update it carries the timestamp that was read, which the WHERE

@@ -565,12 +565,12 @@ Partial Public Class OfflineReceiptSyncStaging
         ' The parameter name comes from DISPLAY_FIELDNAME, but the INSERT text spells
         ' @SerializedXmlData literally. The constant must stay "SerializedXmlData" for the two to
         ' bind.
-        myDb.AddInParameter(myDbCommand, DISPLAY_FIELDNAME, DbType.String, CType(Me.SerializedXmlData, String))
-        myDb.AddInParameter(myDbCommand, "OfflineReceiptSyncStatusId", DbType.Int32, CType(Me.OfflineReceiptSyncStatusId, Integer))
+        myDb.AddInParameter(myDbCommand, DISPLAY_FIELDNAME, DbType.String, Me.SerializedXmlData)
+        myDb.AddInParameter(myDbCommand, "OfflineReceiptSyncStatusId", DbType.Int32, Me.OfflineReceiptSyncStatusId)
         ' DeletedDate is written on every insert and update, so the soft-delete state is saved
         ' along with the other fields.
-        myDb.AddInParameter(myDbCommand, "DeletedDate", DbType.DateTime, CType(Me.DeletedDate, DateTime))
-        myDb.AddInParameter(myDbCommand, "InwardsReceiptId", DbType.Int32, CType(Me.InwardsReceiptId, Integer))
+        myDb.AddInParameter(myDbCommand, "DeletedDate", DbType.DateTime, Me.DeletedDate)
+        myDb.AddInParameter(myDbCommand, "InwardsReceiptId", DbType.Int32, Me.InwardsReceiptId)
         'Add concurtimestamp parameters
         Dim sqlParameter = CType(myDbCommand, SqlCommand).Parameters.Add("@ConcurTimeStamp", Binary, 14)
         If bIsInsert = True Then

@@ -1578,7 +1578,7 @@ Partial Public Class PackrunInvoicePeriod
             myResult = Me.OpenRecord(value)
 
             'If me.enforcedelete = false the check if we can delete
-            If myResult.Result = IMethodResult.MethodResultStatus.Success AndAlso CDate(Me.DeletedDate) < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If myResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)      'Record already marked as 'deleted' - exit method
             End If
 

@@ -938,7 +938,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
                     ' FieldNames.ConcurTimeStamp is a non-empty constant, so the new timestamp is
                     ' always copied back after a save.
-                    If CType(FieldNames.ConcurTimeStamp, String).Length > 0 Then mDataRow(FieldNames.ConcurTimeStamp) = mDb.GetParameterValue(dbCommand, FieldNames.ConcurTimeStamp)
+                    If FieldNames.ConcurTimeStamp.Length > 0 Then mDataRow(FieldNames.ConcurTimeStamp) = mDb.GetParameterValue(dbCommand, FieldNames.ConcurTimeStamp)
 
                     SaveRecordAudit(eventAction)
 
@@ -1305,7 +1305,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
     Public Overrides Function IsTimeStampCurrent() As Boolean
 
         'Check Time Stamp Constraint
-        If CType(FieldNames.ConcurTimeStamp, String).Length = 0 Then Return True
+        If FieldNames.ConcurTimeStamp.Length = 0 Then Return True
 
         Dim filterArgs As New FilterArguments
         With filterArgs
@@ -1612,7 +1612,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
     Public Overrides Sub ReActivateRecord(ByVal value As Object)
 
         'Allow Undelete if deleted via DeletedDate field
-        If CType(FieldNames.DeletedDate, String).Length = 0 Then Exit Sub
+        If FieldNames.DeletedDate.Length = 0 Then Exit Sub
 
         'Retrieve record that is to be Undeleted.
         Dim record As New ProductSize(mSysArgs, mDbTransaction)

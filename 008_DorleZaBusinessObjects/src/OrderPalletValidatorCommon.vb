@@ -222,18 +222,18 @@ Public Class OrderPalletValidatorCommon
                 ' matching line. Despatched amounts are summed over all matching lines.
                 Dim issueQty As Decimal = lineData.NzDec("LineQuantity")
                 Dim despatched As Decimal
-                Dim pallets As Decimal
+                Dim palletQuantity As Decimal
                 If CBool(lineData("FillByWeight")) Then
                     despatched = CDec(issueLines.Sum(Function(x) x.NzDec("DespatchedWeight")))
-                    pallets = grouping.Sum(Function(x) x.NzDec("PackWeight"))
+                    palletQuantity = grouping.Sum(Function(x) x.NzDec("PackWeight"))
                 Else
                     despatched = CDec(issueLines.Sum(Function(x) x.NzInt("DespatchedPacks")))
-                    pallets = grouping.Sum(Function(x) x.NzDec("PackCount"))
+                    palletQuantity = grouping.Sum(Function(x) x.NzDec("PackCount"))
                 End If
                 ' Reaching the issue quantity exactly is allowed. For example, issue 500,
                 ' despatched 420 and pallet 100 gives 520, which exceeds 500, so a Warning is
                 ' returned.
-                If despatched + pallets > issueQty Then
+                If despatched + palletQuantity > issueQty Then
                     Return New MethodResult(IMethodResult.MethodResultStatus.Warning, String.Format("Despatch would exceed quantity for planting: {0} and Product: {1} for this despatch.", grouping.First.NzStr("PlantingCode"), grouping.First.NzStr("ProductCode")))
                 End If
             Else

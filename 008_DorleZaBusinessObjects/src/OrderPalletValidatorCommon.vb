@@ -224,7 +224,7 @@ Public Class OrderPalletValidatorCommon
                 Dim despatched As Decimal
                 Dim palletQuantity As Decimal
                 If CBool(lineData("FillByWeight")) Then
-                    despatched = CDec(issueLines.Sum(Function(x) x.NzDec("DespatchedWeight")))
+                    despatched = issueLines.Sum(Function(x) x.NzDec("DespatchedWeight"))
                     palletQuantity = grouping.Sum(Function(x) x.NzDec("PackWeight"))
                 Else
                     despatched = CDec(issueLines.Sum(Function(x) x.NzInt("DespatchedPacks")))

@@ -462,7 +462,7 @@ Public Class PaymentPoolDataFactory
             ' Price less modifier. SalesModifierId 1 takes a fixed amount per unit, and 2 takes a
             ' percentage of the unit price. Example: price 20, rate 5, id 2 gives 1.00 off per
             ' unit, so 10 units give 200 − 10 = 190. A row with no sales gets 0.
-            poolRow("GrossSalesOriginal") = CDec((From x In rowsToDelete Where x.NzStr("UniqueId") = uniqueId Select CDec(x.NzDec("Price")) - CDec(x.NzDec("Modifier"))).Sum)
+            poolRow("GrossSalesOriginal") = (From x In rowsToDelete Where x.NzStr("UniqueId") = uniqueId Select x.NzDec("Price") - x.NzDec("Modifier")).Sum
             ' GrossSalesOriginal leaves out write-offs, while GrossSales includes them. The
             ' sold-based charge methods test one or the other.
             poolRow("GrossSales") = poolRow("GrossSalesOriginal") + poolRow.NzDec("WriteOffValue")
@@ -523,7 +523,7 @@ Public Class PaymentPoolDataFactory
                 Next
             End If
 
-            poolRow("GrossSalesOriginal") = CDec((From x In rowsToDelete Where x.NzStr("UniqueId") = uniqueId Select CDec(x.NzDec("Price")) - CDec(x.NzDec("Modifier"))).Sum)
+            poolRow("GrossSalesOriginal") = (From x In rowsToDelete Where x.NzStr("UniqueId") = uniqueId Select x.NzDec("Price") - x.NzDec("Modifier")).Sum
             poolRow("GrossSales") = poolRow("GrossSalesOriginal") + poolRow.NzDec("WriteOffValue")
             poolRow("GrossSalesAdj") = poolRow("GrossSales")
             poolRow("GrossTotal") = poolRow("GrossSales")
@@ -1216,7 +1216,7 @@ Public Class PaymentPoolDataFactory
             Dim costValue As Decimal = (From x In tipped Select x.NzDec("Cost")).Sum
             ' Create a joint average cost from the produce/packrun
             Dim poolRows As IEnumerable(Of DataRow) = (From dr As DataRow In poolData Where dr.NzStr(groupColumn) = tipped.Key)
-            Dim totalQty As Decimal = (From dr In poolRows Select CDec(dr.NzDec("Quantity"))).Sum
+            Dim totalQty As Decimal = (From dr In poolRows Select dr.NzDec("Quantity")).Sum
             ' A group with no quantity in the pool is left as the earlier steps set it.
             If totalQty > 0 Then
                 ' Use the average rate to calculate each row cost

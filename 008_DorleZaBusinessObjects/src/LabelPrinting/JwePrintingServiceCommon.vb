@@ -11,7 +11,7 @@ Public Class JwePrintingServiceCommon
         Dim labelContent As String = ""
         If label.PrintFromByte Then
             ' Get the cached labelContent for the template.
-            Dim rawFileBytes As Byte() = templateService.GetTemplateLayouyByteFromCache(label.TemplateID)
+            Dim rawFileBytes As Byte() = templateService.GetTemplateLayoutByteFromCache(label.TemplateID)
             ' A missing cached template throws rather than printing a label built from an empty
             ' template.
             If rawFileBytes Is Nothing Then

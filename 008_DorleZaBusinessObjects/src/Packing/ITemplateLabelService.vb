@@ -15,7 +15,7 @@ Namespace Packing
         ''' </summary>
         ''' <param name="fixedLabelTemplateId">Template Id</param>
         ''' <returns>Label Template Layout</returns>
-        Function GetTemplateLayouyByteFromCache(fixedLabelTemplateId As Integer) As Byte()
+        Function GetTemplateLayoutByteFromCache(fixedLabelTemplateId As Integer) As Byte()
 
     End Interface
 End Namespace

@@ -28,7 +28,7 @@ Namespace Packing
 
 		End Sub
 
-		Public Function GetTemplateLayouyByteFromCache(fixedLabelTemplateId As Integer) As Byte() Implements ITemplateLabelService.GetTemplateLayouyByteFromCache
+		Public Function GetTemplateLayoutByteFromCache(fixedLabelTemplateId As Integer) As Byte() Implements ITemplateLabelService.GetTemplateLayoutByteFromCache
 			Dim results As Byte()
 			Try
 				' An unknown ID throws KeyNotFoundException, caught so the caller gets Nothing.

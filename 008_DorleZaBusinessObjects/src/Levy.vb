@@ -1264,15 +1264,15 @@ Public Class Levy
 
             With levyProduce
                 With levyProduce
-                    Dim filerArgs As New LevyProduce.FilterArguments
-                    With filerArgs
+                    Dim filterArgs As New LevyProduce.FilterArguments
+                    With filterArgs
                         .ProduceId("=") = methodId
                         .LevyId("=") = levyId
                     End With
 
                     ' An id that already has a link is not inserted again, so a repeated entry in
                     ' ProduceIds adds only one row.
-                    If .OpenRecordByFilterArguments(filerArgs).Result <> IMethodResult.MethodResultStatus.Successful Then
+                    If .OpenRecordByFilterArguments(filterArgs).Result <> IMethodResult.MethodResultStatus.Successful Then
                         .AddNew()
                         .LevyId = levyId
                         .ProduceId = methodId

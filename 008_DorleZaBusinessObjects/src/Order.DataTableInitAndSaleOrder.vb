@@ -508,11 +508,11 @@ Partial Public Class Order
                 .SourceFacilityId = facilityId
                 .LocalTransportCompanyId = Registry.AppReg(sysargs).DefaultTransportCompany
 
-                Dim daddress = order.Customer.Entity.GetDefaultDespatchAddress
-                If daddress Is Nothing Then
+                Dim despatchAddress = order.Customer.Entity.GetDefaultDespatchAddress
+                If despatchAddress Is Nothing Then
                     Throw New ApplicationException("Unable to create despatch, no entity address found for customer " & order.Customer.CustomerDescription)
                 End If
-                .EntityAddressId = CInt(daddress.ID)
+                .EntityAddressId = CInt(despatchAddress.ID)
                 .DespatchDate = despatchDate
                 If Registry.AppReg(sysargs).SetFirstDespatchAsPrimary Then
                     .PrimaryDespatch = True

@@ -403,12 +403,12 @@ Partial Public Class Order
             Dim cmd As DbCommand = db.GetSqlStringCommand(entityQuery)
             db.AddInParameter(cmd, "DespatchID", DbType.Int32, nDespatchId)
             db.AddInParameter(cmd, "OrderID", DbType.Int32, nOrderId)
-            Dim dtescription As DataTable = Data.ExecuteDataTable(mSysArgs, mDbTransaction, cmd)
+            Dim dtDescription As DataTable = Data.ExecuteDataTable(mSysArgs, mDbTransaction, cmd)
             ' QuantityThisDespatch and QuantityRemaining are added empty; the query does not
             ' fill them.
-            dtescription.Columns.Add(New DataColumn("QuantityThisDespatch", GetType(Integer)))
-            dtescription.Columns.Add(New DataColumn("QuantityRemaining", GetType(Integer)))
-            Return dtescription
+            dtDescription.Columns.Add(New DataColumn("QuantityThisDespatch", GetType(Integer)))
+            dtDescription.Columns.Add(New DataColumn("QuantityRemaining", GetType(Integer)))
+            Return dtDescription
         Catch ex As Exception
             Throw ex
         End Try

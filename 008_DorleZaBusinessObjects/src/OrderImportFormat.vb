@@ -416,11 +416,11 @@ Public Class OrderImportFormat
                 Dim myCmd As System.Data.Common.DbCommand
                 Try
                     myCmd = SaveRecordDbCommandCreate(mDb, mbIsNew)
-                    Dim afftectedRows As Int32 = Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myCmd)
+                    Dim affectedRows As Int32 = Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myCmd)
                     ' Zero affected rows means the timestamp no longer matched. ReOpenRequired
                     ' tells the caller to reload the record before editing again, and nothing
                     ' after this point (id, timestamp, audit, broadcast) runs.
-                    If afftectedRows = 0 Then
+                    If affectedRows = 0 Then
                         Me.ReOpenRequired = True
                         result = New MethodResult(IMethodResult.MethodResultStatus.Timestamp)
                         Return result

@@ -254,7 +254,7 @@ Public Class OrderLineDespatchPalletValidator
         For Each packgroup In pallet.Packs.GroupBy(Function(x) x.ProductId)
             Dim packIds = packgroup.Select(Function(p) p.ID)
             Dim dataRows As IEnumerable(Of DataRow) = packLookup.AsEnumerable.Where(Function(dr) packIds.Contains(dr.NzInt("PackId"))).Distinct
-            Dim alloaction As Integer = 0
+            Dim allocation As Integer = 0
 
             If dataRows.Count > 0 Then
                 For Each subgroup In dataRows.GroupBy(Function(row) row.NzInt("ProductId"))
@@ -263,8 +263,8 @@ Public Class OrderLineDespatchPalletValidator
                     Dim subProductAllocation As Integer = If(countUnitsAtPalletLevel,
                         1,
                         subgroup.Sum(Function(dr) dr.NzInt("Quantity")))
-                    alloaction = subProductAllocation
-                    _quantityManager.AllocateProduct(subgroup.Key, -1, alloaction, 1)
+                    allocation = subProductAllocation
+                    _quantityManager.AllocateProduct(subgroup.Key, -1, allocation, 1)
                 Next
 
                 ' If any pack in the group has sub-product rows, the group is allocated only
@@ -272,12 +272,12 @@ Public Class OrderLineDespatchPalletValidator
                 Continue For
             End If
             'not a sub product
-            alloaction = If(countUnitsAtPalletLevel,
+            allocation = If(countUnitsAtPalletLevel,
                 1,
                 packgroup.Count)
 
             ' Weight is the summed pack weight for this product only, not the whole pallet.
-            _quantityManager.AllocateProduct(packgroup.Key, -1, alloaction, packgroup.Sum(Function(p) p.Weight))
+            _quantityManager.AllocateProduct(packgroup.Key, -1, allocation, packgroup.Sum(Function(p) p.Weight))
         Next
         Return True
     End Function

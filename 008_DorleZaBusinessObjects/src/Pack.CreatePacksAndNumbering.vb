@@ -118,11 +118,11 @@ Partial Public Class Pack
         ' update in the same transaction commits. A conflicting attempt fails and goes round the
         ' retry loop again.
         Transaction = connection.BeginTransaction(System.Data.IsolationLevel.RepeatableRead)
-        Dim cahed = False
+        Dim cached = False
         Dim nextUniquePackNumber As Integer
         Dim packerCode As String = String.Empty
         Dim packCodeLength As Integer = 0
-        While cahed = False
+        While cached = False
             Try
                 ' The cached packer path reads and writes the counter with direct SQL. The other
                 ' path goes through the Facility and Packer objects. Both leave the counter at the
@@ -151,7 +151,7 @@ Partial Public Class Pack
                     End If
                     packCodeLength = packerCode.Length
                 End If
-                cahed = True
+                cached = True
             Catch ex As Exception
                 System.Threading.Thread.Sleep(500)
                 ' A fresh transaction is begun on the same open connection for the next attempt.
@@ -473,7 +473,7 @@ Partial Public Class Pack
                                          Optional ByVal pickerId As Integer = 0,
                                          Optional ByVal packstatus As PackStatus.PackStatusIndex = Nothing,
                                 Optional ByVal MyDbTransaction As System.Data.Common.DbTransaction = Nothing,
-                                Optional ByVal receptAmendment As Boolean = False,
+                                Optional ByVal receiptAmendment As Boolean = False,
                                 Optional ByVal harvestDate As Date = #12/31/2099#,
                                 Optional ByVal isFairTrade As Boolean = False,
                                 Optional ByVal pickerPacks As Dictionary(Of Integer, Integer) = Nothing,
@@ -583,7 +583,7 @@ Partial Public Class Pack
                     .BatchId = batchId
                     ' The facility is stored only for a receipt amendment. New receipts get -1
                     ' even though facilityId was used to find the packer.
-                    .FacilityId = If(receptAmendment, facilityId, -1)
+                    .FacilityId = If(receiptAmendment, facilityId, -1)
                     .Weight = packWeights
                     .PickRateId = pickRateId
                     .DisplayUntilDate = displayUntilDate

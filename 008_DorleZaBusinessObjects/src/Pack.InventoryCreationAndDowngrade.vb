@@ -183,17 +183,17 @@ Partial Public Class Pack
                 ' IDs are read from the TransPack rows after Process has run. palletPacksMap.Add
                 ' throws if the caller's map already holds that pallet number.
                 For Each palletGroup In header.TransPack.GroupBy(Function(tp) tp.PalletId)
-                    Dim palletNUmber As String = palletNumberMap(palletGroup.Key)
+                    Dim palletNumber As String = palletNumberMap(palletGroup.Key)
                     Dim packIds As IEnumerable(Of Integer) = palletGroup.Select(Function(tp) tp.PackId).ToList
-                    palletPacksMap.Add(palletNUmber, packIds)
+                    palletPacksMap.Add(palletNumber, packIds)
                 Next
             Else
                 ' TempPalletId is -1 when tempPalletId was 0. That key is never added to the map,
                 ' so this lookup throws and the call fails unless a temp pallet was given.
                 For Each tempPalletGroup In header.TransPack.GroupBy(Function(tp) tp.TempPalletId)
-                    Dim palletNUmber As String = palletNumberMap(tempPalletGroup.Key)
+                    Dim palletNumber As String = palletNumberMap(tempPalletGroup.Key)
                     Dim packIds As IEnumerable(Of Integer) = tempPalletGroup.Select(Function(tp) tp.PackId).ToList
-                    palletPacksMap.Add(palletNUmber, packIds)
+                    palletPacksMap.Add(palletNumber, packIds)
                 Next
             End If
 

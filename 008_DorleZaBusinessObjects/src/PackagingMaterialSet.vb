@@ -722,11 +722,11 @@ Public Class PackagingMaterialSet
 
         Try
             Dim childResult As IMethodResult
-            Dim pacakgingMaterialSetMaterialObject As PackagingMaterialSetMaterial = New PackagingMaterialSetMaterial(mSysArgs, mDbTransaction)
+            Dim packagingMaterialSetMaterialObject As PackagingMaterialSetMaterial = New PackagingMaterialSetMaterial(mSysArgs, mDbTransaction)
 
-            pacakgingMaterialSetMaterialObject.EnforceDelete = True
+            packagingMaterialSetMaterialObject.EnforceDelete = True
             ' Material links are deleted before the pallet type check below runs.
-            childResult = pacakgingMaterialSetMaterialObject.DeleteRecordsByPackagingMaterialSetId(CInt(value), broadCastEvents, ignoreWarnings)
+            childResult = packagingMaterialSetMaterialObject.DeleteRecordsByPackagingMaterialSetId(CInt(value), broadCastEvents, ignoreWarnings)
             If childResult.Result <> IMethodResult.MethodResultStatus.Successful Then
                 Return childResult
             End If

@@ -529,14 +529,14 @@ Public Class PackrunInstructions
                 Dim pId = CInt(parentId)
 
                 Dim cnt As Integer
-                Dim ckeckedId As Integer
+                Dim checkedId As Integer
 
                 Dim filterAgs As New FilterArguments
 
                 With filterAgs
                     For cnt = 0 To checkedValues.Length - 1
 
-                        ckeckedId = CInt(checkedValues(cnt))
+                        checkedId = CInt(checkedValues(cnt))
                         .ClearFilterParameters()
                         If Me.RecordExists(filterAgs) = False Then
 
@@ -555,9 +555,9 @@ Public Class PackrunInstructions
                     Next
 
                     For cnt = 0 To unCheckedValues.Length - 1
-                        ckeckedId = CInt(unCheckedValues(cnt))
+                        checkedId = CInt(unCheckedValues(cnt))
                         .ClearFilterParameters()
-                        .Id("=") = ckeckedId
+                        .Id("=") = checkedId
                         If Me.RecordExists(filterAgs) = True Then
 
                             ' EnforceDelete stays True on this instance after the loop. A

@@ -388,14 +388,14 @@ Partial Public Class Pallet
                 Dim nPalletId = oFirstPallet.NzInt("PalletId")
                 Dim nFacilityId = oFirstPallet.NzInt("FacilityId")
                 Dim nPalletTypeId = oFirstPallet.NzInt("PalletTypeId")
-                Dim strPallotNumber = oFirstPallet.NzStr(DISPLAY_FIELDNAME)
+                Dim strPalletNumber = oFirstPallet.NzStr(DISPLAY_FIELDNAME)
                 Dim strFullPalletNumber = oFirstPallet.NzStr("FullPalletNumber")
                 Dim nInwardsReceiptId = oFirstPallet.NzInt("InwardsReceiptId")
                 Dim nSortOder = oFirstPallet.NzInt("SortOrder")
 
                 tp = th.CreateTransPallet()
                 tp.PalletId = nPalletId
-                tp.LookupField = strPallotNumber
+                tp.LookupField = strPalletNumber
                 tp.PalletStatusId = CInt(PalletStatus.PalletStatusIndex.Tipped)
                 tp.PalletTypeId = nPalletTypeId
                 tp.InwardsReceiptId = nInwardsReceiptId

@@ -522,7 +522,7 @@ Partial Public Class Pallet
                 ByRef errMsg As String,
                 receiptTypeId As Integer,
                 sourceFacilityId As Integer,
-                destinationFacililtyId As Integer,
+                destinationFacilityId As Integer,
                 destinationFacilityCode As String,
                 trans As DbTransaction,
                 pallets As IEnumerable(Of Pallet),
@@ -541,7 +541,7 @@ Partial Public Class Pallet
             Dim transferOrderLine = New OrderLine(Me.mSysArgs, trans)
 
             ' The order and despatch header are built from the first pallet only.
-            Dim errRes = transferOrder.OpenAutoTransferOrder(pallets.First, receiptTypeId, destinationFacilityCode, destinationFacililtyId, errMsg)
+            Dim errRes = transferOrder.OpenAutoTransferOrder(pallets.First, receiptTypeId, destinationFacilityCode, destinationFacilityId, errMsg)
             LogAutoTransferMessage("OpenAutoTransferOrder", errRes.Result = IMethodResult.MethodResultStatus.Success, MethodBase.GetCurrentMethod.Name)
             If errRes.Result <> IMethodResult.MethodResultStatus.Success Then
                 Throw New ApplicationException(errMsg)
@@ -659,7 +659,7 @@ Partial Public Class Pallet
     Public Function TransferToDestinationFacility(ByRef errMsg As String,
                                                   receiptTypeId As Integer,
                                                   sourceFacilityId As Integer,
-                                                  destinationFacililtyId As Integer,
+                                                  destinationFacilityId As Integer,
                                                   destinationFacilityCode As String,
                                                   pallets As IEnumerable(Of Pallet)) As IMethodResult
 
@@ -673,7 +673,7 @@ Partial Public Class Pallet
                     Dim transManRes = TransferToDestinationFacility(errMsg,
                                                                     receiptTypeId,
                                                                     sourceFacilityId,
-                                                                    destinationFacililtyId,
+                                                                    destinationFacilityId,
                                                                     destinationFacilityCode,
                                                                     trans, pallets, "")
                     ' Abort and Exception results are both turned into an exception, so every

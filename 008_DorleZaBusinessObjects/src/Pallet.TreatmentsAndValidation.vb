@@ -59,12 +59,12 @@ Partial Public Class Pallet
                 End If
 
                 'Loop through the list of pallet ids.
-                For Each piaceId As Integer In palletIds
+                For Each palletId As Integer In palletIds
                     'Create a new intance of the pallet class.
                     Dim pallet As New Pallet(SysArgs, dbTrans)
 
                     'Get method result object.
-                    Dim methodResult As IMethodResult = pallet.OpenRecord(piaceId)
+                    Dim methodResult As IMethodResult = pallet.OpenRecord(palletId)
                     ' A pallet that cannot be opened fails the whole batch, unlike a missing
                     ' treatment in end mode, which only skips that pallet.
                     If methodResult.Result <> IMethodResult.MethodResultStatus.Successful Then Throw New Exception(String.Format("Error opening pallet record: {0}", methodResult.ErrorMessage))
@@ -123,7 +123,7 @@ Partial Public Class Pallet
                     ' Pallets skipped by Continue For get no trans pallet. In delete mode no
                     ' treatment record is changed in this method; only the id of the record the
                     ' lookup opened is passed on below.
-                    newPallet.PalletId = piaceId
+                    newPallet.PalletId = palletId
                     newPallet.LookupField = pallet.LookupField
                     newPallet.PalletStatusId = pallet.PalletStatusId
                     newPallet.PalletTypeId = pallet.PalletTypeId

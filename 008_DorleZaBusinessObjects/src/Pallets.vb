@@ -95,8 +95,8 @@ Partial Public Class Pallet : Inherits BaseBusinessClass : Implements IBulkTrans
 				Dim p2ptFilter As New ProductToPalletType.FilterArguments
 				p2ptFilter.ProductId("=") = pallet.ProductId
 				p2ptFilter.PalletTypeId("=") = pallet.PalletTypeId
-				Dim palletTypess = p2ptWrapper.ListAsProductToPalletTypesWithProperties(p2ptFilter, New List(Of String) From {"UnitsPerPallet", "PalletTypeId", "ProductId", "NettWeight"})
-				_productToPalletTypeCache.AddRange(palletTypess)
+				Dim productToPalletTypes = p2ptWrapper.ListAsProductToPalletTypesWithProperties(p2ptFilter, New List(Of String) From {"UnitsPerPallet", "PalletTypeId", "ProductId", "NettWeight"})
+				_productToPalletTypeCache.AddRange(productToPalletTypes)
 			End If
 
 			If methresult.Result <> IMethodResult.MethodResultStatus.Success Then
@@ -281,8 +281,8 @@ Partial Public Class Pallet : Inherits BaseBusinessClass : Implements IBulkTrans
 					Dim packP2ptFilter As New ProductToPalletType.FilterArguments
 					packP2ptFilter.ProductId("=") = pack.ProductId
 					packP2ptFilter.PalletTypeId("=") = pallet.PalletTypeId
-					Dim palletTypess = p2ptWrapper.ListAsProductToPalletTypesWithProperties(packP2ptFilter, New List(Of String) From {"UnitsPerPallet", "PalletTypeId", "ProductId", "NettWeight"})
-					_productToPalletTypeCache.AddRange(palletTypess)
+					Dim productToPalletTypes = p2ptWrapper.ListAsProductToPalletTypesWithProperties(packP2ptFilter, New List(Of String) From {"UnitsPerPallet", "PalletTypeId", "ProductId", "NettWeight"})
+					_productToPalletTypeCache.AddRange(productToPalletTypes)
 				End If
 
 				' pp2pt is also reassigned per pack, so after the loop it is the last pack's

@@ -1721,14 +1721,14 @@ Partial Public Class PaymentInvoiceCostLine
         Dim result As New List(Of PaymentInvoiceCostLine)
         Dim objClass As PaymentInvoiceCostLine
         Dim datTable As DataTable
-        Dim earlistNotDeletedRowSQL As String =
+        Dim earliestNotDeletedRowSQL As String =
             "SELECT  PaymentInvoiceCostLineId, PaymentInvoiceId, CostTypeId, VarietyId, GradeId, HandlingUnitId, FruitPerPack, Rate, Quantity, Total, DeletedDate, " &
                     "CreatedDateTime, ConcurTimeStamp, PaymentPoolCostId, PaymentPoolHandlingUnitCostId, ProductId, PaymentPoolSundryCostTypeId, SundryCostTypeId, " &
                     "GstApplicable FROM [dbo].[PaymentInvoiceCostLine]"
 
         ' The selected columns match FieldNames.OpenRecordSelect. Each result row is wrapped in
         ' its own instance sharing this object's system arguments and transaction.
-        Using dbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, earlistNotDeletedRowSQL, String.Empty)
+        Using dbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, earliestNotDeletedRowSQL, String.Empty)
             datTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, dbCommand)
         End Using
 
@@ -1753,12 +1753,12 @@ Partial Public Class PaymentInvoiceCostLine
         Dim result As New List(Of PaymentInvoiceCostLine)
         Dim objClass As PaymentInvoiceCostLine
         Dim datTable As DataTable
-        Dim earlistNotDeletedRowSQL As String =
+        Dim earliestNotDeletedRowSQL As String =
             "SELECT  PaymentInvoiceCostLineId, PaymentInvoiceId, CostTypeId, VarietyId, GradeId, HandlingUnitId, FruitPerPack, Rate, Quantity, Total, DeletedDate, " &
                     "CreatedDateTime, ConcurTimeStamp, PaymentPoolCostId, PaymentPoolHandlingUnitCostId, ProductId, PaymentPoolSundryCostTypeId, SundryCostTypeId, " &
                     "GstApplicable FROM [dbo].[PaymentInvoiceCostLine]"
 
-        Using dbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, earlistNotDeletedRowSQL, String.Empty)
+        Using dbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, earliestNotDeletedRowSQL, String.Empty)
             datTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, dbCommand)
         End Using
 
@@ -2035,12 +2035,12 @@ Partial Public Class PaymentInvoiceCostLine
         Dim result As New List(Of PaymentInvoiceCostLine)
         Dim objClass As PaymentInvoiceCostLine
         Dim datTable As DataTable
-        Dim earlistNotDeletedRowSQL As String =
+        Dim earliestNotDeletedRowSQL As String =
             "SELECT  PaymentInvoiceCostLineId, PaymentInvoiceId, CostTypeId, VarietyId, GradeId, HandlingUnitId, FruitPerPack, Rate, Quantity, Total, DeletedDate, " &
                     "CreatedDateTime, ConcurTimeStamp, PaymentPoolCostId, PaymentPoolHandlingUnitCostId, ProductId, PaymentPoolSundryCostTypeId, SundryCostTypeId, " &
                     "GstApplicable FROM [dbo].[PaymentInvoiceCostLine]"
 
-        Using dbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, earlistNotDeletedRowSQL, String.Empty)
+        Using dbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, earliestNotDeletedRowSQL, String.Empty)
             datTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, dbCommand)
         End Using
 

@@ -2638,16 +2638,16 @@ Public Class PaymentPool
     If Me.PaymentLevelId = 3 OrElse Me.Processed Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
     Dim supplierCostLine As New PaymentPoolSupplierCostLine(mSysArgs, mDbTransaction)
 
-    Dim paymentPoolSuppliyerCostLineFilter As New PaymentPoolSupplierCostLine.FilterArguments
-    paymentPoolSuppliyerCostLineFilter.PaymentPoolId("=") = Me.ID
-    paymentPoolSuppliyerCostLineFilter.CostTypeId("=") = -3
+    Dim paymentPoolSupplierCostLineFilter As New PaymentPoolSupplierCostLine.FilterArguments
+    paymentPoolSupplierCostLineFilter.PaymentPoolId("=") = Me.ID
+    paymentPoolSupplierCostLineFilter.CostTypeId("=") = -3
 
     Dim mthRsult As IMethodResult
     ' EnforceDelete together with ignoreWarnings True forces removal of the supplier cost lines
     ' for cost type -3, and events are broadcast. The lines go before the pool cost row. If there
     ' is no pool cost row afterwards, that still counts as success.
     supplierCostLine.EnforceDelete = True
-    mthRsult = supplierCostLine.DeleteRecordsByFilterArguments(paymentPoolSuppliyerCostLineFilter, True, True)
+    mthRsult = supplierCostLine.DeleteRecordsByFilterArguments(paymentPoolSupplierCostLineFilter, True, True)
     If mthRsult.Result <> IMethodResult.MethodResultStatus.Success Then
       mthRsult.ErrorMessage = String.Format("Error deleting throughput Supplier Cost Lines - {0}", mthRsult.ErrorMessage)
       Return mthRsult

@@ -1857,7 +1857,7 @@ Partial Public Class ProductCodeMask
         End If
 
         ' The query below returns exactly one row, so Rows(0) is always present.
-        objProductId_Attributes = FetchAtributeIdsForPreview()
+        objProductId_Attributes = FetchAttributeIdsForPreview()
         For Each dr As DataRow In previewAttributeData.Rows
             Dim strCharacters As String = String.Empty
             Dim strProductDescription As String = String.Empty
@@ -2007,7 +2007,7 @@ Partial Public Class ProductCodeMask
 
             ' Each row's ProductCodeAttributeTypeId decides whether the code piece or the
             ' description piece is appended.
-            strMaskedValue &= FetchMaskValueByAttrubuteType(strProductCode, strProductDesciption, dr.NzStr("Characters"), dr.NzInt("ProductCodeAttributeTypeId"))
+            strMaskedValue &= FetchMaskValueByAttributeType(strProductCode, strProductDesciption, dr.NzStr("Characters"), dr.NzInt("ProductCodeAttributeTypeId"))
         Next
 
         Dim newProduct As New Product(mSysArgs, mDbTransaction)
@@ -2066,7 +2066,7 @@ Partial Public Class ProductCodeMask
     ''' that many leading characters: "GRANNY" with "3" gives "GRA". An empty or non-numeric count,
     ''' or one that is not smaller, leaves the text whole: "AB" with "3" stays "AB".
     ''' </summary>
-    Private Function FetchMaskValueByAttrubuteType(code As String, description As String, characters As String, attributeType As ProductCodeAttributeType.ProductCodeAttributeTypeIndex) As String
+    Private Function FetchMaskValueByAttributeType(code As String, description As String, characters As String, attributeType As ProductCodeAttributeType.ProductCodeAttributeTypeIndex) As String
         Dim strMaskedValue As String = String.Empty
 
         Select Case attributeType
@@ -2117,7 +2117,7 @@ Partial Public Class ProductCodeMask
     ''' no FROM clause, so there is exactly one row even when the tables are empty, and a column is
     ''' NULL when its table has no rows.
     ''' </summary>
-    Private Function FetchAtributeIdsForPreview() As DataTable
+    Private Function FetchAttributeIdsForPreview() As DataTable
         Dim varSql As String
         Dim varWhere As String
         Dim varOrderBy As String

@@ -659,7 +659,7 @@ Public Class ProductOwner
                 End If
                 Return middleTierResult
             Case Else
-                Dim _enitityId As Integer = CInt(parentId)
+                Dim _entityId As Integer = CInt(parentId)
                 Dim filterArgs As New FilterArguments
                 With filterArgs
 
@@ -670,7 +670,7 @@ Public Class ProductOwner
                         .Id() = _productOwnerId
                         If Not RecordExists(filterArgs) Then
                             AddNew()
-                            EntityId = _enitityId
+                            EntityId = _entityId
                             Dim resResult As IMethodResult = SaveRecord(False)
                             If resResult.Result <> IMethodResult.MethodResultStatus.Ok Then
                                 Return resResult

@@ -86,13 +86,13 @@ Public Class PalletIndicatorHelper
         ' Indicators whose type has no column here, such as types outside the option filters, are
         ' skipped.
         For Each dr As DataRow In From row As DataRow In dtPalletIndicators Where sourceTable.Columns.Contains(prependText & row.NzStr("PalletIndicatorTypeCode"))
-            Dim sourceRowss = sourceRows(dr.NzInt("PalletId"))
+            Dim palletSourceRows = sourceRows(dr.NzInt("PalletId"))
 
-            If sourceRowss Is Nothing Then Continue For
-            If sourceRowss.Count = 0 Then Continue For
+            If palletSourceRows Is Nothing Then Continue For
+            If palletSourceRows.Count = 0 Then Continue For
 
             Dim fieldName = prependText & dr.NzStr("PalletIndicatorTypeCode")
-            For Each r As DataRow In sourceRowss
+            For Each r As DataRow In palletSourceRows
                 ' Codes "A" then "B" for one pallet and type give "A, B", in the query's code
                 ' order.
                 If Not String.IsNullOrWhiteSpace(r.NzStr(fieldName)) Then

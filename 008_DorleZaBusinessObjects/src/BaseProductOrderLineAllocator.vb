@@ -173,7 +173,7 @@ Public Class BaseProductOrderLineAllocator
             Dim remainingUnits As Decimal = If(orderLine.OrderUnitTypeId = OrderUnitType.OrderUnitTypeIndex.Kg, weight, units)
             Dim orderLineId As Integer = CInt(orderLine.ID)
 
-            If Not _Options.StrictValidation OrElse Allocator.RemainingQuantitiy(orderLineId) > 0 Then
+            If Not _Options.StrictValidation OrElse Allocator.RemainingQuantity(orderLineId) > 0 Then
                 Dim allocatedUnits As Decimal = Allocator.AllocateUnits(key, orderLineId, remainingUnits, False)
                 Select Case orderLine.OrderUnitTypeId
                     Case OrderUnitType.OrderUnitTypeIndex.Kg

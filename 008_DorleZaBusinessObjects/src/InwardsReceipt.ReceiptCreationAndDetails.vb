@@ -78,7 +78,7 @@ Partial Public Class InwardsReceipt
                 Dim quantity As Integer = kvp.Value
                 ' Removing sends the same count negated, so 5 units become -5.
                 If remove Then quantity *= -1
-                Dim result As IMethodResult = InwardsReceiptHandlingUnitSummary.UpdateHandligUnitSummary(mSysArgs, handlingUnitId, receiptId, quantity, facilityId, trans)
+                Dim result As IMethodResult = InwardsReceiptHandlingUnitSummary.UpdateHandlingUnitSummary(mSysArgs, handlingUnitId, receiptId, quantity, facilityId, trans)
                 ' Throwing sends a failed summary update to the Catch, so that when the
                 ' transaction is owned here no partial counts are committed.
                 If result.Result <> IMethodResult.MethodResultStatus.Success Then Throw New Exception(result.ErrorMessage)

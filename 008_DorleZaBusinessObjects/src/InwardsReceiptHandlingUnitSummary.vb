@@ -1221,7 +1221,7 @@ Public Class InwardsReceiptHandlingUnitSummary
     ''' trans it opens its own connection and transaction; with trans every step joins the caller's
     ''' transaction and nothing is committed here.
     ''' </summary>
-    Public Shared Function UpdateHandligUnitSummary(sysArgs As Torvovia.Interfaces.ISystemArguments, handlingUnitId As Integer, receiptId As Integer, packQty As Integer, facilityId As Integer, Optional trans As System.Data.Common.DbTransaction = Nothing) As Torvovia.Interfaces.IMethodResult
+    Public Shared Function UpdateHandlingUnitSummary(sysArgs As Torvovia.Interfaces.ISystemArguments, handlingUnitId As Integer, receiptId As Integer, packQty As Integer, facilityId As Integer, Optional trans As System.Data.Common.DbTransaction = Nothing) As Torvovia.Interfaces.IMethodResult
         ' Decides who owns the transaction. Commit, rollback, event-cache handling and closing the
         ' connection below all happen only when this call opened the transaction itself.
         Dim openTransLocal As Boolean = (trans Is Nothing)

@@ -722,7 +722,7 @@ Public Class InwardsReceiptHelper
 		Public PackQuantity As Integer = 0
 		Public Weight As Decimal = 0
 		Public LabelTypeId As Integer = 0
-		Public CusotmerGroupId As Integer = 0
+		Public CustomerGroupId As Integer = 0
 		Public PalletCardFormatId As Integer = 0
 		Public PrintPalletCard As Boolean = False
 		Public PrintPackLabel As Boolean = False

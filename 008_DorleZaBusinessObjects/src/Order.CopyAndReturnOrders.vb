@@ -443,7 +443,7 @@ Partial Public Class Order
     Public ReadOnly Property OrderedProductLines As List(Of OrderLine)
         Get
             Dim dao As New OrderLine(mSysArgs, mDbTransaction)
-            Return dao.ListAsOrderedLinesdByOrderId(CInt(Me.ID), Now)
+            Return dao.ListAsOrderedLinesByOrderId(CInt(Me.ID), Now)
         End Get
     End Property
 

@@ -478,7 +478,7 @@ OrderLine.POLineQuantity
         Return Me.ListAsOrderLines(filterArgs, True)
     End Function
 
-    Public Function ListAsOrderedLinesdByOrderId(ByVal value As Integer, deletedDate As Date) As List(Of OrderLine)
+    Public Function ListAsOrderedLinesByOrderId(ByVal value As Integer, deletedDate As Date) As List(Of OrderLine)
         Dim filterArgs As New FilterArguments
         With filterArgs
             .DeletedDate(">=") = deletedDate

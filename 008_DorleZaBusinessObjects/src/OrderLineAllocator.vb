@@ -272,7 +272,7 @@ Public Class OrderLineAllocator
 
 
     '''<summary> Returns how much is still available on the order line</summary>
-    Public ReadOnly Property RemainingQuantitiy(orderLineId As Integer) As Decimal
+    Public ReadOnly Property RemainingQuantity(orderLineId As Integer) As Decimal
         Get
             ' An unknown id reports 0 remaining.
             Dim quantities = OrderLineQuantitiesMap.SafeGetValue(orderLineId, New OrderLineQuantities(0, 0))

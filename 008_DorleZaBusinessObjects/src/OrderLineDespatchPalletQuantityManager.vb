@@ -59,7 +59,7 @@ Public Class OrderLineDespatchPalletQuantityManager
     ''' <param name="facilityId">This is no longer used</param>
     ''' <param name="units">The number of units on the pallet</param>
     ''' <returns></returns>
-    Public Function GetAllcoatedOrderLineForProduct(productId As Integer,
+    Public Function GetAllocatedOrderLineForProduct(productId As Integer,
                                      facilityId As Integer,
                                      units As Integer, weight As Decimal) As IAllocationOrderLine
 

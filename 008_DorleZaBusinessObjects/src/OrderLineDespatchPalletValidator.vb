@@ -284,7 +284,7 @@ Public Class OrderLineDespatchPalletValidator
 
     Public Function GetValidatedOrderLine(productId As Integer, facilityId As Integer, units As Integer, weight As Decimal) As IAllocationOrderLine Implements IOrderPalletValidator.GetValidatedOrderLine
         ' As with allocation, the lookup uses facility -1.
-        Return _quantityManager.GetAllcoatedOrderLineForProduct(productId, -1, units, weight)
+        Return _quantityManager.GetAllocatedOrderLineForProduct(productId, -1, units, weight)
     End Function
 
     Public Function GetAllocationErrors() As String Implements IOrderPalletValidator.GetAllocationErrors

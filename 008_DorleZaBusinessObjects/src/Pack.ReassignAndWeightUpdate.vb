@@ -64,7 +64,7 @@ Partial Public Class Pack
     ''' <param name="nCurrentQuantity">The current quantity still awaiting despatch</param>
     ''' <param name="nDespatchID">An optional Despatch ID which can be used to further refine the calculation</param>
     ''' <returns>Either the current quantity if the parameters are incorrect or the 'despatched' quantity based on the unit type</returns>
-    Public Function GetQuantityDespacthedForOrderLine(nOrderLineID As Integer, nOrderUnitTypeID As Integer,
+    Public Function GetQuantityDespatchedForOrderLine(nOrderLineID As Integer, nOrderUnitTypeID As Integer,
                                                       nProductID As Integer,
                                                       nCurrentQuantity As Decimal, Optional nDespatchID As Integer = 0) As Decimal
         ' A zero ID means the line cannot be looked up, so the caller's quantity is returned

@@ -369,7 +369,7 @@ Partial Public Class PrintingService
                     .PrintPackLabel = printPackLabel
                     .PalletCardFormatId = palletCardFormatId
                     .LabelTypeId = labelTypeId
-                    .CusotmerGroupId = customerGroupId
+                    .CustomerGroupId = customerGroupId
                     .AppUserId = deviceUserId
                     .ErrMsg = errMsg
                     .DeviceName = deviceName

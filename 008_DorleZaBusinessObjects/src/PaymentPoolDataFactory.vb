@@ -447,7 +447,7 @@ Public Class PaymentPoolDataFactory
 
         End Using
 
-        Dim rowsToDelete As List(Of DataRow) = salesData.AsEnumerable.ToList
+        Dim sourceRows As List(Of DataRow) = salesData.AsEnumerable.ToList
 
         ' The sales columns are created here, so one of the sales methods must run before anything
         ' else in FetchPoolData touches them.
@@ -462,7 +462,7 @@ Public Class PaymentPoolDataFactory
             ' Price less modifier. SalesModifierId 1 takes a fixed amount per unit, and 2 takes a
             ' percentage of the unit price. Example: price 20, rate 5, id 2 gives 1.00 off per
             ' unit, so 10 units give 200 − 10 = 190. A row with no sales gets 0.
-            poolRow("GrossSalesOriginal") = (From x In rowsToDelete Where x.NzStr("UniqueId") = uniqueId Select x.NzDec("Price") - x.NzDec("Modifier")).Sum
+            poolRow("GrossSalesOriginal") = (From x In sourceRows Where x.NzStr("UniqueId") = uniqueId Select x.NzDec("Price") - x.NzDec("Modifier")).Sum
             ' GrossSalesOriginal leaves out write-offs, while GrossSales includes them. The
             ' sold-based charge methods test one or the other.
             poolRow("GrossSales") = poolRow("GrossSalesOriginal") + poolRow.NzDec("WriteOffValue")
@@ -495,7 +495,7 @@ Public Class PaymentPoolDataFactory
 
         End Using
 
-        Dim rowsToDelete As List(Of DataRow) = salesData.AsEnumerable.ToList
+        Dim sourceRows As List(Of DataRow) = salesData.AsEnumerable.ToList
 
         poolData.Columns.Add("GrossSales", GetType(Decimal))
         poolData.Columns.Add("GrossSalesAdj", GetType(Decimal))
@@ -511,7 +511,7 @@ Public Class PaymentPoolDataFactory
             ' pallet weight. Example: 400 kg of a 1000 kg pallet keeps 0.4 of the price. The Price
             ' values are changed in place on the fetched sales rows.
             If poolRow.NzInt("PaymentMethodId") = 2 Then
-                Dim salesLines As IEnumerable(Of DataRow) = From x In rowsToDelete Where x.NzStr("UniqueId") = uniqueId
+                Dim salesLines As IEnumerable(Of DataRow) = From x In sourceRows Where x.NzStr("UniqueId") = uniqueId
 
                 ' As many lines as the customer has in a bin-based pallet, so we need to pro-rate each pricing line
                 For Each pallet As IGrouping(Of Integer, DataRow) In salesLines.GroupBy(Function(dr) dr.NzInt("PalletId"))
@@ -523,7 +523,7 @@ Public Class PaymentPoolDataFactory
                 Next
             End If
 
-            poolRow("GrossSalesOriginal") = (From x In rowsToDelete Where x.NzStr("UniqueId") = uniqueId Select x.NzDec("Price") - x.NzDec("Modifier")).Sum
+            poolRow("GrossSalesOriginal") = (From x In sourceRows Where x.NzStr("UniqueId") = uniqueId Select x.NzDec("Price") - x.NzDec("Modifier")).Sum
             poolRow("GrossSales") = poolRow("GrossSalesOriginal") + poolRow.NzDec("WriteOffValue")
             poolRow("GrossSalesAdj") = poolRow("GrossSales")
             poolRow("GrossTotal") = poolRow("GrossSales")
@@ -903,13 +903,13 @@ Public Class PaymentPoolDataFactory
 
         ' Only rows for the pool's payment run are used. When gathering by date range, rows were
         ' relabelled above so that all of them count.
-        Dim rowsToDelete As List(Of DataRow) = (From x In ds.Tables(0).AsEnumerable
+        Dim sourceRows As List(Of DataRow) = (From x In ds.Tables(0).AsEnumerable
                                                 Where x.NzInt("PaymentRunId") = Me.PaymentPool.PaymentRunId
                                                 Select x).ToList
 
         For Each poolRow As DataRow In poolData.Rows
             Dim uniqueId As String = poolRow.NzStr("UniqueId")
-            Dim value As Decimal = (From x In rowsToDelete Where x.NzStr("UniqueId") = uniqueId Select x.NzDec("Cost")).Sum
+            Dim value As Decimal = (From x In sourceRows Where x.NzStr("UniqueId") = uniqueId Select x.NzDec("Cost")).Sum
 
             ' With gross after freight, freight comes straight off the sales figures instead of
             ' going into the freight cost column.
@@ -956,7 +956,7 @@ Public Class PaymentPoolDataFactory
 
         End Using
 
-        Dim rowsToDelete As List(Of DataRow) = (From x In costData.AsEnumerable
+        Dim sourceRows As List(Of DataRow) = (From x In costData.AsEnumerable
                                                 Where x.NzInt("PaymentRunId") = Me.PaymentPool.PaymentRunId
                                                 Select x).ToList
         ' Example: a FreightMarkup of 0.1 makes a cost of 200 into 220.
@@ -964,7 +964,7 @@ Public Class PaymentPoolDataFactory
 
         For Each poolRow As DataRow In poolData.Rows
             Dim uniqueId As String = poolRow.NzStr("UniqueId")
-            Dim value As Decimal = (From x In rowsToDelete Where x.NzStr("UniqueId") = uniqueId Select x.NzDec("Cost")).Sum * markup
+            Dim value As Decimal = (From x In sourceRows Where x.NzStr("UniqueId") = uniqueId Select x.NzDec("Cost")).Sum * markup
 
             ' The freight column is accumulated with += so that amounts already placed there by
             ' AddPoolCosts are kept. It must exist already (see AddPoolCosts).
@@ -1074,7 +1074,7 @@ Public Class PaymentPoolDataFactory
 
         End Using
 
-        Dim rowsToDelete As List(Of DataRow) = (From x In costData.AsEnumerable
+        Dim sourceRows As List(Of DataRow) = (From x In costData.AsEnumerable
                                                 Where x.NzInt("PaymentRunId") = Me.PaymentPool.PaymentRunId
                                                 Select x).ToList
 
@@ -1093,13 +1093,13 @@ Public Class PaymentPoolDataFactory
             End If
         Next
 
-        For Each sundryCost As IGrouping(Of Integer, DataRow) In rowsToDelete.GroupBy(Function(g) g.NzInt("SundryCostTypeId"))
+        For Each sundryCost As IGrouping(Of Integer, DataRow) In sourceRows.GroupBy(Function(g) g.NzInt("SundryCostTypeId"))
             columnName = $"{sundryCost.Key}_SundryCost"
             columnNameAdj = $"{sundryCost.Key}_SundryCostAdj"
 
             For Each poolRow As DataRow In poolData.Rows
                 Dim uniqueId As String = poolRow.NzStr("UniqueId")
-                Dim value As Decimal = (From x In rowsToDelete Where x.NzStr("UniqueId") = uniqueId AndAlso
+                Dim value As Decimal = (From x In sourceRows Where x.NzStr("UniqueId") = uniqueId AndAlso
                                                         x.NzInt("SundryCostTypeId") = sundryCost.Key
                                         Select x.NzDec("Cost")).Sum
 
@@ -1156,13 +1156,13 @@ Public Class PaymentPoolDataFactory
 
         End Using
 
-        Dim rowsToDelete As List(Of DataRow) = (From x In costData.AsEnumerable
+        Dim sourceRows As List(Of DataRow) = (From x In costData.AsEnumerable
                                                 Where x.NzInt("PaymentRunId") = Me.PaymentPool.PaymentRunId
                                                 Select x).ToList
 
         For Each poolRow As DataRow In poolData.Rows
             Dim uniqueId As String = poolRow.NzStr("UniqueId")
-            Dim value As Decimal = (From x In rowsToDelete Where x.NzStr("UniqueId") = uniqueId
+            Dim value As Decimal = (From x In sourceRows Where x.NzStr("UniqueId") = uniqueId
                                     Select x.NzDec("Cost")).Sum
 
             poolRow(costCol) += value
@@ -1260,9 +1260,9 @@ Public Class PaymentPoolDataFactory
 
         End Using
 
-        Dim rowsToDelete As List(Of DataRow) = freightData.AsEnumerable().ToList
+        Dim sourceRows As List(Of DataRow) = freightData.AsEnumerable().ToList
 
-        For Each supplierFreight As DataRow In rowsToDelete
+        For Each supplierFreight As DataRow In sourceRows
             Dim supplierId As Integer = supplierFreight.NzInt("SupplierId")
             Dim supplierRows As IEnumerable(Of DataRow) = From x As DataRow In poolData Where x("SupplierId") = supplierId
             ' Find out how big the supplier pool is - So that the freight can be apportioned
@@ -1316,9 +1316,9 @@ Public Class PaymentPoolDataFactory
 
         End Using
 
-        Dim rowsToDelete As List(Of DataRow) = crateDr.AsEnumerable().ToList
+        Dim sourceRows As List(Of DataRow) = crateDr.AsEnumerable().ToList
 
-        For Each supplierPackagingRow As DataRow In rowsToDelete
+        For Each supplierPackagingRow As DataRow In sourceRows
             ' select only those rows for the supplier that haven't already had a hireage cost assigned  (i.e. if two types of HU hired from a supplier)
             Dim supplierId As Integer = supplierPackagingRow.NzInt("SupplierId")
             Dim handlingUnitId As Integer = supplierPackagingRow.NzInt("HandlingUnitId")
@@ -1388,9 +1388,9 @@ Public Class PaymentPoolDataFactory
 
         End Using
 
-        Dim rowsToDelete As List(Of DataRow) = palletDr.AsEnumerable().ToList
+        Dim sourceRows As List(Of DataRow) = palletDr.AsEnumerable().ToList
 
-        For Each supplierPackagingRow As DataRow In rowsToDelete
+        For Each supplierPackagingRow As DataRow In sourceRows
             Dim supplierId As Integer = supplierPackagingRow.NzInt("SupplierId")
             Dim supplierRows As IEnumerable(Of DataRow) = From x As DataRow In poolData Where x("SupplierId") = supplierId
             Dim totalKgs As Decimal = (From r In supplierRows Select r.NzDec("Kgs")).Sum

@@ -304,7 +304,6 @@ Partial Public Class Pallet
             End If
 
             If checkRunCompleted Then
-                ' # 20110106
                 If Not Registry.AppReg(mSysArgs).PreventPalletisationOnCompletedPackruns Then
                 Else
                     If packToUnpalletise.PackJob.Packrun.PackrunStatusId = PackrunStatus.PackrunStatusIndex.Completed Then
@@ -504,7 +503,6 @@ Partial Public Class Pallet
                 ' Checked for each pack; a completed run returns False before Process runs, so no
                 ' transaction has been processed for any pack yet.
                 If checkRunCompleted Then
-                    ' # 20110106
                     If Not Registry.AppReg(mSysArgs, myDbTransaction).PreventPalletisationOnCompletedPackruns Then
                     Else
                         If packToUnpalletise.PackJob.Packrun.PackrunStatusId = PackrunStatus.PackrunStatusIndex.Completed Then

@@ -84,8 +84,7 @@ Imports DorleZa.RegistryWrappers
   ' should be selected after a StandardUI.Find has been done for the matching record.
   Public Overrides ReadOnly Property FindMember() As String
     Get
-      Dim strFindMember As String = FieldNames.PlantingId
-      Return strFindMember
+      Return FieldNames.PlantingId
     End Get
   End Property
   ''' <summary>

@@ -874,8 +874,7 @@ Public Class InwardReceiptCharacteristic
 
         ' The rows are already materialised in a list. LINQ operators applied to the result run in
         ' memory, not in SQL.
-        Dim theResults As IQueryable(Of InwardReceiptCharacteristic) = objList.ToArray().AsQueryable()
-        Return theResults
+        Return objList.ToArray().AsQueryable()
     End Function
 
 

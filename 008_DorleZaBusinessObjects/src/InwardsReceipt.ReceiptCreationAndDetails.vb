@@ -388,8 +388,7 @@ Partial Public Class InwardsReceipt
 
         Try
             Using queryCommand As DbCommand = Data.CreateCommand(Me.mSysArgs, Me.mDbTransaction, arguments, selectSQL, whereSQL, orderBySQL)
-                Dim tbl As DataTable = Data.ExecuteDataTable(Me.mSysArgs, Me.mDbTransaction, queryCommand)
-                Return tbl
+                Return Data.ExecuteDataTable(Me.mSysArgs, Me.mDbTransaction, queryCommand)
             End Using
         Catch ex As Exception
             Throw ex

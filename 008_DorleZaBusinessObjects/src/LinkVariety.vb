@@ -564,8 +564,7 @@ Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatu
       ' made elsewhere, such as by triggers, are not read. The same SELECT also returns the
       ' timestamp the database gave the new row.
       sbSQL.Append("); SELECT @ReturnId = SCOPE_IDENTITY(), @ConcurTimeStamp = ConcurTimeStamp FROM [dbo].[LinkVariety] WHERE LinkVarietyId= SCOPE_IDENTITY()")
-      Dim myDbCommand As DbCommand = myDb.GetSqlStringCommand(sbSQL.ToString)
-      Return myDbCommand
+      Return myDb.GetSqlStringCommand(sbSQL.ToString)
    End Function
 
    ''' <summary> Creates and initializes SQL UPDATE command. Override this routine to add Update record for existing data SQL. </summary>

@@ -1353,8 +1353,7 @@ Partial Public Class LocationHeightRacking
     Public Function ListAsDataTableByDeletedDate(ByVal value As DateTime) As DataTable
         Dim filterArgs = New FilterArguments()
         filterArgs.DeletedDate(">=") = value
-        Dim dtt As DataTable = ListAsDataTable(filterArgs)
-        Return dtt
+        Return ListAsDataTable(filterArgs)
     End Function
 
     Public Function ListAsLocationHeightRackingsByDeletedDate(ByVal value As DateTime) As List(Of LocationHeightRacking)

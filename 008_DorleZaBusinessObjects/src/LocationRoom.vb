@@ -1073,8 +1073,7 @@ WHERE LocationRoom.FacilityId = {0} AND LocationRoom.DeletedDate > GetDate()
             mDb.AddInParameter(sqlCommand, "@RoomCode", DbType.String, roomCode)
             mDb.AddInParameter(sqlCommand, "@FacilityId", DbType.Int32, facilityId)
 
-            Dim dat As DataTable = Data.ExecuteDataTable(mSysArgs, sqlCommand)
-            Return dat
+            Return Data.ExecuteDataTable(mSysArgs, sqlCommand)
         Catch ex As Exception
             errmsg = "Get Pallets From Room :" & ex.Message
         End Try

@@ -691,8 +691,7 @@ Public Overrides Function OpenRecord(ByVal value As Object) As IMethodResult
 
 ' CInt(Nothing) is 0, so a missing value also fails here without a query.
 If CInt(value) = 0 Then
-Dim result As IMethodResult = New MethodResult(IMethodResult.MethodResultStatus.Fail, "Unable to open record where Id has not been specified.")
-Return result
+Return New MethodResult(IMethodResult.MethodResultStatus.Fail, "Unable to open record where Id has not been specified.")
 Else
 
 

@@ -762,8 +762,7 @@ Public Class OrderImportFormat
     ''' <returns>A <see cref="IMethodResult"></see> indicating the success of the method.</returns>
     Protected Overrides Function DeleteChildren(ByVal value As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult
         Try
-            Dim methodResult1 As IMethodResult = New MethodResult(IMethodResult.MethodResultStatus.Success)
-            Return methodResult1
+            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
             Return New MethodResult("Error deleting child records for Order Import Format", ex)
         End Try

@@ -324,8 +324,7 @@ $" HAVING (dbo.OrderLine.DeletedDate >= GETDATE()) And (dbo.OrderLine.OrderID = 
             If enableFacilityOnOrderLine Then
                 db.AddInParameter(sqlCommand, "facilityId", DbType.Int32, facilityId)
             End If
-            Dim resultTable As DataTable = Data.ExecuteDataTable(mSysArgs, mDbTransaction, sqlCommand)
-            Return resultTable
+            Return Data.ExecuteDataTable(mSysArgs, mDbTransaction, sqlCommand)
         Catch ex As Exception
             Return Nothing
         End Try

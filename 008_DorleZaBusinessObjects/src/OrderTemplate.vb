@@ -2031,8 +2031,7 @@ WHERE OrderTemplateId = @OrderTemplateId and IsOrderedProduct = @IsOrderedProduc
    Public ReadOnly Property OrderTemplateLines As List(Of OrderTemplateLine)
        Get
            Dim pc As New OrderTemplateLine(mSysArgs, mDbTransaction)
-           Dim recordList As List(Of OrderTemplateLine) = pc.ListAsOrderTemplateLinesByOrderTemplateId(CInt(ID), Now)
-           Return recordList
+           Return pc.ListAsOrderTemplateLinesByOrderTemplateId(CInt(ID), Now)
        End Get
     End Property
 

@@ -65,8 +65,7 @@ Partial Public Class OrderVersion
             If IsDBNull(mDataRow("ConcurTimeStamp")) Then
                 Return Nothing
             Else
-                Dim buffer As Byte() = DirectCast(mDataRow("ConcurTimeStamp"), Byte())
-                Return buffer
+                Return DirectCast(mDataRow("ConcurTimeStamp"), Byte())
             End If
         End Get
         Set(ByVal Value As Byte())

@@ -1315,8 +1315,7 @@ Partial Public Class PackrunInvoicePeriod
         ' list, so the value AddNew put in memory is not written by this statement.
         Sql.Append("); SELECT @ReturnId = SCOPE_IDENTITY(), @ConcurTimeStamp = ConcurTimeStamp FROM [dbo].[PackrunInvoicePeriod] WHERE PackrunInvoicePeriodId= SCOPE_IDENTITY()")
 
-        Dim myDbCommand As DbCommand = myDb.GetSqlStringCommand(Sql.ToString)
-        Return myDbCommand
+        Return myDb.GetSqlStringCommand(Sql.ToString)
     End Function
 
     '''------------------------------------------------------------------------------

@@ -1828,8 +1828,7 @@ Public Class PackrunProductRate
 
         Try
             Using myCmd As DbCommand = Data.CreateCommand(mSysArgs, mDbTransaction, args, sSQL, sWhere, "")
-                Dim nRate As Decimal = Data.ExecuteScalar(Of Decimal)(mSysArgs, mDbTransaction, myCmd, 0)
-                Return nRate
+                Return Data.ExecuteScalar(Of Decimal)(mSysArgs, mDbTransaction, myCmd, 0)
             End Using
         Catch ex As Exception
             Throw ex

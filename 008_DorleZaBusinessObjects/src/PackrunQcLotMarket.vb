@@ -936,8 +936,7 @@ Public Class PackrunQcLotMarket
         Select Case mSysArgs.ClientType
             Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.RemoteHTMLClient, _
                 Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WCFServerObjectClient
-                Dim datTable As DataTable = mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
-                Return datTable
+                Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
         End Select
         Dim SQLSelect As String
         Dim SQLOrderBy As String

@@ -419,8 +419,7 @@ ORDER BY Quantity DESC"
 			db.AddInParameter(selectCommand, "PalletId", DbType.Int32, palletId)
 			db.AddInParameter(selectCommand, "PalletStatusId", DbType.Int32, statusId)
 
-			Dim table As DataTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, selectCommand)
-			Return table
+			Return Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, selectCommand)
 
 		Catch ex As Exception
 			Throw ex

@@ -679,8 +679,7 @@ Partial Public Class Pallet
                                orderValidator, tran,
                                False, processPalletDispatch, packIds,
                                writeErrorToOrderPallet, "") Then
-            Dim result = New MethodResult(IMethodResult.MethodResultStatus.DbError, errm)
-            Return result
+            Return New MethodResult(IMethodResult.MethodResultStatus.DbError, errm)
         End If
 
         Dim success = New MethodResult(IMethodResult.MethodResultStatus.Success)

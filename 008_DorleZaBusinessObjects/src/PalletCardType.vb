@@ -508,8 +508,7 @@ Public Class PalletCardType
         ' is re-read for its new ConcurTimeStamp. Both values come back through output parameters
         ' rather than a result set.
         sb.Append("); SELECT @ReturnId = SCOPE_IDENTITY(), @ConcurTimeStamp = ConcurTimeStamp FROM [dbo].[PalletCardType] WHERE " & FieldNames.PalletCardTypeId & "= SCOPE_IDENTITY()")
-        Dim myDbCommand As DbCommand = myDb.GetSqlStringCommand(sb.ToString)
-        Return myDbCommand
+        Return myDb.GetSqlStringCommand(sb.ToString)
     End Function
     Protected Overrides Function CreateUpdateDbCommand(ByVal myDb As Microsoft.Practices.EnterpriseLibrary.Data.Database) As System.Data.Common.DbCommand
         Dim sb As New StringBuilder

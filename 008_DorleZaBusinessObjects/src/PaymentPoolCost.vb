@@ -771,8 +771,7 @@ Imports Torvovia.Interfaces
 		' The identity, CreatedDateTime and ConcurTimeStamp are not sent. The trailing SELECT
 		' reads back the new id and stamp in the same batch, so no second round trip is needed.
 		sb.Append("); SELECT @ReturnId = SCOPE_IDENTITY(), @ConcurTimeStamp = ConcurTimeStamp FROM [dbo].[PaymentPoolCost] WHERE PaymentPoolCostId= SCOPE_IDENTITY()")
-		Dim myDbCommand As DbCommand = myDb.GetSqlStringCommand(sb.ToString)
-		Return myDbCommand
+		Return myDb.GetSqlStringCommand(sb.ToString)
 	End Function
 
 	Protected Overrides Function CreateUpdateDbCommand(ByVal myDb As Database) As DbCommand

@@ -742,8 +742,7 @@ Public Class PaymentPoolOperationalCost
                 ' against ID.
                 .Id() = CInt(OldId)
                 .ConcurTimeStamp() = ConcurTimeStamp
-                Dim bReturn As Boolean = IsTimeStampCurrent(filterArgs)
-                Return bReturn
+                Return IsTimeStampCurrent(filterArgs)
             End With
 
         End If

@@ -1576,8 +1576,7 @@ Imports DorleZa.Utils
         Catch SqlEx As SqlClient.SqlException
             'Error Code 547 designates a SQL Server foreign key constraint error (Error Code 547)
             If SqlEx.Number = 547 Then
-                Dim oMethodResult As IMethodResult = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(SqlEx.Message), SqlEx)
-                Return oMethodResult
+                Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(SqlEx.Message), SqlEx)
             Else
                 Return New MethodResult("Error Deleting 'Planting' Record: " & SqlEx.Message, SqlEx)
             End If

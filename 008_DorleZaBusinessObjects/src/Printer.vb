@@ -706,8 +706,7 @@ Public Class Printer
         ' new timestamp of the row this batch just inserted. The in-memory CreatedDateTime keeps
         ' the local time set by AddNew until the record is reopened.
         sSql.Append("); SELECT @ReturnId = SCOPE_IDENTITY(), @ConcurTimeStamp = ConcurTimeStamp FROM [dbo].[Printer] WHERE PrinterId= SCOPE_IDENTITY()")  'Don't forget t modify this if PK is varchar
-        Dim myDbCommand As DbCommand = myDb.GetSqlStringCommand(sSql.ToString)
-        Return myDbCommand
+        Return myDb.GetSqlStringCommand(sSql.ToString)
 
     End Function
 

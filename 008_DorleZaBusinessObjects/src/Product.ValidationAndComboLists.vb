@@ -607,8 +607,7 @@ Partial Public Class Product
 
         ' Create a command
         Using cmd As DbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, SQL_SELECT, sWhere, SQL_ORDER_BY, SQL_LIST_PREFIX)
-            Dim oDatatable As DataTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, cmd)
-            Return oDatatable
+            Return Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, cmd)
         End Using
     End Function
 

@@ -896,8 +896,7 @@ Partial Public Class ProductToCustomer
         sbSQL.Append("); SELECT @ReturnId = SCOPE_IDENTITY(), @ConcurTimeStamp = ConcurTimeStamp FROM " & TABLE_NAME & " WHERE ProductToCustomerId= SCOPE_IDENTITY()")
 
         ' Create a Command object.
-        Dim myDbCommand As DbCommand = myDb.GetSqlStringCommand(sbSQL.ToString)
-        Return myDbCommand
+        Return myDb.GetSqlStringCommand(sbSQL.ToString)
 
     End Function
 

@@ -1020,8 +1020,7 @@ Public Class ProductToPalletTypeFacilityToMaterialSet
 
         Try
 
-            Dim result = New MethodResult(IMethodResult.MethodResultStatus.Success)
-            Return result
+            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
             Return New MethodResult("Error deleting child records for Product To Pallet Type Facility To Material Set", ex)

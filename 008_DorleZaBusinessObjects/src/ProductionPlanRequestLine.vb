@@ -2285,8 +2285,7 @@ Protected Overrides Sub NewCommon(ByVal sysArgs As ISystemArguments, ByVal trans
   UsesDeletedDate = True
 End Sub
 Public Overrides Function GetOpenRecordSelect() As String
-  Dim sql As String = FieldNames.OpenRecordSelect
-  Return sql
+  Return FieldNames.OpenRecordSelect
 End Function
 ''' <summary>
 ''' Round-trips the row as a dictionary. Setting it also rebuilds OldId, the new flag and the

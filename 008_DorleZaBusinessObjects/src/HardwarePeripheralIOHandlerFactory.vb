@@ -7,20 +7,20 @@ Public Class HardwarePeripheralIOHandlerFactory
   Public Shared Function GetHandlerInstance(hardwarePeripheral As HardwarePeripheral) As BusinessObjects.HardwarePeripheralIOHandler
     Dim handler As New BusinessObjects.HardwarePeripheralIOHandler
     Select Case hardwarePeripheral.HardwareDataFormatId
-      Case 1 : handler.InputHandler = New EvrenexScale()
-      Case 2 : handler.InputHandler = New PackingStationScale()
-      Case 3 : handler.InputHandler = New BrasaZacale()
-      Case 4 : handler.InputHandler = New EvvazoScale()
-      Case 5 : handler.InputHandler = New IxvinixScale()
-      Case 6 : handler.InputHandler = New ElvalinScale()
-      Case 7 : handler.InputHandler = New ANDScale()
+      Case HardwareDataFormat.HardwareDataFormatIndex.EvrenexScale : handler.InputHandler = New EvrenexScale()
+      Case HardwareDataFormat.HardwareDataFormatIndex.PackingStationScale : handler.InputHandler = New PackingStationScale()
+      Case HardwareDataFormat.HardwareDataFormatIndex.BrasaZacale : handler.InputHandler = New BrasaZacale()
+      Case HardwareDataFormat.HardwareDataFormatIndex.EvvazoScale : handler.InputHandler = New EvvazoScale()
+      Case HardwareDataFormat.HardwareDataFormatIndex.IxvinixScale : handler.InputHandler = New IxvinixScale()
+      Case HardwareDataFormat.HardwareDataFormatIndex.ElvalinScale : handler.InputHandler = New ElvalinScale()
+      Case HardwareDataFormat.HardwareDataFormatIndex.ANDScale : handler.InputHandler = New ANDScale()
 
       Case Else : handler.InputHandler = Nothing
     End Select
 
     Select Case hardwarePeripheral.HardwareCommsMethodId
-      Case 1 : handler.CommsHandler = New TcpIpCommsHandler()
-      Case 2 : handler.CommsHandler = New SerialCommsHandler()
+      Case HardwareCommsMethod.HardwareCommsMethodIndex.Tcpip : handler.CommsHandler = New TcpIpCommsHandler()
+      Case HardwareCommsMethod.HardwareCommsMethodIndex.Serial : handler.CommsHandler = New SerialCommsHandler()
       Case Else : handler.CommsHandler = Nothing
     End Select
 

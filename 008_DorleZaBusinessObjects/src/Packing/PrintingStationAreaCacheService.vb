@@ -172,7 +172,7 @@ Namespace Packing
 
         ''' <summary>
         ''' Reports problems as a Failed result instead of throwing; LoadCache turns that result
-        ''' into an exception. Comms method 2 needs an EvdaniaId on each row and method 3 needs an
+        ''' into an exception. Comms method StarNet needs an EvdaniaId on each row and TCPIPNetwork needs an
         ''' IpAddress. Every row also needs a PrintingStationAreaName, and any other comms method
         ''' fails.
         ''' </summary>
@@ -192,10 +192,10 @@ Namespace Packing
                     ' The comms method is read from the first row. All rows of a group share one
                     ' grader, so they share one value.
                     Select Case grp.ElementAtOrDefault(0).NzInt("CommsMethodId")
-                        Case 2
+                        Case CommsMethod.CommsMethodIndex.StarNet
                             result = dt.AsEnumerable.Where(Function(row) String.IsNullOrEmpty(row.NzStr("PrintingStationAreaName")) OrElse String.IsNullOrEmpty(row.NzStr("EvdaniaId"))).Count > 0
 
-                        Case 3
+                        Case CommsMethod.CommsMethodIndex.TCPIPNetwork
                             result = dt.AsEnumerable.Where(Function(row) String.IsNullOrEmpty(row.NzStr("PrintingStationAreaName")) OrElse String.IsNullOrEmpty(row.NzStr("IpAddress"))).Count > 0
 
                         Case Else

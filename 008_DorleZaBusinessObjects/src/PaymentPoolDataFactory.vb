@@ -313,9 +313,9 @@ Public Class PaymentPoolDataFactory
             args.AddParameter("PaymentPoolId", -9)
             Return args
         End If
-        ' Pools at level 3 can gather packruns by the payment run's date range. Other pools use
+        ' Pools at Packrun level can gather packruns by the payment run's date range. Other pools use
         ' either the packed-on date range or the payment run id.
-        If (pool.PaymentLevelId = 3) AndAlso (Registry.AppReg(_sysArgs).GatherPackrunsByPaymentRunDate) Then
+        If (pool.PaymentLevelId = PaymentLevel.PaymentLevelIndex.Packrun) AndAlso (Registry.AppReg(_sysArgs).GatherPackrunsByPaymentRunDate) Then
             args.SetDateRange("", "PackrunDate", pool.PaymentRun.StartDate, pool.PaymentRun.EndDate)
         Else
             If pool.GatherSubmissionByDateRange Then
@@ -1206,9 +1206,9 @@ Public Class PaymentPoolDataFactory
                                                 Select x).ToList
 
         groupColumn = "ProduceId"
-        ' At level 3 the costs are shared within each packrun. Otherwise they are shared within
+        ' At Packrun level the costs are shared within each packrun. Otherwise they are shared within
         ' each produce.
-        If Me.PaymentPool.PaymentLevelId = 3 Then groupColumn = "PackrunId"
+        If Me.PaymentPool.PaymentLevelId = PaymentLevel.PaymentLevelIndex.Packrun Then groupColumn = "PackrunId"
 
         ' Group by produce or packrun (so that all warehouse rows for the produce/packrun) are pooled together.
         For Each tipped As IGrouping(Of Integer, DataRow) In tippedRows.GroupBy(Function(r) r.NzInt(groupColumn))
@@ -1487,14 +1487,14 @@ Public Class PaymentPoolDataFactory
 
         Select Case Me.PaymentPool.PaymentLevelId
 
-            Case 2 ' pool by supplier module
+            Case PaymentLevel.PaymentLevelIndex.SupplierModule ' pool by supplier module
                 ' UniqueId is "{run}_{module, packrun or supplier}_{product}", for example
                 ' "12_7_305". Every query in this class builds the same expression, so its rows
                 ' can be matched to the product rows by this key.
                 _uniqueId = $"CAST({_paymentRunIdField} As varchar) + '_' + CAST(SupplierModuleId AS varchar) + '_' + CAST(ProductId AS varchar) AS UniqueId"
                 _additionalGrouping = ", SupplierModuleId"
 
-            Case 3 ' pool by packrun
+            Case PaymentLevel.PaymentLevelIndex.Packrun ' pool by packrun
                 _uniqueId = $"CAST({_paymentRunIdField} As varchar) + '_' + CAST(PackrunId AS varchar) + '_' + CAST(ProductId AS varchar) AS UniqueId"
                 _additionalGrouping = ", PackrunId, SupplierModuleId"
 
@@ -1563,7 +1563,7 @@ Public Class PaymentPoolDataFactory
                 End If
             Next
             ' Packrun pools are always split by PackrunId, whatever pivot options are set.
-            If Me.PaymentPool.PaymentLevelId = 3 Then
+            If Me.PaymentPool.PaymentLevelId = PaymentLevel.PaymentLevelIndex.Packrun Then
                 subPoolIds.Add(New SubPoolGrouping("PackrunId",
                     (From row As DataRow In subPoolData Select row.NzInt("PackrunId")).Distinct.ToList))
             End If

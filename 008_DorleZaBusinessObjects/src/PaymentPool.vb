@@ -2585,9 +2585,9 @@ Public Class PaymentPool
   End Function
 
   Public Function AddThroughputCostType() As IMethodResult
-    ' Any payment level other than 3 removes the cost type -3 rows instead of adding them. Level 3
-    ' adds that cost type.
-    If Me.PaymentLevelId <> 3 Then
+    ' Any payment level other than Packrun removes the cost type -3 rows instead of adding them.
+    ' Packrun level adds that cost type.
+    If Me.PaymentLevelId <> PaymentLevel.PaymentLevelIndex.Packrun Then
       Return Me.RemoveThroughputCosts()
     Else
       Return Me.AddDefaultCostType(-3)
@@ -2634,8 +2634,8 @@ Public Class PaymentPool
   End Function
 
   Private Function RemoveThroughputCosts() As IMethodResult
-    ' Processed pools and pools at level 3 are left untouched, and the result is Success.
-    If Me.PaymentLevelId = 3 OrElse Me.Processed Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+    ' Processed pools and pools at Packrun level are left untouched, and the result is Success.
+    If Me.PaymentLevelId = PaymentLevel.PaymentLevelIndex.Packrun OrElse Me.Processed Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
     Dim supplierCostLine As New PaymentPoolSupplierCostLine(mSysArgs, mDbTransaction)
 
     Dim paymentPoolSupplierCostLineFilter As New PaymentPoolSupplierCostLine.FilterArguments

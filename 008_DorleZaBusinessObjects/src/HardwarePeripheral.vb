@@ -814,10 +814,10 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         If HardwareCommsMethodId = 0 Then errors.Add(New ValidateRecordResult(FieldNames.HardwareCommsMethodId, "Hardware Comms Method must be specified."))
         If HardwareDataFormatId = 0 Then errors.Add(New ValidateRecordResult(FieldNames.HardwareDataFormatId, "Hardware Data Format must be specified."))
 
-        ' The connection fields required depend on the comms method id. Id 1 needs IpAddress
-        ' and a non-zero Port; id 2 needs ComPort, BaudRate and DataBits. Other ids need none
+        ' The connection fields required depend on the comms method id. Tcpip needs IpAddress
+        ' and a non-zero Port; Serial needs ComPort, BaudRate and DataBits. Other ids need none
         ' of them. Parity is never checked, so 0 is accepted.
-        If HardwareCommsMethodId = 1 Then
+        If HardwareCommsMethodId = HardwareCommsMethod.HardwareCommsMethodIndex.Tcpip Then
             If String.IsNullOrEmpty(IpAddress) Then
                 errors.Add(New ValidateRecordResult(FieldNames.IpAddress, "IPAddress must be specified."))
             End If
@@ -827,7 +827,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             End If
         End If
 
-        If HardwareCommsMethodId = 2 Then
+        If HardwareCommsMethodId = HardwareCommsMethod.HardwareCommsMethodIndex.Serial Then
             If String.IsNullOrEmpty(ComPort) Then
                 errors.Add(New ValidateRecordResult(FieldNames.ComPort, "Com Port must be specified."))
             End If

@@ -1090,7 +1090,7 @@ Public Class InwardsReceiptImporter
             .SupplierId = ReceiptSupplierId
             .DestinationFacilityId = ReceiptFacilityId
             .SourceFacilityId = -1
-            .InwardsReceiptTypeId = 2
+            .InwardsReceiptTypeId = InwardsReceiptType.InwardsReceiptTypeIndex.FromSupplier
             .InwardsReceiptNumber = inwardsReceiptNumber
             .ReceiptedDate = Now()
             .ExternalLoadNumber = externalLoadNumber
@@ -1148,7 +1148,7 @@ Public Class InwardsReceiptImporter
             .SupplierId = ReceiptSupplierId
             .DestinationFacilityId = ReceiptFacilityId
             .SourceFacilityId = -1
-            .InwardsReceiptTypeId = 2
+            .InwardsReceiptTypeId = InwardsReceiptType.InwardsReceiptTypeIndex.FromSupplier
             .InwardsReceiptNumber = inwardsReceiptNumber
             .ReceiptedDate = Now()
             .ExternalLoadNumber = _fileData.Rows(0).NzStr(loadNumberField)

@@ -750,9 +750,9 @@ Public Class LocationRow
       errors.Add(New ValidateRecordResult(FieldNames.Height, "Height must be specified."))
     End If
 
-    ' Pallet Racking is checked here only when LocationRowTypeId is 2. For any other type an
+    ' Pallet Racking is checked here only when LocationRowTypeId is Racking. For any other type an
     ' empty value passes this method.
-    If Me.LocationRowTypeId = 2 AndAlso String.IsNullOrEmpty(Me.PalletRacking) Then
+    If Me.LocationRowTypeId = LocationRowType.LocationRowTypeIndex.Racking AndAlso String.IsNullOrEmpty(Me.PalletRacking) Then
       errors.Add(New ValidateRecordResult(FieldNames.PalletRacking, "Pallet Racking must be specified."))
     End If
     Return errors

@@ -1366,7 +1366,7 @@ WHERE (OperationalCostTemplateId = @TemplateId)"
 
         Dim args As New OperationalCostCharacteristic.FilterArguments
         With args
-            .CharacteristicParentId = 5
+            .CharacteristicParentId = CharacteristicParent.CharacteristicParentIndex.Template
             .UniqueParentId = value
             ' Uses a strict ">" cut-off, unlike the ">=" used by the ByDeletedDate lists in this
             ' class.

@@ -351,7 +351,7 @@ $" HAVING (dbo.OrderLine.DeletedDate >= GETDATE()) And (dbo.OrderLine.OrderID = 
             Me.OrderId = myOrder.ID
             Me.ProductId = group.Key
             Me.Quantity = 0
-            Me.OrderUnitTypeId = 3
+            Me.OrderUnitTypeId = OrderUnitType.OrderUnitTypeIndex.Pack
             Me.LineNumber = myOrder.OrderLines.Count + 1
             mret = SaveRecord()
             If mret.Result <> IMethodResult.MethodResultStatus.Success Then

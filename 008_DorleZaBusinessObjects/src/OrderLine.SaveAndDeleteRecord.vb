@@ -528,11 +528,11 @@ Partial Public Class OrderLine
         ' that type Mix Count.
         Select Case FetchOrderLineProductRelationType(ProductId)
             Case ProductRelationType.ProductRelationTypeIndex.SubProduct
-                If OrderUnitTypeId <> 4 Then
+                If OrderUnitTypeId <> OrderUnitType.OrderUnitTypeIndex.MixCount Then
                     errors.Add(New Torvovia.Core.ValidateRecordResult("OrderUnitTypeID", "Order Unit Type must be set to Mix Count for sub products."))
                 End If
             Case Else
-                If OrderUnitTypeId = 4 Then
+                If OrderUnitTypeId = OrderUnitType.OrderUnitTypeIndex.MixCount Then
                     errors.Add(New Torvovia.Core.ValidateRecordResult("OrderUnitTypeID", "Only sub products can be set to Mix Count."))
                 End If
         End Select

@@ -71,9 +71,9 @@ Partial Public Class Packrun
             Dim supervisorJoinSql As String = ""
             Dim supervisorGroupBySql As String = ""
             Dim appCt As DorleZa.RegistryWrappers.AppRegistryWraper = Registry.AppReg(mSysArgs)
-            ' With format 4 the Code column shows the stored PackrunCode. Otherwise it shows the
+            ' With format SetManually the Code column shows the stored PackrunCode. Otherwise it shows the
             ' numeric PackrunId.
-            If appCt.PackrunCodeFormatId = 4 Then extraColumns = ", Packrun.PackrunCode AS Code"
+            If appCt.PackrunCodeFormatId = PackrunCodeFormat.PackrunCodeFormatIndex.SetManually Then extraColumns = ", Packrun.PackrunCode AS Code"
             If appCt.EnablePackrunInvoiceReport Then
                 ' Invoiced is true when at least one ServiceInvoice of type 1000, with DeletedDate
                 ' equal to 2099-12-31, references the run. A missing count becomes 0 and the BIT

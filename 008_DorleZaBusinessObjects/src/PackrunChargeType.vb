@@ -994,10 +994,10 @@ Public Class PackrunChargeType
         Else
             intLastAction = IObjectEvents.zalbeRexAction.DataUpdated
         End If
-        ' When ChargeBasisId is 1, the charge value is forced to zero before either branch
+        ' When ChargeBasisId is Normal, the charge value is forced to zero before either branch
         ' runs, so it applies to both the remote and the local save. For example, a value of
-        ' 12.50 entered with basis 1 is saved as 0.
-        If ChargeBasisId = 1 Then ChargeValue = 0D
+        ' 12.50 entered with basis Normal is saved as 0.
+        If ChargeBasisId = ChargeBasis.ChargeBasisIndex.Normal Then ChargeValue = 0D
         'Save Data
         Dim records As List(Of IValidateRecordResult)
 

@@ -439,7 +439,7 @@ Partial Public Class Pallet
                         .LookupField = sPackNumber
                         .PackedOnDate = dtPacked
                         .BestBeforeDate = dtBestBefore
-                        .PackStatusId = 7
+                        .PackStatusId = PackStatus.PackStatusIndex.Tipped
                         .ProductId = nProductID
                         .PackJobId = nPackJobID
                         .PlantingId = nPlantingID

@@ -521,7 +521,7 @@ Partial Public Class Pallet
 
       ' This throws instead of returning a validation error, so the catch below reports it with
       ' the Exception status.
-      If pallet.PalletStatusId = 5 AndAlso pallet.FacilityId <> locRoom.FacilityId Then
+      If pallet.PalletStatusId = PalletStatus.PalletStatusIndex.InTransit AndAlso pallet.FacilityId <> locRoom.FacilityId Then
         Throw New Exception("Process_TransPallet_LocatePallet: Unable to locate pallet, facility of pallet does not match the location room facility")
       End If
 

@@ -644,11 +644,11 @@ Public Class PaymentAccountSubsidy
 					' ApplicationException if that fails. This step is outside the Try below,
 					' so such an exception reaches the caller instead of coming back as a
 					' MethodResult.
-					If SubsidyParentId <= 0 AndAlso Subsidy.SubsidyTypeId = 1 Then
+					If SubsidyParentId <= 0 AndAlso Subsidy.SubsidyTypeId = SubsidyType.SubsidyTypeIndex.Planting Then
 
 						With obj
 							.AddNew()
-							.SubsidyTypeId = 1
+							.SubsidyTypeId = SubsidyType.SubsidyTypeIndex.Planting
 							.SubsidyId = SubsidyId
 							.ChildObjectId = PaymentAccountId
 							.Total = Amount

@@ -723,14 +723,14 @@ Public Class PaymentPoolDataFactory
         costRows.AddRange((From cost In Me.PaymentPool.PaymentPoolHandlingUnitCosts
                            Select New PoolCost(cost.CostType, cost.Rate, cost.HandlingUnitId, 0, 0, False)))
 
-        ' ChargeMethodId 5 costs are split off so that the call with True applies only them and
+        ' PercentageofSales costs are split off so that the call with True applies only them and
         ' the call with False applies everything else. No cost is charged twice.
         If percentageOfSales Then
             costRows = (From r As PoolCost In costRows
-                             Where r.CostType.ChargeMethodId = 5).ToList
+                             Where r.CostType.ChargeMethodId = ChargeMethod.ChargeMethodIndex.PercentageofSales).ToList
         Else
             costRows = (From r As PoolCost In costRows
-                             Where r.CostType.ChargeMethodId <> 5).ToList
+                             Where r.CostType.ChargeMethodId <> ChargeMethod.ChargeMethodIndex.PercentageofSales).ToList
         End If
 
 
@@ -767,7 +767,7 @@ Public Class PaymentPoolDataFactory
             ' Example for a flat charge: a rate of 500 over a supplier's 2000 kg gives 0.25 per
             ' kg, so a row of 400 kg is charged 100. The per-supplier rate is kept in rowKgs,
             ' keyed by SupplierId.
-            If cost.CostType.ChargeMethodId = 7 AndAlso dvPoolData.Count > 0 Then
+            If cost.CostType.ChargeMethodId = ChargeMethod.ChargeMethodIndex.FlatCharge AndAlso dvPoolData.Count > 0 Then
 
                 For Each supplierGroup As IGrouping(Of Object, DataRow) In dvPoolData.ToTable.AsEnumerable.GroupBy(Function(row) row("SupplierId"))
                     ' cost.Rate / sum of the supplier's kilos

@@ -99,7 +99,7 @@ Public Class PaymentRunRollOver
                 ' current run.
                 myNextPaymentRun.AddNew()
             End If
-            myNextPaymentRun.PaymentRunStatusId = 1
+            myNextPaymentRun.PaymentRunStatusId = PaymentRunStatus.PaymentRunStatusIndex.Current
             Dim objResult = myNextPaymentRun.SaveRecord
 
             If objResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Passed Then
@@ -125,7 +125,7 @@ Public Class PaymentRunRollOver
                 Return False
             End If
 
-            myCurrentPaymentRun.PaymentRunStatusId = 2
+            myCurrentPaymentRun.PaymentRunStatusId = PaymentRunStatus.PaymentRunStatusIndex.AwaitingProcessing
             Dim objResult = myCurrentPaymentRun.SaveRecord
 
             If objResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Passed Then

@@ -2169,10 +2169,10 @@ Public Class PrintingStationArea
             errList.Add(New ValidateRecordResult(FieldNames.SecondaryPrinterId, "Secondary Printer must be specified."))
         End If
 
-        ' Display mode 7 needs both outlet quantities above zero, for example 10 and 10. A 0 or a
+        ' Display mode CardMultiView needs both outlet quantities above zero, for example 10 and 10. A 0 or a
         ' negative value on either side adds an error for that field. The quantities are not
         ' checked for any other mode.
-        If PrintingAreaDisplayModeId = 7 Then
+        If PrintingAreaDisplayModeId = PrintingAreaDisplayMode.PrintingAreaDisplayModeIndex.CardMultiView Then
             If FirstQuantity <= 0 Then
                 errList.Add(New ValidateRecordResult(FieldNames.FirstQuantity, "First Quantity must be specified."))
             End If

@@ -1795,7 +1795,7 @@ Public Class PurchaseOrderSundryCost
     Public Function GetCharacteristics(value As Integer, deleted As DateTime) As IEnumerable(Of ICharacteristicValue) Implements ICharacteristicParent.GetCharacteristics
         Dim filterArgs As New OperationalCostCharacteristic.FilterArguments
         With filterArgs
-            .CharacteristicParentId = 3
+            .CharacteristicParentId = CharacteristicParent.CharacteristicParentIndex.PurchaseOrder
             .UniqueParentId = value
             .DeletedDate(">") = deleted
         End With

@@ -3306,9 +3306,9 @@ WHERE
                 End If
 
                 If updateStatus Then
-                    ' Status 2 is the value that FetchListForComboControlBySupplierModuleId
+                    ' Closed is the status that FetchListForComboControlBySupplierModuleId
                     ' filters out when excludeCompleted is set.
-                    plan.PlantingStatusId = 2
+                    plan.PlantingStatusId = PlantingStatus.PlantingStatusIndex.Closed
                 End If
 
                 ' The source is saved before cloning. Clone keeps the loaded field values, so the
@@ -3327,9 +3327,9 @@ WHERE
                 ' rolls back the whole batch.
                 plan.UseCustomPlantingCode = copyFromExistingPlantingCode
                 plan.PlantedDate = startDate
-                ' Status 1 is the column default for a new planting and the status that
+                ' Open is the column default for a new planting and the status that
                 ' GetRemainingPlantsBySupplierModuleTable counts.
-                plan.PlantingStatusId = 1
+                plan.PlantingStatusId = PlantingStatus.PlantingStatusIndex.Open
                 plan.EndDate = endDate
                 plan.SeasonId = newSeasonId
                 ' The copy is inserted because Clone set mbIsNew. NumberOfPlants, PlantsRemaining,

@@ -319,7 +319,7 @@ Public Class IntendedRunType
         Select Case mSysArgs.ClientType
             Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebClient, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebClientDemo
                 Dim webResult = New Torvovia.Core.MethodResult
-                If mSysArgs.DalvaVanProvider.SaveRecordData(CType(Me, Torvovia.Interfaces.IDataObject), webResult.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveRecordData(Me, webResult.ErrorMessage) Then
                     If broadCastEvents Then Broadcast(zalbeRexAction, ID)
                     webResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful
                 Else
@@ -398,7 +398,7 @@ Public Class IntendedRunType
         Select Case mSysArgs.ClientType
             Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebClient, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebClientDemo
                 Dim webResult = New Torvovia.Core.MethodResult
-                If mSysArgs.DalvaVanProvider.SaveCheckedListData(CType(Me, Torvovia.Interfaces.IDataObject), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, webResult.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, webResult.ErrorMessage) Then
                     webResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful
                 Else
                     webResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.SystemError
@@ -586,7 +586,7 @@ Public Class IntendedRunType
         Select Case mSysArgs.ClientType
             Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebClient, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebClientDemo
                 methodResult = New Torvovia.Core.MethodResult
-                If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, Torvovia.Interfaces.IDataObject), value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                     If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful
                 Else
@@ -658,7 +658,7 @@ Public Class IntendedRunType
         Dim methodResult As New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.ValidateError)
         Select Case mSysArgs.ClientType
             Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebClient, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebClientDemo
-                If mSysArgs.DalvaVanProvider.DeleteRecordOK(CType(Me, Torvovia.Interfaces.IDataObject), value, methodResult.ErrorMessage, methodResult.WarningMessage, ignoreWarnings) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, methodResult.ErrorMessage, methodResult.WarningMessage, ignoreWarnings) Then
                     methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful
                 Else
                     methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.ValidateError
@@ -817,7 +817,7 @@ Public Class IntendedRunType
 
         Select Case mSysArgs.ClientType
             Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebClient, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebClientDemo
-                dat = mSysArgs.DalvaVanProvider.ListAsDataTable(CType(Me, Torvovia.Interfaces.IDataObject), filterArgs)
+                dat = mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
                 Return dat
 
             Case Else
@@ -922,7 +922,7 @@ Public Class IntendedRunType
     Public Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As DataSet
         Select Case mSysArgs.ClientType
             Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebClient, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebClientDemo
-                Return mSysArgs.DalvaVanProvider.FetchDataSet(CType(Me, Torvovia.Interfaces.IDataObject), fetchName, filterArgs)
+                Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
 
             Case Else
                 Select Case fetchName
@@ -946,7 +946,7 @@ Public Class IntendedRunType
 
         Select Case mSysArgs.ClientType
             Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebClient, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebClientDemo
-                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, Torvovia.Interfaces.IDataObject), methodName, szData, errmsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
 
             Case Else
                 Select Case methodName
@@ -963,7 +963,7 @@ Public Class IntendedRunType
 
         Select Case mSysArgs.ClientType
             Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebClient, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebClientDemo
-                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, Torvovia.Interfaces.IDataObject), fetchName, dsData, errMsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
 
             Case Else
                 Select Case fetchName
@@ -1223,7 +1223,7 @@ Public Class IntendedRunType
 		Select Case mSysArgs.ClientType
 			Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebClient, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebClientDemo
 
-				dat = mSysArgs.DalvaVanProvider.ListAsDataTable(CType(Me, Torvovia.Interfaces.IDataObject), filterArgs)
+				dat = mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
 				Return dat
 
 			Case Else

@@ -318,7 +318,7 @@ Public Class LossType
             ' run on that path.
             Case ISystemArguments.ClientTypeIndex.WeldeMexWcf, ISystemArguments.ClientTypeIndex.AzureApi
                 Dim resultXxxx As IMethodResult = New MethodResult
-                If mSysArgs.DalvaVanProvider.SaveRecordData(CType(Me, IDataObject), ErrorMessage:=resultXxxx.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveRecordData(Me, ErrorMessage:=resultXxxx.ErrorMessage) Then
                     If broadCastEvents Then
                         Me.Broadcast(SoftAction, Me.ID)
                     End If
@@ -414,7 +414,7 @@ Public Class LossType
                 Dim result As IMethodResult = New MethodResult
                 Select Case mSysArgs.ClientType
                     Case ISystemArguments.ClientTypeIndex.WeldeMexWcf, ISystemArguments.ClientTypeIndex.AzureApi
-                        If mSysArgs.DalvaVanProvider.SaveCheckedListData(CType(Me, IDataObject), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, ErrorMessage:=result.ErrorMessage) Then
+                        If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, ErrorMessage:=result.ErrorMessage) Then
                             result.Result = IMethodResult.MethodResultStatus.Success
 
                         Else
@@ -604,7 +604,7 @@ Public Class LossType
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WeldeMexWcf, ISystemArguments.ClientTypeIndex.AzureApi
                 Dim result As IMethodResult = New MethodResult
-                If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -674,7 +674,7 @@ Public Class LossType
             ' The remote provider decides eligibility and fills both messages. Any refusal is
             ' reported as CriticalFailure.
             Case ISystemArguments.ClientTypeIndex.WeldeMexWcf, ISystemArguments.ClientTypeIndex.AzureApi
-                If mSysArgs.DalvaVanProvider.DeleteRecordOK(CType(Me, IDataObject), value, result.ErrorMessage, result.WarningMessage, ignoreWarnings) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, result.ErrorMessage, result.WarningMessage, ignoreWarnings) Then
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.CriticalFailure
@@ -803,7 +803,7 @@ Public Class LossType
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WeldeMexWcf, ISystemArguments.ClientTypeIndex.AzureApi
-                Return mSysArgs.DalvaVanProvider.ListAsDataTable(CType(Me, IDataObject), filterArgs)
+                Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
 
         End Select
 
@@ -898,7 +898,7 @@ Public Class LossType
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WeldeMexWcf, ISystemArguments.ClientTypeIndex.AzureApi
-                Return mSysArgs.DalvaVanProvider.FetchDataSet(CType(Me, IDataObject), fetchName, filterArgs)
+                Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
 
             Case Else
                 '-- Return a Dataset for the fetchname specified
@@ -913,7 +913,7 @@ Public Class LossType
     Public Overrides Function PerformGenericOperation(ByVal methodName As String, ByVal szData As String, ByRef errmsg As String) As Boolean
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.AzureApi, ISystemArguments.ClientTypeIndex.WeldeMexWcf
-                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), methodName, szData, errmsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
 
             Case Else
                 '-- This method supports Windows/Web/Cloud Client Code.
@@ -929,7 +929,7 @@ Public Class LossType
         '-- This method supports Windows/Web/Cloud Client Code.
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.AzureApi, ISystemArguments.ClientTypeIndex.WeldeMexWcf
-                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), fetchName, dsData, errMsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
 
             Case Else
                 Select Case fetchName

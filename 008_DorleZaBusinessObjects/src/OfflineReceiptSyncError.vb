@@ -457,7 +457,7 @@ Public Class OfflineReceiptSyncError
             ' database concurrency check below run only for the other client types.
             Case ISystemArguments.ClientTypeIndex.WinForm, ISystemArguments.ClientTypeIndex.WebForm
                 Dim mresult As New MethodResult
-                If mSysArgs.DalvaVanProvider.SaveRecordData(CType(Me, IDataObject), mresult.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveRecordData(Me, mresult.ErrorMessage) Then
                     ' The broadcast is sent only after the provider reports a successful save.
                     If broadCastEvents Then Broadcast(zalberexAction, ID)
                     mresult.Result = IMethodResult.MethodResultStatus.Successful
@@ -746,7 +746,7 @@ Public Class OfflineReceiptSyncError
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WinForm, ISystemArguments.ClientTypeIndex.WebForm
                 Dim mresult As New MethodResult
-                If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, mresult.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mresult.ErrorMessage) Then
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     mresult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -821,7 +821,7 @@ Public Class OfflineReceiptSyncError
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WinForm, ISystemArguments.ClientTypeIndex.WebForm
-                If mSysArgs.DalvaVanProvider.DeleteRecordOK(CType(Me, IDataObject), value, mr.ErrorMessage, mr.WarningMessage, ignoreWarnings) Then mr.Result = IMethodResult.MethodResultStatus.Successful Else mr.Result = IMethodResult.MethodResultStatus.Failure
+                If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, mr.ErrorMessage, mr.WarningMessage, ignoreWarnings) Then mr.Result = IMethodResult.MethodResultStatus.Successful Else mr.Result = IMethodResult.MethodResultStatus.Failure
                 Return mr
             Case Else
 
@@ -973,7 +973,7 @@ Public Class OfflineReceiptSyncError
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WinForm, ISystemArguments.ClientTypeIndex.WebForm
-                Return mSysArgs.DalvaVanProvider.ListAsDataTable(CType(Me, IDataObject), filterArgs)
+                Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
             Case Else
                 ' Only the empty argument is supported, and any other value throws.
                 Select Case filterArgs.OptionalStringArgument
@@ -1098,7 +1098,7 @@ Public Class OfflineReceiptSyncError
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WinForm, ISystemArguments.ClientTypeIndex.WebForm
-                Return mSysArgs.DalvaVanProvider.FetchDataSet(CType(Me, IDataObject), fetchName, filterArgs)
+                Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
             Case Else
                 ' No fetch names are handled on the direct path, so the code below always throws.
                 Select Case fetchName
@@ -1123,7 +1123,7 @@ Public Class OfflineReceiptSyncError
     Public Overrides Function PerformGenericOperation(ByVal methodName As String, szData As String, ByRef errmsg As String) As Boolean
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WinForm, ISystemArguments.ClientTypeIndex.WebForm
-                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), methodName, szData, errmsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
             Case Else
                 ' No methods are handled on the direct path; the call always returns False with
                 ' errmsg set.
@@ -1139,7 +1139,7 @@ Public Class OfflineReceiptSyncError
     Public Overrides Function PerformGenericOperation(ByVal fetchName As String, dsData As DataSet, ByRef errMsg As String) As Boolean
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WinForm, ISystemArguments.ClientTypeIndex.WebForm
-                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), fetchName, dsData, errMsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
             Case Else
                 ' No fetch names are handled on the direct path; the call always returns False
                 ' with errMsg set.

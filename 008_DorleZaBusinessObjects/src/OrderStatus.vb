@@ -329,7 +329,7 @@ Public Class OrderStatus
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.RadWcfClient, ISystemArguments.ClientTypeIndex.RadWebClient
                 Dim datSaveRecordMethodResult As New MethodResult
-                If mSysArgs.DalvaVanProvider.SaveRecordData(CType(Me, IDataObject), datSaveRecordMethodResult.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveRecordData(Me, datSaveRecordMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
                         Broadcast(datEventType, ID)
                     End If

@@ -750,7 +750,7 @@ Public Class PackJobToPrintingStationArea
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.Rad, ISystemArguments.ClientTypeIndex.RadWeb
                 Dim methRet As IMethodResult = New MethodResult
-                If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, Me.EnforceDelete, methRet.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methRet.ErrorMessage) Then
 
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.RecordDelete, value)
 
@@ -829,7 +829,7 @@ Public Class PackJobToPrintingStationArea
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.Rad, ISystemArguments.ClientTypeIndex.RadWeb
-                If mSysArgs.DalvaVanProvider.DeleteRecordOK(CType(Me, IDataObject), value, mret.ErrorMessage, mret.WarningMessage, ignoreWarnings) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, mret.ErrorMessage, mret.WarningMessage, ignoreWarnings) Then
                     mret.Result = IMethodResult.MethodResultStatus.Complete
                 Else
                     mret.Result = IMethodResult.MethodResultStatus.Invalid

@@ -832,7 +832,7 @@ End Property
       Select Case mSysArgs.ClientType
         Case ISystemArguments.ClientTypeIndex.MVC16s, ISystemArguments.ClientTypeIndex.MVC32r
           Dim localMr As New MethodResult
-          If mSysArgs.DalvaVanProvider.SaveRecordData(CType(Me, IDataObject), localMr.ErrorMessage) Then
+          If mSysArgs.DalvaVanProvider.SaveRecordData(Me, localMr.ErrorMessage) Then
             If broadCastEvents Then Broadcast(action, Me.ID)
             localMr.Result = IMethodResult.MethodResultStatus.Success
           Else
@@ -922,7 +922,7 @@ End Property
     Select Case mSysArgs.ClientType
       Case ISystemArguments.ClientTypeIndex.MVC16s, ISystemArguments.ClientTypeIndex.MVC32r
         Dim localMr As New MethodResult
-        If mSysArgs.DalvaVanProvider.SaveCheckedListData(CType(Me, IDataObject), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, localMr.ErrorMessage) Then
+        If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, localMr.ErrorMessage) Then
           localMr.Result = IMethodResult.MethodResultStatus.Success
         Else
           localMr.Result = IMethodResult.MethodResultStatus.WCFErrorOnCrud
@@ -2126,7 +2126,7 @@ End Property
       Case ISystemArguments.ClientTypeIndex.MVC16s, ISystemArguments.ClientTypeIndex.MVC32r
         ' MVC16s and MVC32r clients get both the error text and the warning text from
         ' DalvaVanProvider.
-        If mSysArgs.DalvaVanProvider.DeleteRecordOK(CType(Me, IDataObject),
+        If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me,
                                                    value,
                                                    mr.ErrorMessage,
                                                    mr.WarningMessage,
@@ -2235,7 +2235,7 @@ End Property
     Select Case mSysArgs.ClientType
       Case ISystemArguments.ClientTypeIndex.MVC16s, ISystemArguments.ClientTypeIndex.MVC32r
         mr = New MethodResult
-        If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
+        If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
           If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.eRadDelete, value)
           mr.Result = IMethodResult.MethodResultStatus.Success
         Else

@@ -509,7 +509,7 @@ Public Class PackagingMaterialTransaction
     Select Case mSysArgs.ClientType
       Case ISystemArguments.ClientTypeIndex.ServerSide, ISystemArguments.ClientTypeIndex.Unknown
         Dim bResultRemote As New MethodResult
-        If Me.mSysArgs.DalvaVanProvider.SaveRecordData(DirectCast(Me, Torvovia.Interfaces.IDataObject), bResultRemote.ErrorMessage) Then
+        If Me.mSysArgs.DalvaVanProvider.SaveRecordData(Me, bResultRemote.ErrorMessage) Then
           If broadCastEvents = True Then
             Me.Broadcast(action, Me.ID)
           End If
@@ -769,7 +769,7 @@ Public Class PackagingMaterialTransaction
     Select Case mSysArgs.ClientType
       Case ISystemArguments.ClientTypeIndex.ServerSide, ISystemArguments.ClientTypeIndex.Unknown
         Dim bResultRemote As New MethodResult
-        If Me.mSysArgs.DalvaVanProvider.DeleteRecord(DirectCast(Me, Torvovia.Interfaces.IDataObject), value, ignoreWarnings, Me.EnforceDelete, bResultRemote.ErrorMessage) Then
+        If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, bResultRemote.ErrorMessage) Then
           If broadCastEvents = True Then
             Me.Broadcast(IObjectEvents.zalbeRexAction.itemDeleted, value)
           End If
@@ -828,7 +828,7 @@ Public Class PackagingMaterialTransaction
     Dim rslt As New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Failure)
     Select Case mSysArgs.ClientType
       Case ISystemArguments.ClientTypeIndex.ServerSide, ISystemArguments.ClientTypeIndex.Unknown
-        If Me.mSysArgs.DalvaVanProvider.DeleteRecordOK(DirectCast(Me, Torvovia.Interfaces.IDataObject), value, rslt.ErrorMessage, rslt.WarningMessage, ignoreWarnings) Then
+        If Me.mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, rslt.ErrorMessage, rslt.WarningMessage, ignoreWarnings) Then
           rslt.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
         Else
           rslt.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Failure

@@ -591,7 +591,7 @@ Public Class Packer
             ' reports success.
             Case ISystemArguments.ClientTypeIndex.Winform, ISystemArguments.ClientTypeIndex.WebApi
                 Dim mr As New MethodResult
-                If mSysArgs.DalvaVanProvider.SaveRecordData(CType(Me, IDataObject), mr.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveRecordData(Me, mr.ErrorMessage) Then
                     If broadCastEvents Then Broadcast(rAction, ID)
                     mr.Result = IMethodResult.MethodResultStatus.ResultOk
                 Else
@@ -658,7 +658,7 @@ Public Class Packer
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.Winform, ISystemArguments.ClientTypeIndex.WebApi
                 Dim mr As New MethodResult
-                If mSysArgs.DalvaVanProvider.SaveCheckedListData(CType(Me, IDataObject), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, mr.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, mr.ErrorMessage) Then
                     mr.Result = IMethodResult.MethodResultStatus.ResultOk
                 Else
                     mr.Result = IMethodResult.MethodResultStatus.ServerError
@@ -841,7 +841,7 @@ Public Class Packer
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.Winform, ISystemArguments.ClientTypeIndex.WebApi
                 Dim mr As New MethodResult
-                If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.actionDelete, value)
                     mr.Result = IMethodResult.MethodResultStatus.ResultOk
                 Else
@@ -907,7 +907,7 @@ Public Class Packer
                 ' The remote path starts as Failed and becomes Ok only when the provider
                 ' accepts the delete.
                 Dim mr As New MethodResult(IMethodResult.MethodResultStatus.Failed)
-                If mSysArgs.DalvaVanProvider.DeleteRecordOK(CType(Me, IDataObject), value, mr.ErrorMessage, mr.WarningMessage, ignoreWarnings) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, mr.ErrorMessage, mr.WarningMessage, ignoreWarnings) Then
                     mr.Result = IMethodResult.MethodResultStatus.ResultOk
                 Else
                     mr.Result = IMethodResult.MethodResultStatus.Failed
@@ -1053,7 +1053,7 @@ Public Class Packer
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.Winform, ISystemArguments.ClientTypeIndex.WebApi
-                Return mSysArgs.DalvaVanProvider.ListAsDataTable(CType(Me, IDataObject), filterArgs)
+                Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
             Case Else
                 ' Only the empty OptionalStringArgument has a query. Any other value throws,
                 ' not falling back to the default list.
@@ -1140,7 +1140,7 @@ Public Class Packer
     Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As IFilterArguments) As DataSet
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.Winform, ISystemArguments.ClientTypeIndex.WebApi
-                Return mSysArgs.DalvaVanProvider.FetchDataSet(CType(Me, IDataObject), fetchName, filterArgs)
+                Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
             Case Else
                 Select Case fetchName
                     Case Else

@@ -425,7 +425,7 @@ Imports System.Text
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WebService, ISystemArguments.ClientTypeIndex.JSON
                 Dim webresult As New MethodResult
-                If (mSysArgs.DalvaVanProvider.SaveRecordData(CType(Me, IDataObject), webresult.ErrorMessage)) Then
+                If (mSysArgs.DalvaVanProvider.SaveRecordData(Me, webresult.ErrorMessage)) Then
                     If broadCastEvents Then
                         Broadcast(eActionType, ID)
                     End If
@@ -499,7 +499,7 @@ Imports System.Text
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WebService, ISystemArguments.ClientTypeIndex.JSON
                 Dim webresult As New MethodResult
-                If (mSysArgs.DalvaVanProvider.SaveCheckedListData(CType(Me, IDataObject), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, webresult.ErrorMessage)) Then
+                If (mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, webresult.ErrorMessage)) Then
                     webresult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     webresult.Result = IMethodResult.MethodResultStatus.Error
@@ -669,7 +669,7 @@ Imports System.Text
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WebService, ISystemArguments.ClientTypeIndex.JSON
                 Dim webresult As New MethodResult
-                If (mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, webresult.ErrorMessage)) Then
+                If (mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, webresult.ErrorMessage)) Then
                     If broadCastEvents Then
                         Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
@@ -754,7 +754,7 @@ Imports System.Text
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WebService, ISystemArguments.ClientTypeIndex.JSON
-                If (mSysArgs.DalvaVanProvider.DeleteRecordOK(CType(Me, IDataObject), value, result.ErrorMessage, result.WarningMessage, ignoreWarnings)) Then
+                If (mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, result.ErrorMessage, result.WarningMessage, ignoreWarnings)) Then
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.Failed
@@ -922,7 +922,7 @@ Imports System.Text
     Public Overrides Function ListAsDataTable(filterArgs As IFilterArguments) As System.Data.DataTable
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WebService, ISystemArguments.ClientTypeIndex.JSON
-                Return mSysArgs.DalvaVanProvider.ListAsDataTable(CType(Me, IDataObject), filterArgs)
+                Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
             Case Else
         End Select
 
@@ -1031,7 +1031,7 @@ Imports System.Text
     Public Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As IFilterArguments) As DataSet
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WebService, ISystemArguments.ClientTypeIndex.JSON
-                Return mSysArgs.DalvaVanProvider.FetchDataSet(CType(Me, IDataObject), fetchName, filterArgs)
+                Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
             Case Else
         End Select
 
@@ -1046,7 +1046,7 @@ Imports System.Text
     Public Overrides Function PerformGenericOperation(ByVal methodName As String, ByVal szData As String, ByRef errmsg As String) As Boolean
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WebService, ISystemArguments.ClientTypeIndex.JSON
-                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), methodName, szData, errmsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
             Case Else
                 ' Local clients get False and this message for any method name. Only web and
                 ' JSON clients reach an operation.
@@ -1058,7 +1058,7 @@ Imports System.Text
     Public Overrides Function PerformGenericOperation(ByVal fetchName As String, ByVal dsData As DataSet, ByRef errMsg As String) As Boolean
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WebService, ISystemArguments.ClientTypeIndex.JSON
-                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), fetchName, dsData, errMsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
             Case Else
                 errMsg = "FetchName = " & fetchName & " is not supported for " & Me.GetType().Name
                 Return False

@@ -1122,7 +1122,7 @@ End Function
                 ' Data service clients skip local validation and the HasChanges check entirely.
                 ' The service does the save, and its error text is written into the result's
                 ' ErrorMessage.
-                If Me.mSysArgs.DalvaVanProvider.SaveRecordData(CType(Me, IDataObject), objDataServiceMethodResult.ErrorMessage) Then
+                If Me.mSysArgs.DalvaVanProvider.SaveRecordData(Me, objDataServiceMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
                         Me.Broadcast(event_type, Me.ID)
                     End If
@@ -2180,7 +2180,7 @@ End Function
             Case ISystemArguments.ClientTypeIndex.ThinDataService, ISystemArguments.ClientTypeIndex.FatDataService
                 ' Data service clients get the service's list. The selectStatement, orderBy and
                 ' where arguments are not used on that path.
-                Return Me.mSysArgs.DalvaVanProvider.ListAsDataTable(CType(Me, IDataObject), filterArgs)
+                Return Me.mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
         End Select
 
         ' Handle this "MultiPart" select differently than expression.

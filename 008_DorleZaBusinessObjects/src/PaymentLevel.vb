@@ -557,7 +557,7 @@ Required(ErrorMessage:="Code is required")> Public Property PaymentLevelCode As 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WinForm, ISystemArguments.ClientTypeIndex.WebApi
                 Dim rc As New MethodResult
-                If Not mSysArgs.DalvaVanProvider.SaveCheckedListData(DirectCast(Me, IDataObject), parentObjectTypeName,
+                If Not mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName,
                                                                parentId, checkedValues, unCheckedValues, optionalArgument,
                                                                 rc.ErrorMessage) Then
                     rc.Result = IMethodResult.MethodResultStatus.Unknown

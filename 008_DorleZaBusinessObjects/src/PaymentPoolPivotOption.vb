@@ -296,7 +296,7 @@ Public Class PaymentPoolPivotOption
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.PcdbServer, ISystemArguments.ClientTypeIndex.Olap
                 Dim result As New MethodResult
-                If mSysArgs.DalvaVanProvider.SaveRecordData(DirectCast(Me, IDataObject), result.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveRecordData(Me, result.ErrorMessage) Then
                     If broadCastEvents Then
                         Me.Broadcast(rsAction, Me.ID)
                     End If
@@ -371,7 +371,7 @@ Public Class PaymentPoolPivotOption
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.PcdbServer, ISystemArguments.ClientTypeIndex.Olap
                 Dim result As New MethodResult
-                Dim success As Boolean = mSysArgs.DalvaVanProvider.SaveCheckedListData(DirectCast(Me, IDataObject), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, result.ErrorMessage)
+                Dim success As Boolean = mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, result.ErrorMessage)
                 If success Then
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -546,7 +546,7 @@ Public Class PaymentPoolPivotOption
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.PcdbServer, ISystemArguments.ClientTypeIndex.Olap
                 Dim result As New MethodResult
-                If mSysArgs.DalvaVanProvider.DeleteRecord(DirectCast(Me, IDataObject), value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
                         Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
@@ -618,7 +618,7 @@ Public Class PaymentPoolPivotOption
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.PcdbServer, ISystemArguments.ClientTypeIndex.Olap
-                If mSysArgs.DalvaVanProvider.DeleteRecordOK(DirectCast(Me, IDataObject), value, result.ErrorMessage, result.WarningMessage, ignoreWarnings) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, result.ErrorMessage, result.WarningMessage, ignoreWarnings) Then
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     result.Result = IMethodResult.MethodResultStatus.Failed
@@ -741,7 +741,7 @@ Public Class PaymentPoolPivotOption
     Public Overrides Function ListAsDataTable(ByVal filterArgs As IFilterArguments) As DataTable
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.PcdbServer, ISystemArguments.ClientTypeIndex.Olap
-                Return mSysArgs.DalvaVanProvider.ListAsDataTable(DirectCast(Me, IDataObject), filterArgs)
+                Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
             Case Else
                 Dim sSqlCommand As String
                 Dim sOrderBySql As String
@@ -851,7 +851,7 @@ Public Class PaymentPoolPivotOption
     Public Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As DataSet
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.PcdbServer, ISystemArguments.ClientTypeIndex.Olap
-                Return mSysArgs.DalvaVanProvider.FetchDataSet(DirectCast(Me, IDataObject), fetchName, filterArgs)
+                Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
             Case Else
                 ' No named fetch sets exist for local clients; every name throws.
                 Select Case fetchName
@@ -864,7 +864,7 @@ Public Class PaymentPoolPivotOption
     Public Overrides Function PerformGenericOperation(ByVal methodName As String, ByVal szData As String, ByRef errmsg As String) As Boolean
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.PcdbServer, ISystemArguments.ClientTypeIndex.Olap
-                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(DirectCast(Me, IDataObject), methodName, szData, errmsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
             Case Else
                 ' No generic operations exist for local clients; every name fails with errmsg set.
                 Select Case methodName
@@ -878,7 +878,7 @@ Public Class PaymentPoolPivotOption
     Public Overrides Function PerformGenericOperation(ByVal fetchName As String, ByVal dsData As DataSet, ByRef errMsg As String) As Boolean
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.PcdbServer, ISystemArguments.ClientTypeIndex.Olap
-                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(DirectCast(Me, IDataObject), fetchName, dsData, errMsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
             Case Else
                 Select Case fetchName
                     Case Else

@@ -397,7 +397,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             ' other client types validate and save directly.
             Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
                 Dim result As New MethodResult()
-                If mSysArgs.DalvaVanProvider.SaveRecordData(CType(Me, IDataObject), result.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveRecordData(Me, result.ErrorMessage) Then
                     If broadCastEvents Then
                         Broadcast(objectEventAction, Me.ID)
                     End If
@@ -490,7 +490,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
 
                 Dim result As New MethodResult()
-                If mSysArgs.DalvaVanProvider.SaveCheckedListData(CType(Me, IDataObject), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, result.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, result.ErrorMessage) Then
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.ProviderFailure
@@ -685,7 +685,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
 
                 Dim result As IMethodResult = New MethodResult()
-                If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
                         Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
@@ -772,7 +772,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
             Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
 
-                If mSysArgs.DalvaVanProvider.DeleteRecordOK(CType(Me, IDataObject), value, bMethodResult.ErrorMessage, bMethodResult.WarningMessage, ignoreWarnings) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, bMethodResult.ErrorMessage, bMethodResult.WarningMessage, ignoreWarnings) Then
                     bMethodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     bMethodResult.Result = IMethodResult.MethodResultStatus.Failure
@@ -932,7 +932,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         Select Case mSysArgs.ClientType
 
             Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
-                Return mSysArgs.DalvaVanProvider.ListAsDataTable(CType(Me, IDataObject), filterArgs)
+                Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
 
             Case Else
 
@@ -1041,7 +1041,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         Select Case mSysArgs.ClientType
 
             Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
-                Return mSysArgs.DalvaVanProvider.FetchDataSet(CType(Me, IDataObject), fetchName, filterArgs)
+                Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
 
             Case Else
                 Select Case fetchName
@@ -1062,7 +1062,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         Select Case mSysArgs.ClientType
 
             Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
-                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), methodName, szData, errmsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
 
             Case Else
 
@@ -1086,7 +1086,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         Select Case mSysArgs.ClientType
 
             Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
-                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), fetchName, dsData, errMsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
 
             Case Else
 

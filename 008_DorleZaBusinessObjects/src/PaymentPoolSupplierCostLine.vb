@@ -730,7 +730,7 @@ Public Class PaymentPoolSupplierCostLine
             ' this branch. The provider writes any error text into result.ErrorMessage.
             Case ISystemArguments.ClientTypeIndex.WCFClient, ISystemArguments.ClientTypeIndex.MySqlClient
                 Dim result As New MethodResult
-                If mSysArgs.DalvaVanProvider.SaveRecordData(DirectCast(Me, IDataObject), result.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveRecordData(Me, result.ErrorMessage) Then
                     If broadCastEvents Then Broadcast(saveAction, Me.ID)
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -816,7 +816,7 @@ Public Class PaymentPoolSupplierCostLine
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WCFClient, ISystemArguments.ClientTypeIndex.MySqlClient
                 Dim result As New MethodResult
-                If mSysArgs.DalvaVanProvider.SaveCheckedListData(DirectCast(Me, IDataObject), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, result.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, result.ErrorMessage) Then
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.Abort
@@ -1074,7 +1074,7 @@ Public Class PaymentPoolSupplierCostLine
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WCFClient, ISystemArguments.ClientTypeIndex.MySqlClient
                 Dim result As New MethodResult
-                If mSysArgs.DalvaVanProvider.DeleteRecord(DirectCast(Me, IDataObject), value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -1153,7 +1153,7 @@ Public Class PaymentPoolSupplierCostLine
                 ' The remote result starts as NoRecordsToOpen and stays that way when the
                 ' provider refuses. The provider fills in the error and warning text.
                 Dim deleteOkMethodResult As New MethodResult(IMethodResult.MethodResultStatus.NoRecordsToOpen)
-                If mSysArgs.DalvaVanProvider.DeleteRecordOK(DirectCast(Me, IDataObject), value, deleteOkMethodResult.ErrorMessage, deleteOkMethodResult.WarningMessage, ignoreWarnings) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, deleteOkMethodResult.ErrorMessage, deleteOkMethodResult.WarningMessage, ignoreWarnings) Then
                     deleteOkMethodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     deleteOkMethodResult.Result = IMethodResult.MethodResultStatus.NoRecordsToOpen
@@ -1421,7 +1421,7 @@ Public Class PaymentPoolSupplierCostLine
             Case ISystemArguments.ClientTypeIndex.WCFClient, ISystemArguments.ClientTypeIndex.MySqlClient
                 ' Remote clients get the table from DalvaVanProvider; the SQL below is not used
                 ' for them.
-                Return mSysArgs.DalvaVanProvider.ListAsDataTable(DirectCast(Me, IDataObject), filterArgs)
+                Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
         End Select
 
         ' Only an empty OptionalStringArgument is handled; anything else throws
@@ -1561,7 +1561,7 @@ Public Class PaymentPoolSupplierCostLine
     Public Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As IFilterArguments) As DataSet
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WCFClient, ISystemArguments.ClientTypeIndex.MySqlClient
-                Return mSysArgs.DalvaVanProvider.FetchDataSet(DirectCast(Me, IDataObject), fetchName, filterArgs)
+                Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
         End Select
 
         ' No fetch names are defined here, so outside WCF and MySql clients this always
@@ -1579,7 +1579,7 @@ Public Class PaymentPoolSupplierCostLine
                                                       ByRef errmsg As String) As Boolean
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WCFClient, ISystemArguments.ClientTypeIndex.MySqlClient
-                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(DirectCast(Me, IDataObject), methodName, szData, errmsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
         End Select
 
         ' No local operations exist. Any name returns False with a message instead of
@@ -1596,7 +1596,7 @@ Public Class PaymentPoolSupplierCostLine
                                              ByRef errMsg As String) As Boolean
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WCFClient, ISystemArguments.ClientTypeIndex.MySqlClient
-                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(DirectCast(Me, IDataObject), fetchName, dsData, errMsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
         End Select
 
         ' No local operations exist. Any name returns False with a message instead of

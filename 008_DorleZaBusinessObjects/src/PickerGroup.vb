@@ -492,7 +492,7 @@ Public Class PickerGroup
             Case ISystemArguments.ClientTypeIndex.Desktop, ISystemArguments.ClientTypeIndex.Web
 
                 saveCheckedListDataResult = New MethodResult()
-                If mSysArgs.DalvaVanProvider.SaveCheckedListData(CType(Me, IDataObject), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, saveCheckedListDataResult.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, saveCheckedListDataResult.ErrorMessage) Then
                     saveCheckedListDataResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     saveCheckedListDataResult.Result = IMethodResult.MethodResultStatus.Failed

@@ -525,7 +525,7 @@ Public Class Printer
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WebSvc, ISystemArguments.ClientTypeIndex.GUIWithWebSvc
                 Dim myResult As New MethodResult
-                If mSysArgs.DalvaVanProvider.SaveRecordData(CType(Me, IDataObject), myResult.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveRecordData(Me, myResult.ErrorMessage) Then
                     If broadCastEvents Then
                         Broadcast(saveType, ID)
                     End If
@@ -599,7 +599,7 @@ Public Class Printer
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WebSvc, ISystemArguments.ClientTypeIndex.GUIWithWebSvc
                 Dim myResult As New MethodResult
-                If mSysArgs.DalvaVanProvider.SaveCheckedListData(CType(Me, IDataObject), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, myResult.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, myResult.ErrorMessage) Then
                     myResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     myResult.Result = IMethodResult.MethodResultStatus.WebServiceFailed
@@ -835,7 +835,7 @@ Public Class Printer
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WebSvc, ISystemArguments.ClientTypeIndex.GUIWithWebSvc
                 result = New MethodResult
-                If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
                         Broadcast(IObjectEvents.zalbeRexAction.Deleting, value)
                     End If
@@ -901,7 +901,7 @@ Public Class Printer
         Dim result As New MethodResult(IMethodResult.MethodResultStatus.Failed)
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WebSvc, ISystemArguments.ClientTypeIndex.GUIWithWebSvc
-                If mSysArgs.DalvaVanProvider.DeleteRecordOK(CType(Me, IDataObject), value, result.ErrorMessage, result.WarningMessage, ignoreWarnings) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, result.ErrorMessage, result.WarningMessage, ignoreWarnings) Then
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.Failed
@@ -1140,7 +1140,7 @@ Public Class Printer
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WebSvc, ISystemArguments.ClientTypeIndex.GUIWithWebSvc
-                Return mSysArgs.DalvaVanProvider.ListAsDataTable(CType(Me, IDataObject), filterArgs)
+                Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
         End Select
         Dim sSelect As String
         Dim sSelectOrder As String
@@ -1247,7 +1247,7 @@ Public Class Printer
     Public Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As System.Data.DataSet
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WebSvc, ISystemArguments.ClientTypeIndex.GUIWithWebSvc
-                Return mSysArgs.DalvaVanProvider.FetchDataSet(CType(Me, IDataObject), fetchName, filterArgs)
+                Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
             Case Else
                 Select Case fetchName
                     Case Else
@@ -1261,7 +1261,7 @@ Public Class Printer
     Public Overrides Function PerformGenericOperation(ByVal methodName As String, ByVal szData As String, ByRef errmsg As String) As Boolean
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WebSvc, ISystemArguments.ClientTypeIndex.GUIWithWebSvc
-                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), methodName, szData, errmsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
             Case Else
                 Select Case methodName
                     Case Else
@@ -1276,7 +1276,7 @@ Public Class Printer
     Public Overrides Function PerformGenericOperation(ByVal fetchName As String, ByVal dsData As System.Data.DataSet, ByRef errMsg As String) As Boolean
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WebSvc, ISystemArguments.ClientTypeIndex.GUIWithWebSvc
-                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), fetchName, dsData, errMsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
             Case Else
                 Select Case fetchName
                     Case Else

@@ -832,7 +832,7 @@ Public Class PrintingStationArea
             Dim opResult As MethodResult
             opResult = New MethodResult()
 
-            If mSysArgs.DalvaVanProvider.SaveCheckedListData(CType(Me, IDataObject), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, opResult.ErrorMessage) Then
+            If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, opResult.ErrorMessage) Then
                 opResult.Result = MethodResultStatus.Successful
             Else
                 opResult.Result = MethodResultStatus.Abort
@@ -1027,7 +1027,7 @@ Public Class PrintingStationArea
         ' database clients.
         If mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.mobile OrElse mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.webClient Then
             opResult = New MethodResult()
-            If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, Me.EnforceDelete, opResult.ErrorMessage) Then
+            If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, opResult.ErrorMessage) Then
                 If broadCastEvents Then
                     Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                 End If
@@ -1112,7 +1112,7 @@ Public Class PrintingStationArea
         Dim opResult = New MethodResult(MethodResultStatus.InvalidParameter)
 
         If mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.mobile OrElse mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.webClient Then
-            If mSysArgs.DalvaVanProvider.DeleteRecordOK(CType(Me, IDataObject), value, opResult.ErrorMessage, opResult.WarningMessage, ignoreWarnings) Then
+            If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, opResult.ErrorMessage, opResult.WarningMessage, ignoreWarnings) Then
                 opResult.Result = MethodResultStatus.Successful
             Else
                 opResult.Result = MethodResultStatus.InvalidParameter
@@ -1425,7 +1425,7 @@ Public Class PrintingStationArea
         ' Mobile and web clients get the list from DalvaVanProvider; none of the SQL below runs for
         ' them.
         If mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.mobile OrElse mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.webClient Then
-            Return mSysArgs.DalvaVanProvider.ListAsDataTable(CType(Me, IDataObject), filterArgs)
+            Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
         End If
 
 
@@ -1575,7 +1575,7 @@ Public Class PrintingStationArea
 
     Public Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As IFilterArguments) As DataSet
         If mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.mobile OrElse mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.webClient Then
-            Return mSysArgs.DalvaVanProvider.FetchDataSet(CType(Me, IDataObject), fetchName, filterArgs)
+            Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
         End If
 
         ' No fetch names are defined for direct database clients, so every name throws.
@@ -1586,7 +1586,7 @@ Public Class PrintingStationArea
     End Function
     Public Overrides Function PerformGenericOperation(ByVal methodName As String, ByVal szData As String, ByRef errmsg As String) As Boolean
         If mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.mobile OrElse mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.webClient Then
-            Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), methodName, szData, errmsg)
+            Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
         End If
 
         ' No operations are defined for direct database clients, so every name returns False with
@@ -1599,7 +1599,7 @@ Public Class PrintingStationArea
     End Function
     Public Overrides Function PerformGenericOperation(ByVal fetchName As String, ByVal dsData As DataSet, ByRef errMsg As String) As Boolean
         If mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.mobile OrElse mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.webClient Then
-            Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), fetchName, dsData, errMsg)
+            Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
         End If
 
         Select Case fetchName

@@ -294,7 +294,7 @@ Public Class ProductCodeAttribute
         ' reported as ClientServerComms, with the provider's text in ErrorMessage.
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.GenericClientHosted, ISystemArguments.ClientTypeIndex.GenericClientRemote
-                If mSysArgs.DalvaVanProvider.SaveRecordData(CType(Me, IDataObject), rvo.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveRecordData(Me, rvo.ErrorMessage) Then
                     If broadCastEvents Then
                         Broadcast(sAction, Me.ID)
                     End If
@@ -516,7 +516,7 @@ Public Class ProductCodeAttribute
                 rvo = New MethodResult
                 ' EnforceDelete is passed to the provider, so a remote delete follows the same
                 ' flag as a local one.
-                If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, rvo.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rvo.ErrorMessage) Then
                     If broadCastEvents Then
                         Broadcast(IObjectEvents.zalbeRexAction.rsDelete, value)
                     End If
@@ -572,7 +572,7 @@ Public Class ProductCodeAttribute
             Case ISystemArguments.ClientTypeIndex.GenericClientHosted, ISystemArguments.ClientTypeIndex.GenericClientRemote
                 ' Remote clients get both error and warning text back from the provider in the
                 ' same result.
-                If mSysArgs.DalvaVanProvider.DeleteRecordOK(CType(Me, IDataObject), value, rvo.ErrorMessage, rvo.WarningMessage, ignoreWarnings) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, rvo.ErrorMessage, rvo.WarningMessage, ignoreWarnings) Then
                     rvo.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     rvo.Result = IMethodResult.MethodResultStatus.Failed

@@ -576,7 +576,7 @@ Public Class ProductCodeFieldType
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.Android, ISystemArguments.ClientTypeIndex.Mobile
                 Dim resultMsg As New MethodResult
-                Dim rc As Boolean = (mSysArgs.DalvaVanProvider.SaveRecordData(CType(Me, Torvovia.Interfaces.IDataObject), resultMsg.ErrorMessage))
+                Dim rc As Boolean = (mSysArgs.DalvaVanProvider.SaveRecordData(Me, resultMsg.ErrorMessage))
                 If rc Then
                     If broadCastEvents Then Broadcast(soft, ID)
                     resultMsg.Result = IMethodResult.MethodResultStatus.Pass
@@ -670,7 +670,7 @@ Public Class ProductCodeFieldType
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.Android, ISystemArguments.ClientTypeIndex.Mobile
                 Dim resultMsg As New MethodResult
-                Dim rc As Boolean = (mSysArgs.DalvaVanProvider.SaveCheckedListData(CType(Me, Torvovia.Interfaces.IDataObject), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, resultMsg.ErrorMessage))
+                Dim rc As Boolean = (mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, resultMsg.ErrorMessage))
                 If rc Then
                     resultMsg.Result = IMethodResult.MethodResultStatus.Pass
                 Else
@@ -907,7 +907,7 @@ Public Class ProductCodeFieldType
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.Android, ISystemArguments.ClientTypeIndex.Mobile
                 Dim resultMsg As New MethodResult
-                Dim rc As Boolean = (mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, Torvovia.Interfaces.IDataObject), value, ignoreWarnings, EnforceDelete, resultMsg.ErrorMessage))
+                Dim rc As Boolean = (mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, resultMsg.ErrorMessage))
                 If rc Then
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.softDELETE, value)
                     resultMsg.Result = IMethodResult.MethodResultStatus.Pass
@@ -991,7 +991,7 @@ Public Class ProductCodeFieldType
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.Android, ISystemArguments.ClientTypeIndex.Mobile
                 Dim rc As Boolean
-                rc = (mSysArgs.DalvaVanProvider.DeleteRecordOK(CType(Me, Torvovia.Interfaces.IDataObject), value, result.ErrorMessage, result.WarningMessage, ignoreWarnings))
+                rc = (mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, result.ErrorMessage, result.WarningMessage, ignoreWarnings))
                 If rc Then
                     result.Result = IMethodResult.MethodResultStatus.Pass
                 Else
@@ -1182,7 +1182,7 @@ Public Class ProductCodeFieldType
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.Android, ISystemArguments.ClientTypeIndex.Mobile
-                Return mSysArgs.DalvaVanProvider.ListAsDataTable(CType(Me, Torvovia.Interfaces.IDataObject), filterArgs)
+                Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
             Case Else
                 ' Only the default list is supported. A Nothing string equals "" in a Visual Basic
                 ' Select Case, so it takes the default branch; any other value throws
@@ -1309,7 +1309,7 @@ Public Class ProductCodeFieldType
     Public Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As IFilterArguments) As DataSet
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.Android, ISystemArguments.ClientTypeIndex.Mobile
-                Return mSysArgs.DalvaVanProvider.FetchDataSet(CType(Me, Torvovia.Interfaces.IDataObject), fetchName, filterArgs)
+                Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
             Case Else
                 ' No named data sets are defined for desktop clients; every fetchName throws.
                 Select Case fetchName
@@ -1331,7 +1331,7 @@ Public Class ProductCodeFieldType
     Public Overrides Function PerformGenericOperation(ByVal methodName As String, ByVal szData As String, ByRef errmsg As String) As Boolean
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.Android, ISystemArguments.ClientTypeIndex.Mobile
-                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, Torvovia.Interfaces.IDataObject), methodName, szData, errmsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
             Case Else
                 ' No generic operations are defined for desktop clients; every name returns False
                 ' with the message in errmsg.
@@ -1354,7 +1354,7 @@ Public Class ProductCodeFieldType
     Public Overrides Function PerformGenericOperation(ByVal fetchName As String, ByVal dsData As DataSet, ByRef errMsg As String) As Boolean
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.Android, ISystemArguments.ClientTypeIndex.Mobile
-                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, Torvovia.Interfaces.IDataObject), fetchName, dsData, errMsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
             Case Else
                 Select Case fetchName
                     Case Else

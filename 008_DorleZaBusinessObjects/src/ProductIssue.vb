@@ -972,7 +972,7 @@ Public Class ProductIssue
             ' The branch below is not used.
             Case ISystemArguments.ClientTypeIndex.DapperORM_Win, ISystemArguments.ClientTypeIndex.DapperORM_Web
                 Dim result As New MethodResult
-                If mSysArgs.DalvaVanProvider.SaveCheckedListData(DirectCast(Me, IDataObject), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, result.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, result.ErrorMessage) Then
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.Failed

@@ -748,7 +748,7 @@ Imports System.Runtime.Serialization
 
                 ' On middle-tier clients the server does the validation and SQL. Events are
                 ' broadcast only when the server reports success.
-                If mSysArgs.DalvaVanProvider.SaveRecordData(CType(Me, IDataObject), mrServerAction.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveRecordData(Me, mrServerAction.ErrorMessage) Then
                     If broadCastEvents Then
                         Me.Broadcast(enmEventAction, Me.ID)
                     End If
@@ -874,7 +874,7 @@ Imports System.Runtime.Serialization
 
             Case ISystemArguments.ClientTypeIndex.RichClientMtier, ISystemArguments.ClientTypeIndex.WebMtier
                 Dim mrServerAction As New MethodResult
-                If mSysArgs.DalvaVanProvider.SaveCheckedListData(CType(Me, IDataObject), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, mrServerAction.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, mrServerAction.ErrorMessage) Then
                     mrServerAction.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     mrServerAction.Result = IMethodResult.MethodResultStatus.DatabaseError
@@ -1097,7 +1097,7 @@ Imports System.Runtime.Serialization
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.RichClientMtier, ISystemArguments.ClientTypeIndex.WebMtier
                 Dim mrServerAction As New MethodResult
-                If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, Me.EnforceDelete, mrServerAction.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mrServerAction.ErrorMessage) Then
                     If broadCastEvents Then
                         Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
@@ -1192,7 +1192,7 @@ Imports System.Runtime.Serialization
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.RichClientMtier, ISystemArguments.ClientTypeIndex.WebMtier
-                If mSysArgs.DalvaVanProvider.DeleteRecordOK(CType(Me, IDataObject), value, mr.ErrorMessage, mr.WarningMessage, ignoreWarnings) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, mr.ErrorMessage, mr.WarningMessage, ignoreWarnings) Then
                     mr.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     mr.Result = IMethodResult.MethodResultStatus.RequiredFieldsNotSet
@@ -1396,7 +1396,7 @@ Imports System.Runtime.Serialization
         Select Case mSysArgs.ClientType
 
             Case ISystemArguments.ClientTypeIndex.RichClientMtier, ISystemArguments.ClientTypeIndex.WebMtier
-                Return mSysArgs.DalvaVanProvider.ListAsDataTable(CType(Me, IDataObject), filterArgs)
+                Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
 
             Case Else
 
@@ -1541,7 +1541,7 @@ Imports System.Runtime.Serialization
         Select Case mSysArgs.ClientType
 
             Case ISystemArguments.ClientTypeIndex.RichClientMtier, ISystemArguments.ClientTypeIndex.WebMtier
-                Return mSysArgs.DalvaVanProvider.FetchDataSet(CType(Me, IDataObject), fetchName, filterArgs)
+                Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
 
             ' Locally no fetch names exist; any name throws.
             Case Else : Throw New SystemException("FetchName = " & fetchName & " is not supported for " & Me.GetType.Name)
@@ -1556,7 +1556,7 @@ Imports System.Runtime.Serialization
         Select Case mSysArgs.ClientType
 
             Case ISystemArguments.ClientTypeIndex.RichClientMtier, ISystemArguments.ClientTypeIndex.WebMtier
-                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), methodName, szData, errmsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
 
             Case Else
                 ' Locally no operation is supported; False is returned with the reason in
@@ -1572,7 +1572,7 @@ Imports System.Runtime.Serialization
         Select Case mSysArgs.ClientType
 
             Case ISystemArguments.ClientTypeIndex.RichClientMtier, ISystemArguments.ClientTypeIndex.WebMtier
-                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), fetchName, dsData, errMsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
 
             Case Else
                 errMsg = "FetchName = " & fetchName & " is not supported for " & Me.GetType.Name

@@ -479,7 +479,7 @@ Public Class ProductToSubProduct
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.ClientThin, ISystemArguments.ClientTypeIndex.ClientRDA
                 Dim providerResult As New MethodResult
-                If mSysArgs.DalvaVanProvider.SaveRecordData(CType(Me, IDataObject), providerResult.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveRecordData(Me, providerResult.ErrorMessage) Then
                     If broadCastEvents Then Broadcast(myActionType, ID)
                     providerResult.Result = IMethodResult.MethodResultStatus.Ok
                 Else
@@ -539,7 +539,7 @@ Public Class ProductToSubProduct
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.ClientThin, ISystemArguments.ClientTypeIndex.ClientRDA
                 Dim providerResult As New MethodResult
-                If mSysArgs.DalvaVanProvider.SaveCheckedListData(CType(Me, IDataObject), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, providerResult.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, providerResult.ErrorMessage) Then
                     providerResult.Result = IMethodResult.MethodResultStatus.Ok
                 Else
                     providerResult.Result = IMethodResult.MethodResultStatus.SoftFail
@@ -755,7 +755,7 @@ Public Class ProductToSubProduct
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.ClientThin, ISystemArguments.ClientTypeIndex.ClientRDA
                 Dim providerResult As IMethodResult = New MethodResult
-                If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     providerResult.Result = IMethodResult.MethodResultStatus.Ok
                 Else
@@ -818,7 +818,7 @@ Public Class ProductToSubProduct
         Dim myMethodResult As New MethodResult(IMethodResult.MethodResultStatus.InValid)
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.ClientThin, ISystemArguments.ClientTypeIndex.ClientRDA
-                If mSysArgs.DalvaVanProvider.DeleteRecordOK(CType(Me, IDataObject), value, myMethodResult.ErrorMessage, myMethodResult.WarningMessage, ignoreWarnings) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, myMethodResult.ErrorMessage, myMethodResult.WarningMessage, ignoreWarnings) Then
                     myMethodResult.Result = IMethodResult.MethodResultStatus.Ok
                 Else
                     myMethodResult.Result = IMethodResult.MethodResultStatus.InValid
@@ -961,7 +961,7 @@ Public Class ProductToSubProduct
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.ClientThin, ISystemArguments.ClientTypeIndex.ClientRDA
-                Return (mSysArgs.DalvaVanProvider.ListAsDataTable(CType(Me, IDataObject), filterArgs))
+                Return (mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs))
             Case Else
 
                 ' Only an empty OptionalStringArgument is supported; any other value throws.
@@ -1080,7 +1080,7 @@ Public Class ProductToSubProduct
     Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As IFilterArguments) As DataSet
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.ClientThin, ISystemArguments.ClientTypeIndex.ClientRDA
-                Return (mSysArgs.DalvaVanProvider.FetchDataSet(CType(Me, IDataObject), fetchName, filterArgs))
+                Return (mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs))
             Case Else
                 Dim s As String = fetchName
                 Throw New SystemException("FetchName = " & fetchName & " is not supported for " & Me.GetType.Name)
@@ -1091,7 +1091,7 @@ Public Class ProductToSubProduct
     Overrides Function PerformGenericOperation(ByVal methodName As String, ByVal szData As String, ByRef errmsg As String) As Boolean
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.ClientThin, ISystemArguments.ClientTypeIndex.ClientRDA
-                Return (mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), methodName, szData, errmsg))
+                Return (mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg))
             Case Else
                 Dim s As String = methodName
                 errmsg = "MethodName = " & methodName & " is not supported for " & Me.GetType.Name
@@ -1102,7 +1102,7 @@ Public Class ProductToSubProduct
     Overrides Function PerformGenericOperation(ByVal fetchName As String, ByVal dsData As DataSet, ByRef errMsg As String) As Boolean
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.ClientThin, ISystemArguments.ClientTypeIndex.ClientRDA
-                Return (mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), fetchName, dsData, errMsg))
+                Return (mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg))
             Case Else
                 Dim s As String = fetchName
                 errMsg = "FetchName = " & fetchName & " is not supported for " & Me.GetType.Name

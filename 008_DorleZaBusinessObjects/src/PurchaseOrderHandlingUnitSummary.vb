@@ -389,7 +389,7 @@ Public Class PurchaseOrderHandlingUnitSummary : Inherits BaseBusinessClass
             ' HasChanges test, audit, ID update or OldId update happens on this path.
             Case ISystemArguments.ClientTypeIndex.RadWebspeed, ISystemArguments.ClientTypeIndex.RadserverX'use WebServices/API
                 Dim saveResult As New MethodResult
-                If Not mSysArgs.DalvaVanProvider.SaveRecordData(DirectCast(Me, IDataObject), saveResult.ErrorMessage) Then
+                If Not mSysArgs.DalvaVanProvider.SaveRecordData(Me, saveResult.ErrorMessage) Then
                     saveResult.Result = IMethodResult.MethodResultStatus.BusinessException
                 Else
                     If broadCastEvents Then
@@ -463,7 +463,7 @@ Public Class PurchaseOrderHandlingUnitSummary : Inherits BaseBusinessClass
 		Select Case mSysArgs.ClientType
 			Case ISystemArguments.ClientTypeIndex.RadWebspeed, ISystemArguments.ClientTypeIndex.RadserverX'use WebServices/API
 				Dim saveResult As New MethodResult
-				If Not mSysArgs.DalvaVanProvider.SaveCheckedListData(DirectCast(Me, IDataObject), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, saveResult.ErrorMessage) Then
+				If Not mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, saveResult.ErrorMessage) Then
 					saveResult.Result = IMethodResult.MethodResultStatus.BusinessException
 				Else
 					saveResult.Result = IMethodResult.MethodResultStatus.Success
@@ -640,7 +640,7 @@ Public Class PurchaseOrderHandlingUnitSummary : Inherits BaseBusinessClass
 		Select Case mSysArgs.ClientType
 			Case ISystemArguments.ClientTypeIndex.RadWebspeed, ISystemArguments.ClientTypeIndex.RadserverX'use WebServices/API
 				Dim deleteResult As New MethodResult
-				If Not mSysArgs.DalvaVanProvider.DeleteRecord(DirectCast(Me, IDataObject), value, ignoreWarnings, EnforceDelete, deleteResult.ErrorMessage) Then
+				If Not mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, deleteResult.ErrorMessage) Then
 					deleteResult.Result = IMethodResult.MethodResultStatus.BusinessException
 				Else
 					If broadCastEvents Then
@@ -708,7 +708,7 @@ Public Class PurchaseOrderHandlingUnitSummary : Inherits BaseBusinessClass
 		Dim resultRecordDel As New MethodResult(IMethodResult.MethodResultStatus.UIException)
 		Select Case mSysArgs.ClientType
 			Case ISystemArguments.ClientTypeIndex.RadWebspeed, ISystemArguments.ClientTypeIndex.RadserverX'use WebServices/API
-				If mSysArgs.DalvaVanProvider.DeleteRecordOK(DirectCast(Me, IDataObject), value, resultRecordDel.ErrorMessage, resultRecordDel.WarningMessage, ignoreWarnings) Then
+				If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, resultRecordDel.ErrorMessage, resultRecordDel.WarningMessage, ignoreWarnings) Then
 					resultRecordDel.Result = IMethodResult.MethodResultStatus.Success
 				Else
 					resultRecordDel.Result = IMethodResult.MethodResultStatus.UIException

@@ -805,7 +805,7 @@ Public Class PurchaseOrderLine
 		Select Case mSysArgs.ClientType
 			Case ISystemArguments.ClientTypeIndex.ApiClient, ISystemArguments.ClientTypeIndex.MobileClient
 				Dim result As MethodResult = New MethodResult
-				If mSysArgs.DalvaVanProvider.SaveRecordData(CType(Me, IDataObject), result.ErrorMessage) = True Then
+				If mSysArgs.DalvaVanProvider.SaveRecordData(Me, result.ErrorMessage) = True Then
 					' SUCCESS
 					If broadCastEvents Then Broadcast(rSaveAction, ID)
 					result.Result = IMethodResult.MethodResultStatus.OK
@@ -882,7 +882,7 @@ Public Class PurchaseOrderLine
 
 			Case ISystemArguments.ClientTypeIndex.ApiClient, ISystemArguments.ClientTypeIndex.MobileClient
 				Dim result As MethodResult = New MethodResult
-				If mSysArgs.DalvaVanProvider.SaveCheckedListData(CType(Me, IDataObject), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, result.ErrorMessage) = True Then
+				If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, result.ErrorMessage) = True Then
 					' SUCCESS
 					result.Result = IMethodResult.MethodResultStatus.OK
 				Else
@@ -1091,7 +1091,7 @@ Public Class PurchaseOrderLine
 
 			Case ISystemArguments.ClientTypeIndex.ApiClient, ISystemArguments.ClientTypeIndex.MobileClient
 				result = New MethodResult
-				If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, result.ErrorMessage) = True Then
+				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) = True Then
 					' SUCCESS
 					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
 					result.Result = IMethodResult.MethodResultStatus.OK
@@ -1147,7 +1147,7 @@ Public Class PurchaseOrderLine
 
 		Select Case mSysArgs.ClientType
 			Case ISystemArguments.ClientTypeIndex.ApiClient, ISystemArguments.ClientTypeIndex.MobileClient
-				If mSysArgs.DalvaVanProvider.DeleteRecordOK(CType(Me, IDataObject), value, method_result.ErrorMessage, method_result.WarningMessage, ignoreWarnings) = True Then
+				If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, method_result.ErrorMessage, method_result.WarningMessage, ignoreWarnings) = True Then
 					' SUCCESS
 					method_result.Result = IMethodResult.MethodResultStatus.OK
 					Return method_result
@@ -1310,7 +1310,7 @@ Public Class PurchaseOrderLine
 
 		Select Case mSysArgs.ClientType
 			Case ISystemArguments.ClientTypeIndex.ApiClient, ISystemArguments.ClientTypeIndex.MobileClient
-				Return CType(mSysArgs.DalvaVanProvider.ListAsDataTable(CType(Me, IDataObject), filterArgs), DataTable)
+				Return CType(mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs), DataTable)
 			Case Else
 
 				Dim sqlListColumnsOnly As String
@@ -1417,7 +1417,7 @@ Public Class PurchaseOrderLine
 
 		Select Case mSysArgs.ClientType
 			Case ISystemArguments.ClientTypeIndex.ApiClient, ISystemArguments.ClientTypeIndex.MobileClient
-				Return mSysArgs.DalvaVanProvider.FetchDataSet(CType(Me, IDataObject), fetchName, filterArgs)
+				Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
 			Case Else
 				Select Case fetchName
 
@@ -1434,7 +1434,7 @@ Public Class PurchaseOrderLine
 	Public Overrides Function PerformGenericOperation(ByVal methodName As String, ByVal szData As String, ByRef errmsg As String) As Boolean
 		Select Case mSysArgs.ClientType
 			Case ISystemArguments.ClientTypeIndex.ApiClient, ISystemArguments.ClientTypeIndex.MobileClient
-				Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), methodName, szData, errmsg)
+				Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
 			Case Else
 				Select Case methodName
 
@@ -1451,7 +1451,7 @@ Public Class PurchaseOrderLine
 	Public Overrides Function PerformGenericOperation(ByVal fetchName As String, ByVal dsData As DataSet, ByRef errMsg As String) As Boolean
 		Select Case mSysArgs.ClientType
 			Case ISystemArguments.ClientTypeIndex.ApiClient, ISystemArguments.ClientTypeIndex.MobileClient
-				Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), fetchName, dsData, errMsg)
+				Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
 			Case Else
 				Select Case fetchName
 
@@ -1871,7 +1871,7 @@ Public Class PurchaseOrderLine
 
 		Select Case mSysArgs.ClientType
 			Case ISystemArguments.ClientTypeIndex.ApiClient, ISystemArguments.ClientTypeIndex.MobileClient
-				Return CType(mSysArgs.DalvaVanProvider.ListAsDataTable(CType(Me, IDataObject), filterArgs), DataTable)
+				Return CType(mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs), DataTable)
 			Case Else
 
 				' Unlike ListAsDataTable, this ignores OptionalStringArgument and adds the line's

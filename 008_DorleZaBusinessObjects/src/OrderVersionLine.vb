@@ -1921,8 +1921,7 @@ Public Overrides Function ListAsDataTable(filterArgs As Torvovia.Interfaces.IFil
 			End Select
 
 			Dim sqlWhereAdditional As String = Torvovia.Core.Data.CreateWhereFromArrayList(filterArgs)
-			Dim filterArgsAsOrderVersionLine As IFilterArguments = CType(filterArgs, Object)
-			Using dbCommand As DbCommand = Torvovia.Core.Data.CreateCommand(Me.mDb, Me.mDbTransaction, filterArgsAsOrderVersionLine, sqlSelect, sqlWhereAdditional, SQL_SELECT_ORDER_BY, SQL_GROUP_BY)
+			Using dbCommand As DbCommand = Torvovia.Core.Data.CreateCommand(Me.mDb, Me.mDbTransaction, filterArgs, sqlSelect, sqlWhereAdditional, SQL_SELECT_ORDER_BY, SQL_GROUP_BY)
 				Return Torvovia.Core.Data.ExecuteDataTable(Me.mSysArgs, Me.mDbTransaction, dbCommand)
 			End Using
 	End Select

@@ -120,10 +120,10 @@ Public Class JwePrintingRequestService
     ''' </summary>
     Protected Overrides Sub OnReceivedData(data() As Byte, bytesRead As Integer)
         If bytesRead <> 0 Then
-            Dim tempString As String = Me._textEncoding.GetString(data, 0, bytesRead)
-            If Not String.IsNullOrEmpty(tempString) Then
-                tempString = CleanIncommingMessage(tempString)
-                ProcessReceivedData(tempString, Now)
+            Dim receivedText As String = Me._textEncoding.GetString(data, 0, bytesRead)
+            If Not String.IsNullOrEmpty(receivedText) Then
+                receivedText = CleanIncomingMessage(receivedText)
+                ProcessReceivedData(receivedText, Now)
             End If
         End If
     End Sub
@@ -132,7 +132,7 @@ Public Class JwePrintingRequestService
     ''' Trims whitespace, then drops one leading "?". For example, " ?3¦A1¦2" followed by CR LF
     ''' becomes "3¦A1¦2".
     ''' </summary>
-    Private Shared Function CleanIncommingMessage(requestData As String) As String
+    Private Shared Function CleanIncomingMessage(requestData As String) As String
         If String.IsNullOrEmpty(requestData) Then
             Return String.Empty
         End If

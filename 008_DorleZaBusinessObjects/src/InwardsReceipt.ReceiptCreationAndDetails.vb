@@ -78,7 +78,7 @@ Partial Public Class InwardsReceipt
                 Dim quantity As Integer = kvp.Value
                 ' Removing sends the same count negated, so 5 units become -5.
                 If remove Then quantity *= -1
-                Dim result As IMethodResult = InwardsReceiptHandlingUnitSummary.UpdateHandligUnitSummary(mSysArgs, handlingUnitId, receiptId, quantity, facilityId, trans)
+                Dim result As IMethodResult = InwardsReceiptHandlingUnitSummary.UpdateHandlingUnitSummary(mSysArgs, handlingUnitId, receiptId, quantity, facilityId, trans)
                 ' Throwing sends a failed summary update to the Catch, so that when the
                 ' transaction is owned here no partial counts are committed.
                 If result.Result <> IMethodResult.MethodResultStatus.Success Then Throw New Exception(result.ErrorMessage)
@@ -388,8 +388,7 @@ Partial Public Class InwardsReceipt
 
         Try
             Using queryCommand As DbCommand = Data.CreateCommand(Me.mSysArgs, Me.mDbTransaction, arguments, selectSQL, whereSQL, orderBySQL)
-                Dim tbl As DataTable = Data.ExecuteDataTable(Me.mSysArgs, Me.mDbTransaction, queryCommand)
-                Return tbl
+                Return Data.ExecuteDataTable(Me.mSysArgs, Me.mDbTransaction, queryCommand)
             End Using
         Catch ex As Exception
             Throw ex

@@ -1090,7 +1090,7 @@ Public Class InwardsReceiptImporter
             .SupplierId = ReceiptSupplierId
             .DestinationFacilityId = ReceiptFacilityId
             .SourceFacilityId = -1
-            .InwardsReceiptTypeId = 2
+            .InwardsReceiptTypeId = InwardsReceiptType.InwardsReceiptTypeIndex.FromSupplier
             .InwardsReceiptNumber = inwardsReceiptNumber
             .ReceiptedDate = Now()
             .ExternalLoadNumber = externalLoadNumber
@@ -1148,7 +1148,7 @@ Public Class InwardsReceiptImporter
             .SupplierId = ReceiptSupplierId
             .DestinationFacilityId = ReceiptFacilityId
             .SourceFacilityId = -1
-            .InwardsReceiptTypeId = 2
+            .InwardsReceiptTypeId = InwardsReceiptType.InwardsReceiptTypeIndex.FromSupplier
             .InwardsReceiptNumber = inwardsReceiptNumber
             .ReceiptedDate = Now()
             .ExternalLoadNumber = _fileData.Rows(0).NzStr(loadNumberField)
@@ -1246,7 +1246,7 @@ Public Class InwardsReceiptImporter
                 ' receipt transaction header.
                 packs.CreateReceiptedPacks(plantingId, GetBCBatchId(plantingId, inwardsreceipt), product.ID, Now(), _
                                                         inwardsreceipt.DestinationFacilityId, auditGroup, _
-                                                        createdPackIds, CType(palletqty, Integer), palletWeight, _
+                                                        createdPackIds, palletqty, palletWeight, _
                                                         -1, inwardsreceipt.ReceiptedDate, -1, _
                                                        PackStatus.PackStatusIndex.Instore, _dbTrans)
 

@@ -331,7 +331,7 @@ Partial Public Class Order
     ''' </summary>
     Public Function RecordCountByOrderNumber(ByVal value As String, ByVal deletedDate As DateTime) As Integer
         Dim fa As New FilterArguments
-        fa.DeletedDate(">=") = CDate(deletedDate)
+        fa.DeletedDate(">=") = deletedDate
         fa.OrderNumber("=") = value
 
         Return RecordCount(fa)
@@ -442,7 +442,7 @@ Partial Public Class Order
                 Dim cmd = .GetSqlStringCommand(sql)
 
                 ' The order ID is passed as a parameter rather than joined into the SQL text.
-                .AddInParameter(cmd, "OrderId", DbType.Int32, CInt(orderId))
+                .AddInParameter(cmd, "OrderId", DbType.Int32, orderId)
 
                 Return Data.ExecuteDataTable(mSysArgs, mDbTransaction, cmd)
             Catch ex As Exception
@@ -484,7 +484,7 @@ Partial Public Class Order
                 .FacilityId = -1
                 .CustomerId = customerId
                 .OrderDate = despatchDate
-                .OrderTypeId = 1 'sale order
+                .OrderTypeId = OrderType.OrderTypeIndex.Sale
                 .CurrencyId = Registry.AppReg(sysargs).DefaultCurrencyId
                 .PaymentMethodId = .Customer.CustomerPaymentMethodId
                 .Priced = True
@@ -508,11 +508,11 @@ Partial Public Class Order
                 .SourceFacilityId = facilityId
                 .LocalTransportCompanyId = Registry.AppReg(sysargs).DefaultTransportCompany
 
-                Dim daddress = order.Customer.Entity.GetDefaultDespatchAddress
-                If daddress Is Nothing Then
+                Dim despatchAddress = order.Customer.Entity.GetDefaultDespatchAddress
+                If despatchAddress Is Nothing Then
                     Throw New ApplicationException("Unable to create despatch, no entity address found for customer " & order.Customer.CustomerDescription)
                 End If
-                .EntityAddressId = CInt(daddress.ID)
+                .EntityAddressId = CInt(despatchAddress.ID)
                 .DespatchDate = despatchDate
                 If Registry.AppReg(sysargs).SetFirstDespatchAsPrimary Then
                     .PrimaryDespatch = True

@@ -416,11 +416,11 @@ Public Class OrderImportFormat
                 Dim myCmd As System.Data.Common.DbCommand
                 Try
                     myCmd = SaveRecordDbCommandCreate(mDb, mbIsNew)
-                    Dim afftectedRows As Int32 = Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myCmd)
+                    Dim affectedRows As Int32 = Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myCmd)
                     ' Zero affected rows means the timestamp no longer matched. ReOpenRequired
                     ' tells the caller to reload the record before editing again, and nothing
                     ' after this point (id, timestamp, audit, broadcast) runs.
-                    If afftectedRows = 0 Then
+                    If affectedRows = 0 Then
                         Me.ReOpenRequired = True
                         result = New MethodResult(IMethodResult.MethodResultStatus.Timestamp)
                         Return result
@@ -762,8 +762,7 @@ Public Class OrderImportFormat
     ''' <returns>A <see cref="IMethodResult"></see> indicating the success of the method.</returns>
     Protected Overrides Function DeleteChildren(ByVal value As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult
         Try
-            Dim methodResult1 As IMethodResult = New MethodResult(IMethodResult.MethodResultStatus.Success)
-            Return methodResult1
+            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
             Return New MethodResult("Error deleting child records for Order Import Format", ex)
         End Try

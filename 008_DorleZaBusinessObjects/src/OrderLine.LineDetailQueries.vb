@@ -324,8 +324,7 @@ $" HAVING (dbo.OrderLine.DeletedDate >= GETDATE()) And (dbo.OrderLine.OrderID = 
             If enableFacilityOnOrderLine Then
                 db.AddInParameter(sqlCommand, "facilityId", DbType.Int32, facilityId)
             End If
-            Dim resultTable As DataTable = Data.ExecuteDataTable(mSysArgs, mDbTransaction, sqlCommand)
-            Return resultTable
+            Return Data.ExecuteDataTable(mSysArgs, mDbTransaction, sqlCommand)
         Catch ex As Exception
             Return Nothing
         End Try
@@ -352,7 +351,7 @@ $" HAVING (dbo.OrderLine.DeletedDate >= GETDATE()) And (dbo.OrderLine.OrderID = 
             Me.OrderId = myOrder.ID
             Me.ProductId = group.Key
             Me.Quantity = 0
-            Me.OrderUnitTypeId = 3
+            Me.OrderUnitTypeId = OrderUnitType.OrderUnitTypeIndex.Pack
             Me.LineNumber = myOrder.OrderLines.Count + 1
             mret = SaveRecord()
             If mret.Result <> IMethodResult.MethodResultStatus.Success Then

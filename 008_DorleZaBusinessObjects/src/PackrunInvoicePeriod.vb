@@ -1315,8 +1315,7 @@ Partial Public Class PackrunInvoicePeriod
         ' list, so the value AddNew put in memory is not written by this statement.
         Sql.Append("); SELECT @ReturnId = SCOPE_IDENTITY(), @ConcurTimeStamp = ConcurTimeStamp FROM [dbo].[PackrunInvoicePeriod] WHERE PackrunInvoicePeriodId= SCOPE_IDENTITY()")
 
-        Dim myDbCommand As DbCommand = myDb.GetSqlStringCommand(Sql.ToString)
-        Return myDbCommand
+        Return myDb.GetSqlStringCommand(Sql.ToString)
     End Function
 
     '''------------------------------------------------------------------------------
@@ -1578,7 +1577,7 @@ Partial Public Class PackrunInvoicePeriod
             myResult = Me.OpenRecord(value)
 
             'If me.enforcedelete = false the check if we can delete
-            If myResult.Result = IMethodResult.MethodResultStatus.Success AndAlso CDate(Me.DeletedDate) < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If myResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)      'Record already marked as 'deleted' - exit method
             End If
 

@@ -304,10 +304,9 @@ Partial Public Class Pallet
             End If
 
             If checkRunCompleted Then
-                ' # 20110106
                 If Not Registry.AppReg(mSysArgs).PreventPalletisationOnCompletedPackruns Then
                 Else
-                    If packToUnpalletise.PackJob.Packrun.PackrunStatusId = 2 Then
+                    If packToUnpalletise.PackJob.Packrun.PackrunStatusId = PackrunStatus.PackrunStatusIndex.Completed Then
                         ' Completed.
                         errmsg = "Packrun is completed and pack cannot be unpalletised. Re-open packrun first"
                         Throw New Exception(errmsg)
@@ -504,10 +503,9 @@ Partial Public Class Pallet
                 ' Checked for each pack; a completed run returns False before Process runs, so no
                 ' transaction has been processed for any pack yet.
                 If checkRunCompleted Then
-                    ' # 20110106
                     If Not Registry.AppReg(mSysArgs, myDbTransaction).PreventPalletisationOnCompletedPackruns Then
                     Else
-                        If packToUnpalletise.PackJob.Packrun.PackrunStatusId = 2 Then
+                        If packToUnpalletise.PackJob.Packrun.PackrunStatusId = PackrunStatus.PackrunStatusIndex.Completed Then
                             ' Completed.
                             errmsg = "Packrun is completed and pack cannot be unpalletised. Re-open packrun first"
                             Throw New Exception(errmsg)
@@ -681,8 +679,7 @@ Partial Public Class Pallet
                                orderValidator, tran,
                                False, processPalletDispatch, packIds,
                                writeErrorToOrderPallet, "") Then
-            Dim result = New MethodResult(IMethodResult.MethodResultStatus.DbError, errm)
-            Return result
+            Return New MethodResult(IMethodResult.MethodResultStatus.DbError, errm)
         End If
 
         Dim success = New MethodResult(IMethodResult.MethodResultStatus.Success)

@@ -2585,9 +2585,9 @@ Public Class PaymentPool
   End Function
 
   Public Function AddThroughputCostType() As IMethodResult
-    ' Any payment level other than 3 removes the cost type -3 rows instead of adding them. Level 3
-    ' adds that cost type.
-    If Me.PaymentLevelId <> 3 Then
+    ' Any payment level other than Packrun removes the cost type -3 rows instead of adding them.
+    ' Packrun level adds that cost type.
+    If Me.PaymentLevelId <> PaymentLevel.PaymentLevelIndex.Packrun Then
       Return Me.RemoveThroughputCosts()
     Else
       Return Me.AddDefaultCostType(-3)
@@ -2634,20 +2634,20 @@ Public Class PaymentPool
   End Function
 
   Private Function RemoveThroughputCosts() As IMethodResult
-    ' Processed pools and pools at level 3 are left untouched, and the result is Success.
-    If Me.PaymentLevelId = 3 OrElse Me.Processed Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+    ' Processed pools and pools at Packrun level are left untouched, and the result is Success.
+    If Me.PaymentLevelId = PaymentLevel.PaymentLevelIndex.Packrun OrElse Me.Processed Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
     Dim supplierCostLine As New PaymentPoolSupplierCostLine(mSysArgs, mDbTransaction)
 
-    Dim paymentPoolSuppliyerCostLineFilter As New PaymentPoolSupplierCostLine.FilterArguments
-    paymentPoolSuppliyerCostLineFilter.PaymentPoolId("=") = Me.ID
-    paymentPoolSuppliyerCostLineFilter.CostTypeId("=") = -3
+    Dim paymentPoolSupplierCostLineFilter As New PaymentPoolSupplierCostLine.FilterArguments
+    paymentPoolSupplierCostLineFilter.PaymentPoolId("=") = Me.ID
+    paymentPoolSupplierCostLineFilter.CostTypeId("=") = -3
 
     Dim mthRsult As IMethodResult
     ' EnforceDelete together with ignoreWarnings True forces removal of the supplier cost lines
     ' for cost type -3, and events are broadcast. The lines go before the pool cost row. If there
     ' is no pool cost row afterwards, that still counts as success.
     supplierCostLine.EnforceDelete = True
-    mthRsult = supplierCostLine.DeleteRecordsByFilterArguments(paymentPoolSuppliyerCostLineFilter, True, True)
+    mthRsult = supplierCostLine.DeleteRecordsByFilterArguments(paymentPoolSupplierCostLineFilter, True, True)
     If mthRsult.Result <> IMethodResult.MethodResultStatus.Success Then
       mthRsult.ErrorMessage = String.Format("Error deleting throughput Supplier Cost Lines - {0}", mthRsult.ErrorMessage)
       Return mthRsult

@@ -998,7 +998,7 @@ Imports DorleZa.Utils
             .SupplierModuleId = supplierModuleId
             .ProduceId = produceId
             .VarietyId = varietyId
-            .PlantingCode = CType(plantingCode, String)
+            .PlantingCode = plantingCode
             .SeasonId = seasonId
         End With
         'perform the open record here
@@ -1013,7 +1013,7 @@ Imports DorleZa.Utils
             .SupplierModuleId = supplierModuleId
             .ProduceId = produceId
             .VarietyId = varietyId
-            .PlantingCode = CType(plantingCode, String)
+            .PlantingCode = plantingCode
             .SeasonId = seasonId
         End With
         Return Me.RecordExists(oFilterArgs)
@@ -1576,8 +1576,7 @@ Imports DorleZa.Utils
         Catch SqlEx As SqlClient.SqlException
             'Error Code 547 designates a SQL Server foreign key constraint error (Error Code 547)
             If SqlEx.Number = 547 Then
-                Dim oMethodResult As IMethodResult = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(SqlEx.Message), SqlEx)
-                Return oMethodResult
+                Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(SqlEx.Message), SqlEx)
             Else
                 Return New MethodResult("Error Deleting 'Planting' Record: " & SqlEx.Message, SqlEx)
             End If
@@ -3307,9 +3306,9 @@ WHERE
                 End If
 
                 If updateStatus Then
-                    ' Status 2 is the value that FetchListForComboControlBySupplierModuleId
+                    ' Closed is the status that FetchListForComboControlBySupplierModuleId
                     ' filters out when excludeCompleted is set.
-                    plan.PlantingStatusId = 2
+                    plan.PlantingStatusId = PlantingStatus.PlantingStatusIndex.Closed
                 End If
 
                 ' The source is saved before cloning. Clone keeps the loaded field values, so the
@@ -3328,9 +3327,9 @@ WHERE
                 ' rolls back the whole batch.
                 plan.UseCustomPlantingCode = copyFromExistingPlantingCode
                 plan.PlantedDate = startDate
-                ' Status 1 is the column default for a new planting and the status that
+                ' Open is the column default for a new planting and the status that
                 ' GetRemainingPlantsBySupplierModuleTable counts.
-                plan.PlantingStatusId = 1
+                plan.PlantingStatusId = PlantingStatus.PlantingStatusIndex.Open
                 plan.EndDate = endDate
                 plan.SeasonId = newSeasonId
                 ' The copy is inserted because Clone set mbIsNew. NumberOfPlants, PlantsRemaining,

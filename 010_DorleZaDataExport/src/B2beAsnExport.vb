@@ -379,7 +379,7 @@ Public Class B2beAsnExport
     ''' product/pallet-type record the result is "0.00". A UnitsPerPallet of zero throws.
     ''' </summary>
     Private Function CalculateGrossWeight(palletTypeId As Integer, ProductCode As String, palletUnitcount As Decimal, cgProductId As Integer) As String
-        Dim grosWeight As String
+        Dim grossWeight As String
         Dim prod As New Product(_sysArgs)
         Dim cgProd As New CustomerGroupProductDefinition(_sysArgs)
         Dim prodPall As New ProductToPalletType(_sysArgs)
@@ -414,12 +414,12 @@ Public Class B2beAsnExport
             Dim tareWeight As Decimal = prodPall.GrossWeight - prodPall.NettWeight
             ' "#.00" drops a leading zero, so 0.5 prints as ".50", and it uses the current
             ' culture's decimal separator.
-            grosWeight = ((prodPall.NettWeight / prodPall.UnitsPerPallet * palletUnitcount) + tareWeight).ToString("#.00")
+            grossWeight = ((prodPall.NettWeight / prodPall.UnitsPerPallet * palletUnitcount) + tareWeight).ToString("#.00")
         Else
-            grosWeight = "0.00"
+            grossWeight = "0.00"
         End If
 
-        Return grosWeight
+        Return grossWeight
     End Function
 
 

@@ -103,13 +103,13 @@ Public Class B2beEdiExport
                 Throw New Exception(result.ErrorMessage)
             End If
 
-            Dim entityAddres As List(Of EntityAddress) = despatch.SourceFacility.Entity.EntityAddresss
-            If entityAddres.Count > 0 Then
+            Dim entityAddresses As List(Of EntityAddress) = despatch.SourceFacility.Entity.EntityAddresss
+            If entityAddresses.Count > 0 Then
                 ' Only addresses of the default despatch address type qualify. First throws if
                 ' the facility has addresses but none of that type. An empty list leaves
                 ' _firstAddressId as it was. The ID becomes the EntityAddressId filter on the
                 ' header and invoice-line queries.
-                _firstAddressId = entityAddres?.Where(Function(x) x.EntityAddressTypeId = Registry.AppReg(_sysArgs).DefaultDespatchAddressType).First.ID
+                _firstAddressId = entityAddresses?.Where(Function(x) x.EntityAddressTypeId = Registry.AppReg(_sysArgs).DefaultDespatchAddressType).First.ID
             End If
 
             'Loop through XML Node tags get Value from SQL View.
@@ -165,9 +165,9 @@ Public Class B2beEdiExport
                 Throw New Exception(result.ErrorMessage)
             End If
 
-            Dim entityAddres As List(Of EntityAddress) = despatch.SourceFacility.Entity.EntityAddresss
-            If entityAddres.Count > 0 Then
-                _firstAddressId = entityAddres?.Where(Function(x) x.EntityAddressTypeId = Registry.AppReg(_sysArgs).DefaultDespatchAddressType).First.ID
+            Dim entityAddresses As List(Of EntityAddress) = despatch.SourceFacility.Entity.EntityAddresss
+            If entityAddresses.Count > 0 Then
+                _firstAddressId = entityAddresses?.Where(Function(x) x.EntityAddressTypeId = Registry.AppReg(_sysArgs).DefaultDespatchAddressType).First.ID
             End If
 
             If String.IsNullOrEmpty(_exportPath) Then

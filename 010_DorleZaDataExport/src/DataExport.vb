@@ -175,16 +175,16 @@ Public Class GeniExport
             dr("TRBATCH") = nextBatchNo
             dr("TRREF") = invoiceNumber
             Dim invTypeId = CInt(grpFirstItem("TypeId"))
-            Dim invicoeType As String
+            Dim invoiceType As String
             ' A credit is written as "C", a debit note as "D", and every other type as "I".
             ' The detail file uses the same mapping.
             Select Case invTypeId
                 Case CInt(BusinessObjects.Util.InvoiceType.CreditInvoice)
-                    invicoeType = "C"
+                    invoiceType = "C"
                 Case CInt(BusinessObjects.Util.InvoiceType.DebitInvoice)
-                    invicoeType = "D"
+                    invoiceType = "D"
                 Case Else
-                    invicoeType = "I"
+                    invoiceType = "I"
             End Select
 
             Dim transactionDate As Date = grpFirstItem("InvoiceDate")
@@ -199,7 +199,7 @@ Public Class GeniExport
                 supinvTotalGst += gst
             Next
 
-            dr("TRTYPE") = invicoeType
+            dr("TRTYPE") = invoiceType
             dr("TRDATE") = transactionDate.ToString("dd/MM/yyyy")
             dr("CODE") = CStr(grpFirstItem("Code"))
             ' Rounding is applied once to the sum, using Math.Round's default to-even midpoint
@@ -248,14 +248,14 @@ Public Class GeniExport
                     invoiceNo = invoiceNo.Replace("/", "")
 
                 End If
-                Dim invicoeType As String
+                Dim invoiceType As String
                 Select Case CInt(groupItem("TypeId"))
                     Case CInt(BusinessObjects.Util.InvoiceType.CreditInvoice)
-                        invicoeType = "C"
+                        invoiceType = "C"
                     Case CInt(BusinessObjects.Util.InvoiceType.DebitInvoice)
-                        invicoeType = "D"
+                        invoiceType = "D"
                     Case Else
-                        invicoeType = "I"
+                        invoiceType = "I"
                 End Select
                 gst = AccountingExportHelper.CalculateGst(_sysArgs, _gstMode, CType(groupItem("TypeId"), BusinessObjects.Util.InvoiceType), groupItem)
                 Dim lineTotal = CDec(groupItem("Amount"))
@@ -264,7 +264,7 @@ Public Class GeniExport
                
                 dr("TRBATCH") = nextBatchNo
                 dr("TRREF") = invoiceNo
-                dr("TRTYPE") = invicoeType
+                dr("TRTYPE") = invoiceType
                 dr("TRDATE") = transactionDate.ToString("dd/MM/yyyy")
                 dr("CODE") = CStr(groupItem("Code"))
                 dr("PRODUCTCODE") = CStr(groupItem("ProductCode"))

@@ -237,13 +237,13 @@ Public Class DispatchWebApiExport
     Private Function CreatePallets(palletData As IEnumerable(Of DataRow)) As IEnumerable(Of PalletJson)
         Dim jsonRecords As New List(Of PalletJson)
 
-        For Each gpaLlet In palletData.GroupBy(Function(dr) dr("PalletNumber"))
-            Dim firstRow = gpaLlet.First
+        For Each palletRows In palletData.GroupBy(Function(dr) dr("PalletNumber"))
+            Dim firstRow = palletRows.First
 
             Dim palletLines As New List(Of PalletLineJson)
 
             Dim json As New PalletJson With {
-                .PalletNumber = CStr(gpaLlet.Key),
+                .PalletNumber = CStr(palletRows.Key),
                 .AlternatePalletNumber = CStr(firstRow("AlternatePalletNumber")),
                 .PalletType = New PalletTypeJson With {.Code = CStr(firstRow("PalletTypeCode"))},
                 .Site = New SiteJson With {.Code = CStr(firstRow("SourceFacility"))},
@@ -253,13 +253,13 @@ Public Class DispatchWebApiExport
             }
 
 
-            For Each dr In gpaLlet
+            For Each dr In palletRows
                 palletLines.Add(CreatePalletLine(dr))
             Next
             json.PalletLines = palletLines
             jsonRecords.Add(json)
 
-            json.PalletIndicators = CreatePalletIndicator(CStr(gpaLlet.Key)) 'the palletnumber is the value in the key
+            json.PalletIndicators = CreatePalletIndicator(CStr(palletRows.Key)) 'the palletnumber is the value in the key
 
         Next
 

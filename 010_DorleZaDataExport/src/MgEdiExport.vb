@@ -292,7 +292,7 @@ Public Class MgEdiExport
         ' Within each despatch, all non-pallet-base rows are written before the pallet-base rows.
         For Each gr In dt.AsEnumerable().GroupBy(Function(row) row.NzInt("DespatchID"))
             Dim pallets As IEnumerable(Of DataRow) = gr.Where(Function(dr) dr("IsPalletBase") = False)
-            Dim pallatBases As IEnumerable(Of DataRow) = gr.Where(Function(dr) dr("IsPalletBase") = True)
+            Dim palletBases As IEnumerable(Of DataRow) = gr.Where(Function(dr) dr("IsPalletBase") = True)
 
             If pallets.Count > 0 Then
                 ' CopyToDataTable throws on an empty sequence, which is why the Count guard above
@@ -306,8 +306,8 @@ Public Class MgEdiExport
                 End If
             End If
 
-            If pallatBases.Count > 0 Then
-                Dim dtPallets As DataTable = pallatBases.Where(Function(dr) dr("IsPalletBase") = True).CopyToDataTable()
+            If palletBases.Count > 0 Then
+                Dim dtPallets As DataTable = palletBases.Where(Function(dr) dr("IsPalletBase") = True).CopyToDataTable()
 
                 If dtPallets.Rows.Count > 0 Then
                     For Each dr As DataRow In dtPallets.Rows

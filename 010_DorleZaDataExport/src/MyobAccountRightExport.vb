@@ -206,8 +206,8 @@ Public Class MyobAccountRightExport
 
 		Dim _emptyRowIndexes As New List(Of Integer)
 
-		Dim lastIt As String = ""
-		Dim numberIt = 0
+		Dim lastInvoiceNo As String = ""
+		Dim rowIndex = 0
 
 		Dim sortedView = New DataView(dt)
 		sortedView.Sort = "Invoice No ASC"
@@ -217,14 +217,14 @@ Public Class MyobAccountRightExport
 		For Each row As DataRow In dt.Rows
 			' The first row never gets a separator in front of it. Invoice No must not be DBNull,
 			' or CStr throws.
-			If lastIt <> "" Then
-				If lastIt <> CStr(row("Invoice No")) Then
-					_emptyRowIndexes.Add(numberIt)
+			If lastInvoiceNo <> "" Then
+				If lastInvoiceNo <> CStr(row("Invoice No")) Then
+					_emptyRowIndexes.Add(rowIndex)
 				End If
 			End If
 
-			lastIt = CStr(row("Invoice No"))
-			numberIt += 1
+			lastInvoiceNo = CStr(row("Invoice No"))
+			rowIndex += 1
 		Next
 
 		Dim AddedRows As Integer = 0
@@ -535,17 +535,17 @@ Public Class MyobAccountRightExport
 		' on the view returning each invoice's rows together.
 		Dim _emptyRowIndexes As New List(Of Integer)
 
-		Dim lastIt As String = ""
-		Dim numberIt = 0
+		Dim lastInvoiceNo As String = ""
+		Dim rowIndex = 0
 		For Each row As DataRow In dtInvoiceData.Rows
-			If lastIt <> "" Then
-				If lastIt <> CStr(row("Invoice No")) Then
-					_emptyRowIndexes.Add(numberIt)
+			If lastInvoiceNo <> "" Then
+				If lastInvoiceNo <> CStr(row("Invoice No")) Then
+					_emptyRowIndexes.Add(rowIndex)
 				End If
 			End If
 
-			lastIt = CStr(row("Invoice No"))
-			numberIt += 1
+			lastInvoiceNo = CStr(row("Invoice No"))
+			rowIndex += 1
 		Next
 
 		Dim AddedRows As Integer = 0
@@ -681,17 +681,17 @@ Public Class MyobAccountRightExport
 
 		Dim _emptyRowIndexes As New List(Of Integer)
 
-		Dim lastIt As String = ""
-		Dim numberIt = 0
+		Dim lastInvoiceNo As String = ""
+		Dim rowIndex = 0
 		For Each row As DataRow In dtInvoiceData.Rows
-			If lastIt <> "" Then
-				If lastIt <> CStr(row("Invoice No")) Then
-					_emptyRowIndexes.Add(numberIt)
+			If lastInvoiceNo <> "" Then
+				If lastInvoiceNo <> CStr(row("Invoice No")) Then
+					_emptyRowIndexes.Add(rowIndex)
 				End If
 			End If
 
-			lastIt = CStr(row("Invoice No"))
-			numberIt += 1
+			lastInvoiceNo = CStr(row("Invoice No"))
+			rowIndex += 1
 		Next
 
 		Dim AddedRows As Integer = 0
@@ -812,17 +812,17 @@ Public Class MyobAccountRightExport
 
 		Dim _emptyRowIndexes As New List(Of Integer)
 
-		Dim lastIt As String = ""
-		Dim numberIt = 0
+		Dim lastInvoiceNo As String = ""
+		Dim rowIndex = 0
 		For Each row As DataRow In dtInvoiceData.Rows
-			If lastIt <> "" Then
-				If lastIt <> CStr(row("Invoice No")) Then
-					_emptyRowIndexes.Add(numberIt)
+			If lastInvoiceNo <> "" Then
+				If lastInvoiceNo <> CStr(row("Invoice No")) Then
+					_emptyRowIndexes.Add(rowIndex)
 				End If
 			End If
 
-			lastIt = CStr(row("Invoice No"))
-			numberIt += 1
+			lastInvoiceNo = CStr(row("Invoice No"))
+			rowIndex += 1
 		Next
 
 		Dim AddedRows As Integer = 0

@@ -113,12 +113,12 @@ Public Class MyobAdvanceExport : Implements IAccountingExport
 
             'divide into two sets ie single invoice records, non single invoice records
             Dim singleInvoiceRecords = From dr As DataRow In dt Where CBool(dr("GenerateSingleSalesInvoice"))
-            Dim nonSiongleInvoiceRecords = dt.AsEnumerable.Except(singleInvoiceRecords)
+            Dim nonSingleInvoiceRecords = dt.AsEnumerable.Except(singleInvoiceRecords)
 
             ' CopyToDataTable throws on an empty sequence, so this check is needed when every row
             ' is flagged for a single invoice.
-            If nonSiongleInvoiceRecords IsNot Nothing AndAlso nonSiongleInvoiceRecords.Count > 0 Then
-                dtNew.Merge(nonSiongleInvoiceRecords.CopyToDataTable)
+            If nonSingleInvoiceRecords IsNot Nothing AndAlso nonSingleInvoiceRecords.Count > 0 Then
+                dtNew.Merge(nonSingleInvoiceRecords.CopyToDataTable)
             End If
 
             For Each invGrp In singleInvoiceRecords.GroupBy(Function(dr) dr.NzInt("OrderID"))

@@ -191,7 +191,7 @@ Public Class MyobExport
         Dim huDescription As String = If(String.IsNullOrEmpty(appReg.HandlingUnitGLDescription), "N/A", appReg.HandlingUnitGLDescription)
         Dim palletCode As String = If(String.IsNullOrEmpty(appReg.PalletGLCode), "N/A", appReg.PalletGLCode)
         Dim palletDescription As String = If(String.IsNullOrEmpty(appReg.PalletGLDescription), "N/A", appReg.PalletGLDescription)
-        Dim frieghtCode As String = If(String.IsNullOrEmpty(appReg.FreightGLCode), "N/A", appReg.FreightGLCode)
+        Dim freightCode As String = If(String.IsNullOrEmpty(appReg.FreightGLCode), "N/A", appReg.FreightGLCode)
         Dim frieghtDescription As String = If(String.IsNullOrEmpty(appReg.FreightGLDescription), "N/A", appReg.FreightGLDescription)
         appReg = Nothing
 
@@ -237,7 +237,7 @@ Public Class MyobExport
                         row.ItemArray = group.First.ItemArray.Clone
                         row.Item("ProductCode") = ""
 
-                        row.Item("Account") = frieghtCode
+                        row.Item("Account") = freightCode
                         row.Item("AccountDescription") = frieghtDescription
 
                         row.Item("Amount") = transportCost

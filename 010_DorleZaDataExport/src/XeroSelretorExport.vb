@@ -26,7 +26,7 @@ Public Class XeroSelretorExport
   Public Overrides Function Export(ByVal exportData As DataTable) As IMethodResult
     DataSource = exportData
 
-    Dim exceptionOccured As Boolean
+    Dim exceptionOccurred As Boolean
     Dim errorMessage As String = $"Export completed with errors:{vbCrLf}{vbCrLf}"
 
     ' This replaces the packrun folder set in the constructor, so every file from Export goes to
@@ -43,21 +43,21 @@ Public Class XeroSelretorExport
       'Create the combined invoice csv
       Dim saleInvoiceResult = ExportSalesInvoices(arDataTable)
       If saleInvoiceResult.Result <> IMethodResult.MethodResultStatus.Successful Then
-        exceptionOccured = True
+        exceptionOccurred = True
         errorMessage &= $"{saleInvoiceResult.ErrorMessage}{vbCrLf}"
       End If
       saleInvoiceResult = Nothing
 
       Dim creditInvoiceResult = ExportCreditInvoices(arDataTable)
       If creditInvoiceResult.Result <> IMethodResult.MethodResultStatus.Successful Then
-        exceptionOccured = True
+        exceptionOccurred = True
         errorMessage &= $"{creditInvoiceResult.ErrorMessage}{vbCrLf}"
       End If
       creditInvoiceResult = Nothing
 
       Dim debitInvoiceResult = ExportDebitInvoices(arDataTable)
       If debitInvoiceResult.Result <> IMethodResult.MethodResultStatus.Successful Then
-        exceptionOccured = True
+        exceptionOccurred = True
         errorMessage &= $"{debitInvoiceResult.ErrorMessage}{vbCrLf}"
       End If
       debitInvoiceResult = Nothing
@@ -69,19 +69,19 @@ Public Class XeroSelretorExport
       'create the purchase order csv
       Dim purchaseOrderResult = ExportPurchaseOrdersToFile(PurchaseOrderFileName, _exportFolder)
       If Not purchaseOrderResult.IsSuccessful Then
-        exceptionOccured = True
+        exceptionOccurred = True
         errorMessage &= $"{purchaseOrderResult.ErrorMessage}{vbCrLf}"
       End If
 
       Dim packagingPurchaseOrderResult = ExportPackagingPurchaseOrdersToFile(PackagingPurchaseOrderFileName, _exportFolder)
       If Not packagingPurchaseOrderResult.IsSuccessful Then
-        exceptionOccured = True
+        exceptionOccurred = True
         errorMessage &= $"{packagingPurchaseOrderResult.ErrorMessage}{vbCrLf}"
       End If
 
       ' Collected failures are turned into one exception so the Catch returns them all as a single
       ' ErrorOccured message.
-      If exceptionOccured Then Throw New Exception(errorMessage)
+      If exceptionOccurred Then Throw New Exception(errorMessage)
 
       Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 

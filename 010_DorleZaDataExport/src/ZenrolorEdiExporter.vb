@@ -467,30 +467,30 @@ Public Class ZenrolorEdiExporter
                     Dim RowDv As New DataView(BufferDt)
                     RowDv.RowFilter = "ID=" & ID
                     If RowDv.Count = 0 Then
-                        Dim metholdresult As IMethodResult
+                        Dim methodResult As IMethodResult
                         If dr("Type") = ExportTypeIndex.Despatch Then
                             Dim despatch As New Despatch(msysargs, DbTransaction)
-                            metholdresult = despatch.OpenRecord(ID)
-                            If metholdresult.Result <> IMethodResult.MethodResultStatus.Successful Then
-                                Throw New Exception(metholdresult.ErrorMessage)
+                            methodResult = despatch.OpenRecord(ID)
+                            If methodResult.Result <> IMethodResult.MethodResultStatus.Successful Then
+                                Throw New Exception(methodResult.ErrorMessage)
                             End If
                             ' Despatches are flagged through ConsignmentRequiresUpdate, while
                             ' receipts use EdiExported.
                             despatch.ConsignmentRequiresUpdate = True
-                            metholdresult = despatch.SaveRecord()
-                            If metholdresult.Result <> IMethodResult.MethodResultStatus.Successful Then
-                                Throw New Exception(metholdresult.ErrorMessage)
+                            methodResult = despatch.SaveRecord()
+                            If methodResult.Result <> IMethodResult.MethodResultStatus.Successful Then
+                                Throw New Exception(methodResult.ErrorMessage)
                             End If
                         Else
                             Dim inwards As New InwardsReceipt(msysargs, DbTransaction)
-                            metholdresult = inwards.OpenRecord(ID)
-                            If metholdresult.Result <> IMethodResult.MethodResultStatus.Successful Then
-                                Throw New Exception(metholdresult.ErrorMessage)
+                            methodResult = inwards.OpenRecord(ID)
+                            If methodResult.Result <> IMethodResult.MethodResultStatus.Successful Then
+                                Throw New Exception(methodResult.ErrorMessage)
                             End If
                             inwards.EdiExported = True
-                            metholdresult = inwards.SaveRecord()
-                            If metholdresult.Result <> IMethodResult.MethodResultStatus.Successful Then
-                                Throw New Exception(metholdresult.ErrorMessage)
+                            methodResult = inwards.SaveRecord()
+                            If methodResult.Result <> IMethodResult.MethodResultStatus.Successful Then
+                                Throw New Exception(methodResult.ErrorMessage)
                             End If
                         End If
 

@@ -680,9 +680,9 @@ Public Class ALDIPurchaseOrderImport
             Dim dispatchDate As Date
             'Fetch Dispatch date
             If salesOrder.OrderTypeId = OrderType.OrderTypeIndex.Sale Then
-                dispatchDate = CalulateDispatchDate(facilityItem, entityAddressId, salesOrder.Customer.RegionId, salesOrder.RequiredDate, entityAddressTransportCompanyId, tran)
+                dispatchDate = CalculateDispatchDate(facilityItem, entityAddressId, salesOrder.Customer.RegionId, salesOrder.RequiredDate, entityAddressTransportCompanyId, tran)
             ElseIf salesOrder.OrderTypeId = OrderType.OrderTypeIndex.ReturnOrder Then
-                dispatchDate = CalulateDispatchDate(facilityItem, entityAddressId, salesOrder.Facility.RegionId, salesOrder.RequiredDate, entityAddressTransportCompanyId, tran)
+                dispatchDate = CalculateDispatchDate(facilityItem, entityAddressId, salesOrder.Facility.RegionId, salesOrder.RequiredDate, entityAddressTransportCompanyId, tran)
             End If
 
             With newDespatch
@@ -742,7 +742,7 @@ Public Class ALDIPurchaseOrderImport
     ''' region, and any setting that is off or record that is missing gives now. Example: a required
     ''' date of the 10th with a 2-day freight time gives a despatch date of the 8th.
     ''' </summary>
-    Private Function CalulateDispatchDate(facilityId As Integer, entityAddressId As Integer, regionId As Integer, requiredDate As Date, addressTransportCompanyId As Integer, trans As DbTransaction) As DateTime
+    Private Function CalculateDispatchDate(facilityId As Integer, entityAddressId As Integer, regionId As Integer, requiredDate As Date, addressTransportCompanyId As Integer, trans As DbTransaction) As DateTime
         Dim dt As DateTime = Now
         Dim r = Registry.AppReg(mSysArgs)
         'If FreightTimes are used we need to go calculate it these

@@ -846,11 +846,11 @@ Public Class InventoryImporter
 
                         ' The mapping for this row's pack date is used, since mappings and
                         ' batches were keyed on it. If none exists, First throws InvalidOperationException.
-                        Dim tmp1 = allProducts(curProductCode).Where(Function(p) p.SupplierCode = curSupplierCode AndAlso p.SupplierModuleCode = curSupplierBlock AndAlso p.HarvestDate = curPackDate).First
-                        curBatchId = tmp1.BatchId
-                        plantingid = tmp1.PlantingId
-                        productID = tmp1.ProductId
-                        uomQuantity = tmp1.PackWeight
+                        Dim packMapping = allProducts(curProductCode).Where(Function(p) p.SupplierCode = curSupplierCode AndAlso p.SupplierModuleCode = curSupplierBlock AndAlso p.HarvestDate = curPackDate).First
+                        curBatchId = packMapping.BatchId
+                        plantingid = packMapping.PlantingId
+                        productID = packMapping.ProductId
+                        uomQuantity = packMapping.PackWeight
 
                         Dim newpack = New Pack(_sysArgs, tran)
                         Dim packs As New List(Of String)
@@ -1123,15 +1123,15 @@ Public Class InventoryImporter
             db.AddInParameter(command, "MappingCode", DbType.String, productCode)
             db.AddInParameter(command, "FormatId", DbType.Int32, importFormat.ID)
             Dim productId = Torvovia.Core.Data.ExecuteScalar(Of Integer)(_sysArgs, command, 0)
-            Dim productRetrievResularsult = productB.OpenRecord(productId)
-            If productRetrievResularsult.Result <> MethodResultStatus.Successful OrElse productCode = "" Then
+            Dim productResult = productB.OpenRecord(productId)
+            If productResult.Result <> MethodResultStatus.Successful OrElse productCode = "" Then
                 Return New MethodResult(MethodResultStatus.BusinessRuleViolation, "Product record not found.")
             End If
             UpdateMappingDictionaries(productCode, productB, varieties, supplierModule, harvestDate, productMap)
         Else
             'Select straight from product
-            Dim productRetrievResularsult = productB.OpenRecordByProductCode(productCode)
-            If productRetrievResularsult.Result <> MethodResultStatus.Successful OrElse productCode = "" Then
+            Dim productResult = productB.OpenRecordByProductCode(productCode)
+            If productResult.Result <> MethodResultStatus.Successful OrElse productCode = "" Then
                 Return New MethodResult(MethodResultStatus.BusinessRuleViolation, "Product record not found.")
             End If
             UpdateMappingDictionaries(productCode, productB, varieties, supplierModule, harvestDate, productMap)

@@ -118,9 +118,9 @@ Public Class PrilaVikPOImportHelper
         Dim srcArray(csvData.Length - 2) As String
         Array.Copy(csvData, 1, srcArray, 0, csvData.Length - 1)
         ' Ports are looked up once per distinct code rather than once per line.
-        Dim distincPorts As List(Of String) = (From line As String In srcArray Select line.Split("|"c)(12)).Distinct.ToList
+        Dim distinctPorts As List(Of String) = (From line As String In srcArray Select line.Split("|"c)(12)).Distinct.ToList
 
-        d = New Port().CreateLookupDataTableFromExternalCodes(_sysArgs, distincPorts)
+        d = New Port().CreateLookupDataTableFromExternalCodes(_sysArgs, distinctPorts)
         Dim marketSet As Boolean = False
         Dim externalMarketId As Integer = -1
         For Each line As String In srcArray

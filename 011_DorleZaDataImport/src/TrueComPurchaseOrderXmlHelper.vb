@@ -22,9 +22,9 @@ Public Class TrueComPurchaseOrderXmlHelper
             ' GetElementsByTagName matches at any depth, so lines are taken in document order
             ' wherever they sit.
             For x As Integer = 0 To document.GetElementsByTagName("POLine").Count - 1
-                Dim el2 = document.GetElementsByTagName("POLine").Item(x)
-                Dim rz = CType(el2, POLine)
-                pol.Add(rz)
+                Dim el = document.GetElementsByTagName("POLine").Item(x)
+                Dim line = CType(el, POLine)
+                pol.Add(line)
             Next
             POLines = pol
 
@@ -105,8 +105,8 @@ Public Class TrueComPurchaseOrderXmlHelper
         Dim pol = New List(Of POLine)
         For x As Integer = 0 To document.GetElementsByTagName("ItemRow").Count - 1
             Dim el = document.GetElementsByTagName("ItemRow").Item(x)
-            Dim rz = CType(el, POLine)
-            pol.Add(rz)
+            Dim line = CType(el, POLine)
+            pol.Add(line)
         Next
         _purchaseOrder = New PurchaseOrder(hd, pol)
     End Sub
@@ -236,8 +236,8 @@ Public Class TrueComPurchaseOrderXmlHelper
         If String.IsNullOrEmpty(_purchaseOrder.Header.CustomerCode) Then
             Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.NotFound, "No Customer code record found. Please ammend XML file and process again.")
         End If
-        Dim ors = cust.OpenRecordByExternalCustomerCode(_purchaseOrder.Header.CustomerCode)
-        If ors.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
+        Dim customerResult = cust.OpenRecordByExternalCustomerCode(_purchaseOrder.Header.CustomerCode)
+        If customerResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
             Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.NotFound, $"Customer with an External Customer Code of {_purchaseOrder.Header.CustomerCode} does not exist. One customer must have their External Customer Code to {_purchaseOrder.Header.CustomerCode} to continue {vbNewLine}")
         End If
         ' These cached ids are read later by GetPOCustomerId and by the product check.
@@ -253,16 +253,16 @@ Public Class TrueComPurchaseOrderXmlHelper
 
         cust.OpenRecordByExternalCustomerCode(_purchaseOrder.Header.CustomerCode)
 
-        Dim ors = ord.OpenRecordByPurchaseOrderNumber(_purchaseOrder.Header.PONumber, CInt(cust.ID), Now)
+        Dim orderResult = ord.OpenRecordByPurchaseOrderNumber(_purchaseOrder.Header.PONumber, CInt(cust.ID), Now)
         ' An existing order with this PO number is reported as a duplicate only when no
         ' import-file record for the number has a DeletedDate at or after now.
-        If ors.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
-            Dim cls2 = New PurchaseOrderImportFile(_sysArgs)
+        If orderResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
+            Dim importFile = New PurchaseOrderImportFile(_sysArgs)
             Dim fil = New PurchaseOrderImportFile.FilterArguments
             fil.PurchaseOrderNumber("=") = _purchaseOrder.Header.PONumber
             fil.DeletedDate(">=") = Now()
-            Dim borp = cls2.OpenRecordByFilterArguments(fil)
-            If borp.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
+            Dim importFileResult = importFile.OpenRecordByFilterArguments(fil)
+            If importFileResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
                 Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.AlreadyExists, $"The Purchase Order Number {_purchaseOrder.Header.PONumber} is already in use by Order {ord.OrderNumber}.")
             End If
         End If

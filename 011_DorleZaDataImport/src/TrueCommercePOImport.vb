@@ -312,9 +312,9 @@ Public Class TrueCommercePOImport
         ' type leaves dispatchDate at the Date default. Orders made by CreateOrder are always
         ' type 1.
         If order.OrderTypeId = 1 Then
-            dispatchDate = CalulateDispatchDate(sourceFacilityId, entityAddressId, order.Customer.RegionId, order.RequiredDate, tran)
+            dispatchDate = CalculateDispatchDate(sourceFacilityId, entityAddressId, order.Customer.RegionId, order.RequiredDate, tran)
         ElseIf order.OrderTypeId = 2 Then
-            dispatchDate = CalulateDispatchDate(sourceFacilityId, entityAddressId, order.Facility.RegionId, order.RequiredDate, tran)
+            dispatchDate = CalculateDispatchDate(sourceFacilityId, entityAddressId, order.Facility.RegionId, order.RequiredDate, tran)
         End If
 
         With newDespatch
@@ -353,7 +353,7 @@ Public Class TrueCommercePOImport
     ''' 10th with 2 freight days gives the 8th. If a lookup fails, or neither setting is on, the
     ''' result is Now. Freight times win when both settings are on.
     ''' </summary>
-    Private Function CalulateDispatchDate(facilityId As Integer,
+    Private Function CalculateDispatchDate(facilityId As Integer,
                                           entityAddressId As Integer,
                                           regionId As Integer,
                                           requiredDate As Date,

@@ -471,10 +471,10 @@ Public Class WebApiInventoryImporter
             result = Nothing
         Next
 
-        Dim recalNew As IMethodResult =
+        Dim recalcResult As IMethodResult =
             New BusinessObjects.PalletToPalletIndicator(_sysargs, tran).CalculatePalletIndicatorsForReporting()
 
-        If Not recalNew.IsSuccessful Then Return recalNew
+        If Not recalcResult.IsSuccessful Then Return recalcResult
 
         Return New MethodResult(ResultStatus.Success)
 

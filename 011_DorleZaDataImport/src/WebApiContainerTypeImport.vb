@@ -19,26 +19,26 @@ Public Class WebApiContainerTypeImport
     If masterData.ContainerTypes Is Nothing Then Exit Sub
     Dim feed As New ContainerType(sysArgs, trans)
 
-    For Each jsonObje As ContainerTypeJson In masterData.ContainerTypes
+    For Each jsonObj As ContainerTypeJson In masterData.ContainerTypes
       ' Cancelling stops before the next record. Records already saved are not undone here.
       If CancelImport Then
         Exit Sub
       End If
 
-      Dim res As IMethodResult = feed.OpenRecordByContainerTypeCode(jsonObje.Code)
+      Dim res As IMethodResult = feed.OpenRecordByContainerTypeCode(jsonObj.Code)
       If res.Result <> IMethodResult.MethodResultStatus.Successful Then feed.AddNew()
 
-      feed.ContainerTypeCode = jsonObje.Code
-      feed.ContainerTypeDescription = jsonObje.Description
+      feed.ContainerTypeCode = jsonObj.Code
+      feed.ContainerTypeDescription = jsonObj.Description
       ' The deleted date is copied as sent, so a record deleted at the source is marked here, not
       ' removed.
-      feed.DeletedDate = jsonObje.DeletedDate
+      feed.DeletedDate = jsonObj.DeletedDate
 
       res = feed.SaveRecord()
-      RaiseEvent RecordSaved(res, feed.ClassNameAsWords, jsonObje.Code)
+      RaiseEvent RecordSaved(res, feed.ClassNameAsWords, jsonObj.Code)
 
       If (res.Result = IMethodResult.MethodResultStatus.Successful) Then
-        jsonObje.Id = feed.ID
+        jsonObj.Id = feed.ID
       End If
     Next
     feed = Nothing

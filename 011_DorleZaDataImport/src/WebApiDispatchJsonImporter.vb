@@ -85,8 +85,8 @@ Public Class WebApiDispatchJsonImporter
                             End If
                             shipmentContainerResult = Nothing
 
-                            Dim impoter As New WebApiInventoryImporter(_sysargs, _tran) With {.DefaultSupplierId = Me.DefaultSupplierId, .CreatingInwardsInventory = True}
-                            impoter.ProcessPallets(facility, container.SohPallets, True, _tran, True, inwardsReceiptId)
+                            Dim importer As New WebApiInventoryImporter(_sysargs, _tran) With {.DefaultSupplierId = Me.DefaultSupplierId, .CreatingInwardsInventory = True}
+                            importer.ProcessPallets(facility, container.SohPallets, True, _tran, True, inwardsReceiptId)
 
                             Dim critErrors As String = String.Empty
                             Dim recpt As New InwardsReceipt(_sysargs, _tran)

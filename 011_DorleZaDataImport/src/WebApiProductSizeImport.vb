@@ -18,7 +18,7 @@ Public Class WebApiProductSizeImport
     Dim res As IMethodResult = New MethodResult(IMethodResult.MethodResultStatus.Successful)
     Dim feed As New ProductSize(sysArgs, trans)
 
-    For Each jsonObje As ProductSizeJson In masterData.ProductSizes
+    For Each jsonObj As ProductSizeJson In masterData.ProductSizes
       If CancelImport Then
         Exit Sub
       End If
@@ -28,18 +28,18 @@ Public Class WebApiProductSizeImport
       Dim failedRes As IMethodResult = Nothing
       For Each produce As ProduceJson In masterData.Produces
         If produce.Id <= 0 Then Continue For
-        res = feed.OpenRecordByProduceIdProductSizeCode(CInt(produce.Id), jsonObje.Code)
+        res = feed.OpenRecordByProduceIdProductSizeCode(CInt(produce.Id), jsonObj.Code)
         If res.Result <> IMethodResult.MethodResultStatus.Successful Then feed.AddNew()
 
-        feed.ProductSizeCode = jsonObje.Code
-        feed.DescriptionField = jsonObje.Description
-        feed.DeletedDate = jsonObje.DeletedDate
+        feed.ProductSizeCode = jsonObj.Code
+        feed.DescriptionField = jsonObj.Description
+        feed.DeletedDate = jsonObj.DeletedDate
         feed.ProduceId = CInt(produce.Id)
 
         res = feed.SaveRecord()
         If (res.Result = IMethodResult.MethodResultStatus.Successful) Then
           ' After the loop this holds the ID of the last produce's record that saved.
-          jsonObje.Id = feed.ID
+          jsonObj.Id = feed.ID
         ElseIf failedRes Is Nothing Then
           failedRes = res
         End If
@@ -47,7 +47,7 @@ Public Class WebApiProductSizeImport
 
       ' One event per size, raised after all its produces are handled, carrying the result of the
       ' first failed save, or else of the last save.
-      RaiseEvent RecordSaved(If(failedRes, res), feed.ClassNameAsWords, jsonObje.Code)
+      RaiseEvent RecordSaved(If(failedRes, res), feed.ClassNameAsWords, jsonObj.Code)
     Next
     feed = Nothing
 

@@ -20,7 +20,7 @@ Public Class WebApiProductToPalletTypeImport
     If masterData.ProductToPalletTypes Is Nothing Then Exit Sub
     Dim feed As New ProductToPalletType(sysArgs, trans)
 
-    For Each jsonObje As ProductToPalletTypeJson In masterData.ProductToPalletTypes
+    For Each jsonObj As ProductToPalletTypeJson In masterData.ProductToPalletTypes
       If CancelImport Then
         Exit Sub
       End If
@@ -28,22 +28,22 @@ Public Class WebApiProductToPalletTypeImport
       Dim res As IMethodResult
       ' Codes are resolved against the fetched lists in masterData. -1 comes back for an unknown
       ' code, and any ID of zero or less counts as missing.
-      Dim productId As Integer = WebApiImportHelper.GetBusinessObjectId(masterData.Products, jsonObje.ProductCode, -1)
-      Dim palletTypeId As Integer = WebApiImportHelper.GetBusinessObjectId(masterData.PalletTypes, jsonObje.PalletTypeCode, -1)
+      Dim productId As Integer = WebApiImportHelper.GetBusinessObjectId(masterData.Products, jsonObj.ProductCode, -1)
+      Dim palletTypeId As Integer = WebApiImportHelper.GetBusinessObjectId(masterData.PalletTypes, jsonObj.PalletTypeCode, -1)
       ' A missing reference is reported as a failed save and the record is skipped. When both are
       ' missing, only the product is reported.
       If productId <= 0 Then
         res =
           New MethodResult(IMethodResult.MethodResultStatus.Failed,
-                           $"Error creating product to pallet type, could not find product record {jsonObje.ProductCode}")
-        RaiseEvent RecordSaved(res, feed.ClassNameAsWords, jsonObje.Code)
+                           $"Error creating product to pallet type, could not find product record {jsonObj.ProductCode}")
+        RaiseEvent RecordSaved(res, feed.ClassNameAsWords, jsonObj.Code)
         Continue For
       End If
       If palletTypeId <= 0 Then
         res =
           New MethodResult(IMethodResult.MethodResultStatus.Failed,
-                           $"Error creating product to pallet type, could not find pallet type record {jsonObje.PalletTypeCode}")
-        RaiseEvent RecordSaved(res, feed.ClassNameAsWords, jsonObje.Code)
+                           $"Error creating product to pallet type, could not find pallet type record {jsonObj.PalletTypeCode}")
+        RaiseEvent RecordSaved(res, feed.ClassNameAsWords, jsonObj.Code)
         Continue For
       End If
 
@@ -57,17 +57,17 @@ Public Class WebApiProductToPalletTypeImport
 
       feed.ProductId = productId
       feed.PalletTypeId = palletTypeId
-      feed.DeletedDate = jsonObje.DeletedDate
-      feed.UnitsPerPallet = jsonObje.UnitsPerPallet
-      feed.GrossWeight = jsonObje.GrossWeight
-      feed.PalletSpace = jsonObje.PalletSpaces
+      feed.DeletedDate = jsonObj.DeletedDate
+      feed.UnitsPerPallet = jsonObj.UnitsPerPallet
+      feed.GrossWeight = jsonObj.GrossWeight
+      feed.PalletSpace = jsonObj.PalletSpaces
 
       res = feed.SaveRecord()
       ' The event is raised before the new ID is written back, so handlers still see the old Id.
-      RaiseEvent RecordSaved(res, feed.ClassNameAsWords, jsonObje.Code)
+      RaiseEvent RecordSaved(res, feed.ClassNameAsWords, jsonObj.Code)
 
       If (res.Result = IMethodResult.MethodResultStatus.Successful) Then
-        jsonObje.Id = feed.ID
+        jsonObj.Id = feed.ID
       End If
     Next
     feed = Nothing

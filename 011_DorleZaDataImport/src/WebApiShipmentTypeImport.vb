@@ -19,26 +19,26 @@ Public Class WebApiShipmentTypeImport
     If masterData.ShipmentTypes Is Nothing Then Exit Sub
     Dim feed As New ShipmentType(sysArgs, trans)
 
-    For Each jsonObje As ShipmentTypeJson In masterData.ShipmentTypes
+    For Each jsonObj As ShipmentTypeJson In masterData.ShipmentTypes
       ' Cancelling stops before the next record. Records already saved are not undone here.
       If CancelImport Then
         Exit Sub
       End If
 
-      Dim res As IMethodResult = feed.OpenRecordByShipmentTypeCode(jsonObje.Code)
+      Dim res As IMethodResult = feed.OpenRecordByShipmentTypeCode(jsonObj.Code)
       If res.Result <> IMethodResult.MethodResultStatus.Successful Then feed.AddNew()
 
-      feed.ShipmentTypeCode = jsonObje.Code
-      feed.ShipmentTypeDescription = jsonObje.Description
+      feed.ShipmentTypeCode = jsonObj.Code
+      feed.ShipmentTypeDescription = jsonObj.Description
       ' The deleted date is copied as sent, so a record deleted at the source is marked here, not
       ' removed.
-      feed.DeletedDate = jsonObje.DeletedDate
+      feed.DeletedDate = jsonObj.DeletedDate
 
       res = feed.SaveRecord()
-      RaiseEvent RecordSaved(res, feed.ClassNameAsWords, jsonObje.Code)
+      RaiseEvent RecordSaved(res, feed.ClassNameAsWords, jsonObj.Code)
 
       If (res.Result = IMethodResult.MethodResultStatus.Successful) Then
-        jsonObje.Id = feed.ID
+        jsonObj.Id = feed.ID
       End If
     Next
     feed = Nothing

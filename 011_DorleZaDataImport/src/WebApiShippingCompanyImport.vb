@@ -19,7 +19,7 @@ Public Class WebApiShippingCompanyImport
     If masterData.ShippingCompanys Is Nothing Then Exit Sub
     Dim feed As New ShippingCompany(sysArgs, trans)
 
-    For Each jsonObje As ShippingCompanyJson In masterData.ShippingCompanys
+    For Each jsonObj As ShippingCompanyJson In masterData.ShippingCompanys
       ' Cancelling stops before the next record. Records already saved are not undone here.
       If CancelImport Then
         Exit Sub
@@ -27,18 +27,18 @@ Public Class WebApiShippingCompanyImport
 
       ' Looked up by the name it is stored under, the Description (the table has no code column), so a
       ' second import finds the record the first one made.
-      Dim res As IMethodResult = feed.OpenRecordByShippingCompanyName(jsonObje.Description)
+      Dim res As IMethodResult = feed.OpenRecordByShippingCompanyName(jsonObj.Description)
       If res.Result <> IMethodResult.MethodResultStatus.Successful Then feed.AddNew()
 
-      feed.ShippingCompanyName = jsonObje.Description
+      feed.ShippingCompanyName = jsonObj.Description
       ' The deleted date is copied as sent, so a deleted source record is marked, not removed.
-      feed.DeletedDate = jsonObje.DeletedDate
+      feed.DeletedDate = jsonObj.DeletedDate
 
       res = feed.SaveRecord()
-      RaiseEvent RecordSaved(res, feed.ClassNameAsWords, jsonObje.Code)
+      RaiseEvent RecordSaved(res, feed.ClassNameAsWords, jsonObj.Code)
 
       If (res.Result = IMethodResult.MethodResultStatus.Successful) Then
-        jsonObje.Id = feed.ID
+        jsonObj.Id = feed.ID
       End If
     Next
     feed = Nothing

@@ -19,26 +19,26 @@ Public Class WebApiVesselImport
     If masterData.Vessels Is Nothing Then Exit Sub
     Dim feed As New Vessel(sysArgs, trans)
 
-    For Each jsonObje As VesselJson In masterData.Vessels
+    For Each jsonObj As VesselJson In masterData.Vessels
       ' Cancelling stops before the next record. Records already saved are not undone here.
       If CancelImport Then
         Exit Sub
       End If
 
-      Dim res As IMethodResult = feed.OpenRecordByVesselCode(jsonObje.Code)
+      Dim res As IMethodResult = feed.OpenRecordByVesselCode(jsonObj.Code)
       If res.Result <> IMethodResult.MethodResultStatus.Successful Then feed.AddNew()
 
-      feed.VesselCode = jsonObje.Code
-      feed.VesselDescription = jsonObje.Description
+      feed.VesselCode = jsonObj.Code
+      feed.VesselDescription = jsonObj.Description
       ' The deleted date is copied as sent, so a record deleted at the source is marked here, not
       ' removed.
-      feed.DeletedDate = jsonObje.DeletedDate
+      feed.DeletedDate = jsonObj.DeletedDate
 
       res = feed.SaveRecord()
-      RaiseEvent RecordSaved(res, feed.ClassNameAsWords, jsonObje.Code)
+      RaiseEvent RecordSaved(res, feed.ClassNameAsWords, jsonObj.Code)
 
       If (res.Result = IMethodResult.MethodResultStatus.Successful) Then
-        jsonObje.Id = feed.ID
+        jsonObj.Id = feed.ID
       End If
     Next
     feed = Nothing

@@ -390,8 +390,8 @@ Partial Public Class PrintingService
             Dim assignedPacks As New List(Of Integer)
             Dim createdPacks As New List(Of Pack)
             Dim productMessages As New List(Of String)
-            Dim subProductPackignHelper = New DorleZa.BusinessObjects.SubProductPackingHelper(MainSysArgs)
-            Dim retMeth As IMethodResult = subProductPackignHelper.CreateProduct(productId, graderId, unitQty, palletNumber, subProductQuantities _
+            Dim subProductPackingHelper = New DorleZa.BusinessObjects.SubProductPackingHelper(MainSysArgs)
+            Dim retMeth As IMethodResult = subProductPackingHelper.CreateProduct(productId, graderId, unitQty, palletNumber, subProductQuantities _
                                                                                        , userId, overridePrinterValidation, assignedPacks, productMessages)
             If retMeth.Result <> IMethodResult.MethodResultStatus.Success Then
                 Throw New Exception(retMeth.ErrorMessage)

@@ -43,7 +43,7 @@ Partial Public Class PrintingService
         Try
             Using vConn As DbConnection = MainSysArgs.Db.CreateConnection
                 vConn.Open()
-                Dim myTyper As DbTransaction = vConn.BeginTransaction
+                Dim transaction As DbTransaction = vConn.BeginTransaction
 
                 err = ""
                 Dim transHeader As TransHeader
@@ -52,20 +52,20 @@ Partial Public Class PrintingService
                 ' Binding both pallet objects to the same transaction makes their reads and
                 ' saves part of one unit. The Finally block unbinds them, so later use never
                 ' touches a finished transaction.
-                sourcePallet.SetDbTransaction(myTyper)
-                palletToTip.SetDbTransaction(myTyper)
+                sourcePallet.SetDbTransaction(transaction)
+                palletToTip.SetDbTransaction(transaction)
 
                 If Not palletToTip.CreateNewPallet(sourcePallet.PalletTypeId, _
                                              err, palletId, _
                                              PalletStatus.PalletStatusIndex.Instore, _
                                              sourcePallet.InwardsReceiptId, _
-                                             myTyper, sourcePallet.FacilityId) Then
+                                             transaction, sourcePallet.FacilityId) Then
                     ' Throwing here sends the creation error text into the Catch block, which
                     ' returns it as SqlError.
                     Throw New Exception(err)
                 End If
 
-                newTrans = New TransactionManager(MainSysArgs, myTyper)
+                newTrans = New TransactionManager(MainSysArgs, transaction)
                 newTrans.UseBulkMethods = True
 
                 transHeader = newTrans.CreateTransHeader( _
@@ -76,12 +76,12 @@ Partial Public Class PrintingService
                 palletToTip.OpenRecord(palletId)
 
                 If Not palletToTip.MovePacksToPallet(palletToTip.LookupField, _
-                                                     packsToTip, err, myTyper, transHeader) Then
+                                                     packsToTip, err, transaction, transHeader) Then
                     Throw New ApplicationException(err)
                 End If
 
                 Dim tp As New TransactionManagerProcessObjects(MainSysArgs, _
-                                                        myTyper, transHeader)
+                                                        transaction, transHeader)
 
                 ' The pack moves are recorded against transHeader, and Process then applies
                 ' them within the same transaction.
@@ -106,7 +106,7 @@ Partial Public Class PrintingService
 
                 ' The commit happens only after every step has succeeded. The cache is
                 ' committed after it, so cached events never run ahead of committed data.
-                myTyper.Commit()
+                transaction.Commit()
                 vConn.Close()
             End Using
             MainSysArgs.ObjectEvents.CacheObjectTypeCommit()

@@ -268,20 +268,20 @@ Partial Public Class PrintingService
     End Function
 
     Public Function LoadPacksToCreate(packJob As PackJob) As Integer
-        Dim flas As New ProductToPalletType.FilterArguments
-        Dim pp2p As New ProductToPalletType(_sysArgs)
+        Dim filterArgs As New ProductToPalletType.FilterArguments
+        Dim productPalletType As New ProductToPalletType(_sysArgs)
 
         ' The job's own pallet type is preferred. The pallet's type is used only when the job's
         ' type is not set above zero.
         If packJob.PalletTypeId > 0 Then
-            flas.PalletTypeId("=") = packJob.PalletTypeId
+            filterArgs.PalletTypeId("=") = packJob.PalletTypeId
         Else
-            flas.PalletTypeId("=") = packJob.Pallet.PalletTypeId
+            filterArgs.PalletTypeId("=") = packJob.Pallet.PalletTypeId
         End If
 
-        flas.ProductId("=") = packJob.ProductId
+        filterArgs.ProductId("=") = packJob.ProductId
 
-        Dim res As Torvovia.Interfaces.IMethodResult = pp2p.OpenRecordByFilterArguments(flas)
+        Dim res As Torvovia.Interfaces.IMethodResult = productPalletType.OpenRecordByFilterArguments(filterArgs)
 
         ' A missing product-to-pallet-type record throws instead of returning a count.
         If res.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
@@ -290,13 +290,13 @@ Partial Public Class PrintingService
 
         ' Convert.ToInt32 rounds a fractional value to the nearest whole number, with halves going
         ' to the even number. For example, 40.5 becomes 40 and 41.5 becomes 42.
-        Return Convert.ToInt32(pp2p.UnitsPerPallet)
+        Return Convert.ToInt32(productPalletType.UnitsPerPallet)
     End Function
 
     Public Function GetGraders() As DataTable Implements IPrintingService.GetGraders
-        Dim tong As New Grader(MainSysArgs)
+        Dim grader As New Grader(MainSysArgs)
 
-        Return tong.ListAsDataTable()
+        Return grader.ListAsDataTable()
     End Function
 
     Public Function ValidateSettingsPin(pin As String) As Boolean Implements IPrintingService.ValidateSettingsPin
@@ -498,7 +498,7 @@ Partial Public Class PrintingService
     End Function
 
     Public Function TipPacks(packNumbers() As String, packrunId As Integer, binWeight As Decimal, preValidatedForBinWeight As Boolean, deviceName As String, facilityId As Integer, allowsMixedMaterial As Boolean) As String Implements IPrintingService.TipPacks
-        Dim reponseMessage As String = String.Empty
+        Dim responseMessage As String = String.Empty
         Dim newPalletId As Integer
         Dim palletNumber As String = String.Empty
         ' The source pallet is found from the first pack number only. A pallet holding exactly one
@@ -520,12 +520,12 @@ Partial Public Class PrintingService
 
             ' If scanning fails, the scan message is returned and nothing is tipped. When an
             ' override is required, a hint to turn override on is appended.
-            If Not ScanPacksToPallet(palletNumber, packNumbers, allowsMixedMaterial, reponseMessage, New DataTable(), True, deviceName, True, requiresOverride) Then
+            If Not ScanPacksToPallet(palletNumber, packNumbers, allowsMixedMaterial, responseMessage, New DataTable(), True, deviceName, True, requiresOverride) Then
                 If requiresOverride Then
-                    reponseMessage = String.Format("{0} {1}", reponseMessage, "Set override on to repalletise.")
+                    responseMessage = String.Format("{0} {1}", responseMessage, "Set override on to repalletise.")
                 End If
 
-                Return reponseMessage
+                Return responseMessage
             End If
         End If
 
@@ -533,7 +533,7 @@ Partial Public Class PrintingService
     End Function
 
     Public Function TipBinByExternalPalletNumber(externalPalletNumber As String, packrunId As Integer, binWeight As Decimal, ByRef preValidatedForBinWeight As Boolean, deviceName As String) As String Implements IPrintingService.TipBinByExternalPalletNumber
-        Dim reponse = String.Empty
+        Dim response = String.Empty
         Dim msg As String
         Dim isSuccess As Boolean
         Dim enableBinWeightAtTip As Boolean = Registry.AppReg(MainSysArgs).EnableBinWeightAtTipping

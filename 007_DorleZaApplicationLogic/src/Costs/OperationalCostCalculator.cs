@@ -1179,8 +1179,8 @@ namespace DorleZa.ApplicationLogic.Costs
                 }
 
                 // fetch debit note related costs
-                var debitNotedIds = DebitNoteOperationalCosts.AsEnumerable().Select(dr => dr.NzInt("DebitNoteId")).Distinct();
-                DebitNoteCostCalculationData = FetchDebitNoteCostCalculationData(debitNotedIds);
+                var debitNoteIds = DebitNoteOperationalCosts.AsEnumerable().Select(dr => dr.NzInt("DebitNoteId")).Distinct();
+                DebitNoteCostCalculationData = FetchDebitNoteCostCalculationData(debitNoteIds);
 
                 return RecalculateQuantitiesForDebitNote();
 

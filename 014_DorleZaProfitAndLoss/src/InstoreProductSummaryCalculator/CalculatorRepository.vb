@@ -40,7 +40,7 @@ Namespace InstoreProductSummaryCalculator
     ''' each pack once.
     ''' </summary>
     Protected Friend Function FetchReceiptSummaries(inwardsReceiptIds As List(Of Integer)) As DataTable
-      Dim select_Renamed = "
+      Dim selectSql = "
                 SELECT
                     InwardsReceiptPack.InwardsReceiptId,
                     Pack.ProductId,
@@ -68,7 +68,7 @@ Namespace InstoreProductSummaryCalculator
       filters.InwardsReceiptIds("=") = inwardsReceiptIds
 
       ' Execute the command to fetch the results
-      Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, select_Renamed, CreateWhereFromArrayList(filters), String.Empty, groupBy)
+      Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, selectSql, CreateWhereFromArrayList(filters), String.Empty, groupBy)
         Return ExecuteDataTable(_sysArgs, _dbTrans, cmd)
       End Using
     End Function
@@ -78,7 +78,7 @@ Namespace InstoreProductSummaryCalculator
     ''' lines with no pack job (PackJobId &lt;= 0).
     ''' </summary>
     Protected Friend Function FetchInstoreReceiptPalletLines(receiptId As Integer) As DataTable
-      Dim select_Renamed = "
+      Dim selectSql = "
                 SELECT
                     PalletLine.PalletLineId,
                     Pallet.PalletStatusId,
@@ -112,7 +112,7 @@ Namespace InstoreProductSummaryCalculator
       palletLineFilters.PackJobId("<=") = 0
       filters.MergeFilterParameters(palletLineFilters.FilterParameters)
 
-      Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, select_Renamed, CreateWhereFromArrayList(filters), String.Empty, groupBy)
+      Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, selectSql, CreateWhereFromArrayList(filters), String.Empty, groupBy)
         Return ExecuteDataTable(_sysArgs, _dbTrans, cmd)
       End Using
 
@@ -123,7 +123,7 @@ Namespace InstoreProductSummaryCalculator
     ''' same status list as the receipt pallet lines.
     ''' </summary>
     Protected Friend Function FetchInstorePackedPalletLines(packrunIds As List(Of Integer)) As DataTable
-      Dim select_Renamed = "
+      Dim selectSql = "
                 SELECT
                     PalletLine.PalletLineId,
                     Packrun.PackrunId,
@@ -159,7 +159,7 @@ Namespace InstoreProductSummaryCalculator
         palletFilters.PalletStatusIds("=") = inPalletStatus.ToList
         filters.MergeFilterParameters(palletFilters.FilterParameters)
 
-        Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, select_Renamed, CreateWhereFromArrayList(filters), String.Empty, groupBy)
+        Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, selectSql, CreateWhereFromArrayList(filters), String.Empty, groupBy)
           instorePackedPalletLineData.Merge(ExecuteDataTable(_sysArgs, _dbTrans, cmd))
         End Using
 
@@ -172,7 +172,7 @@ Namespace InstoreProductSummaryCalculator
     ''' No filter arguments are set, so this covers every packrun that has pallets tipped into it.
     ''' </summary>
     Protected Friend Function FetchPackrunTippedWeights() As DataTable
-      Dim select_Renamed = "
+      Dim selectSql = "
                 SELECT
                     Packrun.PackrunId,
                     SUM(PalletLine.Weight) AS TippedWeight
@@ -189,7 +189,7 @@ Namespace InstoreProductSummaryCalculator
       Dim results = New DataTable
 
       Dim filters As New Packrun.FilterArguments
-      Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, select_Renamed, CreateWhereFromArrayList(filters), String.Empty, groupBy)
+      Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, selectSql, CreateWhereFromArrayList(filters), String.Empty, groupBy)
         Return ExecuteDataTable(_sysArgs, _dbTrans, cmd)
       End Using
     End Function
@@ -204,7 +204,7 @@ Namespace InstoreProductSummaryCalculator
 
       ' ISNULL maps packs with no receipt link or no pack job to -1, so they group together
       ' instead of under NULL.
-      Dim select_Renamed = "
+      Dim selectSql = "
                 SELECT
                     Pallet.TippedPackrunId,
                     ISNULL(InwardsReceiptPack.InwardsReceiptId, - 1) AS InwardsReceiptId,
@@ -230,7 +230,7 @@ Namespace InstoreProductSummaryCalculator
       Dim where = CreateWhereFromArrayList(filters) & " AND Pallet.PalletId > 0"
 
       ' Execute the command to fetch the results
-      Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, select_Renamed, where, String.Empty, groupBy)
+      Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, selectSql, where, String.Empty, groupBy)
         Return ExecuteDataTable(_sysArgs, _dbTrans, cmd)
       End Using
     End Function
@@ -247,7 +247,7 @@ Namespace InstoreProductSummaryCalculator
         Dim filters As New Packrun.FilterArguments
         filters.Ids("=") = batch.ToList
 
-        Dim select_Renamed = "
+        Dim selectSql = "
                 SELECT
                     Pallet.TippedPackrunId,
                     ISNULL(Packrun.PackrunId, - 1) AS PackedPackrunId,
@@ -270,7 +270,7 @@ Namespace InstoreProductSummaryCalculator
         Dim where = CreateWhereFromArrayList(filters) & " AND Pallet.PalletId > 0 AND Pallet.InwardsReceiptId <= 0"
 
         ' Execute the command to fetch the results
-        Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, select_Renamed, where, String.Empty, groupBy)
+        Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, selectSql, where, String.Empty, groupBy)
           tippedSummariesData.Merge(ExecuteDataTable(_sysArgs, _dbTrans, cmd))
         End Using
       Next
@@ -286,7 +286,7 @@ Namespace InstoreProductSummaryCalculator
       Dim tippedSummariesData = New DataTable
 
       Dim filters As New Packrun.FilterArguments
-      Dim select_Renamed = "
+      Dim selectSql = "
                 SELECT
                     Pallet.TippedPackrunId,
                     ISNULL(Packrun.PackrunId, - 1) AS PackedPackrunId,
@@ -307,7 +307,7 @@ Namespace InstoreProductSummaryCalculator
       Dim where = CreateWhereFromArrayList(filters) & " AND Pallet.PalletId > 0 AND Pallet.InwardsReceiptId <= 0"
 
       ' Execute the command to fetch the results
-      Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, select_Renamed, where, String.Empty, groupBy)
+      Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, selectSql, where, String.Empty, groupBy)
         tippedSummariesData.Merge(ExecuteDataTable(_sysArgs, _dbTrans, cmd))
       End Using
 

@@ -27,15 +27,15 @@ Namespace MobileMasterData
             Dim dtGrader As DataTable = New Grader(_sysArgs) _
                 .FetchListWithProperties(New Grader.FilterArguments,{"GraderId", "GraderCode"})
 
-            Dim GradertList as new list(Of MobileGraderModel)
+            Dim graderList as new list(Of MobileGraderModel)
             for each graderRow As DataRow in dtGrader.Rows
-                GradertList.Add(new MobileGraderModel With {
+                graderList.Add(new MobileGraderModel With {
                         .GraderId = graderRow.NzInt("GraderId"),
                         .GraderCode = graderRow.NzStr("GraderCode")
                     })
             Next
 
-            Return GradertList
+            Return graderList
 
         End Function
 

@@ -43,12 +43,12 @@ Public Class PaymentPricingDataProvider
     End Sub
 
     Public Function FetchPricingDataSource(ByVal fargs As IFilterArguments) As DataTable
-        ' Inwards receipts are included only for payment type 1. The parameter is removed again
+        ' Inwards receipts are included only for the Received payment type. The parameter is removed again
         ' after the received fetch, so the sales, subsidy and paid-to-date queries never receive
         ' it.
         Dim inwardsReceiptsFilterArgument = New FilterParameter("vw_PaymentPricingReceived", "IncludeInwardsReceipts", DbType.Boolean, True)
 
-        If Payment.PaymentTypeId = 1 Then
+        If Payment.PaymentTypeId = PaymentType.PaymentTypeIndex.Received Then
             fargs.FilterParameters.Add(inwardsReceiptsFilterArgument)
         End If
 
@@ -250,7 +250,7 @@ Public Class PaymentPricingDataProvider
             ' (FreightChargeTypeId 2). Every later sale, and a leading return, gets a copy of the
             ' receipt row instead. If the first sale is a return, the receipt row keeps no sale
             ' data at all.
-            If saleRow.NzInt("FreightChargeTypeId") <> 2 AndAlso saleRow Is salesInfo.AsEnumerable().First Then
+            If saleRow.NzInt("FreightChargeTypeId") <> FreightChargeType.FreightChargeTypeIndex.ReturntoGrower AndAlso saleRow Is salesInfo.AsEnumerable().First Then
                 rowToUse = receiptRow
             Else
                 '' Create a copy of receiptRow, minus the sales data
@@ -279,7 +279,7 @@ Public Class PaymentPricingDataProvider
         Dim calcSoldTce As Decimal
 
         Dim freightChargeTypeId As Integer = saleRow.NzInt("FreightChargeTypeId")
-        If freightChargeTypeId = 2 Then
+        If freightChargeTypeId = FreightChargeType.FreightChargeTypeIndex.ReturntoGrower Then
             rowToUse("Type") = "Returned"
             rowToUse("ReceivedTce") = 0.0
             rowToUse("ReceivedUnits") = 0.0

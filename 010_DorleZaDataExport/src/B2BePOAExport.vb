@@ -423,9 +423,9 @@ Public Class B2bePOAExport
         oDespatch.OpenRecord(_despatchId)
         Dim oOrder As New Order(_sysArgs)
         If oOrder.OpenRecord(oDespatch.OrderId).Result = IMethodResult.MethodResultStatus.Success Then
-            ' With order status id 4, or when the order cannot be opened, the file carries the
+            ' With a cancelled order, or when the order cannot be opened, the file carries the
             ' header only.
-            If oOrder.OrderStatusId <> 4 Then
+            If oOrder.OrderStatusId <> OrderStatus.OrderStatusIndex.Cancelled Then
                 For Each docLine In GetDatatableXMLElements(xmlDs.Tables("POLine"))
                     header.Add(docLine)
                 Next

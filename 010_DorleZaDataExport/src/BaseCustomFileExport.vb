@@ -134,7 +134,7 @@ Public MustInherit Class BaseCustomFileExport
     Protected Function GetCsvFieldValue(mapping As MappingCache, row As DataRow) As String
         ' A fixed-text mapping is written quoted on every line, whatever the row holds.
         If mapping.Field.CustomFileFormatMappingExportFieldId = -1 AndAlso
-            mapping.Field.CustomFileFormatMappingFormatTypeId = 1 Then
+            mapping.Field.CustomFileFormatMappingFormatTypeId = CustomFileFormatMappingFormatType.CustomFileFormatMappingFormatTypeIndex.FreeText Then
             'text entry line
             Return String.Concat(""""c, If(mapping.Field.FreeTextValue, String.Empty).Replace("""", """"""), """"c)
         End If
@@ -212,7 +212,7 @@ Public MustInherit Class BaseCustomFileExport
                         ' A fixed-text mapping writes its FreeTextValue on every row and does
                         ' no column lookup.
                         If mapping.CustomFileFormatMappingExportFieldId = -1 AndAlso
-                            mapping.CustomFileFormatMappingFormatTypeId = 1 Then
+                            mapping.CustomFileFormatMappingFormatTypeId = CustomFileFormatMappingFormatType.CustomFileFormatMappingFormatTypeIndex.FreeText Then
                             'text entry line
                             cellX.CellValue = New CellValue(mapping.FreeTextValue)
                             rowX.Append(cellX)

@@ -91,7 +91,7 @@ Public Class BusinessCentralExport
 
     Private Function ExportSalesInvoices(exportData As DataTable) As IMethodResult
         Try
-            Dim salesDataRows As EnumerableRowCollection(Of DataRow) = exportData.AsEnumerable.Where(Function(row) row.NzInt("TypeId") = 1)
+            Dim salesDataRows As EnumerableRowCollection(Of DataRow) = exportData.AsEnumerable.Where(Function(row) row.NzInt("TypeId") = BusinessObjects.Util.InvoiceType.SalesInvoice)
 
             ' An empty group returns success without requesting a token or posting anything.
             If salesDataRows.Count = 0 Then
@@ -116,7 +116,7 @@ Public Class BusinessCentralExport
 
     Private Function ExportSalesCredits(exportData As DataTable) As IMethodResult
         Try
-            Dim salesDataRows As EnumerableRowCollection(Of DataRow) = exportData.AsEnumerable.Where(Function(row) row.NzInt("TypeId") = 2)
+            Dim salesDataRows As EnumerableRowCollection(Of DataRow) = exportData.AsEnumerable.Where(Function(row) row.NzInt("TypeId") = BusinessObjects.Util.InvoiceType.CreditInvoice)
 
             If salesDataRows.Count = 0 Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
@@ -150,7 +150,7 @@ Public Class BusinessCentralExport
 
     Private Function ExportPurchaseOrders(exportData As DataTable) As IMethodResult
         Try
-            Dim poDataRows As EnumerableRowCollection(Of DataRow) = exportData.AsEnumerable.Where(Function(row) row.NzInt("TypeId") = 4)
+            Dim poDataRows As EnumerableRowCollection(Of DataRow) = exportData.AsEnumerable.Where(Function(row) row.NzInt("TypeId") = BusinessObjects.Util.InvoiceType.PurchaseOrder)
 
             If poDataRows.Count = 0 Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
@@ -169,7 +169,7 @@ Public Class BusinessCentralExport
     Private Function ExportGrowerPaymentInvoices(exportData As DataTable) As IMethodResult
         Try
 
-            Dim gicDataRows As EnumerableRowCollection(Of DataRow) = exportData.AsEnumerable.Where(Function(dr) dr.NzInt("TypeId") = 5)
+            Dim gicDataRows As EnumerableRowCollection(Of DataRow) = exportData.AsEnumerable.Where(Function(dr) dr.NzInt("TypeId") = BusinessObjects.Util.InvoiceType.BuyerCreatedTaxInvoice)
 
             If gicDataRows.Count = 0 Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)

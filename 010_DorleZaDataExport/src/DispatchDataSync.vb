@@ -35,7 +35,7 @@ Public Class DispatchDataSync
                             ' Under ByFacility with transfers enabled, order type 2 counts as done
                             ' and any other type is rejected with ValidationError. In both cases
                             ' nothing is exported.
-                            If despatch.Order.OrderTypeId = 2 Then
+                            If despatch.Order.OrderTypeId = BusinessObjects.OrderType.OrderTypeIndex.Transfer Then
                                 result = New MethodResult(IMethodResult.MethodResultStatus.Successful)
                                 Return result
                             Else
@@ -45,7 +45,7 @@ Public Class DispatchDataSync
                         Else
                             ' With transfers disabled, order type 2 returns early and other types
                             ' go on to the export.
-                            If despatch.Order.OrderTypeId = 2 Then
+                            If despatch.Order.OrderTypeId = BusinessObjects.OrderType.OrderTypeIndex.Transfer Then
                                 result = New MethodResult(IMethodResult.MethodResultStatus.Successful)
                                 Return result
                             End If
@@ -61,7 +61,7 @@ Public Class DispatchDataSync
 
             ' This runs even when validation was skipped, so order type 2 is never exported while
             ' SendTransfersToGardeLin is off.
-            If BusinessObjects.Registry.AppReg(sysArgs,tran).SendTransfersToGardeLin = False AndAlso despatch.Order.OrderTypeId = 2 Then
+            If BusinessObjects.Registry.AppReg(sysArgs,tran).SendTransfersToGardeLin = False AndAlso despatch.Order.OrderTypeId = BusinessObjects.OrderType.OrderTypeIndex.Transfer Then
                 result = New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Return result
             End If

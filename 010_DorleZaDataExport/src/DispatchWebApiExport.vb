@@ -73,7 +73,7 @@ Public Class DispatchWebApiExport
 
         ' Order type 2 passes this check without a connection, and so does every type when
         ' transfers are sent to GardeLin.
-        If Not sendTransfersToGardeLin AndAlso Despatch.Order.OrderTypeId <> 2 AndAlso GardeLinApiConnectionId <= 0 Then
+        If Not sendTransfersToGardeLin AndAlso Despatch.Order.OrderTypeId <> OrderType.OrderTypeIndex.Transfer AndAlso GardeLinApiConnectionId <= 0 Then
             Return New MethodResult(IMethodResult.MethodResultStatus.NoAction, "GardeLin Api Connection must be specified")
         End If
 
@@ -81,7 +81,7 @@ Public Class DispatchWebApiExport
         Dim apiHelper As New WebApiCommunicationHelper(_sysArgs, GardeLinApiConnectionId)
 
 
-        If Despatch.Order.OrderTypeId = 2 OrElse Despatch.Order.OrderTypeId = 3 Then
+        If Despatch.Order.OrderTypeId = OrderType.OrderTypeIndex.Transfer OrElse Despatch.Order.OrderTypeId = OrderType.OrderTypeIndex.SaleAndTransfer Then
             'transfer data
             Dim transferNo = Despatch.Order.OrderNumber
 
@@ -125,7 +125,7 @@ Public Class DispatchWebApiExport
                 If GardeLinApiConnectionId < 0 Then
                     'do nothing as no reference to a request was found.
                     methodResult = New MethodResult(IMethodResult.MethodResultStatus.Success)
-                ElseIf Despatch.Order.OrderTypeId = 3 Then
+                ElseIf Despatch.Order.OrderTypeId = OrderType.OrderTypeIndex.SaleAndTransfer Then
                     methodResult = WebApiRequestHandler.SendRequest(apiHelper, RequestType.SaleAndTransfer, RequestStatus.SentToSite, Despatch.Order.Facility.FacilityCode, transferNo, postJson)
                 ElseIf Despatch.Order.Facility.EnableSiteToSiteTransfers Then
                     methodResult = WebApiRequestHandler.SendRequest(apiHelper, RequestType.Transfer, RequestStatus.SentToSite, Despatch.Order.Facility.FacilityCode, transferNo, postJson)
@@ -138,9 +138,9 @@ Public Class DispatchWebApiExport
         ' Order type 3 runs both branches. When the connection id is above zero, this branch's
         ' result replaces the transfer result. With a connection id of zero or less nothing is
         ' sent here and the earlier result stands.
-        If Despatch.Order.OrderTypeId = 1 _
-            OrElse Despatch.Order.OrderTypeId = 3 _
-            OrElse (Despatch.Order.OrderTypeId = 2 AndAlso Not Despatch.Order.Facility.EnableSiteToSiteTransfers AndAlso sendTransfersToGardeLin) Then
+        If Despatch.Order.OrderTypeId = OrderType.OrderTypeIndex.Sale _
+            OrElse Despatch.Order.OrderTypeId = OrderType.OrderTypeIndex.SaleAndTransfer _
+            OrElse (Despatch.Order.OrderTypeId = OrderType.OrderTypeIndex.Transfer AndAlso Not Despatch.Order.Facility.EnableSiteToSiteTransfers AndAlso sendTransfersToGardeLin) Then
 
             If GardeLinApiConnectionId > 0 Then
                 Dim dispatchData As New DataTable

@@ -65,7 +65,7 @@ Public Class ExchequerExport
         ' With no rows of this type, Success is returned without touching the folder or the
         ' database.
         Dim rows = From row In _exportData
-                    Where row("TypeId") = 1
+                    Where row("TypeId") = BusinessObjects.Util.InvoiceType.SalesInvoice
                    Select row
 
         If rows.Count > 0 Then
@@ -81,7 +81,7 @@ Public Class ExchequerExport
     Private Function ExportCredits() As IMethodResult
         Dim rtnValue As IMethodResult
         Dim rows = From row In _exportData
-                    Where row("TypeId") = 2
+                    Where row("TypeId") = BusinessObjects.Util.InvoiceType.CreditInvoice
                    Select row
 
         If rows.Count > 0 Then
@@ -97,7 +97,7 @@ Public Class ExchequerExport
     Private Function ExportDebits() As IMethodResult
         Dim rtnValue As IMethodResult
         Dim rows = From row In _exportData
-                    Where row("TypeId") = 9
+                    Where row("TypeId") = BusinessObjects.Util.InvoiceType.DebitInvoice
                    Select row
 
         If rows.Count > 0 Then

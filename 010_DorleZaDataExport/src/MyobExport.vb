@@ -105,7 +105,7 @@ Public Class MyobExport
             ' becomes a short date string in the current culture.
             row("Date") = If(CDate(row.Item("OrderDate")) = Torvovia.Interfaces.Constants.EmptyDateValue, Torvovia.Interfaces.Constants.EmptyDateValue, CDate(row.Item("OrderDate")).ToShortDateString)
 
-            If row.Item("TypeId") = 2 Then 'Credit
+            If row.Item("TypeId") = BusinessObjects.Util.InvoiceType.CreditInvoice Then 'Credit
                 args.CreditRef("=") = row("InvoiceNumber")
                 Dim credit As New CreditNote(_sysArgs)
                 ' When the credit note opens, its order number and credit date replace the
@@ -124,7 +124,7 @@ Public Class MyobExport
 
             End If
 
-            If row.Item("TypeId") = 9 Then 'Debit
+            If row.Item("TypeId") = BusinessObjects.Util.InvoiceType.DebitInvoice Then 'Debit
                 debitArgs.DebitRef("=") = row("InvoiceNumber")
                 Dim debit As New DebitNote(_sysArgs)
                 ' When the debit note opens, its order number and debit date replace the

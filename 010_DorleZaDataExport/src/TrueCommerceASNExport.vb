@@ -120,8 +120,8 @@ Partial Public Class TrueCommerceASNExport
         If despatch.Order.Customer.Entity.EntityCommunications.Count > 0 Then
             ' Only communications of type 1 are used, and the first one found wins. With none, the
             ' field stays Nothing and ShipToPhone is written as an empty element.
-            If despatch.Order.Customer.Entity.EntityCommunications.Where(Function(w) w.EntityCommunicationTypeId = 1).Count > 0 Then
-                _shipToPhone = (From s In despatch.Order.Customer.Entity.EntityCommunications Where s.EntityCommunicationTypeId = 1 Select s.Detail).First
+            If despatch.Order.Customer.Entity.EntityCommunications.Where(Function(w) w.EntityCommunicationTypeId = EntityCommunicationType.EntityCommunicationTypeIndex.Phone).Count > 0 Then
+                _shipToPhone = (From s In despatch.Order.Customer.Entity.EntityCommunications Where s.EntityCommunicationTypeId = EntityCommunicationType.EntityCommunicationTypeIndex.Phone Select s.Detail).First
             End If
         End If
 
@@ -129,8 +129,8 @@ Partial Public Class TrueCommerceASNExport
         If despatch.SourceFacility.Entity.EntityCommunications.Count > 0 Then
             ' Same rule for the source facility. With no type 1 entry, ShipFromPhone is written
             ' empty.
-            If despatch.SourceFacility.Entity.EntityCommunications.Where(Function(w) w.EntityCommunicationTypeId = 1).Count > 0 Then
-                _shipFromPhone = (From s In despatch.SourceFacility.Entity.EntityCommunications Where s.EntityCommunicationTypeId = 1 Select s.Detail).First
+            If despatch.SourceFacility.Entity.EntityCommunications.Where(Function(w) w.EntityCommunicationTypeId = EntityCommunicationType.EntityCommunicationTypeIndex.Phone).Count > 0 Then
+                _shipFromPhone = (From s In despatch.SourceFacility.Entity.EntityCommunications Where s.EntityCommunicationTypeId = EntityCommunicationType.EntityCommunicationTypeIndex.Phone Select s.Detail).First
             End If
         End If
 

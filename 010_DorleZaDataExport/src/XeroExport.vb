@@ -34,11 +34,11 @@ Public Class XeroExport
             Dim fileName = $"Xero_BCTI_exporteddate{Now:ddMMyy.HHmmss}.csv"
 
             Dim dailyServiceCharges = (From row In exportData
-            Where row.NzInt("TypeId") = 3
+            Where row.NzInt("TypeId") = BusinessObjects.Util.InvoiceType.ServiceInvoice
             Select row.NzInt("Id")).ToList
 
             Dim invoiceData = (From row In exportData
-                               Where Not row.NzInt("TypeId") = 3)
+                               Where Not row.NzInt("TypeId") = BusinessObjects.Util.InvoiceType.ServiceInvoice)
 
             ' CopyToDataTable throws on an empty sequence, so the invoice export only runs when
             ' rows remain.

@@ -95,7 +95,7 @@ Public Class XeroSelretorExport
   ''' only once.
   ''' </summary>
   Private Function ExportSalesInvoices(ByRef dt As DataTable) As IMethodResult
-    Dim invoiceIds = (From row In _exportData Where row.NzInt("TypeId") = 1 Select row.NzInt("Id")).Distinct
+    Dim invoiceIds = (From row In _exportData Where row.NzInt("TypeId") = BusinessObjects.Util.InvoiceType.SalesInvoice Select row.NzInt("Id")).Distinct
     If invoiceIds.Count > 0 Then
       dt.Merge(ExportSalesInvoices(invoiceIds.ToList))
     End If
@@ -104,7 +104,7 @@ Public Class XeroSelretorExport
 
   Private Function ExportCreditInvoices(ByRef dt As DataTable) As IMethodResult
     ' Type 2 rows are credit notes; their Id is a CreditNoteId.
-    Dim invoiceIds = (From row In _exportData Where row.NzInt("TypeId") = 2 Select row.NzInt("Id")).Distinct
+    Dim invoiceIds = (From row In _exportData Where row.NzInt("TypeId") = BusinessObjects.Util.InvoiceType.CreditInvoice Select row.NzInt("Id")).Distinct
     If invoiceIds.Count > 0 Then
       dt.Merge(ExportCreditInvoices(invoiceIds.ToList))
     End If
@@ -113,7 +113,7 @@ Public Class XeroSelretorExport
 
   Private Function ExportDebitInvoices(ByRef dt As DataTable) As IMethodResult
     ' Type 9 rows are debit notes; their Id is a DebitNoteId.
-    Dim invoiceIds = (From row In _exportData Where row.NzInt("TypeId") = 9 Select row.NzInt("Id")).Distinct
+    Dim invoiceIds = (From row In _exportData Where row.NzInt("TypeId") = BusinessObjects.Util.InvoiceType.DebitInvoice Select row.NzInt("Id")).Distinct
     If invoiceIds.Count > 0 Then
       dt.Merge(ExportDebitInvoices(invoiceIds.ToList))
     End If
@@ -381,13 +381,13 @@ Public Class XeroSelretorExport
       If row.Item("InvoiceType") = "Sales" OrElse row.Item("InvoiceType") = "Credit" Then
         ' Mode 1 follows the despatch GST flag, mode 2 the order line flag, and mode 0 always
         ' treats the row as taxable.
-        If gstMode = 1 AndAlso CBool(row.Item("DespatchGST")) = True Then
+        If gstMode = GSTModeHelper.GSTMode.Application AndAlso CBool(row.Item("DespatchGST")) = True Then
           row.Item("TaxType") = ""
         End If
-        If gstMode = 2 AndAlso CBool(row.Item("OrderLineGST")) = True Then
+        If gstMode = GSTModeHelper.GSTMode.Customer AndAlso CBool(row.Item("OrderLineGST")) = True Then
           row.Item("TaxType") = ""
         End If
-        If gstMode = 0 Then
+        If gstMode = GSTModeHelper.GSTMode.None Then
           row.Item("TaxType") = ""
         End If
       End If

@@ -323,9 +323,9 @@ Public Class BCCustomer
             ' A phone number is added only if the entity has no type 1 communication with the same
             ' detail. Earlier numbers are never removed.
             If Not String.IsNullOrWhiteSpace(.phoneNo) AndAlso
-                        entity.EntityCommunications.Where(Function(x) x.EntityCommunicationTypeId = 1 AndAlso x.Detail = .phoneNo).Count = 0 Then
+                        entity.EntityCommunications.Where(Function(x) x.EntityCommunicationTypeId = EntityCommunicationType.EntityCommunicationTypeIndex.Phone AndAlso x.Detail = .phoneNo).Count = 0 Then
                 entityComm.AddNew()
-                entityComm.EntityCommunicationTypeId = 1 'CommonConstants.EntityCommunicationType.Phone_Business
+                entityComm.EntityCommunicationTypeId = EntityCommunicationType.EntityCommunicationTypeIndex.Phone
                 entityComm.EntityId = entity.ID
                 entityComm.Detail = .phoneNo
 

@@ -251,7 +251,7 @@ Namespace BusinessCentral
                     If requiresExpandedLocationTracking Then
                         .PackagingMaterialReceiptStatusId = 1
                     Else
-                        .PackagingMaterialReceiptStatusId = 2
+                        .PackagingMaterialReceiptStatusId = PackagingMaterialReceiptStatus.PackagingMaterialReceiptStatusIndex.Processed
                     End If
                     .SaveRecord.ThrowIfError()
 
@@ -428,7 +428,7 @@ Namespace BusinessCentral
         Private Function FetchPackagingSupplierPostingGroups() As List(Of String)
             Dim dm As New DataMapping(_sysArgs, _dbTrans)
             Dim filterArgs As New DataMapping.FilterArguments
-            filterArgs.DataMappingRecordTypeId = 3
+            filterArgs.DataMappingRecordTypeId = DataMappingRecordType.DataMappingRecordTypeIndex.PackagingSupplier
             Dim vendorGroups = DirectCast(dm.FetchListWithProperties(filterArgs, {"PostingGroup"}), DataTable).AsEnumerable
             Return vendorGroups.Select(Function(dr) dr.NzStr("PostingGroup")).Distinct.ToList
         End Function

@@ -240,7 +240,7 @@ Public Class BrarovanOrderImport
                 .PoNumber = poNumberString
                 ' A non-numeric version makes CInt throw, which the Catch returns as Fail.
                 .VersionNo = CInt(versionNumberString)
-                .OrderStatusId = 1
+                .OrderStatusId = OrderStatus.OrderStatusIndex.Current
                 .OrderDate = orderDate
                 .RequiredDate = requiredDate
                 .Comment = ""

@@ -102,13 +102,13 @@ Public Class DispatchRequestImport
 
 				order.GardeLinRequestId = dispatchrequestrow.GardeLinId
 				order.GardeLinConnectionId = dispatchrequestrow.GardeLinConnectionId
-				order.OrderStatusId = 1
+				order.OrderStatusId = OrderStatus.OrderStatusIndex.Current
 			Else ' update order
 				' A web-portal order in status 5 goes back to 1 when it is re-imported. The email
 				' further down is sent only if that save succeeds.
-				If (order.WebPortalUserId > 0 AndAlso order.OrderStatusId = 5) Then
+				If (order.WebPortalUserId > 0 AndAlso order.OrderStatusId = OrderStatus.OrderStatusIndex.Pending) Then
 					hasWebPortalUser = True
-					order.OrderStatusId = 1
+					order.OrderStatusId = OrderStatus.OrderStatusIndex.Current
 				End If
 			End If
 
@@ -233,7 +233,7 @@ Public Class DispatchRequestImport
 
 			' Order type 1 takes the customer's default despatch address; every other type takes
 			' the facility's.
-			If order.OrderTypeId = 1 Then
+			If order.OrderTypeId = OrderType.OrderTypeIndex.Sale Then
 				despatchAddress = order.Customer.Entity.GetDefaultDespatchAddress(dispatchrequestrow.GardeLinCode)
 			Else
 				despatchAddress = order.Facility.Entity.GetDefaultDespatchAddress(dispatchrequestrow.GardeLinCode)

@@ -287,10 +287,10 @@ Public Class FreshPackKiwiPalletProcess
 
         For Each palletNumber In distinctPalletNumbers
             If pallet.OpenRecordByPalletNumber(palletNumber).Result = IMethodResult.MethodResultStatus.Success Then
-                ' Only pallets with status 1 may be replaced. Every blocking pallet is
+                ' Only instore pallets may be replaced. Every blocking pallet is
                 ' gathered first, so nothing is deleted when any pallet is blocked, and the
                 ' message lists all of them.
-                If pallet.PalletStatusId = 1 Then
+                If pallet.PalletStatusId = PalletStatus.PalletStatusIndex.Instore Then
                     importablePallets.Add(CInt(pallet.ID), palletNumber)
                 Else
                     nonImportablePallets.Add(palletNumber)
@@ -358,7 +358,7 @@ Public Class FreshPackKiwiPalletProcess
                     .FacilityId = _facilityId
                     .DescriptionField = packrunName
                     .PackrunTypeId = 1
-                    .PackrunStatusId = 1
+                    .PackrunStatusId = PackrunStatus.PackrunStatusIndex.Current
                     .Active = False
                     .CustomerGroupId = -1
                     .PackrunChargeTypeId = _packrunChargeTypeId

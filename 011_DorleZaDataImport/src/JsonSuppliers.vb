@@ -142,20 +142,20 @@ Public Class BCSupplier
             ' A communication is added only when no record of the same type has this exact detail.
             ' Old values are never removed, so a changed e-mail adds a second record.
             If string.IsNullOrWhiteSpace( bcSupplier.email) = False Then
-                If supplierEntity.EntityCommunications.Where(Function(x) x.EntityCommunicationTypeId = 4 AndAlso x.Detail =  bcSupplier.email).Count = 0 Then
+                If supplierEntity.EntityCommunications.Where(Function(x) x.EntityCommunicationTypeId = EntityCommunicationType.EntityCommunicationTypeIndex.Email AndAlso x.Detail =  bcSupplier.email).Count = 0 Then
                     supplierEntityCommunication.AddNew()
-                    supplierEntityCommunication.EntityCommunicationTypeId = 4
+                    supplierEntityCommunication.EntityCommunicationTypeId = EntityCommunicationType.EntityCommunicationTypeIndex.Email
                     supplierEntityCommunication.EntityId = supplierEntity.ID
                     supplierEntityCommunication.Detail =  bcSupplier.email
                     ProcessMethodResult(supplierEntityCommunication.SaveRecord())
                 End If
             End If
             If string.IsNullOrWhiteSpace( bcSupplier.phoneNo) = False Then
-                If supplierEntity.EntityCommunications.Where(Function(x) x.EntityCommunicationTypeId = 1 AndAlso x.Detail =  bcSupplier.phoneNo).Count = 0 Then
+                If supplierEntity.EntityCommunications.Where(Function(x) x.EntityCommunicationTypeId = EntityCommunicationType.EntityCommunicationTypeIndex.Phone AndAlso x.Detail =  bcSupplier.phoneNo).Count = 0 Then
                     ' Calling AddNew again starts a separate record, so the e-mail record saved
                     ' above is not overwritten.
                     supplierEntityCommunication.AddNew()
-                    supplierEntityCommunication.EntityCommunicationTypeId = 1
+                    supplierEntityCommunication.EntityCommunicationTypeId = EntityCommunicationType.EntityCommunicationTypeIndex.Phone
                     supplierEntityCommunication.EntityId = supplierEntity.ID
                     supplierEntityCommunication.Detail =  bcSupplier.phoneNo
                     ProcessMethodResult(supplierEntityCommunication.SaveRecord())

@@ -179,10 +179,10 @@ Public Class PrilaVikPOImport
           ' record.
           _purchaseOrderVersion = 1
           .CustomerId = _header.CustomerId
-          .OrderTypeId = 1 'Retail
+          .OrderTypeId = OrderType.OrderTypeIndex.Sale 'Retail
           .OrderNumber = "***NEW***"
           .PoNumber = _header.PONumber
-          .OrderStatusId = 1
+          .OrderStatusId = OrderStatus.OrderStatusIndex.Current
           .VersionNo = _purchaseOrderVersion
           .OrderDate = fileRow.NzDate("Created Date")
           .FacilityId = -1
@@ -583,9 +583,9 @@ Public Class PrilaVikPOImport
         _purchaseOrderVersion = order.VersionNo + 1
         With orderOpen
           .CustomerId = _header.CustomerId
-          .OrderTypeId = 1 'Retail
+          .OrderTypeId = OrderType.OrderTypeIndex.Sale 'Retail
           .PoNumber = _header.PONumber
-          .OrderStatusId = 1
+          .OrderStatusId = OrderStatus.OrderStatusIndex.Current
           .VersionNo = _purchaseOrderVersion
           .OrderDate = fileRow.NzDate("Created Date")
           .ShipmentTypeId = Registry.AppReg(_sysArgs, tn).DefaultShipmentTypeId

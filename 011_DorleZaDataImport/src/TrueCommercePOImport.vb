@@ -194,12 +194,12 @@ Public Class TrueCommercePOImport
                 With newOrder
                     .AddNew()
                     .CustomerId = customerId
-                    .OrderTypeId = 1
+                    .OrderTypeId = OrderType.OrderTypeIndex.Sale
                     ' OrderNumber is read back after SaveRecord for the despatch ref and the
                     ' log messages.
                     .OrderNumber = "***NEW***"
                     .PoNumber = Header.PONumber
-                    .OrderStatusId = 1
+                    .OrderStatusId = OrderStatus.OrderStatusIndex.Current
                     .VersionNo = Header.POVersion
                     .OrderDate = Header.OrderDate
                     .FacilityId = -1
@@ -311,9 +311,9 @@ Public Class TrueCommercePOImport
         ' Type 1 uses the customer's region and type 2 uses the facility's region. Any other
         ' type leaves dispatchDate at the Date default. Orders made by CreateOrder are always
         ' type 1.
-        If order.OrderTypeId = 1 Then
+        If order.OrderTypeId = OrderType.OrderTypeIndex.Sale Then
             dispatchDate = CalculateDispatchDate(sourceFacilityId, entityAddressId, order.Customer.RegionId, order.RequiredDate, tran)
-        ElseIf order.OrderTypeId = 2 Then
+        ElseIf order.OrderTypeId = OrderType.OrderTypeIndex.Transfer Then
             dispatchDate = CalculateDispatchDate(sourceFacilityId, entityAddressId, order.Facility.RegionId, order.RequiredDate, tran)
         End If
 

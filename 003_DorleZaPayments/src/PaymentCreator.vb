@@ -545,8 +545,7 @@ Public Class PaymentCreator
 
         Using sqlCmd = Torvovia.Core.Data.CreateCommandIgnoreCreatingWhere(sysArgs.Db, dbTrans, Nothing, sql)
             Dim dt As DataTable = Torvovia.Core.Data.ExecuteDataTable(sysArgs, dbTrans, sqlCmd)
-            Dim queryResults = dt.AsEnumerable.Select(Function(dr) dr.NzInt("PaymentInvoiceId")).Distinct().ToList()
-            Return queryResults
+            Return dt.AsEnumerable.Select(Function(dr) dr.NzInt("PaymentInvoiceId")).Distinct().ToList()
         End Using
     End Function
 

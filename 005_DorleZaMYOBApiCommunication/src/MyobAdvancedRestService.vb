@@ -134,8 +134,7 @@ Public Class MyobAdvancedRestService
                 json = JsonConvert.SerializeObject(data)
             End If
             Dim content As StringContent = New StringContent(json, Text.Encoding.UTF8, "application/json")
-            Dim result As HttpResponseMessage = _httpClient.PostAsync(url, content).Result
-            Return result
+            Return _httpClient.PostAsync(url, content).Result
         Catch exc As Exception
             Return New HttpResponseMessage(HttpStatusCode.BadRequest) With {.ReasonPhrase = exc.Message}
         End Try
@@ -146,8 +145,7 @@ Public Class MyobAdvancedRestService
         Try
             json = JsonConvert.SerializeObject(data)
             Dim content As StringContent = New StringContent(json, Text.Encoding.UTF8, "application/json")
-            Dim result As HttpResponseMessage = _httpClient.PutAsync(url, content).Result
-            Return result
+            Return _httpClient.PutAsync(url, content).Result
         Catch exc As Exception
             Return New HttpResponseMessage(HttpStatusCode.BadRequest) With {.ReasonPhrase = exc.Message}
         End Try
@@ -155,8 +153,7 @@ Public Class MyobAdvancedRestService
 
     Public Function AuthenticatedDelete(url As String) As HttpResponseMessage
         Try
-            Dim result As HttpResponseMessage = _httpClient.DeleteAsync(url).Result
-            Return result
+            Return _httpClient.DeleteAsync(url).Result
         Catch exc As Exception
             Return New HttpResponseMessage(HttpStatusCode.BadRequest) With {.ReasonPhrase = exc.Message}
         End Try
@@ -164,8 +161,7 @@ Public Class MyobAdvancedRestService
 
     Public Function AuthenticatedGet(url As String) As HttpResponseMessage
         Try
-            Dim result As HttpResponseMessage = _httpClient.GetAsync(url).Result
-            Return result
+            Return _httpClient.GetAsync(url).Result
         Catch exc As Exception
             ' HttpResponseMessage rejects a reason phrase that contains line breaks, so CR LF
             ' pairs are removed here.
@@ -178,8 +174,7 @@ Public Class MyobAdvancedRestService
         Try
             json = JsonConvert.SerializeObject(data)
             Dim content As StringContent = New StringContent(json, Text.Encoding.UTF8, "application/json")
-            Dim result As HttpResponseMessage = _httpClient.Patch(New Uri(url), content)
-            Return result
+            Return _httpClient.Patch(New Uri(url), content)
         Catch exc As Exception
             Return New HttpResponseMessage(HttpStatusCode.BadRequest) With {.ReasonPhrase = exc.Message}
         End Try

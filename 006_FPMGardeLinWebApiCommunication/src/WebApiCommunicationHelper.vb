@@ -260,8 +260,7 @@ Public Class WebApiCommunicationHelper
     ''' </summary>
     Public Function AuthenticatedDelete(url As String) As HttpResponseMessage
         Try
-            Dim result As HttpResponseMessage = GetLoggedInClient.DeleteAsync(url).Result
-            Return result
+            Return GetLoggedInClient.DeleteAsync(url).Result
         Catch ex As Exception
             Return New HttpResponseMessage(HttpStatusCode.BadRequest) With {.ReasonPhrase = ex.Message.Replace(vbCrLf, "")}
         End Try
@@ -272,8 +271,7 @@ Public Class WebApiCommunicationHelper
             Dim client As HttpClient = GetLoggedInClient()
             ' Six minutes, compared with one hour for posts and patches.
             client.Timeout = TimeSpan.FromMinutes(6)
-            Dim result As HttpResponseMessage = client.GetAsync(url).Result
-            Return result
+            Return client.GetAsync(url).Result
         Catch ex As Exception
             ' ReasonPhrase rejects line breaks, so CRLF pairs are removed from the message
             ' first.
@@ -349,8 +347,7 @@ Public Class WebApiCommunicationHelper
             Dim client As HttpClient = GetLoggedInClient()
             client.Timeout = New TimeSpan(1, 0, 0)
             Dim content As New StringContent(json, Encoding.UTF8, "application/json")
-            Dim result As HttpResponseMessage = client.PostAsync(url, content).Result
-            Return result
+            Return client.PostAsync(url, content).Result
         Catch ex As Exception
             Return New HttpResponseMessage(HttpStatusCode.BadRequest) With {.ReasonPhrase = ex.Message.Replace(vbCrLf, "")}
         End Try
@@ -366,8 +363,7 @@ Public Class WebApiCommunicationHelper
             Dim client As HttpClient = GetLoggedInClient()
             client.Timeout = New TimeSpan(1, 0, 0)
             Dim content As New StringContent(json, Encoding.UTF8, "application/json")
-            Dim result As HttpResponseMessage = client.Patch(New Uri(url), content)
-            Return result
+            Return client.Patch(New Uri(url), content)
         Catch ex As Exception
             Return New HttpResponseMessage(HttpStatusCode.BadRequest) With {.ReasonPhrase = ex.Message.Replace(vbCrLf, "")}
         End Try
@@ -551,8 +547,7 @@ Public Class WebApiCommunicationHelper
             Dim client As HttpClient = GetLoggedInClient()
             client.Timeout = New TimeSpan(1, 0, 0)
             Dim content As New StringContent(json, Encoding.UTF8, "application/json")
-            Dim result As HttpResponseMessage = Await client.PostAsync(url, content)   'use await
-            Return result
+            Return Await client.PostAsync(url, content)   'use await
         Catch ex As Exception
             Return New HttpResponseMessage(HttpStatusCode.BadRequest) With {.ReasonPhrase = ex.Message.Replace(vbCrLf, "")}
         End Try

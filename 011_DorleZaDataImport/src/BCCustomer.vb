@@ -72,8 +72,7 @@ Public Class BCCustomer
     End Function
 
     Public Function GetCustomerDataMaps() As List(Of DataMapping)
-        Dim dm = New DataMapping(_sysArgs).ListAsDataMappingsByDataMappingRecordTypeId(2, Date.Now)
-        Return dm
+        Return New DataMapping(_sysArgs).ListAsDataMappingsByDataMappingRecordTypeId(2, Date.Now)
     End Function
 
     Public Function CreateAndUpdateCustomers(customers As IEnumerable(Of BcCustomerJson)) As IMethodResult

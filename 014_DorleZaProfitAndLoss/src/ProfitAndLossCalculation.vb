@@ -28,8 +28,7 @@ Public Class ProfitAndLossCalculation
     ''' transaction. A ProgressChanged handler on one instance is not seen by later calls.
     ''' </summary>
     Public Function GetCalculatorInstance() As IProfitAndLossCalculator
-        Dim calculator As New DespatchProductSummaryCalculator(_sysArgs, _dbTrans)
-        Return calculator
+        Return New DespatchProductSummaryCalculator(_sysArgs, _dbTrans)
     End Function
 
 

@@ -396,8 +396,7 @@ WHERE Pack.PackNumber = @PackNumber"
     ''' </summary>
     Private ReadOnly Property mDb As Microsoft.Practices.EnterpriseLibrary.Data.Database
         Get
-            Dim db = If(_sysArgs Is Nothing, Nothing, _sysArgs.Db)
-            Return db
+            Return If(_sysArgs Is Nothing, Nothing, _sysArgs.Db)
         End Get
     End Property
     ''' <summary>
@@ -480,8 +479,7 @@ WHERE Pack.PackNumber = @PackNumber"
         Return DorleZa.BusinessObjects.Util.GetCompressedDataTableBytes(dtb)
     End Function
     Public Function LoadProductDataTableBySupplier(supplierId As Integer) As DataTable Implements IPrintingService.LoadProductDataTableBySupplier
-        Dim dtb As DataTable = New Product(MainSysArgs).ListAsDataTableBySupplier(supplierId)
-        Return dtb
+        Return New Product(MainSysArgs).ListAsDataTableBySupplier(supplierId)
     End Function
 
     ''' <summary>

@@ -27,8 +27,7 @@ Partial Public Class PrintingService
                 ' so the helper's database work joins that transaction; a helper kept from
                 ' another call would carry that call's transaction.
                 Dim mh = New MobileOrderingHelper(MainSysArgs, tx)
-                Dim result = mh.CreateOrders(models)
-                Return result
+                Return mh.CreateOrders(models)
 
             End Function)
     End Function
@@ -42,8 +41,7 @@ Partial Public Class PrintingService
             Function(tx As DbTransaction) As IMethodResult
 
                 Dim mh = New MobileOrderingHelper(MainSysArgs, tx)
-                Dim result = mh.UpdateOrders(models)
-                Return result
+                Return mh.UpdateOrders(models)
 
             End Function)
     End Function
@@ -53,8 +51,7 @@ Partial Public Class PrintingService
             Function(tx As DbTransaction) As IMethodResult
 
                 Dim mh = New MobileOrderingHelper(MainSysArgs, tx)
-                Dim result = mh.CreateOrderLines(models)
-                Return result
+                Return mh.CreateOrderLines(models)
 
             End Function)
     End Function
@@ -64,8 +61,7 @@ Partial Public Class PrintingService
             Function(tx As DbTransaction) As IMethodResult
 
                 Dim mh = New MobileOrderingHelper(MainSysArgs, tx)
-                Dim result = mh.UpdateOrderLines(models)
-                Return result
+                Return mh.UpdateOrderLines(models)
 
             End Function)
     End Function

@@ -35,8 +35,7 @@ Partial Public Class PrintingService
         End If
 
         Dim plantings As Planting = New Planting(MainSysArgs)
-        Dim dt As DataTable = plantings.FetchList(args)
-        Return dt
+        Return plantings.FetchList(args)
     End Function
 
 #End Region
@@ -53,8 +52,7 @@ Partial Public Class PrintingService
         args.SetFilter("Product", "DeletedDate", DbType.DateTime, Now(), ">=")
 
         Dim p As New Product(MainSysArgs)
-        Dim dt As DataTable = p.ListAsDataTableByPlantingId(args, plantingId, Now())
-        Return dt
+        Return p.ListAsDataTableByPlantingId(args, plantingId, Now())
     End Function
 
 #End Region
@@ -67,8 +65,7 @@ Partial Public Class PrintingService
         args.SetFilter("PalletCardFormat", "PalletCardTypeId", DbType.Int32, -1, "<>")
 
         Dim lt As New PalletCardFormat(MainSysArgs)
-        Dim dt As DataTable = lt.ListAsDataTable(args)
-        Return dt
+        Return lt.ListAsDataTable(args)
     End Function
 
 #End Region
@@ -77,8 +74,7 @@ Partial Public Class PrintingService
 
     Public Function GetPackLabels() As DataTable Implements IPrintingService.GetPackLabels
         Dim lt As New LabelType(MainSysArgs)
-        Dim dt As DataTable = lt.ListAsDataTable()
-        Return dt
+        Return lt.ListAsDataTable()
     End Function
 
 #End Region

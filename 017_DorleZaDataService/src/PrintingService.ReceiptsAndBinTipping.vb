@@ -415,13 +415,11 @@ Partial Public Class PrintingService
     End Function
 
     Public Function LoadSubProductParents(productId As Integer) As DataTable Implements IPrintingService.LoadSubProductParents
-        Dim data As DataTable = New ProductToSubProduct(MainSysArgs).FetchSubProductParents(productId)
-        Return data
+        Return New ProductToSubProduct(MainSysArgs).FetchSubProductParents(productId)
     End Function
 
     Public Function LoadParentSubProducts(productId As Integer, orderId As Integer) As DataTable Implements IPrintingService.LoadParentSubProducts
-        Dim data As DataTable = New ProductToSubProduct(MainSysArgs).FetchOrderParentSubProducts(productId, orderId)
-        Return data
+        Return New ProductToSubProduct(MainSysArgs).FetchOrderParentSubProducts(productId, orderId)
     End Function
 
     Public Function LoadBinToPartTip(palletNumber As String, ByRef handlingUnitsFillByWeight As Boolean, Optional byNFC As Boolean = False) As DataTable Implements IPrintingService.LoadBinToPartTip

@@ -273,16 +273,14 @@ Partial Public Class PrintingService
     Public Function GetLocationRooms() As DataTable Implements IPrintingService.GetLocationRooms
 
         Dim filterArgs As New BusinessObjects.LocationRoom.FilterArguments
-        Dim rooms As DataTable = New BusinessObjects.LocationRoom(MainSysArgs).FetchListForComboControlForHandheld(filterArgs)
-        Return rooms
+        Return New BusinessObjects.LocationRoom(MainSysArgs).FetchListForComboControlForHandheld(filterArgs)
 
     End Function
 
     Public Function GetLocationRows() As DataTable Implements IPrintingService.GetLocationRows
 
         Dim filterArgs As New BusinessObjects.LocationRow.FilterArguments
-        Dim rows As DataTable = New BusinessObjects.LocationRow(MainSysArgs).FetchListForComboControlForHandheld(filterArgs)
-        Return rows
+        Return New BusinessObjects.LocationRow(MainSysArgs).FetchListForComboControlForHandheld(filterArgs)
 
     End Function
 

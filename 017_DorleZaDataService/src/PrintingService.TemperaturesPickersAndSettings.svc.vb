@@ -354,8 +354,7 @@ Partial Public Class PrintingService
 
         Dim pt As New PalletType(Me.MainSysArgs)
 
-        Dim dt As DataTable = pt.FetchListForTabletComboControl(fa)
-        Return dt
+        Return pt.FetchListForTabletComboControl(fa)
     End Function
 
     Public Function EnablePalletTypeChange() As Boolean Implements IPrintingService.EnablePalletTypeChange

@@ -404,23 +404,20 @@ Partial Public Class PrintingService
     <WebMethod(Description:="Fetches facilities for mobile updating")>
     Public Function FetchMobileFacilities(ByVal lastConcurTimeStamp As Byte()) As List(Of MobileFacilityModel) Implements IFreshMobileContract.FetchMobileFacilities
         Dim fdf As New FacilityDataFetch(Me.MainSysArgs)
-        Dim response = fdf.FetchFacilities(lastConcurTimeStamp)
-        Return response
+        Return fdf.FetchFacilities(lastConcurTimeStamp)
     End Function
 
     <WebMethod(Description:="Fetches customers for mobile updating")>
     Public Function FetchMobileCustomers(ByVal lastConcurTimeStamp As Byte()) As List(Of MobileCustomerModel) Implements IFreshMobileContract.FetchMobileCustomers
         Dim cdf As New CustomerDataFetch(Me.MainSysArgs)
-        Dim response = cdf.FetchCustomers(lastConcurTimeStamp)
-        Return response
+        Return cdf.FetchCustomers(lastConcurTimeStamp)
     End Function
 
     <WebMethod(Description:="Fetches products for mobile updating"), XmlInclude(GetType(MobileProductModel))>
     Public Function FetchMobileProducts(ByVal lastConcurTimeStamp As Byte()) As List(Of MobileProductModel) Implements IFreshMobileContract.FetchMobileProducts
         Try
             Dim pdf As New ProductDataFetch(Me.MainSysArgs,, lastConcurTimeStamp)
-            Dim response = pdf.FetchCustomerProducts()
-            Return response
+            Return pdf.FetchCustomerProducts()
         Catch ex As Exception
             Throw ex
         End Try
@@ -436,8 +433,7 @@ Partial Public Class PrintingService
         ) As MobileCustomerProductListModel Implements IFreshMobileContract.FetchCustomerProductPricing
         Try
             Dim kdf As New CustomerProductDataFetch(MainSysArgs, hash:=hash)
-            Dim resp = kdf.FetchCustomerProducts()
-            Return resp
+            Return kdf.FetchCustomerProducts()
         Catch ex As Exception
             Throw ex
         End Try
@@ -447,8 +443,7 @@ Partial Public Class PrintingService
     Public Function FetchOrderTemplates(ByVal lastConcurTimeStamp As Byte()) As List(Of MobileOrderTemplateModel) Implements IFreshMobileContract.FetchOrderTemplates
         Try
             Dim pdf As New OrderTemplateDataFetch(Me.MainSysArgs,, lastConcurTimeStamp)
-            Dim response = pdf.FetchOrderTemplates()
-            Return response
+            Return pdf.FetchOrderTemplates()
         Catch ex As Exception
             Throw ex
         End Try
@@ -458,8 +453,7 @@ Partial Public Class PrintingService
     Public Function FetchGraders(ByVal lastConcurTimeStamp As Byte()) As List(Of MobileGraderModel) Implements IFreshMobileContract.FetchGraders
         Try
             Dim pdf As New GraderDataFetch(Me.MainSysArgs,, lastConcurTimeStamp)
-            Dim response = pdf.FetchGraders()
-            Return response
+            Return pdf.FetchGraders()
         Catch ex As Exception
             Throw ex
         End Try
@@ -484,29 +478,25 @@ Partial Public Class PrintingService
     <WebMethod(Description:="Fetches orders by customer")>
     Public Function FetchCustomerOrders(ByVal customerCode As String) As List(Of MobileOrderModel) Implements IFreshMobileContract.FetchCustomerOrders
         Dim cdf As New OrderDataFetch(MainSysArgs)
-        Dim resp = cdf.FetchCustomerOrders(customerCode)
-        Return resp
+        Return cdf.FetchCustomerOrders(customerCode)
     End Function
 
     <WebMethod(Description:="Fetches orders by order date")>
     Public Function FetchCustomerOrdersByOrderDate(ByVal orderDate As Date) As List(Of MobileOrderModel) Implements IFreshMobileContract.FetchCustomerOrdersByOrderDate
         Dim cdf As New OrderDataFetch(MainSysArgs)
-        Dim resp = cdf.FetchCustomerOrdersByOrderDate(orderDate)
-        Return resp
+        Return cdf.FetchCustomerOrdersByOrderDate(orderDate)
     End Function
 
     <WebMethod(Description:="Fetches orders by required date")>
     Public Function FetchCustomerOrdersByRequiredDate(ByVal requiredDate As Date) As List(Of MobileOrderModel) Implements IFreshMobileContract.FetchCustomerOrdersByRequiredDate
         Dim cdf As New OrderDataFetch(MainSysArgs)
-        Dim resp = cdf.FetchCustomerOrdersByRequiredDate(requiredDate)
-        Return resp
+        Return cdf.FetchCustomerOrdersByRequiredDate(requiredDate)
     End Function
 
     <WebMethod(Description:="Fetches orders by status description")>
     Public Function FetchCustomerOrdersByStatus(ByVal statusDescription As String) As List(Of MobileOrderModel) Implements IFreshMobileContract.FetchCustomerOrdersByStatus
         Dim cdf As New OrderDataFetch(MainSysArgs)
-        Dim resp = cdf.FetchCustomerOrdersByStatus(statusDescription)
-        Return resp
+        Return cdf.FetchCustomerOrdersByStatus(statusDescription)
     End Function
 
     ''' <summary>

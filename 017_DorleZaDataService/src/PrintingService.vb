@@ -533,7 +533,6 @@ Partial Public Class PrintingService
     End Function
 
     Public Function TipBinByExternalPalletNumber(externalPalletNumber As String, packrunId As Integer, binWeight As Decimal, ByRef preValidatedForBinWeight As Boolean, deviceName As String) As String Implements IPrintingService.TipBinByExternalPalletNumber
-        Dim response = String.Empty
         Dim msg As String
         Dim isSuccess As Boolean
         Dim enableBinWeightAtTip As Boolean = Registry.AppReg(MainSysArgs).EnableBinWeightAtTipping

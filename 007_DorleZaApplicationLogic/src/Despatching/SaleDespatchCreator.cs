@@ -125,8 +125,7 @@ namespace DorleZa.ApplicationLogic.Despatching
             ordLinefilters.set_OrderId("=", orderId);
             string[] columns = new string[] { "OrderID", "FacilityId" };
             var ordLines = new OrderLine(_sysArgs, _dbTrans);
-            var orderLinesDt = (DataTable)ordLines.FetchListWithProperties(ordLinefilters, columns);
-            return orderLinesDt;
+            return (DataTable)ordLines.FetchListWithProperties(ordLinefilters, columns);
         }
 
         /// <summary>

@@ -685,8 +685,7 @@ namespace DorleZa.BusinessObjects
 
             using (DbCommand sqlCmd = Data.CreateCommand(sysArgs, dbTrans, args, sql, whereClause, String.Empty, String.Empty))
             {
-                var val = (PaymentMethod.PaymentMethodIndex)Data.ExecuteScalar<int>(sysArgs, dbTrans, sqlCmd, (int)PaymentMethod.PaymentMethodIndex.QuantityWeight);
-                return val;
+                return (PaymentMethod.PaymentMethodIndex)Data.ExecuteScalar<int>(sysArgs, dbTrans, sqlCmd, (int)PaymentMethod.PaymentMethodIndex.QuantityWeight);
             }
 
         }

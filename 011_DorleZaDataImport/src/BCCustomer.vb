@@ -72,7 +72,7 @@ Public Class BCCustomer
     End Function
 
     Public Function GetCustomerDataMaps() As List(Of DataMapping)
-        Return New DataMapping(_sysArgs).ListAsDataMappingsByDataMappingRecordTypeId(2, Date.Now)
+        Return New DataMapping(_sysArgs).ListAsDataMappingsByDataMappingRecordTypeId(DataMappingRecordType.DataMappingRecordTypeIndex.Customer, Date.Now)
     End Function
 
     Public Function CreateAndUpdateCustomers(customers As IEnumerable(Of BcCustomerJson)) As IMethodResult

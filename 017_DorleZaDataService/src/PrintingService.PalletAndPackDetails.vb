@@ -31,7 +31,7 @@ Partial Public Class PrintingService
 
         ' This status filter applies whether or not a supplier module is given.
         If Registry.AppReg(MainSysArgs).EnablePlantingStatus Then
-            args.PlantingStatusId = 1  'just get those in progress
+            args.PlantingStatusId = PlantingStatus.PlantingStatusIndex.Open  'just get those in progress
         End If
 
         Dim plantings As Planting = New Planting(MainSysArgs)

@@ -75,7 +75,7 @@ Public Class PaymentPricingDataProvider
         Return data
     End Function
 
-    Private Function PrintElasped(ByVal message As String) As TimeSpan
+    Private Function PrintElapsed(ByVal message As String) As TimeSpan
     End Function
 
 

@@ -209,9 +209,9 @@ Public Class InwardsReceiptHandler
         "
         ' Each batch holds inward receipt ids, which are passed to the command as filter
         ' arguments. Every pallet joined to those receipts is flagged.
-        For Each packrunIdBatch In inwardsReceiptIds.InBatches(500)
+        For Each inwardsReceiptIdBatch In inwardsReceiptIds.InBatches(500)
             Dim p As New InwardsReceiptPallet.FilterArguments
-            p.InwardsReceiptIds("=") = packrunIdBatch.ToList
+            p.InwardsReceiptIds("=") = inwardsReceiptIdBatch.ToList
             Using cmd As DbCommand = Data.CreateCommand(sysArgs, Nothing, p, sSql)
                 Data.ExecuteNonQuery(sysArgs, Nothing, cmd)
             End Using

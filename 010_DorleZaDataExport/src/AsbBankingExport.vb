@@ -9,7 +9,7 @@ Public Class AsbBankingExport
     Private _batchTotalAmount As Decimal = 0
     Private _transactionCount As Integer = 0
     Private _branchHashTotal As String = ""
-    Private _accountNumberHastTotal As String = ""
+    Private _accountNumberHashTotal As String = ""
     Private _hashTotal As Double = 0
     Private _exportedFileName As String = ""
     Private _exportedDate As Date = Now

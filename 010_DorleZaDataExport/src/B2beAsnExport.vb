@@ -221,7 +221,7 @@ Public Class B2beAsnExport
         dt.TableName = TABLE_PARTY_NAME
         ds.Tables.Add(dt.Copy)
 
-        dt = FetchShipemntData(errMsg)
+        dt = FetchShipmentData(errMsg)
         If dt Is Nothing Then Return Nothing
         If errMsg <> "" Then Return Nothing
 
@@ -804,7 +804,7 @@ Public Class B2beAsnExport
     ''' stays there unless FetchOrderProductData resolves a product. The steps below run in order:
     ''' batch numbers, best-before dates, then product codes and vendor number.
     ''' </summary>
-    Private Function FetchShipemntData(ByRef errMsg As String) As DataTable
+    Private Function FetchShipmentData(ByRef errMsg As String) As DataTable
         Dim selectText As String = $"SELECT SenderID, PalletTypeId, PalletUnitCount, ProductUnitCount, NetWeight, GrossWeight, '' AS PalletPositionsCount, SSCCNumber,PalletNumber, PalletId, LineNumber, ItemIdentifier,
                                             BuyerItemNumber, QuantityDespatched, ExpiryDate, BestBeforeDate, BatchNumber, SerialNumber, PackSSCCNumber, HazardousGoodsRiskClassCode,
                                             UNADRClassificationCode, PackingGroupRisk, -1 AS CustomerGroupProductId, OrderLineId, ProduceId, RequiredDate, DespatchDate, PurchaseOrderDate, DeliveryDate

@@ -130,7 +130,7 @@ Public Class GeniExport
         If expLevel = ExportLevel.Summary Then
             csvDt = CreateCsvDataTable(batchNo, dt)
         Else
-            csvDt = CreateTrasactionCsvDt(batchNo, dt)
+            csvDt = CreateTransactionCsvDt(batchNo, dt)
         End If
 
         csvDt.TableName = [Enum].GetName(GetType(CsvFileWriter.CsvTableNames), CsvFileWriter.CsvTableNames.DetailLines)
@@ -214,7 +214,7 @@ Public Class GeniExport
         Next
         Return dt
     End Function
-    Private Function CreateTrasactionCsvDt(nextBatchNo As String, selectedDt As DataTable) As DataTable
+    Private Function CreateTransactionCsvDt(nextBatchNo As String, selectedDt As DataTable) As DataTable
         Dim dt As New DataTable
         With dt.Columns
             .Add("TRBATCH")

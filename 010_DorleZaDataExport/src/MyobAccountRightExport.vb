@@ -192,7 +192,7 @@ Public Class MyobAccountRightExport
 
 		' Blank separator rows are added only after all data rows exist, because the indexes
 		' depend on the final sort order.
-		newTable = AddEmptyrows(newTable)
+		newTable = AddEmptyRows(newTable)
 
 		Return newTable
 
@@ -202,7 +202,7 @@ Public Class MyobAccountRightExport
 	''' Sorts by Invoice No and inserts a blank row between invoice blocks. The sort is a string
 	''' sort, so "10" comes before "9".
 	''' </summary>
-	Private Function AddEmptyrows(dt As DataTable) As DataTable
+	Private Function AddEmptyRows(dt As DataTable) As DataTable
 
 		Dim _emptyRowIndexes As New List(Of Integer)
 

@@ -74,7 +74,7 @@ Public Class MyobExport
 
         ' This runs before the GST loop so the added freight rows and remapped accounts are
         ' included in the GST and date handling.
-        AddDispatchFrieghtPalletHUnitCostData(data)
+        AddDispatchFreightPalletHUnitCostData(data)
 
         For Each row As DataRow In data.Rows
 
@@ -177,7 +177,7 @@ Public Class MyobExport
 
     End Sub
 
-    Private Sub AddDispatchFrieghtPalletHUnitCostData(ByRef data As DataTable)
+    Private Sub AddDispatchFreightPalletHUnitCostData(ByRef data As DataTable)
 
         'Dispatch, frieght, palletty & Handling units
         'These extra costs occur during credits but for the sake of less code we are sharing the same cost accounts as the despatches

@@ -305,7 +305,7 @@ Public MustInherit Class GenericFileImporter
 
 
             If numericFieldsToValidate.Contains(col.ColumnName) Then
-                If ValidateNumbericData(row, col.ColumnName, lineNumber, sectionFields).Result <> MethodResultStatus.Successful _
+                If ValidateNumericData(row, col.ColumnName, lineNumber, sectionFields).Result <> MethodResultStatus.Successful _
                     Then containsErrors = True
             End If
         Next
@@ -397,7 +397,7 @@ Public MustInherit Class GenericFileImporter
         End If
 
     End Function
-    Protected Function ValidateNumbericData(row As DataRow, columnName As String, lineNumber As Integer, fields As List(Of ItemField)) As IMethodResult
+    Protected Function ValidateNumericData(row As DataRow, columnName As String, lineNumber As Integer, fields As List(Of ItemField)) As IMethodResult
 
         Dim columnIndex As Integer = (From f In fields Where f.Name = columnName Select index = f.ColumnIndex).FirstOrDefault
         Dim textToValidate As String = row(columnIndex).ToString

@@ -670,7 +670,7 @@ Public Class ProductFileImporter
         ' Columns with a FieldLength get a maximum-length check.
         Dim charFields As IEnumerable(Of String) =
                 ProductFields.Where(Function(f) f.FieldLength > 0).Select(Function(f) f.Name)
-        ' Integer and Decimal columns share one numeric check; see ValidateNumbericData.
+        ' Integer and Decimal columns share one numeric check; see ValidateNumericData.
         Dim numericFields As IEnumerable(Of String) =
                 ProductFields.Where(
                     Function(f) f.DataType Is GetType(Decimal) Or f.DataType Is GetType(Integer)).Select(
@@ -711,7 +711,7 @@ Public Class ProductFileImporter
 
                 If numericFields.Contains(col.ColumnName) Then
                     Dim result As IMethodResult =
-                            ValidateNumbericData(dr, col.ColumnName, lineNumber, ProductFields)
+                            ValidateNumericData(dr, col.ColumnName, lineNumber, ProductFields)
 
                     If result.Result <> IMethodResult.MethodResultStatus.Successful _
                         Then errorsExist = True
@@ -841,7 +841,7 @@ Public Class ProductFileImporter
     ''' Blank fails only when required, non-numeric always fails, and zero fails only when required.
     ''' Example: Weight "0.00" fails as zero, while a blank Veg Fed Rate passes.
     ''' </summary>
-    Private Function ValidateNumbericData(ByVal row As DataRow, ByVal columnName As String, ByVal lineNumber As Integer,
+    Private Function ValidateNumericData(ByVal row As DataRow, ByVal columnName As String, ByVal lineNumber As Integer,
                                           fields As List(Of ProductField)) As IMethodResult
         Dim Col As Integer =
                 (From cols In fields Where cols.Name = columnName Select cols.ColumnIndex).FirstOrDefault
@@ -899,7 +899,7 @@ Public Class ProductFileImporter
 
                 If numericFields.Contains(col.ColumnName) Then
                     Dim result As IMethodResult =
-                            ValidateNumbericData(dr, col.ColumnName, lineNumber, ProductToPalletTypeFields)
+                            ValidateNumericData(dr, col.ColumnName, lineNumber, ProductToPalletTypeFields)
 
                     If result.Result <> IMethodResult.MethodResultStatus.Successful _
                         Then rowHasErrors = True

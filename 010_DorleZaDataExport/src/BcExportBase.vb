@@ -54,11 +54,11 @@ Public Class BcExportBase
                 companyName = _companyName
             End If
 
-            Dim responseString As New StringBuilder()
+            Dim urlBuilder As New StringBuilder()
             ' A trailing slash on the base URL is trimmed to avoid a double slash, e.g. "base/"
             ' with route "r" and company "X" gives "base/companies(name ='X')/r".
-            responseString.Append(_apiUrl.TrimEnd("/"c)).Append($"/companies(name ='{Uri.EscapeDataString(companyName.Replace("'", "''"))}')/{apiRoute}")
-            Return responseString.ToString()
+            urlBuilder.Append(_apiUrl.TrimEnd("/"c)).Append($"/companies(name ='{Uri.EscapeDataString(companyName.Replace("'", "''"))}')/{apiRoute}")
+            Return urlBuilder.ToString()
         End Get
     End Property
 

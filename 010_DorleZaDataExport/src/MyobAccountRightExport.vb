@@ -444,7 +444,7 @@ Public Class MyobAccountRightExport
 
 		Dim args As New vw_PurchaseOrderGroupsData.FilterArguments
 
-		Dim ids = (From row In ExportData.AsEnumerable Select CInt(row.NzInt("Id")))
+		Dim ids = (From row In ExportData.AsEnumerable Select row.NzInt("Id"))
 		' Only finalised purchase order groups are exported.
 		args.Finalised("=") = True
 		args.PurchaseOrderGroupIds("=") = ids.ToList

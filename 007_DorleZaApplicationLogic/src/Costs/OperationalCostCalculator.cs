@@ -1453,7 +1453,7 @@ namespace DorleZa.ApplicationLogic.Costs
                 mDbTransaction = tran;
 
                 PurchaseOrderCostCalculationData = FetchPurchaseOrderCostCalculationData(purchaseOrderIds);
-                PurchaseOrderSundryCosts = FetchPurchaseOrderOperationalCostsByPurchaseOrderIds(purchaseOrderIds) as DataTable;
+                PurchaseOrderSundryCosts = FetchPurchaseOrderOperationalCostsByPurchaseOrderIds(purchaseOrderIds);
 
                 if (PurchaseOrderCostCalculationData.Rows.Count == 0 || PurchaseOrderSundryCosts.Rows.Count == 0)
                 {
@@ -1491,7 +1491,7 @@ namespace DorleZa.ApplicationLogic.Costs
 
                 mDbTransaction = tran;
 
-                PurchaseOrderSundryCosts = FetchPurchaseOrderOperationalCostsByIds(purchaseOrderSundryCostIds) as DataTable;
+                PurchaseOrderSundryCosts = FetchPurchaseOrderOperationalCostsByIds(purchaseOrderSundryCostIds);
 
                 if (PurchaseOrderSundryCosts.Rows.Count == 0)
                 {
@@ -2483,13 +2483,13 @@ namespace DorleZa.ApplicationLogic.Costs
         
         public static DataTable FetchOperationalCosts(ISystemArguments sysArgs, DbTransaction tran, DorleZa.BusinessObjects.vw_OperationalCosts.FilterArguments fargs)
         {
-            return (DataTable)new vw_OperationalCosts(sysArgs, tran).ListAsDataTable(fargs);
+            return new vw_OperationalCosts(sysArgs, tran).ListAsDataTable(fargs);
         }
 
 
         public static DataTable FetchGroupedOperationalCosts(ISystemArguments sysArgs, DbTransaction tran, DorleZa.BusinessObjects.vw_OperationalCosts.FilterArguments fargs)
         {
-            return (DataTable)new vw_OperationalCosts(sysArgs, tran).ListAsGroupedDataTable(fargs);
+            return new vw_OperationalCosts(sysArgs, tran).ListAsGroupedDataTable(fargs);
         }
     }
 }

@@ -123,54 +123,54 @@ namespace DorleZa.ApplicationLogic.MobileOrdering
             bofilters.Clear();
             var mpa = new CustomerMobileProductAttribute();
             mpa.PopulatePropertiesFromDataRow(row);
-            if (((List<object>) mpa.ProduceIds).Count > 0)
+            if (mpa.ProduceIds.Count > 0)
             {
-                bofilters.set_ProduceIds("=", AsListOfInt((List<object>) mpa.ProduceIds));
+                bofilters.set_ProduceIds("=", AsListOfInt(mpa.ProduceIds));
             }
 
-            if (((List<object>) mpa.VarietyIds).Count > 0)
+            if (mpa.VarietyIds.Count > 0)
             {
-                bofilters.set_VarietyIds("=", AsListOfInt((List<object>) mpa.VarietyIds));
+                bofilters.set_VarietyIds("=", AsListOfInt(mpa.VarietyIds));
             }
 
-            if (((List<object>) mpa.ProductColourIds).Count > 0)
+            if (mpa.ProductColourIds.Count > 0)
             {
-                bofilters.set_ProductColourIds("=", AsListOfInt((List<object>) mpa.ProductColourIds));
+                bofilters.set_ProductColourIds("=", AsListOfInt(mpa.ProductColourIds));
             }
 
-            if (((List<object>) mpa.GradeIds).Count > 0)
+            if (mpa.GradeIds.Count > 0)
             {
-                bofilters.set_GradeIds("=", AsListOfInt((List<object>) mpa.GradeIds));
+                bofilters.set_GradeIds("=", AsListOfInt(mpa.GradeIds));
             }
 
-            if (((List<object>) mpa.ProductSizeIds).Count > 0)
+            if (mpa.ProductSizeIds.Count > 0)
             {
-                bofilters.set_ProductSizeIds("=", AsListOfInt((List<object>) mpa.ProductSizeIds));
+                bofilters.set_ProductSizeIds("=", AsListOfInt(mpa.ProductSizeIds));
             }
 
-            if (((List<object>) mpa.HandlingUnitIds).Count > 0)
+            if (mpa.HandlingUnitIds.Count > 0)
             {
-                bofilters.set_HandlingUnitIds("=", AsListOfInt((List<object>) mpa.HandlingUnitIds));
+                bofilters.set_HandlingUnitIds("=", AsListOfInt(mpa.HandlingUnitIds));
             }
 
-            if (((List<object>) mpa.PackTypeIds).Count > 0)
+            if (mpa.PackTypeIds.Count > 0)
             {
-                bofilters.set_PackTypeIds("=", AsListOfInt((List<object>) mpa.PackTypeIds));
+                bofilters.set_PackTypeIds("=", AsListOfInt(mpa.PackTypeIds));
             }
 
-            if (((List<object>) mpa.BrandIDs).Count > 0)
+            if (mpa.BrandIDs.Count > 0)
             {
-                bofilters.set_BrandIds("=", AsListOfInt((List<object>) mpa.BrandIDs));
+                bofilters.set_BrandIds("=", AsListOfInt(mpa.BrandIDs));
             }
 
-            if (((List<object>) mpa.ItemBrandIds).Count > 0)
+            if (mpa.ItemBrandIds.Count > 0)
             {
-                bofilters.set_ItemBrandIds("=", AsListOfInt((List<object>) mpa.ItemBrandIds));
+                bofilters.set_ItemBrandIds("=", AsListOfInt(mpa.ItemBrandIds));
             }
 
-            if (((List<object>) mpa.FruitLabelIds).Count > 0)
+            if (mpa.FruitLabelIds.Count > 0)
             {
-                bofilters.set_FruitLabelIds("=", AsListOfInt((List<object>) mpa.FruitLabelIds));
+                bofilters.set_FruitLabelIds("=", AsListOfInt(mpa.FruitLabelIds));
             }
 
             return bofilters;

@@ -93,14 +93,14 @@ namespace DorleZa.ApplicationLogic.StoredCosts
 
                 DataTable filteredNetSales = OperationalCostCharacteristicComparer.ValidateDataRowsForOperationalCost(_sysArgs, _dbTrans,
                     (CharacteristicParent.CharacteristicParentIndex)testOperationalCharacteristicParentId, testOperationalCostId,
-                    filterNetSales.CopyToDataTable()) as DataTable;
+                    filterNetSales.CopyToDataTable());
 
                 foreach (DataRow netSale in filteredNetSales.Rows)
                 {
                     decimal netSaleTotal = netSale.NzDec("NetSaleTotal");
 
                     // Subtract the fob cost from the total in the case of FOB
-                    if (operationalChargeMethodId == (int)ChargeMethod.ChargeMethodEnum.PercentageOfDifferenceBetweenInvoiceTotalAndFob)
+                    if (operationalChargeMethodId == ChargeMethod.ChargeMethodEnum.PercentageOfDifferenceBetweenInvoiceTotalAndFob)
                     {
                         var dupFob = stDupFob[netSale.NzInt("PalletLineId")];
                         netSaleTotal -= dupFob.Sum(dr => CalculateFobCost(dr));

@@ -888,11 +888,11 @@ Public Class ALDIPurchaseOrderImport
         With salesOrder
             If Not _useorderProducts Then
                 For Each existingLine In .OrderLines
-                    Dim kvp As New KeyValuePair(Of Product, Double)(existingLine.Product, CDec(existingLine.PricePerUnit))
+                    Dim kvp As New KeyValuePair(Of Product, Double)(existingLine.Product, existingLine.PricePerUnit)
                     If orderlinePrice.ContainsKey(kvp) Then
-                        orderlinePrice(kvp) += CDec(existingLine.Quantity)
+                        orderlinePrice(kvp) += existingLine.Quantity
                     Else
-                        orderlinePrice.Add(kvp, CDec(existingLine.Quantity))
+                        orderlinePrice.Add(kvp, existingLine.Quantity)
 
                     End If
                     ' Every existing line is zeroed before the PO lines are applied, and its old
@@ -909,11 +909,11 @@ Public Class ALDIPurchaseOrderImport
                 Next
             Else
                 For Each existingLine In .OrderedProductLines
-                    Dim kvp As New KeyValuePair(Of Product, Double)(existingLine.Product, CDec(existingLine.PricePerUnit))
+                    Dim kvp As New KeyValuePair(Of Product, Double)(existingLine.Product, existingLine.PricePerUnit)
                     If orderlinePrice.ContainsKey(kvp) Then
-                        orderlinePrice(kvp) += CDec(existingLine.Quantity)
+                        orderlinePrice(kvp) += existingLine.Quantity
                     Else
-                        orderlinePrice.Add(kvp, CDec(existingLine.Quantity))
+                        orderlinePrice.Add(kvp, existingLine.Quantity)
 
                     End If
 

@@ -375,13 +375,13 @@ Public Class BrarovanOrderImport
         For Each orderDetailLine In orderDetailLines
 
             ' before stripping out invalid characters check to see if the line is blank 
-            Dim test As String() = Regex.Replace(orderDetailLine, "[^A-Za-z0-9-:,]", "").Split({","c}, StringSplitOptions.RemoveEmptyEntries)
+            Dim lineFields As String() = Regex.Replace(orderDetailLine, "[^A-Za-z0-9-:,]", "").Split({","c}, StringSplitOptions.RemoveEmptyEntries)
 
             ' if the array is empty then there is no information in the line so skip it and move onto the next line
-            If test.Count = 0 Then Continue For
+            If lineFields.Count = 0 Then Continue For
 
             ' ensure array will contain only 2 items
-            If test.Count <> 2 Then
+            If lineFields.Count <> 2 Then
 
                 ' Not caught here. It fails the whole file through ImportOrderFile's Catch.
                 Throw New Exception("Unexpected value found in order detail section.")

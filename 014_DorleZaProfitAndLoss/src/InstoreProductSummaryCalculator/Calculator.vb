@@ -162,9 +162,9 @@ Public Class Calculator
                                          receiptQuantity As Decimal,
                                          receiptWeight As Decimal) As Integer
 
-        Dim justCheck As New InstoreProductInwardSummary(_sysArgs, _dbTrans)
+        Dim inwardSummary As New InstoreProductInwardSummary(_sysArgs, _dbTrans)
 
-        With justCheck
+        With inwardSummary
 
             .AddNew()
             .InwardsReceiptId = row.NzInt("InwardsReceiptId")
@@ -179,7 +179,7 @@ Public Class Calculator
         End With
 
         ' The returned id is the parent key that AddChildRow links the packed rows to.
-        Return _bulkHelper.AddRow(justCheck)
+        Return _bulkHelper.AddRow(inwardSummary)
 
     End Function
 
@@ -490,7 +490,7 @@ Public Class Calculator
     Private Function CreatePackedRecords(parentRowId As Integer,
                                          packrunRatios As Dictionary(Of Integer, Decimal)) As IMethodResult
 
-        Dim justCheck As New InstoreProductPackedSummary(_sysArgs, _dbTrans)
+        Dim packedSummary As New InstoreProductPackedSummary(_sysArgs, _dbTrans)
 
         Dim runIds = packrunRatios.Keys
 
@@ -510,7 +510,7 @@ Public Class Calculator
 
             For Each palletLine In returnPackedGroup
 
-                With justCheck
+                With packedSummary
 
                     .AddNew()
                     .InstoreProductInwardSummaryId = parentRowId
@@ -521,7 +521,7 @@ Public Class Calculator
                     .PackedQuantity = palletLine.NzDec("PackedQuantity") * productDrivenPackedRunRatio
 
                     Dim result = _bulkHelper.AddChildRow(parentRowId,
-                                                         justCheck)
+                                                         packedSummary)
 
                     ' Rows added before a failure stay staged in the bulk helper. The caller's
                     ' ThrowIfError then stops the run before the delete.
@@ -544,12 +544,12 @@ Public Class Calculator
         'Gets the pallet lines for the receipt for the instore product.
         'Used when a pallet hasn't been tipped.
 
-        Dim justCheck As New InstoreProductPackedSummary(_sysArgs, _dbTrans)
+        Dim packedSummary As New InstoreProductPackedSummary(_sysArgs, _dbTrans)
         Dim packedPalletLines = _repository.FetchInstoreReceiptPalletLines(receiptId)
 
         For Each palletLine As DataRow In packedPalletLines.Rows
 
-            With justCheck
+            With packedSummary
 
                 .AddNew()
 
@@ -561,7 +561,7 @@ Public Class Calculator
                 .PackedQuantity = palletLine.NzDec("InstoreQuantity")
 
                 Dim result = _bulkHelper.AddChildRow(parentRowId,
-                                                     justCheck)
+                                                     packedSummary)
 
                 If Not result.IsSuccessful Then
                     Return result

@@ -33,8 +33,7 @@ Public Class BCCustomer
 
     Public Sub ProcessMethodResult(ByVal methodResult As IMethodResult)
         If _baseImport IsNot Nothing Then
-            Dim test = New Decimal(_progress * 100)
-            _baseImport.ProcessMethodResult(methodResult, test)
+            _baseImport.ProcessMethodResult(methodResult, New Decimal(_progress * 100))
         End If
     End Sub
 

@@ -192,7 +192,7 @@ Public Class MyobAccountRightExport
 
 		' Blank separator rows are added only after all data rows exist, because the indexes
 		' depend on the final sort order.
-		newTable = AddEmptyrows(newTable)
+		newTable = AddEmptyRows(newTable)
 
 		Return newTable
 
@@ -202,12 +202,12 @@ Public Class MyobAccountRightExport
 	''' Sorts by Invoice No and inserts a blank row between invoice blocks. The sort is a string
 	''' sort, so "10" comes before "9".
 	''' </summary>
-	Private Function AddEmptyrows(dt As DataTable) As DataTable
+	Private Function AddEmptyRows(dt As DataTable) As DataTable
 
 		Dim _emptyRowIndexes As New List(Of Integer)
 
-		Dim lastIt As String = ""
-		Dim numberIt = 0
+		Dim lastInvoiceNo As String = ""
+		Dim rowIndex = 0
 
 		Dim sortedView = New DataView(dt)
 		sortedView.Sort = "Invoice No ASC"
@@ -217,14 +217,14 @@ Public Class MyobAccountRightExport
 		For Each row As DataRow In dt.Rows
 			' The first row never gets a separator in front of it. Invoice No must not be DBNull,
 			' or CStr throws.
-			If lastIt <> "" Then
-				If lastIt <> CStr(row("Invoice No")) Then
-					_emptyRowIndexes.Add(numberIt)
+			If lastInvoiceNo <> "" Then
+				If lastInvoiceNo <> CStr(row("Invoice No")) Then
+					_emptyRowIndexes.Add(rowIndex)
 				End If
 			End If
 
-			lastIt = CStr(row("Invoice No"))
-			numberIt += 1
+			lastInvoiceNo = CStr(row("Invoice No"))
+			rowIndex += 1
 		Next
 
 		Dim AddedRows As Integer = 0
@@ -444,7 +444,7 @@ Public Class MyobAccountRightExport
 
 		Dim args As New vw_PurchaseOrderGroupsData.FilterArguments
 
-		Dim ids = (From row In ExportData.AsEnumerable Select CInt(row.NzInt("Id")))
+		Dim ids = (From row In ExportData.AsEnumerable Select row.NzInt("Id"))
 		' Only finalised purchase order groups are exported.
 		args.Finalised("=") = True
 		args.PurchaseOrderGroupIds("=") = ids.ToList
@@ -535,17 +535,17 @@ Public Class MyobAccountRightExport
 		' on the view returning each invoice's rows together.
 		Dim _emptyRowIndexes As New List(Of Integer)
 
-		Dim lastIt As String = ""
-		Dim numberIt = 0
+		Dim lastInvoiceNo As String = ""
+		Dim rowIndex = 0
 		For Each row As DataRow In dtInvoiceData.Rows
-			If lastIt <> "" Then
-				If lastIt <> CStr(row("Invoice No")) Then
-					_emptyRowIndexes.Add(numberIt)
+			If lastInvoiceNo <> "" Then
+				If lastInvoiceNo <> CStr(row("Invoice No")) Then
+					_emptyRowIndexes.Add(rowIndex)
 				End If
 			End If
 
-			lastIt = CStr(row("Invoice No"))
-			numberIt += 1
+			lastInvoiceNo = CStr(row("Invoice No"))
+			rowIndex += 1
 		Next
 
 		Dim AddedRows As Integer = 0
@@ -681,17 +681,17 @@ Public Class MyobAccountRightExport
 
 		Dim _emptyRowIndexes As New List(Of Integer)
 
-		Dim lastIt As String = ""
-		Dim numberIt = 0
+		Dim lastInvoiceNo As String = ""
+		Dim rowIndex = 0
 		For Each row As DataRow In dtInvoiceData.Rows
-			If lastIt <> "" Then
-				If lastIt <> CStr(row("Invoice No")) Then
-					_emptyRowIndexes.Add(numberIt)
+			If lastInvoiceNo <> "" Then
+				If lastInvoiceNo <> CStr(row("Invoice No")) Then
+					_emptyRowIndexes.Add(rowIndex)
 				End If
 			End If
 
-			lastIt = CStr(row("Invoice No"))
-			numberIt += 1
+			lastInvoiceNo = CStr(row("Invoice No"))
+			rowIndex += 1
 		Next
 
 		Dim AddedRows As Integer = 0
@@ -812,17 +812,17 @@ Public Class MyobAccountRightExport
 
 		Dim _emptyRowIndexes As New List(Of Integer)
 
-		Dim lastIt As String = ""
-		Dim numberIt = 0
+		Dim lastInvoiceNo As String = ""
+		Dim rowIndex = 0
 		For Each row As DataRow In dtInvoiceData.Rows
-			If lastIt <> "" Then
-				If lastIt <> CStr(row("Invoice No")) Then
-					_emptyRowIndexes.Add(numberIt)
+			If lastInvoiceNo <> "" Then
+				If lastInvoiceNo <> CStr(row("Invoice No")) Then
+					_emptyRowIndexes.Add(rowIndex)
 				End If
 			End If
 
-			lastIt = CStr(row("Invoice No"))
-			numberIt += 1
+			lastInvoiceNo = CStr(row("Invoice No"))
+			rowIndex += 1
 		Next
 
 		Dim AddedRows As Integer = 0

@@ -74,7 +74,7 @@ Public Class MyobExport
 
         ' This runs before the GST loop so the added freight rows and remapped accounts are
         ' included in the GST and date handling.
-        AddDispatchFrieghtPalletHUnitCostData(data)
+        AddDispatchFreightPalletHUnitCostData(data)
 
         For Each row As DataRow In data.Rows
 
@@ -105,7 +105,7 @@ Public Class MyobExport
             ' becomes a short date string in the current culture.
             row("Date") = If(CDate(row.Item("OrderDate")) = Torvovia.Interfaces.Constants.EmptyDateValue, Torvovia.Interfaces.Constants.EmptyDateValue, CDate(row.Item("OrderDate")).ToShortDateString)
 
-            If row.Item("TypeId") = 2 Then 'Credit
+            If row.Item("TypeId") = BusinessObjects.Util.InvoiceType.CreditInvoice Then 'Credit
                 args.CreditRef("=") = row("InvoiceNumber")
                 Dim credit As New CreditNote(_sysArgs)
                 ' When the credit note opens, its order number and credit date replace the
@@ -124,7 +124,7 @@ Public Class MyobExport
 
             End If
 
-            If row.Item("TypeId") = 9 Then 'Debit
+            If row.Item("TypeId") = BusinessObjects.Util.InvoiceType.DebitInvoice Then 'Debit
                 debitArgs.DebitRef("=") = row("InvoiceNumber")
                 Dim debit As New DebitNote(_sysArgs)
                 ' When the debit note opens, its order number and debit date replace the
@@ -177,7 +177,7 @@ Public Class MyobExport
 
     End Sub
 
-    Private Sub AddDispatchFrieghtPalletHUnitCostData(ByRef data As DataTable)
+    Private Sub AddDispatchFreightPalletHUnitCostData(ByRef data As DataTable)
 
         'Dispatch, frieght, palletty & Handling units
         'These extra costs occur during credits but for the sake of less code we are sharing the same cost accounts as the despatches
@@ -191,7 +191,7 @@ Public Class MyobExport
         Dim huDescription As String = If(String.IsNullOrEmpty(appReg.HandlingUnitGLDescription), "N/A", appReg.HandlingUnitGLDescription)
         Dim palletCode As String = If(String.IsNullOrEmpty(appReg.PalletGLCode), "N/A", appReg.PalletGLCode)
         Dim palletDescription As String = If(String.IsNullOrEmpty(appReg.PalletGLDescription), "N/A", appReg.PalletGLDescription)
-        Dim frieghtCode As String = If(String.IsNullOrEmpty(appReg.FreightGLCode), "N/A", appReg.FreightGLCode)
+        Dim freightCode As String = If(String.IsNullOrEmpty(appReg.FreightGLCode), "N/A", appReg.FreightGLCode)
         Dim frieghtDescription As String = If(String.IsNullOrEmpty(appReg.FreightGLDescription), "N/A", appReg.FreightGLDescription)
         appReg = Nothing
 
@@ -237,7 +237,7 @@ Public Class MyobExport
                         row.ItemArray = group.First.ItemArray.Clone
                         row.Item("ProductCode") = ""
 
-                        row.Item("Account") = frieghtCode
+                        row.Item("Account") = freightCode
                         row.Item("AccountDescription") = frieghtDescription
 
                         row.Item("Amount") = transportCost

@@ -26,7 +26,7 @@ Public Class XeroSelretorExport
   Public Overrides Function Export(ByVal exportData As DataTable) As IMethodResult
     DataSource = exportData
 
-    Dim exceptionOccured As Boolean
+    Dim exceptionOccurred As Boolean
     Dim errorMessage As String = $"Export completed with errors:{vbCrLf}{vbCrLf}"
 
     ' This replaces the packrun folder set in the constructor, so every file from Export goes to
@@ -43,21 +43,21 @@ Public Class XeroSelretorExport
       'Create the combined invoice csv
       Dim saleInvoiceResult = ExportSalesInvoices(arDataTable)
       If saleInvoiceResult.Result <> IMethodResult.MethodResultStatus.Successful Then
-        exceptionOccured = True
+        exceptionOccurred = True
         errorMessage &= $"{saleInvoiceResult.ErrorMessage}{vbCrLf}"
       End If
       saleInvoiceResult = Nothing
 
       Dim creditInvoiceResult = ExportCreditInvoices(arDataTable)
       If creditInvoiceResult.Result <> IMethodResult.MethodResultStatus.Successful Then
-        exceptionOccured = True
+        exceptionOccurred = True
         errorMessage &= $"{creditInvoiceResult.ErrorMessage}{vbCrLf}"
       End If
       creditInvoiceResult = Nothing
 
       Dim debitInvoiceResult = ExportDebitInvoices(arDataTable)
       If debitInvoiceResult.Result <> IMethodResult.MethodResultStatus.Successful Then
-        exceptionOccured = True
+        exceptionOccurred = True
         errorMessage &= $"{debitInvoiceResult.ErrorMessage}{vbCrLf}"
       End If
       debitInvoiceResult = Nothing
@@ -69,19 +69,19 @@ Public Class XeroSelretorExport
       'create the purchase order csv
       Dim purchaseOrderResult = ExportPurchaseOrdersToFile(PurchaseOrderFileName, _exportFolder)
       If Not purchaseOrderResult.IsSuccessful Then
-        exceptionOccured = True
+        exceptionOccurred = True
         errorMessage &= $"{purchaseOrderResult.ErrorMessage}{vbCrLf}"
       End If
 
       Dim packagingPurchaseOrderResult = ExportPackagingPurchaseOrdersToFile(PackagingPurchaseOrderFileName, _exportFolder)
       If Not packagingPurchaseOrderResult.IsSuccessful Then
-        exceptionOccured = True
+        exceptionOccurred = True
         errorMessage &= $"{packagingPurchaseOrderResult.ErrorMessage}{vbCrLf}"
       End If
 
       ' Collected failures are turned into one exception so the Catch returns them all as a single
       ' ErrorOccured message.
-      If exceptionOccured Then Throw New Exception(errorMessage)
+      If exceptionOccurred Then Throw New Exception(errorMessage)
 
       Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
@@ -95,7 +95,7 @@ Public Class XeroSelretorExport
   ''' only once.
   ''' </summary>
   Private Function ExportSalesInvoices(ByRef dt As DataTable) As IMethodResult
-    Dim invoiceIds = (From row In _exportData Where row.NzInt("TypeId") = 1 Select row.NzInt("Id")).Distinct
+    Dim invoiceIds = (From row In _exportData Where row.NzInt("TypeId") = BusinessObjects.Util.InvoiceType.SalesInvoice Select row.NzInt("Id")).Distinct
     If invoiceIds.Count > 0 Then
       dt.Merge(ExportSalesInvoices(invoiceIds.ToList))
     End If
@@ -104,7 +104,7 @@ Public Class XeroSelretorExport
 
   Private Function ExportCreditInvoices(ByRef dt As DataTable) As IMethodResult
     ' Type 2 rows are credit notes; their Id is a CreditNoteId.
-    Dim invoiceIds = (From row In _exportData Where row.NzInt("TypeId") = 2 Select row.NzInt("Id")).Distinct
+    Dim invoiceIds = (From row In _exportData Where row.NzInt("TypeId") = BusinessObjects.Util.InvoiceType.CreditInvoice Select row.NzInt("Id")).Distinct
     If invoiceIds.Count > 0 Then
       dt.Merge(ExportCreditInvoices(invoiceIds.ToList))
     End If
@@ -113,7 +113,7 @@ Public Class XeroSelretorExport
 
   Private Function ExportDebitInvoices(ByRef dt As DataTable) As IMethodResult
     ' Type 9 rows are debit notes; their Id is a DebitNoteId.
-    Dim invoiceIds = (From row In _exportData Where row.NzInt("TypeId") = 9 Select row.NzInt("Id")).Distinct
+    Dim invoiceIds = (From row In _exportData Where row.NzInt("TypeId") = BusinessObjects.Util.InvoiceType.DebitInvoice Select row.NzInt("Id")).Distinct
     If invoiceIds.Count > 0 Then
       dt.Merge(ExportDebitInvoices(invoiceIds.ToList))
     End If
@@ -381,13 +381,13 @@ Public Class XeroSelretorExport
       If row.Item("InvoiceType") = "Sales" OrElse row.Item("InvoiceType") = "Credit" Then
         ' Mode 1 follows the despatch GST flag, mode 2 the order line flag, and mode 0 always
         ' treats the row as taxable.
-        If gstMode = 1 AndAlso CBool(row.Item("DespatchGST")) = True Then
+        If gstMode = GSTModeHelper.GSTMode.Application AndAlso CBool(row.Item("DespatchGST")) = True Then
           row.Item("TaxType") = ""
         End If
-        If gstMode = 2 AndAlso CBool(row.Item("OrderLineGST")) = True Then
+        If gstMode = GSTModeHelper.GSTMode.Customer AndAlso CBool(row.Item("OrderLineGST")) = True Then
           row.Item("TaxType") = ""
         End If
-        If gstMode = 0 Then
+        If gstMode = GSTModeHelper.GSTMode.None Then
           row.Item("TaxType") = ""
         End If
       End If

@@ -33,8 +33,7 @@ Public Class BCCustomer
 
     Public Sub ProcessMethodResult(ByVal methodResult As IMethodResult)
         If _baseImport IsNot Nothing Then
-            Dim test = New Decimal(_progress * 100)
-            _baseImport.ProcessMethodResult(methodResult, test)
+            _baseImport.ProcessMethodResult(methodResult, New Decimal(_progress * 100))
         End If
     End Sub
 
@@ -72,8 +71,7 @@ Public Class BCCustomer
     End Function
 
     Public Function GetCustomerDataMaps() As List(Of DataMapping)
-        Dim dm = New DataMapping(_sysArgs).ListAsDataMappingsByDataMappingRecordTypeId(2, Date.Now)
-        Return dm
+        Return New DataMapping(_sysArgs).ListAsDataMappingsByDataMappingRecordTypeId(DataMappingRecordType.DataMappingRecordTypeIndex.Customer, Date.Now)
     End Function
 
     Public Function CreateAndUpdateCustomers(customers As IEnumerable(Of BcCustomerJson)) As IMethodResult
@@ -323,9 +321,9 @@ Public Class BCCustomer
             ' A phone number is added only if the entity has no type 1 communication with the same
             ' detail. Earlier numbers are never removed.
             If Not String.IsNullOrWhiteSpace(.phoneNo) AndAlso
-                        entity.EntityCommunications.Where(Function(x) x.EntityCommunicationTypeId = 1 AndAlso x.Detail = .phoneNo).Count = 0 Then
+                        entity.EntityCommunications.Where(Function(x) x.EntityCommunicationTypeId = EntityCommunicationType.EntityCommunicationTypeIndex.Phone AndAlso x.Detail = .phoneNo).Count = 0 Then
                 entityComm.AddNew()
-                entityComm.EntityCommunicationTypeId = 1 'CommonConstants.EntityCommunicationType.Phone_Business
+                entityComm.EntityCommunicationTypeId = EntityCommunicationType.EntityCommunicationTypeIndex.Phone
                 entityComm.EntityId = entity.ID
                 entityComm.Detail = .phoneNo
 

@@ -390,8 +390,8 @@ Partial Public Class PrintingService
             Dim assignedPacks As New List(Of Integer)
             Dim createdPacks As New List(Of Pack)
             Dim productMessages As New List(Of String)
-            Dim subProductPackignHelper = New DorleZa.BusinessObjects.SubProductPackingHelper(MainSysArgs)
-            Dim retMeth As IMethodResult = subProductPackignHelper.CreateProduct(productId, graderId, unitQty, palletNumber, subProductQuantities _
+            Dim subProductPackingHelper = New DorleZa.BusinessObjects.SubProductPackingHelper(MainSysArgs)
+            Dim retMeth As IMethodResult = subProductPackingHelper.CreateProduct(productId, graderId, unitQty, palletNumber, subProductQuantities _
                                                                                        , userId, overridePrinterValidation, assignedPacks, productMessages)
             If retMeth.Result <> IMethodResult.MethodResultStatus.Success Then
                 Throw New Exception(retMeth.ErrorMessage)
@@ -415,13 +415,11 @@ Partial Public Class PrintingService
     End Function
 
     Public Function LoadSubProductParents(productId As Integer) As DataTable Implements IPrintingService.LoadSubProductParents
-        Dim data As DataTable = New ProductToSubProduct(MainSysArgs).FetchSubProductParents(productId)
-        Return data
+        Return New ProductToSubProduct(MainSysArgs).FetchSubProductParents(productId)
     End Function
 
     Public Function LoadParentSubProducts(productId As Integer, orderId As Integer) As DataTable Implements IPrintingService.LoadParentSubProducts
-        Dim data As DataTable = New ProductToSubProduct(MainSysArgs).FetchOrderParentSubProducts(productId, orderId)
-        Return data
+        Return New ProductToSubProduct(MainSysArgs).FetchOrderParentSubProducts(productId, orderId)
     End Function
 
     Public Function LoadBinToPartTip(palletNumber As String, ByRef handlingUnitsFillByWeight As Boolean, Optional byNFC As Boolean = False) As DataTable Implements IPrintingService.LoadBinToPartTip

@@ -43,7 +43,7 @@ Partial Public Class PrintingService
         Try
             Using vConn As DbConnection = MainSysArgs.Db.CreateConnection
                 vConn.Open()
-                Dim myTyper As DbTransaction = vConn.BeginTransaction
+                Dim transaction As DbTransaction = vConn.BeginTransaction
 
                 err = ""
                 Dim transHeader As TransHeader
@@ -52,20 +52,20 @@ Partial Public Class PrintingService
                 ' Binding both pallet objects to the same transaction makes their reads and
                 ' saves part of one unit. The Finally block unbinds them, so later use never
                 ' touches a finished transaction.
-                sourcePallet.SetDbTransaction(myTyper)
-                palletToTip.SetDbTransaction(myTyper)
+                sourcePallet.SetDbTransaction(transaction)
+                palletToTip.SetDbTransaction(transaction)
 
                 If Not palletToTip.CreateNewPallet(sourcePallet.PalletTypeId, _
                                              err, palletId, _
                                              PalletStatus.PalletStatusIndex.Instore, _
                                              sourcePallet.InwardsReceiptId, _
-                                             myTyper, sourcePallet.FacilityId) Then
+                                             transaction, sourcePallet.FacilityId) Then
                     ' Throwing here sends the creation error text into the Catch block, which
                     ' returns it as SqlError.
                     Throw New Exception(err)
                 End If
 
-                newTrans = New TransactionManager(MainSysArgs, myTyper)
+                newTrans = New TransactionManager(MainSysArgs, transaction)
                 newTrans.UseBulkMethods = True
 
                 transHeader = newTrans.CreateTransHeader( _
@@ -76,12 +76,12 @@ Partial Public Class PrintingService
                 palletToTip.OpenRecord(palletId)
 
                 If Not palletToTip.MovePacksToPallet(palletToTip.LookupField, _
-                                                     packsToTip, err, myTyper, transHeader) Then
+                                                     packsToTip, err, transaction, transHeader) Then
                     Throw New ApplicationException(err)
                 End If
 
                 Dim tp As New TransactionManagerProcessObjects(MainSysArgs, _
-                                                        myTyper, transHeader)
+                                                        transaction, transHeader)
 
                 ' The pack moves are recorded against transHeader, and Process then applies
                 ' them within the same transaction.
@@ -106,7 +106,7 @@ Partial Public Class PrintingService
 
                 ' The commit happens only after every step has succeeded. The cache is
                 ' committed after it, so cached events never run ahead of committed data.
-                myTyper.Commit()
+                transaction.Commit()
                 vConn.Close()
             End Using
             MainSysArgs.ObjectEvents.CacheObjectTypeCommit()
@@ -404,23 +404,20 @@ Partial Public Class PrintingService
     <WebMethod(Description:="Fetches facilities for mobile updating")>
     Public Function FetchMobileFacilities(ByVal lastConcurTimeStamp As Byte()) As List(Of MobileFacilityModel) Implements IFreshMobileContract.FetchMobileFacilities
         Dim fdf As New FacilityDataFetch(Me.MainSysArgs)
-        Dim response = fdf.FetchFacilities(lastConcurTimeStamp)
-        Return response
+        Return fdf.FetchFacilities(lastConcurTimeStamp)
     End Function
 
     <WebMethod(Description:="Fetches customers for mobile updating")>
     Public Function FetchMobileCustomers(ByVal lastConcurTimeStamp As Byte()) As List(Of MobileCustomerModel) Implements IFreshMobileContract.FetchMobileCustomers
         Dim cdf As New CustomerDataFetch(Me.MainSysArgs)
-        Dim response = cdf.FetchCustomers(lastConcurTimeStamp)
-        Return response
+        Return cdf.FetchCustomers(lastConcurTimeStamp)
     End Function
 
     <WebMethod(Description:="Fetches products for mobile updating"), XmlInclude(GetType(MobileProductModel))>
     Public Function FetchMobileProducts(ByVal lastConcurTimeStamp As Byte()) As List(Of MobileProductModel) Implements IFreshMobileContract.FetchMobileProducts
         Try
             Dim pdf As New ProductDataFetch(Me.MainSysArgs,, lastConcurTimeStamp)
-            Dim response = pdf.FetchCustomerProducts()
-            Return response
+            Return pdf.FetchCustomerProducts()
         Catch ex As Exception
             Throw ex
         End Try
@@ -436,8 +433,7 @@ Partial Public Class PrintingService
         ) As MobileCustomerProductListModel Implements IFreshMobileContract.FetchCustomerProductPricing
         Try
             Dim kdf As New CustomerProductDataFetch(MainSysArgs, hash:=hash)
-            Dim resp = kdf.FetchCustomerProducts()
-            Return resp
+            Return kdf.FetchCustomerProducts()
         Catch ex As Exception
             Throw ex
         End Try
@@ -447,8 +443,7 @@ Partial Public Class PrintingService
     Public Function FetchOrderTemplates(ByVal lastConcurTimeStamp As Byte()) As List(Of MobileOrderTemplateModel) Implements IFreshMobileContract.FetchOrderTemplates
         Try
             Dim pdf As New OrderTemplateDataFetch(Me.MainSysArgs,, lastConcurTimeStamp)
-            Dim response = pdf.FetchOrderTemplates()
-            Return response
+            Return pdf.FetchOrderTemplates()
         Catch ex As Exception
             Throw ex
         End Try
@@ -458,8 +453,7 @@ Partial Public Class PrintingService
     Public Function FetchGraders(ByVal lastConcurTimeStamp As Byte()) As List(Of MobileGraderModel) Implements IFreshMobileContract.FetchGraders
         Try
             Dim pdf As New GraderDataFetch(Me.MainSysArgs,, lastConcurTimeStamp)
-            Dim response = pdf.FetchGraders()
-            Return response
+            Return pdf.FetchGraders()
         Catch ex As Exception
             Throw ex
         End Try
@@ -484,29 +478,25 @@ Partial Public Class PrintingService
     <WebMethod(Description:="Fetches orders by customer")>
     Public Function FetchCustomerOrders(ByVal customerCode As String) As List(Of MobileOrderModel) Implements IFreshMobileContract.FetchCustomerOrders
         Dim cdf As New OrderDataFetch(MainSysArgs)
-        Dim resp = cdf.FetchCustomerOrders(customerCode)
-        Return resp
+        Return cdf.FetchCustomerOrders(customerCode)
     End Function
 
     <WebMethod(Description:="Fetches orders by order date")>
     Public Function FetchCustomerOrdersByOrderDate(ByVal orderDate As Date) As List(Of MobileOrderModel) Implements IFreshMobileContract.FetchCustomerOrdersByOrderDate
         Dim cdf As New OrderDataFetch(MainSysArgs)
-        Dim resp = cdf.FetchCustomerOrdersByOrderDate(orderDate)
-        Return resp
+        Return cdf.FetchCustomerOrdersByOrderDate(orderDate)
     End Function
 
     <WebMethod(Description:="Fetches orders by required date")>
     Public Function FetchCustomerOrdersByRequiredDate(ByVal requiredDate As Date) As List(Of MobileOrderModel) Implements IFreshMobileContract.FetchCustomerOrdersByRequiredDate
         Dim cdf As New OrderDataFetch(MainSysArgs)
-        Dim resp = cdf.FetchCustomerOrdersByRequiredDate(requiredDate)
-        Return resp
+        Return cdf.FetchCustomerOrdersByRequiredDate(requiredDate)
     End Function
 
     <WebMethod(Description:="Fetches orders by status description")>
     Public Function FetchCustomerOrdersByStatus(ByVal statusDescription As String) As List(Of MobileOrderModel) Implements IFreshMobileContract.FetchCustomerOrdersByStatus
         Dim cdf As New OrderDataFetch(MainSysArgs)
-        Dim resp = cdf.FetchCustomerOrdersByStatus(statusDescription)
-        Return resp
+        Return cdf.FetchCustomerOrdersByStatus(statusDescription)
     End Function
 
     ''' <summary>

@@ -192,7 +192,7 @@ Public Class MyobExport
         Dim palletCode As String = If(String.IsNullOrEmpty(appReg.PalletGLCode), "N/A", appReg.PalletGLCode)
         Dim palletDescription As String = If(String.IsNullOrEmpty(appReg.PalletGLDescription), "N/A", appReg.PalletGLDescription)
         Dim freightCode As String = If(String.IsNullOrEmpty(appReg.FreightGLCode), "N/A", appReg.FreightGLCode)
-        Dim frieghtDescription As String = If(String.IsNullOrEmpty(appReg.FreightGLDescription), "N/A", appReg.FreightGLDescription)
+        Dim freightDescription As String = If(String.IsNullOrEmpty(appReg.FreightGLDescription), "N/A", appReg.FreightGLDescription)
         appReg = Nothing
 
         Dim palletTable As DataTable = Nothing
@@ -238,7 +238,7 @@ Public Class MyobExport
                         row.Item("ProductCode") = ""
 
                         row.Item("Account") = freightCode
-                        row.Item("AccountDescription") = frieghtDescription
+                        row.Item("AccountDescription") = freightDescription
 
                         row.Item("Amount") = transportCost
 

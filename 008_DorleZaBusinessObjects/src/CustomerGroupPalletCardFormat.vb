@@ -591,7 +591,7 @@ Public Class CustomerGroupPalletCardFormat
                             ' be in the row before AcceptChanges and Broadcast, because both use
                             ' ID.
                             If mbIsNew Then
-                                'UKFVN-226 Need to update the data row with the newly assigned ID as a fetchlist / openrecord is not executed
+                                'Need to update the data row with the newly assigned ID as a fetchlist / openrecord is not executed
                                 mDataRow("CustomerGroupPalletCardFormatId") = CInt(mDb.GetParameterValue(myDbCommand, "ReturnId"))
                             End If
                             ' The test is on a fixed, non-empty literal, so the new timestamp is
@@ -799,22 +799,22 @@ Public Class CustomerGroupPalletCardFormat
         ' Each check adds an error rather than returning, so all missing fields are reported
         ' together. A value of 0 counts as "not entered", and so does -1 for the three ids.
         Dim errors As New System.Collections.Generic.List(Of Torvovia.Interfaces.IValidateRecordResult)
-        'UKFVN-171 A: Customer Group required validation.
+        'Customer Group required validation.
         If Me.CustomerGroupId <= 0 Then
             errors.Add(New Torvovia.Core.ValidateRecordResult(CustomerGroupPalletCardFormat.DISPLAY_FIELDNAME, "Customer Group must be specified."))
         End If
 
-        'UKFVN-171 A: Pallet Card Format required validation.
+        'Pallet Card Format required validation.
         If Me.PalletCardFormatId <= 0 Then
             errors.Add(New Torvovia.Core.ValidateRecordResult(CustomerGroupPalletCardFormat.FieldNames.PalletCardFormatId, "Pallet Card Format must be specified."))
         End If
 
-        'UKFVN-171 A: Pallet Card Type required validation.
+        'Pallet Card Type required validation.
         If Me.PalletCardTypeId <= 0 Then
             errors.Add(New Torvovia.Core.ValidateRecordResult(CustomerGroupPalletCardFormat.FieldNames.PalletCardTypeId, "Pallet Card Type must be specified."))
         End If
 
-        'UKFVN-171 A: Quantity To Print required validation.
+        'Quantity To Print required validation.
         If Me.QuantityToPrint = 0 Then
             errors.Add(New Torvovia.Core.ValidateRecordResult(CustomerGroupPalletCardFormat.FieldNames.QuantityToPrint, "Quantity To Print must be specified."))
         End If

@@ -529,13 +529,11 @@ Public Class LocationRow
           Return New MethodResult(errors)
         End If
 
-        'Code Note: See SAR GE-MFA-10
         If HasChanges = False Then
           Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         End If
 
         Try
-          'Code Note: See SAR GE-MFA-10
           Dim cmdUpdate As DbCommand = Me.SaveRecordDbCommandCreate(mDb, mbIsNew)
           ' ExecuteNonQuery counts only the INSERT or UPDATE rows, not the trailing SELECT. Zero
           ' therefore means the UPDATE's WHERE matched nothing: the row was deleted or its

@@ -310,7 +310,7 @@ Partial Public Class Packrun
 			'Delete existing packrun summary records for this Packrun so that quantities, weights and TCEs can be calculated from Pack Jobs given the Packrun Status.
 			'Do not use DeleteExistingSummaryRecords as this does not work with big packruns.
 
-			'Running the code below reduced FPFIVE-3869 upload of a large packrun file from 40 mins to 15 mins.
+			'Running the code below reduced the upload of a large packrun file from 40 mins to 15 mins.
 			'Myob tends to be slower for the export but is quicker for importing in a file.
 
 			Dim ps As New PackrunSummary.FilterArguments

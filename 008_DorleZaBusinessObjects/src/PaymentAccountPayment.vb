@@ -60,7 +60,7 @@ Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
 End Function
 
 ''' <summary>
-''' PRG-269: Returns the database field name associated with the given property name, regardless of whether a database field exists.
+''' Returns the database field name associated with the given property name, regardless of whether a database field exists.
 ''' </summary>
 Public Shared Function GetPropertysFieldName(m As System.Reflection.MemberInfo) As String
     ' This maps property names used in filter expressions to column names, matching on the

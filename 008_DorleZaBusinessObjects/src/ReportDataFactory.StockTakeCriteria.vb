@@ -100,7 +100,6 @@ Partial Public Class ReportDataFactory
             Public Const SeasonId As String = "SeasonId"
             Public Const TransportCost As String = "TransportCost"
 
-            'FP-2417
             Public Const Voyage As String = "Voyage"
             Public Const BookingRefNo As String = "BookingRefNo"
             Public Const EstimatedDepartureDate As String = "EstimatedDepartureDate"
@@ -123,12 +122,11 @@ Partial Public Class ReportDataFactory
             Public Const ShipmentTypeDescription As String = "ShipmentTypeDescription"
             Public Const ShipmentTypeCode As String = "ShipmentTypeCode"
             Public Const ContainerNumber As String = "ContainerNumber"
-            '=======================================FP-2419
+            '=======================================
             Public Const CreatedDateTime As String = "CreatedDateTime"
         End Class
     End Class
 
-    ' FP-5475 2.110
     Partial Public Class StockTakeCriteriaArguments
         Inherits Torvovia.Core.FilterArguments
 
@@ -659,7 +657,7 @@ Partial Public Class ReportDataFactory
             End Get
         End Property
 
-        '================================================= FP-2871
+        '=================================================
         ''' <summary>
         ''' Sets the filter[for <see cref="Produce.ProductId"/>] value and description (for report).
         ''' </summary>
@@ -689,7 +687,7 @@ Partial Public Class ReportDataFactory
             End Set
         End Property
 
-        '============================================== End FP-2871
+        '==============================================
 
 
         Public Sub SetProduceCode(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")

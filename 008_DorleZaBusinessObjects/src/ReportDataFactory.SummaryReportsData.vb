@@ -302,7 +302,7 @@ Partial Public Class ReportDataFactory
         Dim extraDisplayFields As String = ""
         Dim viewName As String = "[dbo].[vw_SalesSummaryReportComplete]"
 
-        'MC-948 There are some future orders so give the check non-invoiced box to add all orders
+        'There are some future orders so give the check non-invoiced box to add all orders
         If includeNonInvoiced Then
             viewName = "[dbo].[vw_SalesSummaryReportCompleteIncludingNonInvoiced]"
             ' This changes the caller's own filter parameters in place, and the new table name
@@ -363,7 +363,7 @@ Partial Public Class ReportDataFactory
         whereList = Torvovia.Core.Data.CreateWhereFromArrayList(args)
 
         Using command As DbCommand = Torvovia.Core.Data.CreateCommand(sysArgs, transaction, args, reportSPROC, whereList, selectList, groupByList)
-            'longer timeout - MC-4308
+            'longer timeout
             command.CommandTimeout = 600
             Return Torvovia.Core.Data.ExecuteDataTable(sysArgs, transaction, command)
         End Using
@@ -464,7 +464,7 @@ Partial Public Class ReportDataFactory
             extraDisplayFields = ",[CurrencyCode],[ExchangeRate], '" & If(currencyCode, "").Replace("'", "''") & "' AS DefaultCurrencyCode, [TotalDefaultCurrency]"
         End If
 
-        'MC-2503 - Getting data from the object itself rather than calculating in sproc
+        'Getting data from the object itself rather than calculating in sproc
 
         reportSPROC = "SELECT DespatchRef, DespatchID, DespatchDate, OrderNumber, GLCode, CustomerCode, CustomerDescription, PackagingChargesApplicable, " &
                    "ExchequerCode, ChargedToLogistics, Product, Quantity, Rate, Total, OutputChargeGL, " &

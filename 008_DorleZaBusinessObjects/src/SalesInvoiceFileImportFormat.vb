@@ -37,7 +37,7 @@ Public Class SalesInvoiceFileImportFormat
 
     Private Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
 
-    'PC-1544 Added for merge
+    'Added for merge
     Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
         Return New FilterArguments
     End Function
@@ -333,7 +333,7 @@ Public Class SalesInvoiceFileImportFormat
         If errorList.Count > 0 Then
             Return New MethodResult(errorList)
         Else
-            ' PC-1543 Added to only save is user has changed data.
+            ' Added to only save is user has changed data.
             If Not HasChanges Then Return New MethodResult(MethodResultStatus.Success)
 
             Try

@@ -42,7 +42,6 @@ Public Class OrderImport
 
 	Private Function CreateNewOrderFromDataTable(ByVal dataTable As DataTable) As IMethodResult
 		Dim result As IMethodResult = New MethodResult(IMethodResult.MethodResultStatus.Success)
-		' 03-NOV-2020 CBLC-32
 		' Orders with more than 1 product line were getting an order created for every line. Refit GroupBy around PurchaseOrder field rather than DataRow, since every row for the same PurchaseOrder is sharing the same data for every other field anyway.
 		Try
 			' This opens its own connection and transaction, separate from the one handed to

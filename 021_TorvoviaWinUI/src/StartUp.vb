@@ -180,7 +180,7 @@ Public Class StartUp
                     Return StartUpResult.Continue
                 End If
         End Select
-        ' 3/6/2015 R3-633 Add support for login using the command line options -u:username -p:password when running main form.
+        ' 3/6/2015 Add support for login using the command line options -u:username -p:password when running main form.
         'Check to see if we have both the AppUser name and password given on the command line.
         ' This login options is available for WinClient and WebClient.
         If CommandLineOptions.HasUserAndPassword = True Then

@@ -688,17 +688,17 @@ Public Class BatchMarket
             Case ISystemArguments.ClientTypeIndex.rClientScadaServer, ISystemArguments.ClientTypeIndex.rClientWCF
                 '-- Save is performed by the Server, Save the record using the Interface to Save the record on the Server
                 '-- Pass in a reference to the Database Provider Interface, populated by the Class implementing the interface.
-                Dim mmr As New MethodResult
-                If mSysArgs.DalvaVanProvider.SaveRecordData(Me, mmr.ErrorMessage) = True Then
+                Dim result As New MethodResult
+                If mSysArgs.DalvaVanProvider.SaveRecordData(Me, result.ErrorMessage) = True Then
                     If broadCastEvents Then
                         '-- Tell all other clients that this object has been changed/added so they can refresh (if applicable)
                         Broadcast(ObjectEvent, ID)
                     End If
-                    mmr.Result = IMethodResult.MethodResultStatus.Successful
+                    result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
-                    mmr.Result = IMethodResult.MethodResultStatus.Exception
+                    result.Result = IMethodResult.MethodResultStatus.Exception
                 End If
-                Return mmr
+                Return result
 
             Case Else
                 ReOpenRequired = False   'Assume the record does NOT need to be reopened 
@@ -769,15 +769,15 @@ Public Class BatchMarket
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.rClientScadaServer, ISystemArguments.ClientTypeIndex.rClientWCF
-                Dim mmr As New MethodResult
+                Dim result As New MethodResult
                 ' On the data-service path the remote provider applies the whole checked and
                 ' unchecked set in one call.
-                If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, mmr.ErrorMessage) = True Then
-                    mmr.Result = IMethodResult.MethodResultStatus.Successful
+                If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, result.ErrorMessage) = True Then
+                    result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
-                    mmr.Result = IMethodResult.MethodResultStatus.Exception
+                    result.Result = IMethodResult.MethodResultStatus.Exception
                 End If
-                Return mmr
+                Return result
 
             Case Else
                 ' CInt throws when parentId cannot be converted to Integer. Nothing is checked or
@@ -1015,20 +1015,20 @@ Public Class BatchMarket
             Case ISystemArguments.ClientTypeIndex.rClientScadaServer, ISystemArguments.ClientTypeIndex.rClientWCF
                 '-- Save is performed by the Server, Save the record using the Interface to Save the record on the Server
                 '-- Pass in a reference to the Database Provider Interface, populated by the Class implementing the interface.
-                Dim mmr As New MethodResult
+                Dim result As New MethodResult
 
                 ' On the data-service path the delete is done remotely, with EnforceDelete passed
                 ' along. Broadcast uses the value argument.
-                If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mmr.ErrorMessage) = True Then
+                If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) = True Then
                     If broadCastEvents Then
                         '-- Tell all other clients that this object has been changed/added so they can refresh (if applicable)
                         Broadcast(IObjectEvents.zalbeRexAction.rObjectDeleted, value)
                     End If
-                    mmr.Result = IMethodResult.MethodResultStatus.Successful
+                    result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
-                    mmr.Result = IMethodResult.MethodResultStatus.Exception
+                    result.Result = IMethodResult.MethodResultStatus.Exception
                 End If
-                Return mmr
+                Return result
 
             Case Else
                 Try

@@ -696,8 +696,8 @@ Public Class DowntimeReasonToLabourRole
                 .[ClearFilterParameters]()
                 .[Id]("=") = CInt(value) 'only delete specified DowntimeReasonToLabourRoleId
             End With
-            Using Myds As System.Data.Common.DbCommand = CreateDeleteDbCommand(filterArgs)
-                Torvovia.Core.Data.ExecuteNonQuery(Me.mSysArgs, mDbTransaction, Myds)
+            Using deleteCommand As System.Data.Common.DbCommand = CreateDeleteDbCommand(filterArgs)
+                Torvovia.Core.Data.ExecuteNonQuery(Me.mSysArgs, mDbTransaction, deleteCommand)
             End Using
             
             Me.RecordIsDeleted = True

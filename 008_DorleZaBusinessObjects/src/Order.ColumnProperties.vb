@@ -170,15 +170,15 @@ Partial Public Class Order
                     If FacilityId = -1 Then
                         .AddNew()
                     Else
-                        Dim tmr As IMethodResult = .OpenRecord(FacilityId)
-                        If tmr.Result <> IMethodResult.MethodResultStatus.Success Then
+                        Dim openResult As IMethodResult = .OpenRecord(FacilityId)
+                        If openResult.Result <> IMethodResult.MethodResultStatus.Success Then
                             ' The cache is dropped before throwing so the next read starts
                             ' again from a blank record, instead of comparing against whatever
                             ' the failed OpenRecord left behind. The With block keeps its own
                             ' reference, so .ClassNameAsWords in the message still works even
                             ' though _facility is now Nothing.
                             _facility = Nothing
-                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & tmr.ErrorMessage)
+                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & openResult.ErrorMessage)
                         End If
                     End If
                 End If
@@ -215,10 +215,10 @@ Partial Public Class Order
                     If PromotionId = -1 Then
                         .AddNew()
                     Else
-                        Dim tmr As IMethodResult = .OpenRecord(PromotionId)
-                        If tmr.Result <> IMethodResult.MethodResultStatus.Success Then
+                        Dim openResult As IMethodResult = .OpenRecord(PromotionId)
+                        If openResult.Result <> IMethodResult.MethodResultStatus.Success Then
                             _promotion = Nothing
-                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & tmr.ErrorMessage)
+                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & openResult.ErrorMessage)
                         End If
                     End If
                 End If
@@ -265,10 +265,10 @@ Partial Public Class Order
                     If MarketId = -1 Then
                         .AddNew()
                     Else
-                        Dim tmr As IMethodResult = .OpenRecord(MarketId)
-                        If tmr.Result <> IMethodResult.MethodResultStatus.Success Then
+                        Dim openResult As IMethodResult = .OpenRecord(MarketId)
+                        If openResult.Result <> IMethodResult.MethodResultStatus.Success Then
                             _market = Nothing
-                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & tmr.ErrorMessage)
+                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & openResult.ErrorMessage)
                         End If
                     End If
                 End If
@@ -304,10 +304,10 @@ Partial Public Class Order
                     If MarketerId = -1 Then
                         .AddNew()
                     Else
-                        Dim tmr As IMethodResult = .OpenRecord(MarketerId)
-                        If tmr.Result <> IMethodResult.MethodResultStatus.Success Then
+                        Dim openResult As IMethodResult = .OpenRecord(MarketerId)
+                        If openResult.Result <> IMethodResult.MethodResultStatus.Success Then
                             _marketer = Nothing
-                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & tmr.ErrorMessage)
+                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & openResult.ErrorMessage)
                         End If
                     End If
                 End If
@@ -414,10 +414,10 @@ Partial Public Class Order
                     If CurrencyId = -1 Then
                         .AddNew()
                     Else
-                        Dim tmr As IMethodResult = .OpenRecord(CurrencyId)
-                        If tmr.Result <> IMethodResult.MethodResultStatus.Success Then
+                        Dim openResult As IMethodResult = .OpenRecord(CurrencyId)
+                        If openResult.Result <> IMethodResult.MethodResultStatus.Success Then
                             _currency = Nothing
-                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & tmr.ErrorMessage)
+                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & openResult.ErrorMessage)
                         End If
                     End If
                 End If
@@ -465,10 +465,10 @@ Partial Public Class Order
                     If WebPortalUserId = -1 Then
                         .AddNew()
                     Else
-                        Dim tmr As IMethodResult = .OpenRecord(WebPortalUserId)
-                        If tmr.Result <> IMethodResult.MethodResultStatus.Success Then
+                        Dim openResult As IMethodResult = .OpenRecord(WebPortalUserId)
+                        If openResult.Result <> IMethodResult.MethodResultStatus.Success Then
                             _webPortalUser = Nothing
-                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & tmr.ErrorMessage)
+                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & openResult.ErrorMessage)
                         End If
                     End If
                 End If
@@ -504,10 +504,10 @@ Partial Public Class Order
                     If PortId = -1 Then
                         .AddNew()
                     Else
-                        Dim tmr As IMethodResult = .OpenRecord(PortId)
-                        If tmr.Result <> IMethodResult.MethodResultStatus.Success Then
+                        Dim openResult As IMethodResult = .OpenRecord(PortId)
+                        If openResult.Result <> IMethodResult.MethodResultStatus.Success Then
                             _port = Nothing
-                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & tmr.ErrorMessage)
+                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & openResult.ErrorMessage)
                         End If
                     End If
                 End If
@@ -543,10 +543,10 @@ Partial Public Class Order
                     If ShipmentTypeId = -1 Then
                         .AddNew()
                     Else
-                        Dim tmr As IMethodResult = .OpenRecord(ShipmentTypeId)
-                        If tmr.Result <> IMethodResult.MethodResultStatus.Success Then
+                        Dim openResult As IMethodResult = .OpenRecord(ShipmentTypeId)
+                        If openResult.Result <> IMethodResult.MethodResultStatus.Success Then
                             _shipmentType = Nothing
-                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & tmr.ErrorMessage)
+                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & openResult.ErrorMessage)
                         End If
                     End If
                 End If
@@ -612,10 +612,10 @@ Partial Public Class Order
                     If LoadPortId = -1 Then
                         .AddNew()
                     Else
-                        Dim tmr As IMethodResult = .OpenRecord(LoadPortId)
-                        If tmr.Result <> IMethodResult.MethodResultStatus.Success Then
+                        Dim openResult As IMethodResult = .OpenRecord(LoadPortId)
+                        If openResult.Result <> IMethodResult.MethodResultStatus.Success Then
                             _loadPort = Nothing
-                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & tmr.ErrorMessage)
+                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & openResult.ErrorMessage)
                         End If
                     End If
                 End If
@@ -651,10 +651,10 @@ Partial Public Class Order
                     If ShippingCompanyId = -1 Then
                         .AddNew()
                     Else
-                        Dim tmr As IMethodResult = .OpenRecord(ShippingCompanyId)
-                        If tmr.Result <> IMethodResult.MethodResultStatus.Success Then
+                        Dim openResult As IMethodResult = .OpenRecord(ShippingCompanyId)
+                        If openResult.Result <> IMethodResult.MethodResultStatus.Success Then
                             _shippingCompany = Nothing
-                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & tmr.ErrorMessage)
+                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & openResult.ErrorMessage)
                         End If
                     End If
                 End If
@@ -690,10 +690,10 @@ Partial Public Class Order
                     If VesselId = -1 Then
                         .AddNew()
                     Else
-                        Dim tmr As IMethodResult = .OpenRecord(VesselId)
-                        If tmr.Result <> IMethodResult.MethodResultStatus.Success Then
+                        Dim openResult As IMethodResult = .OpenRecord(VesselId)
+                        If openResult.Result <> IMethodResult.MethodResultStatus.Success Then
                             _vessel = Nothing
-                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & tmr.ErrorMessage)
+                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & openResult.ErrorMessage)
                         End If
                     End If
                 End If

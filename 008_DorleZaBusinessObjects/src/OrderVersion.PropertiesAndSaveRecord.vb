@@ -92,10 +92,10 @@ Partial Public Class OrderVersion
                     If PaymentMethodId = -1 Then
                         .AddNew()
                     Else
-                        Dim mrtn As IMethodResult = .OpenRecord(PaymentMethodId)
-                        If mrtn.Result <> IMethodResult.MethodResultStatus.Success Then
+                        Dim result As IMethodResult = .OpenRecord(PaymentMethodId)
+                        If result.Result <> IMethodResult.MethodResultStatus.Success Then
                             _paymentMethod = Nothing
-                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & mrtn.ErrorMessage)
+                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & result.ErrorMessage)
                         End If
                     End If
                 End If
@@ -171,10 +171,10 @@ Partial Public Class OrderVersion
                     If TraderId = -1 Then
                         .AddNew()
                     Else
-                        Dim mrtn As IMethodResult = .OpenRecord(TraderId)
-                        If mrtn.Result <> IMethodResult.MethodResultStatus.Success Then
+                        Dim result As IMethodResult = .OpenRecord(TraderId)
+                        If result.Result <> IMethodResult.MethodResultStatus.Success Then
                             _trader = Nothing
-                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & mrtn.ErrorMessage)
+                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & result.ErrorMessage)
                         End If
                     End If
                 End If
@@ -269,10 +269,10 @@ Partial Public Class OrderVersion
                     If AppUserId = -1 Then
                         .AddNew()
                     Else
-                        Dim mrtn As IMethodResult = .OpenRecord(AppUserId)
-                        If mrtn.Result <> IMethodResult.MethodResultStatus.Success Then
+                        Dim result As IMethodResult = .OpenRecord(AppUserId)
+                        If result.Result <> IMethodResult.MethodResultStatus.Success Then
                             _appUser = Nothing
-                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & mrtn.ErrorMessage)
+                            Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & result.ErrorMessage)
                         End If
                     End If
                 End If
@@ -362,20 +362,20 @@ Partial Public Class OrderVersion
     End Function
 
     Public Overrides Function OpenRecord(ByVal value As Object) As IMethodResult
-        Dim mrtn As IMethodResult
+        Dim result As IMethodResult
         ' When called via Web Services, i've had the value passed through as a String rather than an Integer.
         If CInt(value) = 0 Then
             ' An id of 0 is refused up front with RecordNotFound, without a database query.
-            mrtn = New MethodResult(IMethodResult.MethodResultStatus.RecordNotFound, "Unable to open record where Id has not been specified.")
+            result = New MethodResult(IMethodResult.MethodResultStatus.RecordNotFound, "Unable to open record where Id has not been specified.")
         Else
             Dim filterArgs As New FilterArguments
             With filterArgs
                 .ClearFilterParameters()
                 .Id("=") = CInt(value)
             End With
-            mrtn = OpenRecordByFilterArguments(filterArgs)
+            result = OpenRecordByFilterArguments(filterArgs)
         End If
-        Return mrtn
+        Return result
     End Function
 
     Public Overrides Function OpenRecordByFilterArguments(filterArgs As IFilterArguments) As IMethodResult
@@ -387,7 +387,7 @@ Partial Public Class OrderVersion
     End Function
 
     Public Overrides Function SaveRecord(broadCastEvents As Boolean) As IMethodResult
-        Dim mrtn As New MethodResult
+        Dim result As New MethodResult
         Dim mSysEvent As IObjectEvents.zalbeRexAction
         ' The event is picked before saving because a successful save clears mbIsNew.
         If mbIsNew Then
@@ -400,14 +400,14 @@ Partial Public Class OrderVersion
             ' validation, concurrency check and audit below are not run here, and the
             ' broadcast happens only when the provider reports success.
             Case ISystemArguments.ClientTypeIndex.WebClientIndex, ISystemArguments.ClientTypeIndex.WindowsDBClientIndex
-                If mSysArgs.DalvaVanProvider.SaveRecordData(Me, mrtn.ErrorMessage) = True Then
+                If mSysArgs.DalvaVanProvider.SaveRecordData(Me, result.ErrorMessage) = True Then
                     ' ID is read after the save, so listeners get the stored key.
                     If broadCastEvents Then Broadcast(mSysEvent, ID)
-                    mrtn.Result = IMethodResult.MethodResultStatus.Success
+                    result.Result = IMethodResult.MethodResultStatus.Success
                 Else
-                    mrtn.Result = IMethodResult.MethodResultStatus.SaveError
+                    result.Result = IMethodResult.MethodResultStatus.SaveError
                 End If
-                Return mrtn
+                Return result
             Case Else
                 ' Reset so that ReOpenRequired is True only after a concurrency failure in
                 ' this call.
@@ -417,12 +417,12 @@ Partial Public Class OrderVersion
                 Dim mValidationResults As List(Of IValidateRecordResult) = ValidateRecord()
                 ValidateRecordUsingDatabase(mValidationResults)
                 If mValidationResults.Count > 0 Then
-                    mrtn = New MethodResult(mValidationResults)
+                    result = New MethodResult(mValidationResults)
                 Else
                     ' With nothing changed, the result is Success without touching the
                     ' database, writing an audit or broadcasting.
                     If HasChanges = False Then
-                        mrtn = New MethodResult(IMethodResult.MethodResultStatus.Success)
+                        result = New MethodResult(IMethodResult.MethodResultStatus.Success)
                     Else
                         Try
 
@@ -455,15 +455,15 @@ Partial Public Class OrderVersion
                             If broadCastEvents Then Broadcast(mSysEvent, ID)
                             OldId = ID
                             mbIsNew = False
-                            mrtn.Result = IMethodResult.MethodResultStatus.Success
+                            result.Result = IMethodResult.MethodResultStatus.Success
                         Catch ex As Exception
-                            mrtn = New MethodResult("Error Saving Order Version", ex)
+                            result = New MethodResult("Error Saving Order Version", ex)
                         End Try
-                        Return mrtn
+                        Return result
                     End If
                 End If
         End Select
-        Return mrtn
+        Return result
     End Function
 
 
@@ -475,14 +475,14 @@ Partial Public Class OrderVersion
         ' DalvaVanProvider in a single call.
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WebClientIndex, ISystemArguments.ClientTypeIndex.WindowsDBClientIndex
-                Dim mrtn As New MethodResult
+                Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName,
-                                       parentId, checkedValues, unCheckedValues, optionalArgument, mrtn.ErrorMessage) = True Then
-                    mrtn.Result = IMethodResult.MethodResultStatus.Success
+                                       parentId, checkedValues, unCheckedValues, optionalArgument, result.ErrorMessage) = True Then
+                    result.Result = IMethodResult.MethodResultStatus.Success
                 Else
-                    mrtn.Result = IMethodResult.MethodResultStatus.SaveError
+                    result.Result = IMethodResult.MethodResultStatus.SaveError
                 End If
-                Return mrtn
+                Return result
 
             Case Else
                 ' If the checked value is not in the BusinessObjects table then add a new record
@@ -497,8 +497,8 @@ Partial Public Class OrderVersion
                         If RecordExists(filterArgs) = False Then
                             ' No record so create a new one
                             AddNew()
-                            Dim mrtn As IMethodResult = SaveRecord(False)
-                            If mrtn.Result <> IMethodResult.MethodResultStatus.Success Then Return mrtn
+                            Dim result As IMethodResult = SaveRecord(False)
+                            If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
                         End If
                     Next
                     ' If an "Unchecked" value is in the BusinessObjects table then we need to
@@ -512,8 +512,8 @@ Partial Public Class OrderVersion
                         If RecordExists(filterArgs) Then
                             ' if it exists then we can delete it
                             EnforceDelete = True
-                            Dim mrtn As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
-                            If mrtn.Result <> IMethodResult.MethodResultStatus.Success Then Return mrtn
+                            Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
+                            If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
                         End If
                     Next
                 End With

@@ -503,16 +503,16 @@ Public Class PackagingMaterialToPackagingTag
             ' Hosted clients hand the whole save to the data provider. Local validation, the
             ' concurrency check and the HasChanges shortcut run only on the direct path.
             Case ISystemArguments.ClientTypeIndex.SaaSBusinessConnector, ISystemArguments.ClientTypeIndex.SaaSServerConnector
-                Dim rdpRes As New MethodResult
-                With rdpRes
-                    If mSysArgs.DalvaVanProvider.SaveRecordData(Me, rdpRes.ErrorMessage) Then
+                Dim result As New MethodResult
+                With result
+                    If mSysArgs.DalvaVanProvider.SaveRecordData(Me, result.ErrorMessage) Then
                         If broadCastEvents Then Me.Broadcast(action, ID)
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else
                         .Result = IMethodResult.MethodResultStatus.Failure
                     End If
                 End With
-                res = rdpRes
+                res = result
             Case Else
                 ReOpenRequired = False
                 errors = ValidateRecord()
@@ -572,15 +572,15 @@ Public Class PackagingMaterialToPackagingTag
     Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, ByVal parentObjectTypeName As String, ByVal parentId As Object, ByVal checkedValues() As Object, ByVal unCheckedValues() As Object, ByVal optionalArgument As Object) As IMethodResult
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.SaaSBusinessConnector, ISystemArguments.ClientTypeIndex.SaaSServerConnector
-                Dim rdpRes As New MethodResult
-                With rdpRes
-                    If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, rdpRes.ErrorMessage) Then
+                Dim result As New MethodResult
+                With result
+                    If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, result.ErrorMessage) Then
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else
                         .Result = IMethodResult.MethodResultStatus.Failure
                     End If
                 End With
-                Return rdpRes
+                Return result
             Case Else
                 Dim parentKeyId As Integer = CInt(parentId)
                 Dim childArgs As New FilterArguments
@@ -761,16 +761,16 @@ Public Class PackagingMaterialToPackagingTag
         If value.Equals(0) = True Then Return New MethodResult(IMethodResult.MethodResultStatus.Unsuccessful, "Unable to delete " + ClassNameAsWords + " & record where " + FieldNames.PackagingMaterialToPackagingTagId + " has not been specified.")
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.SaaSBusinessConnector, ISystemArguments.ClientTypeIndex.SaaSServerConnector
-                Dim rdpRes As New MethodResult
-                With rdpRes
-                    If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rdpRes.ErrorMessage) Then
+                Dim result As New MethodResult
+                With result
+                    If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                         If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.delete_item, value)
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else
                         .Result = IMethodResult.MethodResultStatus.Failure
                     End If
                 End With
-                Return rdpRes
+                Return result
             Case Else
                 Try
                     ' Ensure record is OK to be deleted.

@@ -592,14 +592,14 @@ Public Class PackagingPurchaseOrders
             ' Desktop and unit-test clients save through DalvaVanProvider. ValidateRecord and
             ' the uniqueness check below do not run on this path.
             Case ISystemArguments.ClientTypeIndex.CL_DESKTOP, ISystemArguments.ClientTypeIndex.CL_UNITTEST
-                Dim mrx As New MethodResult()
-                If mSysArgs.DalvaVanProvider.SaveRecordData(Me, mrx.ErrorMessage) Then
+                Dim result As New MethodResult()
+                If mSysArgs.DalvaVanProvider.SaveRecordData(Me, result.ErrorMessage) Then
                     If broadCastEvents Then Broadcast(ioe, Me.ID)
-                    mrx.Result = IMethodResult.MethodResultStatus.Success
+                    result.Result = IMethodResult.MethodResultStatus.Success
                 Else
-                    mrx.Result = IMethodResult.MethodResultStatus.Failed
+                    result.Result = IMethodResult.MethodResultStatus.Failed
                 End If
-                Return mrx
+                Return result
             Case Else
                 ReOpenRequired = False
                 ' Field checks and database checks both run before HasChanges is tested. An

@@ -460,9 +460,9 @@ Public Class PackrunPaymentType
 						.ClearFilterParameters()
 						If Not Me.RecordExists(filterArgs) Then
 							Me.AddNew()
-							Dim adds As IMethodResult = Me.SaveRecord(False)
-							If (adds.Result <> IMethodResult.MethodResultStatus.Success) Then
-								Return adds
+							Dim saveResult As IMethodResult = Me.SaveRecord(False)
+							If (saveResult.Result <> IMethodResult.MethodResultStatus.Success) Then
+								Return saveResult
 							End If
 						End If
 					Next

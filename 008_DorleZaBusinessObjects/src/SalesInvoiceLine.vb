@@ -189,13 +189,13 @@ Public ReadOnly Property SalesInvoice() As SalesInvoice
 				If Me.SalesInvoiceId = -1 Then
 					.AddNew()
 				Else
-					Dim istr As IMethodResult = .OpenRecord(Me.SalesInvoiceId)
+					Dim result As IMethodResult = .OpenRecord(Me.SalesInvoiceId)
 					' VB evaluates this left to right as (Result = EditOK) = False, so it is
 					' true for any result other than EditOK. The cached object is dropped
 					' before throwing, so the next read starts from a fresh instance.
-					If istr.Result = IMethodResult.MethodResultStatus.EditOK = False Then
+					If result.Result = IMethodResult.MethodResultStatus.EditOK = False Then
 						_salesInvoice = Nothing
-						Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & istr.ErrorMessage)
+						Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & result.ErrorMessage)
 					End If
 				End If
 			End If
@@ -241,10 +241,10 @@ Public ReadOnly Property Product() As Product
 				If Me.ProductId = -1 Then
 					.AddNew()
 				Else
-					Dim istr As IMethodResult = .OpenRecord(Me.ProductId)
-					If istr.Result = IMethodResult.MethodResultStatus.EditOK = False Then
+					Dim result As IMethodResult = .OpenRecord(Me.ProductId)
+					If result.Result = IMethodResult.MethodResultStatus.EditOK = False Then
 						_product = Nothing
-						Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & istr.ErrorMessage)
+						Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & result.ErrorMessage)
 					End If
 				End If
 			End If
@@ -409,10 +409,10 @@ Public ReadOnly Property OrderLine() As OrderLine
 				If Me.OrderLineId = -1 Then
 					.AddNew()
 				Else
-					Dim istr As IMethodResult = .OpenRecord(Me.OrderLineId)
-					If istr.Result = IMethodResult.MethodResultStatus.EditOK = False Then
+					Dim result As IMethodResult = .OpenRecord(Me.OrderLineId)
+					If result.Result = IMethodResult.MethodResultStatus.EditOK = False Then
 						_orderLine = Nothing
-						Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & istr.ErrorMessage)
+						Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & result.ErrorMessage)
 					End If
 				End If
 			End If
@@ -535,14 +535,14 @@ Public Overrides Function SaveRecord(ByVal broadCastEvents As Boolean) As IMetho
 	' appears in every method that checks ClientType.
 	Select Case mSysArgs.ClientType
 		Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.TabletPC
-			Dim istr As New MethodResult
-			If mSysArgs.DalvaVanProvider.SaveRecordData(Me, istr.ErrorMessage) Then
+			Dim result As New MethodResult
+			If mSysArgs.DalvaVanProvider.SaveRecordData(Me, result.ErrorMessage) Then
 				If broadCastEvents Then Broadcast(eAction, Me.ID)
-				istr.Result = IMethodResult.MethodResultStatus.EditOK
+				result.Result = IMethodResult.MethodResultStatus.EditOK
 			Else
-				istr.Result = IMethodResult.MethodResultStatus.UserFeedBack
+				result.Result = IMethodResult.MethodResultStatus.UserFeedBack
 			End If
-			Return istr
+			Return result
 
 	End Select
 
@@ -624,13 +624,13 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
 	'Calls the Provider's SaveCheckedListData Method
 	Select Case mSysArgs.ClientType
 		Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.TabletPC
-			Dim istr As New MethodResult
-			If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, istr.ErrorMessage) Then
-				istr.Result = IMethodResult.MethodResultStatus.EditOK
+			Dim result As New MethodResult
+			If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, result.ErrorMessage) Then
+				result.Result = IMethodResult.MethodResultStatus.EditOK
 			Else
-				istr.Result = IMethodResult.MethodResultStatus.UserFeedBack
+				result.Result = IMethodResult.MethodResultStatus.UserFeedBack
 			End If
-			Return istr
+			Return result
 	End Select
 
 	Dim intParentId As Integer
@@ -649,10 +649,10 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
 			If RecordExists(filtargs) = False Then
 				'Does not already exist so add it
 				AddNew()
-				Dim istr As IMethodResult = SaveRecord(False)
+				Dim result As IMethodResult = SaveRecord(False)
 
-				If istr.Result <> IMethodResult.MethodResultStatus.EditOK Then
-					Return istr
+				If result.Result <> IMethodResult.MethodResultStatus.EditOK Then
+					Return result
 				End If
 			End If
 		Next
@@ -665,9 +665,9 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
 
 			If RecordExists(filtargs) Then
 				EnforceDelete = True
-				Dim istr As IMethodResult = DeleteRecordsByFilterArguments(filtargs, False, True)
-				If istr.Result <> IMethodResult.MethodResultStatus.EditOK Then
-					Return istr
+				Dim result As IMethodResult = DeleteRecordsByFilterArguments(filtargs, False, True)
+				If result.Result <> IMethodResult.MethodResultStatus.EditOK Then
+					Return result
 				End If
 			End If
 		Next
@@ -899,37 +899,37 @@ End Function
 
 Public Overrides Function DeleteRecordOK(ByVal value As Object, ByVal ignoreWarnings As Boolean) As IMethodResult
 
-	Dim istr As New MethodResult(IMethodResult.MethodResultStatus.BadData)
+	Dim result As New MethodResult(IMethodResult.MethodResultStatus.BadData)
 
 	Select Case mSysArgs.ClientType
 		Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.TabletPC
-			If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, istr.ErrorMessage, istr.WarningMessage, ignoreWarnings) Then
-				istr.Result = IMethodResult.MethodResultStatus.EditOK
+			If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, result.ErrorMessage, result.WarningMessage, ignoreWarnings) Then
+				result.Result = IMethodResult.MethodResultStatus.EditOK
 			Else
-				istr.Result = IMethodResult.MethodResultStatus.BadData
+				result.Result = IMethodResult.MethodResultStatus.BadData
 			End If
-			Return istr
+			Return result
 	End Select
 
 	Dim recTitle As String = ClassNameAsWords
 
-	If Len(istr.ErrorMessage) > 0 Then
+	If Len(result.ErrorMessage) > 0 Then
 
-		Return istr
+		Return result
 
 	ElseIf ignoreWarnings Then
 
 		Return New MethodResult(IMethodResult.MethodResultStatus.EditOK)
 
-	ElseIf Len(istr.WarningMessage) > 0 Then
+	ElseIf Len(result.WarningMessage) > 0 Then
 
-		Return istr
+		Return result
 
 	End If
 
 	'OK to proceed with delete
-	istr.Result = IMethodResult.MethodResultStatus.EditOK
-	Return istr
+	result.Result = IMethodResult.MethodResultStatus.EditOK
+	Return result
 
 End Function
 

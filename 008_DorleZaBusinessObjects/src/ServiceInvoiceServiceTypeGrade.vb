@@ -993,26 +993,26 @@ End Function
 ''' <remarks></remarks>
 Public Overrides Function DeleteRecordOK(value As Object, ignoreWarnings As Boolean) As IMethodResult
 
-Dim errmr As New MethodResult(MethodResultStatus.NoKeyFound)
+Dim result As New MethodResult(MethodResultStatus.NoKeyFound)
 
     Select Case mSysArgs.ClientType
         Case ISystemArguments.ClientTypeIndex.AppServer, ISystemArguments.ClientTypeIndex.WCF
             ' Remote clients get the verdict from the data provider, and any refusal is
             ' reported as NoKeyFound.
-            If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, errmr.ErrorMessage, errmr.WarningMessage, ignoreWarnings) Then
-                errmr.Result = MethodResultStatus.Success
+            If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, result.ErrorMessage, result.WarningMessage, ignoreWarnings) Then
+                result.Result = MethodResultStatus.Success
             Else
-                errmr.Result = MethodResultStatus.NoKeyFound
+                result.Result = MethodResultStatus.NoKeyFound
             End If
-            Return errmr
+            Return result
 
         Case Else
         End Select
 
         Dim className As String = ClassNameAsWords
 
-    If Len(errmr.ErrorMessage) > 0 Then
-        Return errmr
+    If Len(result.ErrorMessage) > 0 Then
+        Return result
     End If
 
     ' Errors always stop the delete; warnings stop it only when ignoreWarnings is False.
@@ -1020,13 +1020,13 @@ Dim errmr As New MethodResult(MethodResultStatus.NoKeyFound)
 Return New MethodResult(MethodResultStatus.Success)
     End If
 
-    If Len(errmr.WarningMessage) > 0 Then
-        Return errmr
+    If Len(result.WarningMessage) > 0 Then
+        Return result
     End If
 
-Errmr.Result = MethodResultStatus.Success
+result.Result = MethodResultStatus.Success
 
-    Return Errmr
+    Return result
 
 End Function
 Public Overrides Function DeleteRecordsByIds(ByVal ids As Object(), ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean, ByVal allowEnforcedDelete As Boolean) As IMethodResult

@@ -1056,20 +1056,20 @@ Public Class AccountingBranch
 
         ' The reactivation uses a separate instance, so the row held by this object is not
         ' loaded or changed by it.
-        Dim BulkOps As New AccountingBranch(Me.mSysArgs, Me.mDbTransaction)
+        Dim record As New AccountingBranch(Me.mSysArgs, Me.mDbTransaction)
 
-        Dim methResult As IMethodResult = BulkOps.OpenRecord(value)
+        Dim methResult As IMethodResult = record.OpenRecord(value)
         If methResult.Result <> IMethodResult.MethodResultStatus.Successful Then
             Throw New ApplicationException(methResult.ErrorMessage)
         End If
         ' The date passed on to the child reactivation is one minute before the branch's
         ' deleted date. For example, a branch deleted at 14:05 lists products as of 14:04. It
         ' must be captured before DeletedDate is cleared on the next line.
-        Dim previousDeletedDate As Date = BulkOps.DeletedDate.AddMinutes(-1)
+        Dim previousDeletedDate As Date = record.DeletedDate.AddMinutes(-1)
         ' Setting the empty date value also sets RecordIsDeleted to False through the
         ' DeletedDate setter.
-        BulkOps.DeletedDate = Constants.EmptyDateValue
-        methResult = BulkOps.SaveRecord()
+        record.DeletedDate = Constants.EmptyDateValue
+        methResult = record.SaveRecord()
         If methResult.Result <> IMethodResult.MethodResultStatus.Successful Then
             Throw New ApplicationException(methResult.ErrorMessage)
         End If

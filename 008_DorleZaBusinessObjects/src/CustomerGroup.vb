@@ -856,22 +856,22 @@ Public Class CustomerGroup
     ''' </summary>
     Public ReadOnly Property BrandToCustomerGroups() As List(Of BrandToCustomerGroup)
         Get
-            Dim bhm As BrandToCustomerGroup = New BrandToCustomerGroup(mSysArgs, mDbTransaction)
-            Return bhm.ListAsBrandToCustomerGroupsByCustomerGroupId(Me.ID, Me.CreatedDateTime)
+            Dim child As BrandToCustomerGroup = New BrandToCustomerGroup(mSysArgs, mDbTransaction)
+            Return child.ListAsBrandToCustomerGroupsByCustomerGroupId(Me.ID, Me.CreatedDateTime)
         End Get
     End Property
 
     Public ReadOnly Property CustomerGroupDateConfigurations() As List(Of CustomerGroupDateConfiguration)
         Get
-            Dim bhm As CustomerGroupDateConfiguration = New CustomerGroupDateConfiguration(mSysArgs, mDbTransaction)
-            Return bhm.ListAsCustomerGroupDateConfigurationsByCustomerGroupId(Me.ID, Me.CreatedDateTime)
+            Dim child As CustomerGroupDateConfiguration = New CustomerGroupDateConfiguration(mSysArgs, mDbTransaction)
+            Return child.ListAsCustomerGroupDateConfigurationsByCustomerGroupId(Me.ID, Me.CreatedDateTime)
         End Get
     End Property
 
     Public ReadOnly Property CustomerPlanLines() As List(Of CustomerPlanLine)
         Get
-            Dim bhm As CustomerPlanLine = New CustomerPlanLine(mSysArgs, mDbTransaction)
-            Return bhm.ListAsCustomerPlanLinesByCustomerGroupId(Me.ID, Me.CreatedDateTime)
+            Dim child As CustomerPlanLine = New CustomerPlanLine(mSysArgs, mDbTransaction)
+            Return child.ListAsCustomerPlanLinesByCustomerGroupId(Me.ID, Me.CreatedDateTime)
         End Get
     End Property
 
@@ -2344,57 +2344,57 @@ Public Class CustomerGroup
 
     Public ReadOnly Property Customers() As List(Of Customer)
         Get
-            Dim bhm As Customer = New Customer(mSysArgs, mDbTransaction)
-            Return bhm.ListAsCustomersByCustomerGroupId(Me.ID, Me.CreatedDateTime)
+            Dim child As Customer = New Customer(mSysArgs, mDbTransaction)
+            Return child.ListAsCustomersByCustomerGroupId(Me.ID, Me.CreatedDateTime)
         End Get
     End Property
 
     Public ReadOnly Property CustomerGroupProductDefinitions() As List(Of CustomerGroupProductDefinition)
         Get
-            Dim bhm As CustomerGroupProductDefinition = New CustomerGroupProductDefinition(mSysArgs, mDbTransaction)
-            Return bhm.ListAsCustomerGroupProductDefinitionsByCustomerGroupId(Me.ID, Me.CreatedDateTime)
+            Dim child As CustomerGroupProductDefinition = New CustomerGroupProductDefinition(mSysArgs, mDbTransaction)
+            Return child.ListAsCustomerGroupProductDefinitionsByCustomerGroupId(Me.ID, Me.CreatedDateTime)
         End Get
     End Property
 
     Public ReadOnly Property Facilitys() As List(Of Facility)
         Get
-            Dim bhm As Facility = New Facility(mSysArgs, mDbTransaction)
-            Return bhm.ListAsFacilitysByCustomerGroupId(Me.ID, Me.CreatedDateTime)
+            Dim child As Facility = New Facility(mSysArgs, mDbTransaction)
+            Return child.ListAsFacilitysByCustomerGroupId(Me.ID, Me.CreatedDateTime)
         End Get
     End Property
 
     Public ReadOnly Property MarketerToCustomerGroups() As List(Of MarketerToCustomerGroup)
         Get
-            Dim bhm As MarketerToCustomerGroup = New MarketerToCustomerGroup(mSysArgs, mDbTransaction)
-            Return bhm.ListAsMarketerToCustomerGroupsByCustomerGroupId(Me.ID, Me.CreatedDateTime)
+            Dim child As MarketerToCustomerGroup = New MarketerToCustomerGroup(mSysArgs, mDbTransaction)
+            Return child.ListAsMarketerToCustomerGroupsByCustomerGroupId(Me.ID, Me.CreatedDateTime)
         End Get
     End Property
 
     Public ReadOnly Property PackJobs() As List(Of PackJob)
         Get
-            Dim bhm As PackJob = New PackJob(mSysArgs, mDbTransaction)
-            Return bhm.ListAsPackJobsByCustomerGroupId(Me.ID, Me.CreatedDateTime)
+            Dim child As PackJob = New PackJob(mSysArgs, mDbTransaction)
+            Return child.ListAsPackJobsByCustomerGroupId(Me.ID, Me.CreatedDateTime)
         End Get
     End Property
 
     Public ReadOnly Property Packruns() As List(Of Packrun)
         Get
-            Dim bhm As Packrun = New Packrun(mSysArgs, mDbTransaction)
-            Return bhm.ListAsPackrunsByCustomerGroupId(Me.ID, Me.CreatedDateTime)
+            Dim child As Packrun = New Packrun(mSysArgs, mDbTransaction)
+            Return child.ListAsPackrunsByCustomerGroupId(Me.ID, Me.CreatedDateTime)
         End Get
     End Property
 
     Public ReadOnly Property ReworkRuns() As List(Of ReworkRun)
         Get
-            Dim bhm As ReworkRun = New ReworkRun(mSysArgs, mDbTransaction)
-            Return bhm.ListAsReworkRunsByCustomerGroupId(Me.ID, Me.CreatedDateTime)
+            Dim child As ReworkRun = New ReworkRun(mSysArgs, mDbTransaction)
+            Return child.ListAsReworkRunsByCustomerGroupId(Me.ID, Me.CreatedDateTime)
         End Get
     End Property
 
     Public ReadOnly Property TemplatePackJobs() As List(Of TemplatePackJob)
         Get
-            Dim bhm As TemplatePackJob = New TemplatePackJob(mSysArgs, mDbTransaction)
-            Return bhm.ListAsTemplatePackJobsByCustomerGroupId(Me.ID, Me.CreatedDateTime)
+            Dim child As TemplatePackJob = New TemplatePackJob(mSysArgs, mDbTransaction)
+            Return child.ListAsTemplatePackJobsByCustomerGroupId(Me.ID, Me.CreatedDateTime)
         End Get
     End Property
 

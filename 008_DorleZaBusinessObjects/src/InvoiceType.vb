@@ -1193,7 +1193,7 @@ Public Class InvoiceType
 
         Dim result As New List(Of InvoiceType)
         Dim dr As DataRow
-        Dim myb As InvoiceType
+        Dim record As InvoiceType
 
         Dim fields As String = "SELECT " & " InvoiceTypeId, InvoiceTypeCode, InvoiceTypeDescription, DeletedDate, CreatedDateTime, ConcurTimeStamp FROM [dbo].[InvoiceType]"
 
@@ -1206,9 +1206,9 @@ Public Class InvoiceType
         End Using
 
         For Each dr In datT.Rows
-            myb = New InvoiceType(mSysArgs, mDbTransaction)
-            myb.OpenRecordByDataRow(dr)
-            result.Add(myb)
+            record = New InvoiceType(mSysArgs, mDbTransaction)
+            record.OpenRecordByDataRow(dr)
+            result.Add(record)
         Next
 
         Return result
@@ -1232,7 +1232,7 @@ Public Class InvoiceType
 
         Dim result As New List(Of InvoiceType)
         Dim dr As DataRow
-        Dim myb As InvoiceType
+        Dim record As InvoiceType
 
         Dim fields As String = "SELECT " & " InvoiceTypeId, InvoiceTypeCode, InvoiceTypeDescription, DeletedDate, CreatedDateTime, ConcurTimeStamp FROM [dbo].[InvoiceType]"
 
@@ -1244,9 +1244,9 @@ Public Class InvoiceType
         End Using
 
         For Each dr In datT.Rows
-            myb = New InvoiceType(mSysArgs, mDbTransaction)
-            myb.OpenRecordByDataRow(dr)
-            result.Add(myb)
+            record = New InvoiceType(mSysArgs, mDbTransaction)
+            record.OpenRecordByDataRow(dr)
+            result.Add(record)
         Next
 
         ' The list is fully loaded before it is returned. Any LINQ applied to this IQueryable
@@ -1538,7 +1538,7 @@ Public Class InvoiceType
 
         Dim result As New List(Of InvoiceType)
         Dim dr As DataRow
-        Dim myb As InvoiceType
+        Dim record As InvoiceType
 
         Dim fields As String = "SELECT " & " InvoiceTypeId, InvoiceTypeCode, InvoiceTypeDescription, DeletedDate, CreatedDateTime, ConcurTimeStamp FROM [dbo].[InvoiceType]"
 
@@ -1550,9 +1550,9 @@ Public Class InvoiceType
         End Using
 
         For Each dr In datT.Rows
-            myb = New InvoiceType(mSysArgs, mDbTransaction)
-            myb.OpenRecordByDataRow(dr)
-            result.Add(myb)
+            record = New InvoiceType(mSysArgs, mDbTransaction)
+            record.OpenRecordByDataRow(dr)
+            result.Add(record)
         Next
 
         Return result
@@ -1564,12 +1564,12 @@ Public Class InvoiceType
         Dim result As New List(Of InvoiceType)
         Dim datT As DataTable = FetchListWithProperties(filterArgs, propertyList)
 
-        Dim myb As InvoiceType
+        Dim record As InvoiceType
 
         For Each dr As DataRow In datT.Rows
-            myb = New InvoiceType(mSysArgs, mDbTransaction)
-            myb.OpenRecordByDataRow(dr)
-            result.Add(myb)
+            record = New InvoiceType(mSysArgs, mDbTransaction)
+            record.OpenRecordByDataRow(dr)
+            result.Add(record)
         Next
 
         Return result

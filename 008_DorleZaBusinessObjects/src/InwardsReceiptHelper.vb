@@ -457,15 +457,15 @@ Public Class InwardsReceiptHelper
 				' overflow.
 				If .PalletType.EmptyContainerTypeId > 0 Then
 
-					Dim ectsns As New EmptyContainerTransaction(mSysArgs, trans)
-					ectsns.AddNew()
-					ectsns.TransactionDate = .Receipt.ReceiptedDate
-					ectsns.InwardsReceiptId = .ReceiptId
-					ectsns.EmptyContainerTransactionTypeId = DorleZaConstants.EmptyContainerTransactionTypeIndex.CreateNewBins
-					ectsns.SupplierId = .Receipt.SupplierId
-					ectsns.Quantity = .PalletQuantity
-					ectsns.EmptyContainerTypeId = .PalletType.EmptyContainerTypeId
-					Dim tResult = ectsns.SaveRecord()
+					Dim containerTransaction As New EmptyContainerTransaction(mSysArgs, trans)
+					containerTransaction.AddNew()
+					containerTransaction.TransactionDate = .Receipt.ReceiptedDate
+					containerTransaction.InwardsReceiptId = .ReceiptId
+					containerTransaction.EmptyContainerTransactionTypeId = DorleZaConstants.EmptyContainerTransactionTypeIndex.CreateNewBins
+					containerTransaction.SupplierId = .Receipt.SupplierId
+					containerTransaction.Quantity = .PalletQuantity
+					containerTransaction.EmptyContainerTypeId = .PalletType.EmptyContainerTypeId
+					Dim tResult = containerTransaction.SaveRecord()
 
 					If tResult.Result <> IMethodResult.MethodResultStatus.Successful Then
 						Throw New ApplicationException("Unable to create empty bin transaction: " & tResult.ErrorMessage)

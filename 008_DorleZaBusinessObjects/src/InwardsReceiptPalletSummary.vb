@@ -335,8 +335,8 @@ RadPropertyKey(InwardsReceiptPalletSummary.TABLE_NAME, "PalletTypeId"),
     ''' mDataTableInit.
     ''' </summary>
     Public Overrides Sub InitDataRow(ByRef dataRow As DataRow)
-        Dim mybrn As New InwardsReceiptPalletSummary(mSysArgs, mDbTransaction)
-        Dim dat As DataRow = mybrn.mDataTable.NewRow
+        Dim record As New InwardsReceiptPalletSummary(mSysArgs, mDbTransaction)
+        Dim dat As DataRow = record.mDataTable.NewRow
         InitDataRow(dataRow, dat, FieldNames.ToArray)
     End Sub
 

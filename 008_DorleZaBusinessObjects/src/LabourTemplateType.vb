@@ -685,17 +685,17 @@ Public Class LabourTemplateType
   ''' </summary>
   Public Overrides Sub ReActivateRecord(ByVal value As Object)
     If Not "DeletedDate".Length = 0 Then
-      Dim dbyTable As New LabourTemplateType(mSysArgs, mDbTransaction)
+      Dim record As New LabourTemplateType(mSysArgs, mDbTransaction)
       Dim reopen As IMethodResult
-      reopen = dbyTable.OpenRecord(value)
+      reopen = record.OpenRecord(value)
       If reopen.Result <> IMethodResult.MethodResultStatus.Successful Then
         Throw New ApplicationException(reopen.ErrorMessage)
       End If
       ' For records soft deleted and re-reactivated, DeletedDate field is a unique key and should be set to
       ' EmptyDateValue and a new and unique value should be given.
-      Dim originalDeletedDate As Date = dbyTable.DeletedDate.AddMinutes(-1)
-      dbyTable.DeletedDate = EmptyDateValue
-      reopen = dbyTable.SaveRecord()
+      Dim originalDeletedDate As Date = record.DeletedDate.AddMinutes(-1)
+      record.DeletedDate = EmptyDateValue
+      reopen = record.SaveRecord()
       If reopen.Result <> IMethodResult.MethodResultStatus.Successful Then
         Throw New ApplicationException(reopen.ErrorMessage)
       End If
@@ -722,9 +722,9 @@ Public Class LabourTemplateType
       datTable = Data.ExecuteDataTable(mSysArgs, mDbTransaction, myCommand)
     End Using
     For Each row As DataRow In datTable.Rows
-      Dim dby As New LabourTemplateType(mSysArgs, mDbTransaction)
-      dby.OpenRecordByDataRow(row)
-      items.Add(dby)
+      Dim record As New LabourTemplateType(mSysArgs, mDbTransaction)
+      record.OpenRecordByDataRow(row)
+      items.Add(record)
     Next
     ' The result wraps an in-memory array, so LINQ queries on it run in memory, not in SQL.
     Return items.ToArray.AsQueryable
@@ -894,9 +894,9 @@ Public Class LabourTemplateType
       datTable = Data.ExecuteDataTable(mSysArgs, mDbTransaction, myCommand)
     End Using
     For Each row As DataRow In datTable.Rows
-      Dim dby As New LabourTemplateType(mSysArgs, mDbTransaction)
-      dby.OpenRecordByDataRow(row)
-      items.Add(dby)
+      Dim record As New LabourTemplateType(mSysArgs, mDbTransaction)
+      record.OpenRecordByDataRow(row)
+      items.Add(record)
     Next
     Return items
   End Function

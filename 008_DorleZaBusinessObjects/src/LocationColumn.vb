@@ -440,9 +440,9 @@ Public Class LocationColumn
 
             Case Else
                 Dim parentIdAsInteger As Integer = CType(parentId, Integer)
-                Dim filterArpdv As New LocationColumn.FilterArguments
+                Dim filterArgs As New LocationColumn.FilterArguments
 
-                With filterArpdv
+                With filterArgs
                     'Add records for new items in the Check List
                     Dim checkedValue As Integer
                     For i = 0 To checkedValues.Length - 1
@@ -453,7 +453,7 @@ Public Class LocationColumn
                         .ClearFilterParameters()
                         .Id("=") = checkedValue
 
-                        If Not RecordExists(filterArpdv) Then
+                        If Not RecordExists(filterArgs) Then
                             AddNew()
                             Dim rm As Torvovia.Interfaces.IMethodResult = SaveRecord(False)
                             If rm.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
@@ -469,11 +469,11 @@ Public Class LocationColumn
                         .ClearFilterParameters()
                         .Id("=") = checkedValue
 
-                        If RecordExists(filterArpdv) Then
+                        If RecordExists(filterArgs) Then
 
 
                             EnforceDelete = True
-                            Dim rm As Torvovia.Interfaces.IMethodResult = DeleteRecordsByFilterArguments(filterArpdv, False, True)
+                            Dim rm As Torvovia.Interfaces.IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
                             If rm.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
                                 Return rm
                             End If

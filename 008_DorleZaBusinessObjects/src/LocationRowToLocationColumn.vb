@@ -897,29 +897,29 @@ Public Class LocationRowToLocationColumn
     ''' constructor's default parameter before the caller adds its own condition.
     ''' </summary>
     Private Function GetDeleteFilterArguments() As LocationRowToLocationColumn.FilterArguments
-        Dim dbf As New LocationRowToLocationColumn.FilterArguments
+        Dim filterArgs As New LocationRowToLocationColumn.FilterArguments
 
-        If Me.EnforceDelete Then dbf.ClearFilterParameters()
+        If Me.EnforceDelete Then filterArgs.ClearFilterParameters()
 
-        Return dbf
+        Return filterArgs
 
     End Function
 
     Public Function DeleteRecordsByLocationRowId(ByVal value As Integer, ByVal bBroadCastEvents As Boolean, ByVal bIgnoreWarnings As Boolean) As IMethodResult
 
-        Dim dbf As LocationRowToLocationColumn.FilterArguments
-        dbf = Me.GetDeleteFilterArguments
-        dbf.LocationRowId("=") = value
-        Return Me.DeleteRecordsByFilterArguments(dbf, bBroadCastEvents, bIgnoreWarnings)
+        Dim filterArgs As LocationRowToLocationColumn.FilterArguments
+        filterArgs = Me.GetDeleteFilterArguments
+        filterArgs.LocationRowId("=") = value
+        Return Me.DeleteRecordsByFilterArguments(filterArgs, bBroadCastEvents, bIgnoreWarnings)
 
     End Function
 
     Public Function DeleteRecordsByLocationColumnId(ByVal value As Integer, ByVal bBroadCastEvents As Boolean, ByVal bIgnoreWarnings As Boolean) As IMethodResult
 
-        Dim dbf As LocationRowToLocationColumn.FilterArguments
-        dbf = Me.GetDeleteFilterArguments
-        dbf.LocationColumnId("=") = value
-        Return Me.DeleteRecordsByFilterArguments(dbf, bBroadCastEvents, bIgnoreWarnings)
+        Dim filterArgs As LocationRowToLocationColumn.FilterArguments
+        filterArgs = Me.GetDeleteFilterArguments
+        filterArgs.LocationColumnId("=") = value
+        Return Me.DeleteRecordsByFilterArguments(filterArgs, bBroadCastEvents, bIgnoreWarnings)
 
     End Function
 

@@ -241,10 +241,10 @@ Public Class LossType
         '-- Methods initializes the Data Row passed from the calling function
         '-- the purpose of the call back is to allow the specific class to set it's own default values rather than the
         '-- default being used. .e.g. DateReceived field should always be set to Now() rather than MinValue by Default.
-        Dim iTableOps As LossType = New LossType(mSysArgs, mDbTransaction)
+        Dim record As LossType = New LossType(mSysArgs, mDbTransaction)
         ' NewRow yields a row carrying that table's column defaults, which are then applied to the
         ' passed row for the listed fields.
-        Dim dr As DataRow = iTableOps.mDataTable.NewRow
+        Dim dr As DataRow = record.mDataTable.NewRow
         InitDataRow(dataRow, dr, LossType.FieldNames.ToArray())
     End Sub
 
@@ -317,16 +317,16 @@ Public Class LossType
             ' validation, duplicate check, timestamp check, audit and AcceptChanges below never
             ' run on that path.
             Case ISystemArguments.ClientTypeIndex.WeldeMexWcf, ISystemArguments.ClientTypeIndex.AzureApi
-                Dim resultXxxx As IMethodResult = New MethodResult
-                If mSysArgs.DalvaVanProvider.SaveRecordData(Me, ErrorMessage:=resultXxxx.ErrorMessage) Then
+                Dim providerResult As IMethodResult = New MethodResult
+                If mSysArgs.DalvaVanProvider.SaveRecordData(Me, ErrorMessage:=providerResult.ErrorMessage) Then
                     If broadCastEvents Then
                         Me.Broadcast(SoftAction, Me.ID)
                     End If
-                    resultXxxx.Result = IMethodResult.MethodResultStatus.Success
+                    providerResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
-                    resultXxxx.Result = IMethodResult.MethodResultStatus.Failure
+                    providerResult.Result = IMethodResult.MethodResultStatus.Failure
                 End If
-                Return resultXxxx
+                Return providerResult
 
         End Select
 

@@ -475,8 +475,8 @@ Partial Public Class Pack
 
         ' PalletId -1 means the pack is on no pallet, so there is nothing to unpalletise.
         If Not p.PalletId = -1 Then
-          Dim LSK As New Pallet(mSysArgs)
-          If Not LSK.UnPalletisePack(p.PalletId, p.ID, errmsg, False, myTransaction, "", False, DorleZaConstants.TransTypeIndex.Repack_Pallet, True, False) Then
+          Dim palletHelper As New Pallet(mSysArgs)
+          If Not palletHelper.UnPalletisePack(p.PalletId, p.ID, errmsg, False, myTransaction, "", False, DorleZaConstants.TransTypeIndex.Repack_Pallet, True, False) Then
             errmsg = "Failed to unpalletise " & errmsg
             Throw New Exception(errmsg)
           End If

@@ -608,8 +608,8 @@ Partial Public Class Pack
 		End If
 		' A separate Pack on the same transaction is opened and saved, so this instance's fields
 		' are not changed by the reactivation.
-		Dim mPLBP As Pack = New Pack(mSysArgs, mDbTransaction)
-		myMethodResult = mPLBP.OpenRecord(value)
+		Dim record As Pack = New Pack(mSysArgs, mDbTransaction)
+		myMethodResult = record.OpenRecord(value)
 		If myMethodResult.Result <> IMethodResult.MethodResultStatus.Successful Then
 			' Failures are thrown as InvalidOperationException rather than returned, because this
 			' Sub has no result to carry them.
@@ -618,9 +618,9 @@ Partial Public Class Pack
 		' This must be read before DeletedDate is overwritten on the next line. The handed-on time
 		' is one minute before the deletion: a Pack deleted at 10:30 passes 10:29 to
 		' ReActivateChildRecords.
-		origdate = mPLBP.DeletedDate.AddMinutes(-1)
-		mPLBP.DeletedDate = Torvovia.Interfaces.Constants.EmptyDateValue
-		myMethodResult = mPLBP.SaveRecord()
+		origdate = record.DeletedDate.AddMinutes(-1)
+		record.DeletedDate = Torvovia.Interfaces.Constants.EmptyDateValue
+		myMethodResult = record.SaveRecord()
 		If myMethodResult.Result <> IMethodResult.MethodResultStatus.Successful Then
 			Throw New InvalidOperationException(myMethodResult.ErrorMessage)
 		End If

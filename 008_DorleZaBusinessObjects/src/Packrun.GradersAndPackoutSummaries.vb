@@ -261,22 +261,22 @@ Partial Public Class Packrun
 	Public Function SetPackrunStatus(status As PackrunStatus.PackrunStatusIndex) As IMethodResult
 		Dim mr As IMethodResult = Nothing
 		Try
-			Dim cms As Boolean = (status = PackrunStatus.PackrunStatusIndex.Completed)
-			Dim pend As Boolean = (status = PackrunStatus.PackrunStatusIndex.Pending)
+			Dim completed As Boolean = (status = PackrunStatus.PackrunStatusIndex.Completed)
+			Dim pending As Boolean = (status = PackrunStatus.PackrunStatusIndex.Pending)
 			' Completed and pending runs become inactive. Other statuses leave Active
 			' unchanged.
-			If (cms Or pend) Then Active = False
+			If (completed Or pending) Then Active = False
 			' reset the submit to portal now that we're not completed
-			If (Not cms) Then ApprovedForWebPortal = False
+			If (Not completed) Then ApprovedForWebPortal = False
 
 			Me.PackrunStatusId = status
 			' With this setting on, an existing end date is kept and is only filled in on
 			' completion when empty. Otherwise the end date is set to now on completion and
 			' cleared for every other status.
 			If Registry.AppReg(mSysArgs).MaintainEndDateOnCompletedPackruns Then
-				If cms AndAlso EndDateTime = Constants.EmptyDateValue Then EndDateTime = Now
+				If completed AndAlso EndDateTime = Constants.EmptyDateValue Then EndDateTime = Now
 			Else
-				EndDateTime = If(cms, Now, Constants.EmptyDateValue)
+				EndDateTime = If(completed, Now, Constants.EmptyDateValue)
 			End If
 			' The status is saved before any summaries are rebuilt. A failed save is thrown
 			' and returned as the result, so summaries are not touched.
@@ -285,7 +285,7 @@ Partial Public Class Packrun
 
 			Dim reg As AppRegistryWraper = Registry.AppReg(mSysArgs, mDbTransaction)
 			If (reg.UsePackrunFinalisation) Then
-				If cms Then
+				If completed Then
 					Dim ps As New PackrunSummary(mSysArgs, mDbTransaction)
 					' Counts this run's existing summary rows, so the first completion always
 					' builds them.

@@ -380,24 +380,24 @@ Partial Public Class Pallet
 
             ' A null or empty packIds means every pack on the pallet. Ids that are not on this
             ' pallet are ignored.
-            For Each fmp As Pack In If((packIds IsNot Nothing AndAlso packIds.Count > 0), thisPallet.Packs.Where(Function(x) packIds.Contains(x.ID)), thisPallet.Packs)
+            For Each thisPack As Pack In If((packIds IsNot Nothing AndAlso packIds.Count > 0), thisPallet.Packs.Where(Function(x) packIds.Contains(x.ID)), thisPallet.Packs)
 
                 With myTransHeader.CreateTransPack
                     .PalletId = nPalletId
-                    .PackId = CType(fmp.ID, Integer)
+                    .PackId = CType(thisPack.ID, Integer)
                     .DespatchId = nDespatchId
-                    .LookupField = fmp.LookupField
+                    .LookupField = thisPack.LookupField
 
                     .DespatchRef = theDespatch.DespatchRef
                     .DespatchDate = theDespatch.DespatchDate
                     .OrderId = theDespatch.OrderId
 
-                    .Weight = fmp.Weight
-                    .PackedOnDate = fmp.PackedOnDate
-                    .BestBeforeDate = fmp.BestBeforeDate
-                    .HarvestDate = fmp.HarvestDate
+                    .Weight = thisPack.Weight
+                    .PackedOnDate = thisPack.PackedOnDate
+                    .BestBeforeDate = thisPack.BestBeforeDate
+                    .HarvestDate = thisPack.HarvestDate
 
-                    .ProductId = fmp.ProductId
+                    .ProductId = thisPack.ProductId
 
                     ' On undespatch the pack status follows the pallet: DespatchedInProgress
                     ' when the pallet returns to that status, otherwise Packed. When pallet
@@ -422,15 +422,15 @@ Partial Public Class Pallet
                                 If Not isOrderLineFound Then
                                     ' Each lookup asks for a quantity of 1 and the pack's own
                                     ' weight.
-                                    Dim pol = orderValidator.GetValidatedOrderLine(fmp.ProductId, thisPallet.FacilityId, 1, fmp.Weight)
+                                    Dim pol = orderValidator.GetValidatedOrderLine(thisPack.ProductId, thisPallet.FacilityId, 1, thisPack.Weight)
                                     packAllocOrderLine = CInt(pol.ID)
                                     isOrderLineFound = pol.OrderUnitTypeId <> OrderUnitTypeIndex.units
                                 End If
                                 .DespatchOrderLineId = packAllocOrderLine
                             Else
-                                .DespatchOrderLineId = CInt(orderValidator.GetValidatedOrderLine(fmp.ProductId, thisPallet.FacilityId, 1, fmp.Weight).ID)
+                                .DespatchOrderLineId = CInt(orderValidator.GetValidatedOrderLine(thisPack.ProductId, thisPallet.FacilityId, 1, thisPack.Weight).ID)
                             End If
-                            If loggingDispatch AndAlso (.DespatchOrderLineId < 1 AndAlso loggingDispatch) Then LogAutoTransferMessage(thisPallet.LookupField + " Pack: " & fmp.ID & "DespatchOrderLineId " & .DespatchOrderLineId, False, MethodBase.GetCurrentMethod().Name)
+                            If loggingDispatch AndAlso (.DespatchOrderLineId < 1 AndAlso loggingDispatch) Then LogAutoTransferMessage(thisPallet.LookupField + " Pack: " & thisPack.ID & "DespatchOrderLineId " & .DespatchOrderLineId, False, MethodBase.GetCurrentMethod().Name)
                         End If
                         Select Case theDespatch.Order.OrderTypeId
                             Case OrderTypeIndex.Pallet_Sell
@@ -442,7 +442,7 @@ Partial Public Class Pallet
                                 .CustomerId = -1
                                 If enableTransactionStatus Then
                                     .PackStatusId = PackStatus.PackStatusIndex.Transit
-                                    .FacilityId = fmp.FacilityId
+                                    .FacilityId = thisPack.FacilityId
                                 Else
                                     ' Unlike the pallet, a pack moved without transit status
                                     ' is always set to Packed, not left at its current status.
@@ -453,7 +453,7 @@ Partial Public Class Pallet
                                 .CustomerId = -1
                                 If enableTransactionStatus Then
                                     .PackStatusId = PackStatus.PackStatusIndex.Transit
-                                    .FacilityId = fmp.FacilityId
+                                    .FacilityId = thisPack.FacilityId
                                 Else
                                     .FacilityId = theDespatch.Order.FacilityId
                                     .PackStatusId = PackStatus.PackStatusIndex.Packed
@@ -463,7 +463,7 @@ Partial Public Class Pallet
                                 .FacilityId = -1
                                 .CustomerId = -1
                         End Select
-                        If Log AndAlso loggingDispatch AndAlso (.FacilityId < 1 Or fmp.PackStatusId < 1) Then LogAutoTransferMessage(thisPallet.LookupField + " Pack: " & fmp.ID & " Faci: " & .FacilityId & " PStat: " & fmp.PackStatusId, False, MethodBase.GetCurrentMethod().Name)
+                        If Log AndAlso loggingDispatch AndAlso (.FacilityId < 1 Or thisPack.PackStatusId < 1) Then LogAutoTransferMessage(thisPallet.LookupField + " Pack: " & thisPack.ID & " Faci: " & .FacilityId & " PStat: " & thisPack.PackStatusId, False, MethodBase.GetCurrentMethod().Name)
                     End If
                 End With
             Next

@@ -1473,8 +1473,8 @@ Public Class PalletIndicatorType
 
     Public Overrides Sub ReActivateRecord(ByVal value As Object)
         If FieldNames.DeletedDate.Length = 0 Then Return
-        Dim oppType As New PalletIndicatorType(mSysArgs, mDbTransaction)
-        Dim m As IMethodResult = oppType.OpenRecord(value)
+        Dim record As New PalletIndicatorType(mSysArgs, mDbTransaction)
+        Dim m As IMethodResult = record.OpenRecord(value)
         If m.Result <> IMethodResult.MethodResultStatus.Success Then
             Throw New ApplicationException(m.ErrorMessage)
         End If
@@ -1482,12 +1482,12 @@ Public Class PalletIndicatorType
         ' example, a type deleted at 10:30 passes 10:29 to
         ' ListAsPalletIndicatorsByPalletIndicatorTypeId. The old DeletedDate has to be captured
         ' here, because the next line clears it.
-        Dim deletedDate As Date = oppType.DeletedDate.AddMinutes(-1)
-        oppType.DeletedDate = Constants.EmptyDateValue
+        Dim deletedDate As Date = record.DeletedDate.AddMinutes(-1)
+        record.DeletedDate = Constants.EmptyDateValue
         ' Saving goes through the normal SaveRecord path, so uniqueness and timestamp checks
         ' apply, and pallet indicators are recalculated before any child is touched. Failures are
         ' thrown as ApplicationException rather than returned as a MethodResult.
-        m = oppType.SaveRecord()
+        m = record.SaveRecord()
         If m.Result <> IMethodResult.MethodResultStatus.Success Then
             Throw New ApplicationException(m.ErrorMessage)
         End If

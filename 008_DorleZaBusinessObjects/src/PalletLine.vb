@@ -862,8 +862,8 @@ Imports DorleZa.Interfaces
 
         ' A new instance is created only to get a row holding the column defaults from
         ' mDataTableInit.
-        Dim dlc As PalletLine = New PalletLine(mSysArgs, mDbTransaction)
-        Dim defaultRow As DataRow = dlc.mDataTable.NewRow()
+        Dim record As PalletLine = New PalletLine(mSysArgs, mDbTransaction)
+        Dim defaultRow As DataRow = record.mDataTable.NewRow()
         InitDataRow(dataRow, defaultRow, FieldNames.ToArray())
 
     End Sub

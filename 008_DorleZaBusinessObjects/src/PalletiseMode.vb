@@ -1166,7 +1166,7 @@ Public Class PalletiseMode
         ' transaction. The list is filled completely before AsQueryable, so any LINQ applied
         ' to the result runs in memory over these objects, not as SQL.
         Dim c As PalletiseMode
-        Dim rds As List(Of PalletiseMode) = New List(Of PalletiseMode)
+        Dim items As List(Of PalletiseMode) = New List(Of PalletiseMode)
         Dim dat As DataTable
         Dim SQL As String
         SQL = "SELECT  PalletiseModeId, PalletiseModeCode, PalletiseModeDescription, DeletedDate, CreatedDateTime, ConcurTimeStamp FROM [dbo].[PalletiseMode]"
@@ -1185,11 +1185,11 @@ Public Class PalletiseMode
                 '-- Open the record from the existing data row
                 .OpenRecordByDataRow(r)
                 '-- and add it to the list
-                rds.Add(c)
+                items.Add(c)
             End With
         Next
         '-- All done, so return the ArrayList
-        Return rds.ToArray.AsQueryable
+        Return items.ToArray.AsQueryable
     End Function
 
     ''' <summary>
@@ -1390,7 +1390,7 @@ Public Class PalletiseMode
     ''' public method  in where you will get Intellisense support.</remarks>
     Private Function ListAsPalletiseModes(filterArgs As IFilterArguments) As List(Of PalletiseMode)
         Dim c As PalletiseMode
-        Dim rds As List(Of PalletiseMode) = New List(Of PalletiseMode)
+        Dim items As List(Of PalletiseMode) = New List(Of PalletiseMode)
         Dim SQL As String
         SQL = "SELECT  PalletiseModeId, PalletiseModeCode, PalletiseModeDescription, DeletedDate, CreatedDateTime, ConcurTimeStamp FROM [dbo].[PalletiseMode]"
         Dim fields As String = String.Empty
@@ -1409,11 +1409,11 @@ Public Class PalletiseMode
                 '-- Open the record from the existing data row
                 .OpenRecordByDataRow(r)
                 '-- and add it to the list
-                rds.Add(c)
+                items.Add(c)
             End With
         Next
         '-- All done, so return the ArrayList
-        Return rds
+        Return items
     End Function
 
     ''' <summary>

@@ -378,8 +378,8 @@ Public Class PaymentMethod
         Get
             ' This runs a query every time the property is read. Callers should keep the returned
             ' list rather than reading the property repeatedly.
-            Dim ody As New ProductOwner(mSysArgs, mDbTransaction)
-            Return ody.ListAsProductOwnersByPaymentMethodId(CInt(ID), CreatedDateTime)
+            Dim child As New ProductOwner(mSysArgs, mDbTransaction)
+            Return child.ListAsProductOwnersByPaymentMethodId(CInt(ID), CreatedDateTime)
         End Get
     End Property
 
@@ -1164,25 +1164,25 @@ Public Class PaymentMethod
     Public Overrides Sub ReActivateRecord(value As Object)
         ' FieldNames.DeletedDate is a non-empty constant, so reactivation always runs.
         If Not FieldNames.DeletedDate.Length = 0 Then
-            Dim ody As New PaymentMethod(mSysArgs, mDbTransaction)
+            Dim record As New PaymentMethod(mSysArgs, mDbTransaction)
             ' A separate instance is used, so the record loaded in this object is not replaced by
             ' the reactivation. A failed open or save throws ApplicationException instead of
             ' returning a result.
-            Dim returnResult As IMethodResult = ody.OpenRecord(value)
+            Dim returnResult As IMethodResult = record.OpenRecord(value)
             If returnResult.Result <> MethodResultStatus.Successful Then
                 Throw New ApplicationException(returnResult.ErrorMessage)
             End If
 
             'Pickup the original deleted date and save then roll back a minute 
             'from that date so that the child deleted items can be reactivated.
-            Dim orginalDeletedDate As DateTime = ody.DeletedDate
+            Dim orginalDeletedDate As DateTime = record.DeletedDate
             ' For example, a record deleted at 10:30 looks up its children with 10:29 as the date.
             orginalDeletedDate = orginalDeletedDate.AddMinutes(-1)
             'Set the Payment Method to re-activate
-            ody.DeletedDate = Constants.EmptyDateValue
+            record.DeletedDate = Constants.EmptyDateValue
             ' The parent is saved before the children are reactivated, so children are never
             ' reactivated under a payment method that is still deleted.
-            returnResult = ody.SaveRecord()
+            returnResult = record.SaveRecord()
             If returnResult.Result <> MethodResultStatus.Successful Then
                 Throw New ApplicationException(returnResult.ErrorMessage)
             End If
@@ -1200,8 +1200,8 @@ Public Class PaymentMethod
     ''' <remarks>Used to cancel a previous DeleteRecord
     ''' where data was deleted in error.</remarks>
     Public Overrides Sub ReActivateChildRecords(value As Object, originalDeletedDate As DateTime)
-        Dim ody As New ProductOwner(mSysArgs, mDbTransaction)
-        Dim childData As List(Of ProductOwner) = ody.ListAsProductOwnersByPaymentMethodId(CInt(value), originalDeletedDate)
+        Dim child As New ProductOwner(mSysArgs, mDbTransaction)
+        Dim childData As List(Of ProductOwner) = child.ListAsProductOwnersByPaymentMethodId(CInt(value), originalDeletedDate)
         For Each childRecord As ProductOwner In childData
             ' Each child reactivates itself through its own ReActivateRecord, using its own ID.
             childRecord.ReActivateRecord(childRecord.ID)

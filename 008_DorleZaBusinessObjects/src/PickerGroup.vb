@@ -1069,7 +1069,7 @@ Public Class PickerGroup
     ''' <remarks></remarks>
     Private Function ListAsPickerGroups(ByVal filterArgs As IFilterArguments) As List(Of PickerGroup)
         ' Initialise our list object we will use to return data.
-        Dim emps As New List(Of PickerGroup)
+        Dim pickerGroups As New List(Of PickerGroup)
         Dim datTable As DataTable
         Dim datRow As DataRow
         Dim bo As PickerGroup
@@ -1092,11 +1092,11 @@ Public Class PickerGroup
             ' Fully populate the object with the fresh data.
             bo.OpenRecordByDataRow(datRow)
             ' Add temporary business object into our collection to return.
-            emps.Add(bo)
+            pickerGroups.Add(bo)
         Next
 
         ' Return our freshly queried dataset.
-        Return emps
+        Return pickerGroups
     End Function
     ''' <summary>
     ''' List as IQueryable of PickerGroups by DeletedDate.

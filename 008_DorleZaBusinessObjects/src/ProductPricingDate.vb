@@ -1035,7 +1035,7 @@ Public Class ProductPricingDate
 
     Private Function ProductPricingDates(ByVal filterArgs As IFilterArguments) As IQueryable(Of ProductPricingDate)
         'This improved function replaces List as IQueryable used prior to October 2015
-        Dim psnRecords As New List(Of ProductPricingDate)
+        Dim records As New List(Of ProductPricingDate)
         Dim strSQL As String = "SELECT  ProductPricingDateId, ProductPricingDateCode, ProductPricingDateDescription, DeletedDate, CreatedDateTime, ConcurTimeStamp FROM [dbo].[ProductPricingDate]"
         Dim datTable As DataTable
         ' Each row read becomes its own ProductPricingDate in this transaction through
@@ -1044,13 +1044,13 @@ Public Class ProductPricingDate
             datTable = Data.ExecuteDataTable(Me.mSysArgs, Me.mDbTransaction, datCommand)
         End Using
         For Each datRow As DataRow In datTable.Rows
-            Dim atcCtry As New ProductPricingDate(Me.mSysArgs, Me.mDbTransaction)
-            atcCtry.OpenRecordByDataRow(datRow)
-            psnRecords.Add(atcCtry)
+            Dim record As New ProductPricingDate(Me.mSysArgs, Me.mDbTransaction)
+            record.OpenRecordByDataRow(datRow)
+            records.Add(record)
         Next
         ' The query has already run. Further LINQ on the result is evaluated in memory over the
         ' loaded rows, not sent to the database.
-        Return psnRecords.ToArray.AsQueryable
+        Return records.ToArray.AsQueryable
     End Function
 #End Region
 
@@ -1229,18 +1229,18 @@ Public Class ProductPricingDate
     End Function
 
     Private Function ListAsProductPricingDates(ByVal filterArgs As IFilterArguments) As List(Of ProductPricingDate)
-        Dim psnRecords As New List(Of ProductPricingDate)
+        Dim records As New List(Of ProductPricingDate)
         Dim strSQL As String = "SELECT  ProductPricingDateId, ProductPricingDateCode, ProductPricingDateDescription, DeletedDate, CreatedDateTime, ConcurTimeStamp FROM [dbo].[ProductPricingDate]"
         Dim datTable As DataTable
         Using datCommand As DbCommand = Data.CreateCommand(Me.mDb, Me.mDbTransaction, filterArgs, strSQL, String.Empty)
             datTable = Data.ExecuteDataTable(Me.mSysArgs, Me.mDbTransaction, datCommand)
         End Using
         For Each datRow As DataRow In datTable.Rows
-            Dim atcCtry As New ProductPricingDate(Me.mSysArgs, Me.mDbTransaction)
-            atcCtry.OpenRecordByDataRow(datRow)
-            psnRecords.Add(atcCtry)
+            Dim record As New ProductPricingDate(Me.mSysArgs, Me.mDbTransaction)
+            record.OpenRecordByDataRow(datRow)
+            records.Add(record)
         Next
-        Return psnRecords
+        Return records
     End Function
 
 #End Region

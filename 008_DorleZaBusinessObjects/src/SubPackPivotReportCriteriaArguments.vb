@@ -9,17 +9,17 @@ Partial Public Class ReportDataFactory
                 ' caller always gets a new list, so adding to or removing from it leaves the
                 ' stored filter unchanged. When no SubProductId filter exists, the result is an
                 ' empty list, never Nothing.
-                Dim lvd = Me.GetFilterParameter(ViewTableName, "SubProductId")
-                If lvd Is Nothing Then Return New List(Of Object)
-                Dim lvs As New List(Of Object)
-                If TypeOf lvd.FieldValue Is IList Then
-                    For Each lValue As Object In CType(lvd.FieldValue, IList)
-                        lvs.Add(lValue)
+                Dim filterParameter = Me.GetFilterParameter(ViewTableName, "SubProductId")
+                If filterParameter Is Nothing Then Return New List(Of Object)
+                Dim values As New List(Of Object)
+                If TypeOf filterParameter.FieldValue Is IList Then
+                    For Each lValue As Object In CType(filterParameter.FieldValue, IList)
+                        values.Add(lValue)
                     Next
                 Else
-                    lvs.Add(lvd.FieldValue)
+                    values.Add(filterParameter.FieldValue)
                 End If
-                Return lvs
+                Return values
             End Get
             Set(value As List(Of Object))
                 ' This setter stores the ids with no operator and no description text. Call
@@ -127,17 +127,17 @@ Partial Public Class ReportDataFactory
                 ' SetPackrunId, the PackrunId property, this property and SetPackrunIds all use
                 ' the same PackrunId key. A single id stored by the scalar setters therefore reads
                 ' back here as a one-item list.
-                Dim lvd = Me.GetFilterParameter(ViewTableName, "PackrunId")
-                If lvd Is Nothing Then Return New List(Of Object)
-                Dim lvs As New List(Of Object)
-                If TypeOf lvd.FieldValue Is IList Then
-                    For Each lValue As Object In CType(lvd.FieldValue, IList)
-                        lvs.Add(lValue)
+                Dim filterParameter = Me.GetFilterParameter(ViewTableName, "PackrunId")
+                If filterParameter Is Nothing Then Return New List(Of Object)
+                Dim values As New List(Of Object)
+                If TypeOf filterParameter.FieldValue Is IList Then
+                    For Each lValue As Object In CType(filterParameter.FieldValue, IList)
+                        values.Add(lValue)
                     Next
                 Else
-                    lvs.Add(lvd.FieldValue)
+                    values.Add(filterParameter.FieldValue)
                 End If
-                Return lvs
+                Return values
             End Get
             Set(value As List(Of Object))
                 Me.SetFilter(ViewTableName, "PackrunId", DbType.Int32, value)
@@ -203,17 +203,17 @@ Partial Public Class ReportDataFactory
             Get
                 ' Same single-or-list handling as SubProductIds. A grade stored by SetPackGradeId
                 ' comes back as a one-item list.
-                Dim lvd = Me.GetFilterParameter(ViewTableName, "PackGradeId")
-                If lvd Is Nothing Then Return New List(Of Object)
-                Dim lvs As New List(Of Object)
-                If TypeOf lvd.FieldValue Is IList Then
-                    For Each lValue As Object In CType(lvd.FieldValue, IList)
-                        lvs.Add(lValue)
+                Dim filterParameter = Me.GetFilterParameter(ViewTableName, "PackGradeId")
+                If filterParameter Is Nothing Then Return New List(Of Object)
+                Dim values As New List(Of Object)
+                If TypeOf filterParameter.FieldValue Is IList Then
+                    For Each lValue As Object In CType(filterParameter.FieldValue, IList)
+                        values.Add(lValue)
                     Next
                 Else
-                    lvs.Add(lvd.FieldValue)
+                    values.Add(filterParameter.FieldValue)
                 End If
-                Return lvs
+                Return values
             End Get
             Set(value As List(Of Object))
                 Me.SetFilter(ViewTableName, "PackGradeId", DbType.Int32, value)
@@ -293,17 +293,17 @@ Partial Public Class ReportDataFactory
             Get
                 ' Same single-or-list handling as SubProductIds. A variety stored by
                 ' SetPackVarietyId comes back as a one-item list.
-                Dim lvd = Me.GetFilterParameter(ViewTableName, "PackVarietyId")
-                If lvd Is Nothing Then Return New List(Of Object)
-                Dim lvs As New List(Of Object)
-                If TypeOf lvd.FieldValue Is IList Then
-                    For Each lValue As Object In CType(lvd.FieldValue, IList)
-                        lvs.Add(lValue)
+                Dim filterParameter = Me.GetFilterParameter(ViewTableName, "PackVarietyId")
+                If filterParameter Is Nothing Then Return New List(Of Object)
+                Dim values As New List(Of Object)
+                If TypeOf filterParameter.FieldValue Is IList Then
+                    For Each lValue As Object In CType(filterParameter.FieldValue, IList)
+                        values.Add(lValue)
                     Next
                 Else
-                    lvs.Add(lvd.FieldValue)
+                    values.Add(filterParameter.FieldValue)
                 End If
-                Return lvs
+                Return values
             End Get
             Set(value As List(Of Object))
                 Me.SetFilter(ViewTableName, "PackVarietyId", DbType.Int32, value)
@@ -383,17 +383,17 @@ Partial Public Class ReportDataFactory
             Get
                 ' Same single-or-list handling as SubProductIds. A produce stored by
                 ' SetPackProduceId comes back as a one-item list.
-                Dim lvd = Me.GetFilterParameter(ViewTableName, "PackProduceId")
-                If lvd Is Nothing Then Return New List(Of Object)
-                Dim lvs As New List(Of Object)
-                If TypeOf lvd.FieldValue Is IList Then
-                    For Each lValue As Object In CType(lvd.FieldValue, IList)
-                        lvs.Add(lValue)
+                Dim filterParameter = Me.GetFilterParameter(ViewTableName, "PackProduceId")
+                If filterParameter Is Nothing Then Return New List(Of Object)
+                Dim values As New List(Of Object)
+                If TypeOf filterParameter.FieldValue Is IList Then
+                    For Each lValue As Object In CType(filterParameter.FieldValue, IList)
+                        values.Add(lValue)
                     Next
                 Else
-                    lvs.Add(lvd.FieldValue)
+                    values.Add(filterParameter.FieldValue)
                 End If
-                Return lvs
+                Return values
             End Get
             Set(value As List(Of Object))
                 Me.SetFilter(ViewTableName, "PackProduceId", DbType.Int32, value)
@@ -473,17 +473,17 @@ Partial Public Class ReportDataFactory
             Get
                 ' Same single-or-list handling as SubProductIds. A variety stored by
                 ' SetSubPackVarietyId comes back as a one-item list.
-                Dim lvd = Me.GetFilterParameter(ViewTableName, "SubPackVarietyId")
-                If lvd Is Nothing Then Return New List(Of Object)
-                Dim lvs As New List(Of Object)
-                If TypeOf lvd.FieldValue Is IList Then
-                    For Each lValue As Object In CType(lvd.FieldValue, IList)
-                        lvs.Add(lValue)
+                Dim filterParameter = Me.GetFilterParameter(ViewTableName, "SubPackVarietyId")
+                If filterParameter Is Nothing Then Return New List(Of Object)
+                Dim values As New List(Of Object)
+                If TypeOf filterParameter.FieldValue Is IList Then
+                    For Each lValue As Object In CType(filterParameter.FieldValue, IList)
+                        values.Add(lValue)
                     Next
                 Else
-                    lvs.Add(lvd.FieldValue)
+                    values.Add(filterParameter.FieldValue)
                 End If
-                Return lvs
+                Return values
             End Get
             Set(value As List(Of Object))
                 Me.SetFilter(ViewTableName, "SubPackVarietyId", DbType.Int32, value)

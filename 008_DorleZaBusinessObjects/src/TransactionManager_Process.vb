@@ -66,9 +66,9 @@ Partial Public Class TransactionManager
         ' Runs after the pack insert so each pack has its ID. Trans packs are matched to packs by
         ' LookupField. If no pack shares the LookupField, FirstOrDefault returns Nothing and reading
         ' ID throws.
-        For Each ehb In processObjects.TransHeader.TransPack
-            Dim i = ehb
-            ehb.PackId = l_Packs.Where(Function(o) o.LookupField = i.LookupField).FirstOrDefault().ID
+        For Each transPack In processObjects.TransHeader.TransPack
+            Dim i = transPack
+            transPack.PackId = l_Packs.Where(Function(o) o.LookupField = i.LookupField).FirstOrDefault().ID
         Next
         ' Trans packs are inserted only after PackId is set on each one.
         l_ReturnValue = l_BulkManager.Process(processObjects.TransHeader.TransPack, BulkTransactionManager.BulkTransactionType.Insert, True)
@@ -175,9 +175,9 @@ Partial Public Class TransactionManager
             End If
         Next
 
-        For Each ehb In processObjects.TransHeader.TransPack
-            Dim i = ehb
-            ehb.PackId = l_Packs.Where(Function(o) o.LookupField = i.LookupField).FirstOrDefault().ID
+        For Each transPack In processObjects.TransHeader.TransPack
+            Dim i = transPack
+            transPack.PackId = l_Packs.Where(Function(o) o.LookupField = i.LookupField).FirstOrDefault().ID
         Next
 
         l_ReturnValue = l_BulkManager.Process(processObjects.TransHeader.TransPack, BulkTransactionManager.BulkTransactionType.Insert, True)

@@ -146,8 +146,8 @@ namespace DorleZa.ApplicationLogic.StockReturns
                             var pro = new TransactionManagerProcessObjects(_sysArgs, trans, transDetailHeader);
                             trMan.Process(pro);
 
-                            var pro2 = new TransactionManagerProcessObjects(_sysArgs, trans, transDetailHeaderPack);
-                            trMan.Process(pro2);
+                            var processObjects = new TransactionManagerProcessObjects(_sysArgs, trans, transDetailHeaderPack);
+                            trMan.Process(processObjects);
                         }
                     }
                     
@@ -212,11 +212,11 @@ namespace DorleZa.ApplicationLogic.StockReturns
                 {
                     pack.OpenRecord(packId);
 
-                    var dt2 = QuerySourcePallet(packId, tran);
+                    var packSourceRows = QuerySourcePallet(packId, tran);
                     if (dt == null)
-                        dt = dt2;
+                        dt = packSourceRows;
                     else
-                        dt.Merge(dt2);
+                        dt.Merge(packSourceRows);
                 }
 
                 var palletPacks = dt.AsEnumerable().GroupBy(dr => dr.NzStr("PalletNumber"));
@@ -352,8 +352,8 @@ namespace DorleZa.ApplicationLogic.StockReturns
 				    transPack.BestBeforeDate = pack.BestBeforeDate;
 				}
 
-				var pro1 = new TransactionManagerProcessObjects(_sysArgs, trans, transHeadPacks);
-				trMan.Process(pro1);
+				var processObjects = new TransactionManagerProcessObjects(_sysArgs, trans, transHeadPacks);
+				trMan.Process(processObjects);
 
 				if (!outerTransaction)
 				{

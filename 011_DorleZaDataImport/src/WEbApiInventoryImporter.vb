@@ -338,8 +338,8 @@ Public Class WebApiInventoryImporter
                 If packerId <= 0 Then _
                 Throw New ApplicationException("Could not find packer: " & packr.Key)
 
-                Dim dummyPrId As Integer = 0
-                result = PRmanager.GetDummyRunForPacker(_sysargs, packerId, dummyPrId, tran)
+                Dim dummyPackJobId As Integer = 0
+                result = PRmanager.GetDummyRunForPacker(_sysargs, packerId, dummyPackJobId, tran)
                 If result.Result <> ResultStatus.Success Then
                     Throw New ApplicationException("Could not find/create dummy packrun for packer: " & result.ErrorMessage)
                 End If
@@ -397,7 +397,7 @@ Public Class WebApiInventoryImporter
                             ' number the pack was created with is read back from newPackNumber.
                             result = packObject.CreatePack(
                                 If(generatePackNumbers, String.Empty, pack.PackNumber),
-                                facilityId, dummyPrId, productID, batchId, plantingId, pack.Weight,
+                                facilityId, dummyPackJobId, productID, batchId, plantingId, pack.Weight,
                                 pack.PackDate, batchPacks.Key.HarvestDate, pack.BestBeforeDate,
                                 pack.DisplayUntilDate, packerId, tran,
                                 PackStatus.PackStatusIndex.Available, newPackNumber, fairTrade)

@@ -369,7 +369,7 @@ Public Class RunPackoutReportDalvaTroStandardCombined
 
                     Dim averageRRCount As Decimal = 0
                     Dim sizeCount As Decimal = 0
-                    Dim ppp As Decimal = 0
+                    Dim weightShare As Decimal = 0
                     For Each row As DataRow In dt.Rows
                         Dim mmCount = row.NzStr("MMCount")
                         Dim countMin = row.NzInt("MMCountMin")
@@ -382,14 +382,14 @@ Public Class RunPackoutReportDalvaTroStandardCombined
                             ' Midpoint of the size range, e.g. 70 and 75 give 72.5.
                             sizeCount = ((countMin + countMax) / 2)
                         End If
-                        ppp = 0
+                        weightShare = 0
 
                         If gradeTotalPackedWeight <> 0 Then
-                            ppp = row.NzDec("PackedWeight") / gradeTotalPackedWeight
+                            weightShare = row.NzDec("PackedWeight") / gradeTotalPackedWeight
                         End If
                         ' Weight-averaged size. E.g. 60% of the grade weight at 72 and 40% at 80
                         ' gives 43.2 + 32 = 75.20 (avg.).
-                        averageRRCount += sizeCount * ppp
+                        averageRRCount += sizeCount * weightShare
 
                     Next
 

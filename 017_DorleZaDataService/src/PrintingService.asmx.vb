@@ -432,8 +432,8 @@ Partial Public Class PrintingService
         ByVal hash As String
         ) As MobileCustomerProductListModel Implements IFreshMobileContract.FetchCustomerProductPricing
         Try
-            Dim kdf As New CustomerProductDataFetch(MainSysArgs, hash:=hash)
-            Return kdf.FetchCustomerProducts()
+            Dim dataFetch As New CustomerProductDataFetch(MainSysArgs, hash:=hash)
+            Return dataFetch.FetchCustomerProducts()
         Catch ex As Exception
             Throw ex
         End Try
@@ -477,26 +477,26 @@ Partial Public Class PrintingService
     ''' </summary>
     <WebMethod(Description:="Fetches orders by customer")>
     Public Function FetchCustomerOrders(ByVal customerCode As String) As List(Of MobileOrderModel) Implements IFreshMobileContract.FetchCustomerOrders
-        Dim cdf As New OrderDataFetch(MainSysArgs)
-        Return cdf.FetchCustomerOrders(customerCode)
+        Dim orderFetch As New OrderDataFetch(MainSysArgs)
+        Return orderFetch.FetchCustomerOrders(customerCode)
     End Function
 
     <WebMethod(Description:="Fetches orders by order date")>
     Public Function FetchCustomerOrdersByOrderDate(ByVal orderDate As Date) As List(Of MobileOrderModel) Implements IFreshMobileContract.FetchCustomerOrdersByOrderDate
-        Dim cdf As New OrderDataFetch(MainSysArgs)
-        Return cdf.FetchCustomerOrdersByOrderDate(orderDate)
+        Dim orderFetch As New OrderDataFetch(MainSysArgs)
+        Return orderFetch.FetchCustomerOrdersByOrderDate(orderDate)
     End Function
 
     <WebMethod(Description:="Fetches orders by required date")>
     Public Function FetchCustomerOrdersByRequiredDate(ByVal requiredDate As Date) As List(Of MobileOrderModel) Implements IFreshMobileContract.FetchCustomerOrdersByRequiredDate
-        Dim cdf As New OrderDataFetch(MainSysArgs)
-        Return cdf.FetchCustomerOrdersByRequiredDate(requiredDate)
+        Dim orderFetch As New OrderDataFetch(MainSysArgs)
+        Return orderFetch.FetchCustomerOrdersByRequiredDate(requiredDate)
     End Function
 
     <WebMethod(Description:="Fetches orders by status description")>
     Public Function FetchCustomerOrdersByStatus(ByVal statusDescription As String) As List(Of MobileOrderModel) Implements IFreshMobileContract.FetchCustomerOrdersByStatus
-        Dim cdf As New OrderDataFetch(MainSysArgs)
-        Return cdf.FetchCustomerOrdersByStatus(statusDescription)
+        Dim orderFetch As New OrderDataFetch(MainSysArgs)
+        Return orderFetch.FetchCustomerOrdersByStatus(statusDescription)
     End Function
 
     ''' <summary>

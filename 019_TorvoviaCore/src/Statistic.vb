@@ -479,15 +479,15 @@ Partial Public Class Statistic
     'Statistic has a link table record in table StatisticCanvasLayoutToPanel where StatisticId matches this Statistic record's StatisticId
     Public ReadOnly Property StatisticCanvasLayoutToPanels As List(Of StatisticCanvasLayoutToPanel)
         Get
-            Dim acctEnts As New StatisticCanvasLayoutToPanel(Me.mSysArgs, Me.mDbTransaction)
-            Return acctEnts.ListAsStatisticCanvasLayoutToPanelsByStatisticId(Me.ID)
+            Dim child As New StatisticCanvasLayoutToPanel(Me.mSysArgs, Me.mDbTransaction)
+            Return child.ListAsStatisticCanvasLayoutToPanelsByStatisticId(Me.ID)
         End Get
     End Property
     'Statistic has a link table record in table StatisticFilter where StatisticId matches this Statistic record's StatisticId
     Public ReadOnly Property StatisticFilters As List(Of StatisticFilter)
         Get
-            Dim acctEnts As New StatisticFilter(Me.mSysArgs, Me.mDbTransaction)
-            Return acctEnts.ListAsStatisticFiltersByStatisticId(Me.ID, Me.CreatedDateTime)
+            Dim child As New StatisticFilter(Me.mSysArgs, Me.mDbTransaction)
+            Return child.ListAsStatisticFiltersByStatisticId(Me.ID, Me.CreatedDateTime)
         End Get
     End Property
 #End Region

@@ -797,27 +797,27 @@ Public Class FormSecurityView
 
 
         Dim Tag As String
-        For Each mtl As TreeListNode In MyTVNodes
-            With mtl
+        For Each treeNode As TreeListNode In MyTVNodes
+            With treeNode
                 Try
                     If bKeyFieldNameDefined Then
                         If sKeyFieldName = "Guid" Then
-                            Tag = CType(mtl.GetValue(MyTreeView.KeyFieldName), Guid).ToString
+                            Tag = CType(treeNode.GetValue(MyTreeView.KeyFieldName), Guid).ToString
                         Else
-                            Tag = CType(mtl.GetValue(MyTreeView.KeyFieldName), String)
+                            Tag = CType(treeNode.GetValue(MyTreeView.KeyFieldName), String)
                         End If
-                        MyNode = NodeAdd(MyTreeView, CType(mtl.GetValue(0), String), MyTreeView.Name, parentNode, Tag, "")
+                        MyNode = NodeAdd(MyTreeView, CType(treeNode.GetValue(0), String), MyTreeView.Name, parentNode, Tag, "")
                     Else
                         ' Without a key field, the display text of column 0 is both text and key.
                         ' Two nodes with the same text therefore share a key.
                         pszText = .GetDisplayText(0)
                         MyNode = NodeAdd(MyTreeView, pszText, MyTreeView.Name, parentNode, pszText, "")
                     End If
-                    DevExpressTreeNodesAdd(MyTreeView, mtl.Nodes, MyNode)
+                    DevExpressTreeNodesAdd(MyTreeView, treeNode.Nodes, MyNode)
                 Catch ex As Exception
                 End Try
             End With
-        Next mtl
+        Next treeNode
     End Sub
 
     ''' <summary>
@@ -1330,50 +1330,50 @@ Public Class FormSecurityView
         Dim MyNode As TreeListNode
         If parentNode Is Nothing Then
 
-            For Each mtl As TreeListNode In TrVwMain.Nodes
-                If Not mtl.Tag Is Nothing Then
-                    With CType(mtl.Tag, ObjectSecurityNode)
+            For Each treeNode As TreeListNode In TrVwMain.Nodes
+                If Not treeNode.Tag Is Nothing Then
+                    With CType(treeNode.Tag, ObjectSecurityNode)
                         If .AssemblyName = assemblyName And .ParentName = parentName And .ChildName = childName And .KeyName = keyName Then
                             'Found in root nodes
-                            GetNodeByAssemblyParentChildAndKey = mtl
+                            GetNodeByAssemblyParentChildAndKey = treeNode
                             Exit Function
                         End If
                     End With
                 End If
 
                 'no match so far so compare subnodes
-                If mtl.HasChildren Then
-                    MyNode = GetNodeByAssemblyParentChildAndKey(assemblyName, parentName, childName, keyName, mtl)
+                If treeNode.HasChildren Then
+                    MyNode = GetNodeByAssemblyParentChildAndKey(assemblyName, parentName, childName, keyName, treeNode)
                     If Not MyNode Is Nothing Then
                         GetNodeByAssemblyParentChildAndKey = MyNode
                         Exit Function
                     End If
                 End If
 
-            Next mtl
+            Next treeNode
 
         Else
             'Check parent node
-            For Each mtl As TreeListNode In parentNode.Nodes
-                If Not mtl.Tag Is Nothing Then
-                    With CType(mtl.Tag, ObjectSecurityNode)
+            For Each treeNode As TreeListNode In parentNode.Nodes
+                If Not treeNode.Tag Is Nothing Then
+                    With CType(treeNode.Tag, ObjectSecurityNode)
                         If .AssemblyName = assemblyName And .ParentName = parentName And .ChildName = childName And .KeyName = keyName Then
                             'Found in child nodes
-                            GetNodeByAssemblyParentChildAndKey = mtl
+                            GetNodeByAssemblyParentChildAndKey = treeNode
                             Exit Function
                         End If
                     End With
                 End If
 
                 'no match so far so compare subnodes
-                If mtl.HasChildren Then
-                    MyNode = GetNodeByAssemblyParentChildAndKey(assemblyName, parentName, childName, keyName, mtl)
+                If treeNode.HasChildren Then
+                    MyNode = GetNodeByAssemblyParentChildAndKey(assemblyName, parentName, childName, keyName, treeNode)
                     If Not MyNode Is Nothing Then
                         GetNodeByAssemblyParentChildAndKey = MyNode
                         Exit Function
                     End If
                 End If
-            Next mtl
+            Next treeNode
 
         End If
 
@@ -1406,50 +1406,50 @@ Public Class FormSecurityView
         Dim MyNode As TreeListNode
         If parentNode Is Nothing Then
 
-            For Each mtl As TreeListNode In TrVwMain.Nodes
+            For Each treeNode As TreeListNode In TrVwMain.Nodes
 
-                If TypeOf mtl.Tag Is ObjectSecurityNode Then
-                    If CType(mtl.Tag, ObjectSecurityNode).ObjectSecurityId = id Then
+                If TypeOf treeNode.Tag Is ObjectSecurityNode Then
+                    If CType(treeNode.Tag, ObjectSecurityNode).ObjectSecurityId = id Then
                         'Found in root nodes
-                        GetNodeByIdFromParent = mtl
+                        GetNodeByIdFromParent = treeNode
                         Exit Function
                     End If
                 End If
 
                 'no match so far so compare subnodes
-                If mtl.HasChildren Then
-                    MyNode = GetNodeByIdFromParent(id, mtl)
+                If treeNode.HasChildren Then
+                    MyNode = GetNodeByIdFromParent(id, treeNode)
                     If Not MyNode Is Nothing Then
                         GetNodeByIdFromParent = MyNode
                         Exit Function
                     End If
                 End If
 
-            Next mtl
+            Next treeNode
 
         Else
             'Check parent node
 
-            For Each mtl As TreeListNode In parentNode.Nodes
+            For Each treeNode As TreeListNode In parentNode.Nodes
 
-                If TypeOf mtl.Tag Is ObjectSecurityNode Then
-                    If CType(mtl.Tag, ObjectSecurityNode).ObjectSecurityId = id Then
+                If TypeOf treeNode.Tag Is ObjectSecurityNode Then
+                    If CType(treeNode.Tag, ObjectSecurityNode).ObjectSecurityId = id Then
                         'Found in child nodes
-                        GetNodeByIdFromParent = mtl
+                        GetNodeByIdFromParent = treeNode
                         Exit Function
                     End If
                 End If
 
                 'no match so far so compare subnodes
-                If mtl.HasChildren Then
-                    MyNode = GetNodeByIdFromParent(id, mtl)
+                If treeNode.HasChildren Then
+                    MyNode = GetNodeByIdFromParent(id, treeNode)
                     If Not MyNode Is Nothing Then
                         GetNodeByIdFromParent = MyNode
                         Exit Function
                     End If
                 End If
 
-            Next mtl
+            Next treeNode
 
         End If
 
@@ -1698,23 +1698,23 @@ Public Class FormSecurityView
         'Note, security is not applied initially.
 
         If parentNode Is Nothing Then
-            For Each mtl As TreeListNode In TrVwMain.Nodes
-                ApplySecurityByNode(mtl)
+            For Each treeNode As TreeListNode In TrVwMain.Nodes
+                ApplySecurityByNode(treeNode)
                 'Process child nodes if any
-                If mtl.HasChildren Then
-                    SecurityApplyToFormUnderScrutinyByParentNode(mtl)
+                If treeNode.HasChildren Then
+                    SecurityApplyToFormUnderScrutinyByParentNode(treeNode)
                 End If
-            Next mtl
+            Next treeNode
         Else
             'Check parent node
 
-            For Each mtl As TreeListNode In parentNode.Nodes
-                ApplySecurityByNode(mtl)
+            For Each treeNode As TreeListNode In parentNode.Nodes
+                ApplySecurityByNode(treeNode)
                 'Process child nodes if any
-                If mtl.HasChildren Then
-                    SecurityApplyToFormUnderScrutinyByParentNode(mtl)
+                If treeNode.HasChildren Then
+                    SecurityApplyToFormUnderScrutinyByParentNode(treeNode)
                 End If
-            Next mtl
+            Next treeNode
 
         End If
 

@@ -893,14 +893,14 @@ Public Class CreditNoteOperationalCost
         Select Case mSysArgs.ClientType
 
             Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.ServiceClient, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.None
-                Dim mrd As New Torvovia.Core.MethodResult
-                If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mrd.ErrorMessage) Then
+                Dim result As New Torvovia.Core.MethodResult
+                If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
-                    mrd.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
+                    result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
-                    mrd.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.ApplicationError
+                    result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.ApplicationError
                 End If
-                Return mrd
+                Return result
         End Select
 
         Try

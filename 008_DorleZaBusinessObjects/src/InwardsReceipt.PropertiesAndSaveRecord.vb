@@ -570,11 +570,11 @@ Partial Public Class InwardsReceipt
 
             Try
                Dim cmd As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
-               Dim reyn As Integer = ExecuteNonQuery(mSysArgs, mDbTransaction, cmd)
+               Dim rowsAffected As Integer = ExecuteNonQuery(mSysArgs, mDbTransaction, cmd)
                ' No affected rows gives RecordDidntExist with ReOpenRequired set; nothing is
                ' audited or broadcast, the row keeps its pending changes and mbIsNew is left as it
                ' was.
-               If reyn = 0 Then
+               If rowsAffected = 0 Then
                   ReOpenRequired = True
                   methodResult = New MethodResult(IMethodResult.MethodResultStatus.RecordDidntExist)
                   Return methodResult

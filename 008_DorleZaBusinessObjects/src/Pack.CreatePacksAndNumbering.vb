@@ -108,7 +108,7 @@ Partial Public Class Pack
         ' A failed attempt waits 500 ms and tries again. After about 3000 passes (roughly 25
         ' minutes) an ApplicationException is thrown.
         Dim loopCount As Integer = 3000
-        Dim retialiCount As Integer = 1
+        Dim attemptCount As Integer = 1
         Dim returnedIndexes As New List(Of String)
         Dim connection As System.Data.Common.DbConnection = Nothing
         Dim Transaction As System.Data.Common.DbTransaction = Nothing
@@ -168,8 +168,8 @@ Partial Public Class Pack
                     Throw
                 End Try
             End Try
-            retialiCount += 1
-            If retialiCount > loopCount Then
+            attemptCount += 1
+            If attemptCount > loopCount Then
                 Transaction.Dispose()
                 connection.Dispose()
                 Throw New ApplicationException("Unable to retrieve and Write")

@@ -469,56 +469,56 @@ Partial Public Class Packrun
 
 			Case Else
 				Dim thisClass As String = ClassNameAsWords
-				Dim relid As Integer
+				Dim relatedCount As Integer
 
 				'====================================================
 				Dim pallet As New Pallet(mSysArgs, mDbTransaction)
-				relid = pallet.RecordCountByTippedPackrunId(CInt(value), Date.Now)
-				If relid > 0 Then
-					mr.ErrorMessage &= thisClass & " is currently assigned to " & relid & " " & pallet.ClassNameAsWords & " record(s), cannot delete. Untip the pallets on this run and try again if you still wish to delete." & vbNewLine
+				relatedCount = pallet.RecordCountByTippedPackrunId(CInt(value), Date.Now)
+				If relatedCount > 0 Then
+					mr.ErrorMessage &= thisClass & " is currently assigned to " & relatedCount & " " & pallet.ClassNameAsWords & " record(s), cannot delete. Untip the pallets on this run and try again if you still wish to delete." & vbNewLine
 				End If
 
 				'====================================================
 				Dim pipl As New PackrunInvoicePackagingLine(mSysArgs, mDbTransaction)
-				relid = pipl.RecordCountByPackrunId(CInt(value), Date.Now)
-				If relid > 0 Then
-					mr.ErrorMessage &= thisClass & " is currently assigned to " & relid & " " & pipl.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
+				relatedCount = pipl.RecordCountByPackrunId(CInt(value), Date.Now)
+				If relatedCount > 0 Then
+					mr.ErrorMessage &= thisClass & " is currently assigned to " & relatedCount & " " & pipl.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
 				End If
 
 				'====================================================
 				Dim pitl As New PackrunInvoiceThroughputLine(mSysArgs, mDbTransaction)
-				relid = pitl.RecordCountByPackrunId(CInt(value), Date.Now)
-				If relid > 0 Then
-					mr.ErrorMessage &= thisClass & " is currently assigned to " & relid & " " & pitl.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
+				relatedCount = pitl.RecordCountByPackrunId(CInt(value), Date.Now)
+				If relatedCount > 0 Then
+					mr.ErrorMessage &= thisClass & " is currently assigned to " & relatedCount & " " & pitl.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
 				End If
 
 				'====================================================
 				Dim pmu As New PackrunPackagingMaterialUsage(mSysArgs, mDbTransaction)
-				relid = pmu.RecordCountByPackrunId(CInt(value), Date.Now)
-				If relid > 0 Then
-					mr.ErrorMessage &= thisClass & " is currently assigned to " & relid & " " & pmu.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
+				relatedCount = pmu.RecordCountByPackrunId(CInt(value), Date.Now)
+				If relatedCount > 0 Then
+					mr.ErrorMessage &= thisClass & " is currently assigned to " & relatedCount & " " & pmu.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
 				End If
 
 				'====================================================
 				Dim ptds As New Global.DorleZa.DapperObjects.BusinessObjects.PackrunDowntime(mSysArgs, mDbTransaction)
-				relid = ptds.RecordCountByPackrunId(CInt(value), Date.Now)
-				If relid > 0 Then
+				relatedCount = ptds.RecordCountByPackrunId(CInt(value), Date.Now)
+				If relatedCount > 0 Then
 					' Downtime links only warn; they do not block the delete.
-					mr.WarningMessage &= thisClass & " is currently assigned to " & relid & " " & ptds.ClassNameToText & " record(s)." & vbNewLine
+					mr.WarningMessage &= thisClass & " is currently assigned to " & relatedCount & " " & ptds.ClassNameToText & " record(s)." & vbNewLine
 				End If
 
 				'====================================================
 				Dim pts As New PackrunSummary(mSysArgs, mDbTransaction)
-				relid = pts.RecordCountByPackrunId(CInt(value), Date.Now)
-				If relid > 0 Then
-					mr.ErrorMessage &= thisClass & " is currently assigned to " & relid & " " & pts.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
+				relatedCount = pts.RecordCountByPackrunId(CInt(value), Date.Now)
+				If relatedCount > 0 Then
+					mr.ErrorMessage &= thisClass & " is currently assigned to " & relatedCount & " " & pts.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
 				End If
 
 				'====================================================
 				Dim ptr As New PackrunTransferRate(mSysArgs, mDbTransaction)
-				relid = ptr.RecordCountByPackrunId(CInt(value), Date.Now)
-				If relid > 0 Then
-					mr.ErrorMessage &= thisClass & " is currently assigned to " & relid & " " & ptr.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
+				relatedCount = ptr.RecordCountByPackrunId(CInt(value), Date.Now)
+				If relatedCount > 0 Then
+					mr.ErrorMessage &= thisClass & " is currently assigned to " & relatedCount & " " & ptr.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
 				End If
 
 				' Blocking links return before the charge type check, so charge type warnings
@@ -530,9 +530,9 @@ Partial Public Class Packrun
 				'================================
 				' Check that all packrun to packrun charge type links have been removed
 				Dim pcrc As New PackrunToPackrunChargeType(mSysArgs, mDbTransaction)
-				relid = pcrc.RecordCountByPackrunId(CInt(value), Date.Now)
-				If relid > 0 Then
-					mr.WarningMessage &= thisClass & " is currently assigned to " & relid & " " & pcrc.ClassNameAsWords & " record(s)." & vbNewLine
+				relatedCount = pcrc.RecordCountByPackrunId(CInt(value), Date.Now)
+				If relatedCount > 0 Then
+					mr.WarningMessage &= thisClass & " is currently assigned to " & relatedCount & " " & pcrc.ClassNameAsWords & " record(s)." & vbNewLine
 				End If
 
 				' ignoreWarnings is honoured only after the blocking checks have passed.

@@ -1201,7 +1201,7 @@ Partial Public Class PackrunInvoicePeriod
         filterArgs = New FilterArguments
 
         For i As Integer = 0 To checkedValues.Length - 1
-            Dim lute As Integer = CType(checkedValues(i), Integer)
+            Dim checkedId As Integer = CType(checkedValues(i), Integer)
 
             'Only Add record into the 'IN' table if it doesnt exist.
             With (filterArgs)
@@ -1224,12 +1224,12 @@ Partial Public Class PackrunInvoicePeriod
         Next
 
         For i As Integer = 0 To unCheckedValues.Length - 1
-            Dim lute As Integer = CType(unCheckedValues(i), Integer)
+            Dim uncheckedId As Integer = CType(unCheckedValues(i), Integer)
 
             'Delete record into the 'IN' table if it exists.
             With (filterArgs)
                 .ClearFilterParameters()
-                .Id("=") = lute
+                .Id("=") = uncheckedId
             End With
             If RecordExists(filterArgs) = True Then
                 Me.EnforceDelete = True

@@ -1506,11 +1506,11 @@ Public Class PurchaseOrder
             itm.ReActivateRecord(itm.ID)
         Next
 
-        Dim recl As List(Of PurchaseOrderLine)
+        Dim purchaseOrderLines As List(Of PurchaseOrderLine)
         Dim record1 As New PurchaseOrderLine(mSysArgs, mDbTransaction)
 
-        recl = record1.ListAsPurchaseOrderLinesByPurchaseOrderId(value, originalDeletedDate)
-        For Each itm As PurchaseOrderLine In recl
+        purchaseOrderLines = record1.ListAsPurchaseOrderLinesByPurchaseOrderId(value, originalDeletedDate)
+        For Each itm As PurchaseOrderLine In purchaseOrderLines
             itm.ReActivateRecord(itm.ID)
         Next
 

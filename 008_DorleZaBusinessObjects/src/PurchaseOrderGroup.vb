@@ -1430,10 +1430,10 @@ Public Class PurchaseOrderGroup
     ' exactly on an EndDate falls into the period that starts there.
     fa.StartDate("<=") = purchaseOrder.InvoiceDate
     fa.EndDate(">") = purchaseOrder.InvoiceDate
-    Dim rez = paymentGroupObject.ListAsDataTable(fa).AsEnumerable()
+    Dim paymentGroupRows = paymentGroupObject.ListAsDataTable(fa).AsEnumerable()
     ' FirstOrDefault gives 0 when no period matches, and the group search below then runs with
     ' payment group 0. If periods overlap, the first row returned is used.
-    Dim paymentGroupId = rez.Select(Function(dr) dr.NzInt("PurchaseOrderPaymentGroupId")).FirstOrDefault()
+    Dim paymentGroupId = paymentGroupRows.Select(Function(dr) dr.NzInt("PurchaseOrderPaymentGroupId")).FirstOrDefault()
     'Part B  get groups for supplier 
     'Part C -> limit list and choose group for invoice.
     Dim matchedGroupForInvoice = ListAsPurchaseOrderGroupsByPurchaseOrderPaymentGroupId(paymentGroupId, Now()).AsEnumerable(). _

@@ -78,8 +78,8 @@ Public Class QualityManagerInterfaceFreshPlatform
         ' Any failure while reading results, including a missing result, ends the loop. The
         ' rows added so far are still returned.
         Try
-            For Each ass In results.Assessments
-                For Each findinggrouptype In ass.FindingTypeGroups.OrderBy(Function(x) x.FindingTypeGroupSortOrder)
+            For Each assessment In results.Assessments
+                For Each findinggrouptype In assessment.FindingTypeGroups.OrderBy(Function(x) x.FindingTypeGroupSortOrder)
                     For Each finding In findinggrouptype.Findings.OrderBy(Function(x) x.FindingTypeSortOrder)
                         ' Only numeric findings above zero become rows. CInt rounds before the
                         ' test, so "0.4" gives 0 and is skipped, while "2.5" gives 2 and is

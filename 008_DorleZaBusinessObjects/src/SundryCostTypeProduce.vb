@@ -723,8 +723,8 @@ Public Class SundryCostTypeProduce
                     ' Only a SqlException with this Number is turned into the foreign-key
                     ' message. Every other exception gets the generic delete message.
                     If TypeOf (ex) Is SqlClient.SqlException Then
-                        Dim sex As SqlClient.SqlException = DirectCast(ex, SqlClient.SqlException)
-                        If sex.Number = 547 Then
+                        Dim sqlEx As SqlClient.SqlException = DirectCast(ex, SqlClient.SqlException)
+                        If sqlEx.Number = 547 Then
                             Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

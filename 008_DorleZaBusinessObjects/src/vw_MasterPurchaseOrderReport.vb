@@ -209,8 +209,8 @@ Imports System.Runtime.Serialization
                 dt = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mdbTransaction, cmd)
             End Using
             Return dt
-        Catch exJam As Exception
-            Throw New Exception(exJam.Message)
+        Catch ex As Exception
+            Throw New Exception(ex.Message)
         End Try
     End Function
 

@@ -231,11 +231,11 @@ Public Class vw_OrderReconciliationOrderData
 
             Return dt
 
-        Catch iex As Exception
+        Catch ex As Exception
             ' Only the message is carried over. The original exception type, inner exception
             ' and stack trace are not passed on, so a caller sees a plain Exception whether
             ' the query or the split failed.
-            Throw New Exception(iex.Message)
+            Throw New Exception(ex.Message)
         End Try
 
     End Function

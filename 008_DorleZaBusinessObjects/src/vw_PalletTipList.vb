@@ -292,7 +292,7 @@ FROM dbo.Pallet AS Pallet_1 INNER JOIN
 dbo.Pack AS Pack_1 ON Pallet_1.PalletId = Pack_1.PalletID
 GROUP BY Pallet_1.PalletId) AS PalletFT"
 
-				Dim wher As String = ""
+				Dim whereClause As String = ""
 				Dim sort As String = ""
 				Dim dtFairTrade As New DataTable
 				Dim dtNextSetUp As New DataTable
@@ -305,8 +305,8 @@ GROUP BY Pallet_1.PalletId) AS PalletFT"
 				' run three queries of 2000, 2000 and 500 ids.
 				For Each list As IEnumerable(Of Integer) In palletIds.InBatches(2000)
 					fa.AddParameter("", "PalletId", DbType.Int32, list.ToList(), "=")
-					wher = CreateWhereFromArrayList(fa)
-					Using nextCmd As DbCommand = CreateCommand(mSysArgs, mdbTransaction, fa, sqlPackrunStatuses, wher, "", sort)
+					whereClause = CreateWhereFromArrayList(fa)
+					Using nextCmd As DbCommand = CreateCommand(mSysArgs, mdbTransaction, fa, sqlPackrunStatuses, whereClause, "", sort)
 						dtNextSetUp = ExecuteDataTable(mSysArgs, mdbTransaction, nextCmd)
 					End Using
 

@@ -710,7 +710,7 @@ Partial Public Class DispatchRequestDataSet
             MyBase.Columns.Add(Me.columnPrice)
             Me.columnDeletedDate = New Global.System.Data.DataColumn("DeletedDate", GetType(Date), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnDeletedDate)
-            Me.columnDeletedDate.DefaultValue = CType(DispatchRequestLineDataTable.columnDeletedDate_defaultValue,Date)
+            Me.columnDeletedDate.DefaultValue = DispatchRequestLineDataTable.columnDeletedDate_defaultValue
             Me.columnCustomerSuitabilityCode = New Global.System.Data.DataColumn("CustomerSuitabilityCode", GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnCustomerSuitabilityCode)
             Me.columnStorageTypeCode = New Global.System.Data.DataColumn("StorageTypeCode", GetType(String), Nothing, Global.System.Data.MappingType.Element)
@@ -727,7 +727,7 @@ Partial Public Class DispatchRequestDataSet
             MyBase.Columns.Add(Me.columnImportFileName)
             Me.columnDispatchDate = New Global.System.Data.DataColumn("DispatchDate", GetType(Date), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnDispatchDate)
-            Me.columnDispatchDate.DefaultValue = CType(DispatchRequestLineDataTable.columnDispatchDate_defaultValue,Date)
+            Me.columnDispatchDate.DefaultValue = DispatchRequestLineDataTable.columnDispatchDate_defaultValue
         End Sub
         Protected Overrides Function NewRowFromBuilder(ByVal builder As Global.System.Data.DataRowBuilder) As Global.System.Data.DataRow
             Return New DispatchRequestLineRow(builder)
@@ -1491,7 +1491,7 @@ Partial Public Class DispatchRequestDataSet
             MyBase.Columns.Add(Me.columnVesselDescription)
             Me.columnDeletedDate = New Global.System.Data.DataColumn("DeletedDate", GetType(Date), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnDeletedDate)
-            Me.columnDeletedDate.DefaultValue = CType(VesselDataTable.columnDeletedDate_defaultValue,Date)
+            Me.columnDeletedDate.DefaultValue = VesselDataTable.columnDeletedDate_defaultValue
         End Sub
         Protected Overrides Function NewRowFromBuilder(ByVal builder As Global.System.Data.DataRowBuilder) As Global.System.Data.DataRow
             Return New VesselRow(builder)

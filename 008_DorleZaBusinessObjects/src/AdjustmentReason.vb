@@ -1206,7 +1206,7 @@ Imports System.ComponentModel.DataAnnotations
         'rad DBNative="int NOT NULL" CSType="int" ControlType="textbox" PrimaryKey="FALSE" DBTable="AdjustmentReason" DBField="AdjustmentReasonId" UniqueField="AdjustmentReasonId"
         With mDataTable.Columns
             Dim myCol As New DataColumn("AdjustmentReasonId", GetType(System.Int32))
-            myCol.DefaultValue = CType(0, Int32)
+            myCol.DefaultValue = 0
             .Add(myCol)
         End With
 

@@ -871,7 +871,7 @@ Public Class ApiKey
         Dim sWhere As String
 
         ' CStr turns Nothing into "", so a null argument uses the default select.
-        Select Case CStr(filterArgs.OptionalStringArgument)
+        Select Case filterArgs.OptionalStringArgument
             Case ""
                 ' Column aliases here are the display names from the property attributes, not
                 ' the field names.

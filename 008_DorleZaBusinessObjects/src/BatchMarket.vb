@@ -370,7 +370,7 @@ Public Class BatchMarket
             Return CType(Me.mDataRow.Item(DISPLAY_FIELDNAME), Integer)
         End Get
         Set(Value As Integer)
-            Me.mDataRow.Item(DISPLAY_FIELDNAME) = CType(Value, Integer)
+            Me.mDataRow.Item(DISPLAY_FIELDNAME) = Value
         End Set
     End Property
 
@@ -426,7 +426,7 @@ Public Class BatchMarket
             Return CType(Me.mDataRow.Item(FieldNames.MarketId), Integer)
         End Get
         Set(Value As Integer)
-            Me.mDataRow.Item(FieldNames.MarketId) = CType(Value, Integer)
+            Me.mDataRow.Item(FieldNames.MarketId) = Value
         End Set
     End Property
 
@@ -482,7 +482,7 @@ Public Class BatchMarket
             ' RecordIsDeleted follows the date. Any value other than EmptyDateValue marks the
             ' record deleted, and setting EmptyDateValue marks it active again.
             Me.RecordIsDeleted = (Value <> Constants.EmptyDateValue)
-            Me.mDataRow.Item(FieldNames.DeletedDate) = CType(Value, DateTime)
+            Me.mDataRow.Item(FieldNames.DeletedDate) = Value
         End Set
     End Property
 
@@ -524,7 +524,7 @@ Public Class BatchMarket
         End Get
         Set(ByVal Value() As Byte)
             'Cast value to Data type in DB
-            mDataRow("ConcurTimeStamp") = CType(Value, Byte())
+            mDataRow("ConcurTimeStamp") = Value
         End Set
     End Property
 

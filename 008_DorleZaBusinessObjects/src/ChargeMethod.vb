@@ -1350,7 +1350,7 @@ Public Class ChargeMethod
                 ' NotImplementedException.
                 Select Case fetchName
                     Case Else
-                        Throw New NotImplementedException("FetchName = " & CStr(fetchName) & " is not supported for " & Me.GetType.Name)
+                        Throw New NotImplementedException("FetchName = " & fetchName & " is not supported for " & Me.GetType.Name)
                 End Select
         End Select
     End Function
@@ -1363,7 +1363,7 @@ Public Class ChargeMethod
                 ' On non-Windows clients every method name returns False with errmsg set.
                 Select Case methodName
                     Case Else
-                        errmsg = "MethodName = " & CStr(methodName) & " is not supported for " & Me.GetType.Name
+                        errmsg = "MethodName = " & methodName & " is not supported for " & Me.GetType.Name
                         Return False
                 End Select
         End Select
@@ -1376,7 +1376,7 @@ Public Class ChargeMethod
             Case Else
                 Select Case fetchName
                     Case Else
-                        errMsg = "FetchName = " & CStr(fetchName) & " is not supported for " & Me.GetType.Name
+                        errMsg = "FetchName = " & fetchName & " is not supported for " & Me.GetType.Name
                         Return False
                 End Select
         End Select
@@ -1553,26 +1553,26 @@ Public Class ChargeMethod
             datCol.DefaultValue = Nothing
             .Columns.Add(datCol)
             datCol = New DataColumn("IsPurchaseOrderMethod", GetType(System.Boolean))
-            datCol.DefaultValue = CBool(False)
+            datCol.DefaultValue = False
             .Columns.Add(datCol)
             datCol = New DataColumn("IsPackrunMethod", GetType(System.Boolean))
-            datCol.DefaultValue = CBool(False)
+            datCol.DefaultValue = False
             .Columns.Add(datCol)
             datCol = New DataColumn("IsDespatchMethod", GetType(System.Boolean))
-            datCol.DefaultValue = CBool(False)
+            datCol.DefaultValue = False
             .Columns.Add(datCol)
             datCol = New DataColumn("IsCreditChargeMethod", GetType(System.Boolean))
-            datCol.DefaultValue = CBool(False)
+            datCol.DefaultValue = False
             .Columns.Add(datCol)
             datCol = New DataColumn("IsPaymentAccountChargeMethod", GetType(System.Boolean))
-            datCol.DefaultValue = CBool(False)
+            datCol.DefaultValue = False
             .Columns.Add(datCol)
             datCol = New DataColumn("IsDebitChargeMethod", GetType(System.Boolean))
-            datCol.DefaultValue = CBool(False)
+            datCol.DefaultValue = False
             .Columns.Add(datCol)
 
             datCol = New DataColumn("IsWeightBased", GetType(System.Boolean))
-            datCol.DefaultValue = CBool(False)
+            datCol.DefaultValue = False
             .Columns.Add(datCol)
         End With
     End Sub

@@ -500,7 +500,7 @@ Public Class ChargeMethodToCharacteristicParent
                     Else
                         If mbIsNew Then
                             'Obtain value for Autokey ID Fields
-                            mDataRow("ChargeMethodToCharacteristicParentId") = CInt(CType(mDb.GetParameterValue(cmd, "ReturnId"), Object))
+                            mDataRow("ChargeMethodToCharacteristicParentId") = CInt(mDb.GetParameterValue(cmd, "ReturnId"))
                         End If
                         If "ConcurTimeStamp".Length > 0 Then
                             ' Keep the rowversion the database just produced. The next update

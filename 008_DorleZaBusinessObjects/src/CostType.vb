@@ -117,7 +117,7 @@ Public Class CostType
 
         Public Property IsPackingCharge(Optional arithOperator As String = OPERATOR_EQUAL) As Boolean
             Get
-                Return MyBase.GetFilterValue(CostType.TABLE_NAME, CostType.FieldNames.IsPackingCharge, CBool(False))
+                Return MyBase.GetFilterValue(CostType.TABLE_NAME, CostType.FieldNames.IsPackingCharge, False)
             End Get
             Set(value As Boolean)
                 MyBase.SetFilter(CostType.TABLE_NAME, CostType.FieldNames.IsPackingCharge, DbType.Boolean, value, arithOperator)
@@ -126,7 +126,7 @@ Public Class CostType
 
         Public Property AdjustsGrossSales(Optional arithOperator As String = OPERATOR_EQUAL) As Boolean
             Get
-                Return MyBase.GetFilterValue(CostType.TABLE_NAME, CostType.FieldNames.AdjustsGrossSales, CBool(False))
+                Return MyBase.GetFilterValue(CostType.TABLE_NAME, CostType.FieldNames.AdjustsGrossSales, False)
             End Get
             Set(value As Boolean)
                 MyBase.SetFilter(CostType.TABLE_NAME, CostType.FieldNames.AdjustsGrossSales, DbType.Boolean, value, arithOperator)
@@ -135,7 +135,7 @@ Public Class CostType
 
         Public Property ReduceFromTotalFrieght(Optional arithOperator As String = OPERATOR_EQUAL) As Boolean
             Get
-                Return MyBase.GetFilterValue(CostType.TABLE_NAME, CostType.FieldNames.ReduceFromTotalFrieght, CBool(False))
+                Return MyBase.GetFilterValue(CostType.TABLE_NAME, CostType.FieldNames.ReduceFromTotalFrieght, False)
             End Get
             Set(value As Boolean)
                 MyBase.SetFilter(CostType.TABLE_NAME, CostType.FieldNames.ReduceFromTotalFrieght, DbType.Boolean, value, arithOperator)
@@ -171,7 +171,7 @@ Public Class CostType
 
         Public Property IsCommissionCost(Optional arithOperator As String = OPERATOR_EQUAL) As Boolean
             Get
-                Return MyBase.GetFilterValue(CostType.TABLE_NAME, CostType.FieldNames.IsCommissionCost, CBool(False))
+                Return MyBase.GetFilterValue(CostType.TABLE_NAME, CostType.FieldNames.IsCommissionCost, False)
             End Get
             Set(value As Boolean)
                 MyBase.SetFilter(CostType.TABLE_NAME, CostType.FieldNames.IsCommissionCost, DbType.Boolean, value, arithOperator)

@@ -1027,7 +1027,7 @@ Public Class CreditPack
             Case Else
                 ' CStr(Nothing) is "", so a missing OptionalStringArgument selects the default
                 ' list; any other value throws.
-                Select Case CStr(filterArgs.OptionalStringArgument)
+                Select Case filterArgs.OptionalStringArgument
                     Case ""
                         strFetchSql = LIST_SQL
                         strOrderBySql = LIST_SQL_ORDER_BY
@@ -1055,7 +1055,7 @@ Public Class CreditPack
     End Function
     Public Overloads Overrides Function FetchListForComboControl(ByVal filterArgs As IFilterArguments) As DataTable
         Dim strFetchSql, strOrderBySql, strGroupBySql As String
-        Select Case CStr(filterArgs.OptionalStringArgument)
+        Select Case filterArgs.OptionalStringArgument
             Case ""
                 strGroupBySql = ""
                 strOrderBySql = ""
@@ -1089,7 +1089,7 @@ Public Class CreditPack
         End If
 
         Dim strFetchSql, strOrderBySql As String
-        Select Case CStr(filterArgs.OptionalStringArgument)
+        Select Case filterArgs.OptionalStringArgument
             Case ""
                 ' The inner joins drop CreditPack rows whose Pack or Pallet row does not exist,
                 ' such as a row with PalletId -1.

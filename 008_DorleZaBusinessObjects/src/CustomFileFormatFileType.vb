@@ -1187,11 +1187,11 @@ Public Class CustomFileFormatFileType
             .Columns.Add(lDatCol)
 
             lDatCol = New DataColumn(FieldNames.CustomFileFormatFileTypeCode, GetType(String))
-            lDatCol.DefaultValue = CStr("")
+            lDatCol.DefaultValue = ""
             .Columns.Add(lDatCol)
 
             lDatCol = New DataColumn(DISPLAY_FIELDNAME, GetType(String))
-            lDatCol.DefaultValue = CStr("")
+            lDatCol.DefaultValue = ""
             .Columns.Add(lDatCol)
 
             lDatCol = New DataColumn(FieldNames.DeletedDate, GetType(Date))

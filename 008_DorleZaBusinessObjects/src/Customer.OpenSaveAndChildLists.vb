@@ -121,7 +121,7 @@ Partial Public Class Customer
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WindowsGUI
                 Dim rsaMethRes As New MethodResult
-                If CType(mSysArgs.DalvaVanProvider, IDalvaVanProvider).SaveRecordData(CType(Me, IDataObject), rsaMethRes.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveRecordData(CType(Me, IDataObject), rsaMethRes.ErrorMessage) Then
                     If broadCastEvents Then
                         Broadcast(actionType, ID)
                     End If
@@ -191,7 +191,7 @@ Partial Public Class Customer
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WindowsGUI
                 Dim rsaMethRes As New MethodResult
-                If CType(mSysArgs.DalvaVanProvider, IDalvaVanProvider).SaveCheckedListData(CType(Me, IDataObject), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, rsaMethRes.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveCheckedListData(CType(Me, IDataObject), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, rsaMethRes.ErrorMessage) Then
                     rsaMethRes.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     rsaMethRes.Result = IMethodResult.MethodResultStatus.WebException

@@ -1092,7 +1092,7 @@ Public Class CustomerPlan
 
 				' CStr of an unset argument gives Nothing, which Select Case treats as "". Any
 				' other value throws.
-				Select Case CStr(filterArgs.OptionalStringArgument)
+				Select Case filterArgs.OptionalStringArgument
                     Case "" '  No change to basic list SQL
                         szSelect = Me.LIST_SQL
                         szOrderBy = Me.LIST_SQL_ORDER_BY
@@ -1118,7 +1118,7 @@ Public Class CustomerPlan
 		Dim szSelect As String
 		Dim szOrderBy As String
 		Dim szGroupBy As String
-		Select Case CStr(filterArgs.OptionalStringArgument)
+		Select Case filterArgs.OptionalStringArgument
 			Case "" '  No change to basic list SQL
 				szGroupBy = ""
 				szOrderBy = ""
@@ -1167,7 +1167,7 @@ Public Class CustomerPlan
 
 		Dim szSelect As String
 		Dim szGroupBy As String
-		Select Case CStr(filterArgs.OptionalStringArgument)
+		Select Case filterArgs.OptionalStringArgument
 			Case "" '  No change to basic list SQL
 				szGroupBy = ""
 				szSelect = "SELECT [dbo].[CustomerPlan].CustomerPlanId AS [ID], [dbo].[CustomerPlan].CustomerPlanCode AS [Code]" & _
@@ -1210,7 +1210,7 @@ Public Class CustomerPlan
             Case Else
                 ' No generic operations are defined locally. The call returns False with errmsg
                 ' set and never throws.
-                Select Case CStr(methodName)
+                Select Case methodName
                     Case Else
                         errmsg = "MethodName = " & methodName & " is not supported for " & Me.GetType().Name
                         Return False

@@ -885,7 +885,7 @@ Public Class DataMappingRecordType : Inherits BaseBusinessClass
       Public Property Id(Optional ByVal arithOperator As String = "=") As Integer
          Get
             ' Returns 0 when no id filter has been set.
-            Return GetFilterValue(TABLE_NAME, FieldNames.DataMappingRecordTypeId, CType(0, Integer))
+            Return GetFilterValue(TABLE_NAME, FieldNames.DataMappingRecordTypeId, 0)
          End Get
          Set(ByVal value As Integer)
             SetFilter(TABLE_NAME, FieldNames.DataMappingRecordTypeId, System.Data.DbType.Int32, value, arithOperator)
@@ -893,7 +893,7 @@ Public Class DataMappingRecordType : Inherits BaseBusinessClass
       End Property
       Public Property DataMappingRecordTypeCode(Optional ByVal arithOperator As String = "=") As String
          Get
-            Return GetFilterValue(TABLE_NAME, FieldNames.DataMappingRecordTypeCode, CType("", String))
+            Return GetFilterValue(TABLE_NAME, FieldNames.DataMappingRecordTypeCode, "")
          End Get
          Set(ByVal value As String)
             SetFilter(TABLE_NAME, FieldNames.DataMappingRecordTypeCode, System.Data.DbType.AnsiString, value, arithOperator)
@@ -901,7 +901,7 @@ Public Class DataMappingRecordType : Inherits BaseBusinessClass
       End Property
       Public Property DataMappingRecordTypeDescription(Optional ByVal arithOperator As String = "=") As String
          Get
-            Return GetFilterValue(TABLE_NAME, DISPLAY_FIELDNAME, CType("", String))
+            Return GetFilterValue(TABLE_NAME, DISPLAY_FIELDNAME, "")
          End Get
          Set(ByVal value As String)
             SetFilter(TABLE_NAME, DataMappingRecordType.DISPLAY_FIELDNAME, System.Data.DbType.AnsiString, value, arithOperator)

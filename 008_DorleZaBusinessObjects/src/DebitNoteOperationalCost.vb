@@ -800,7 +800,7 @@ Public Class DebitNoteOperationalCost
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WinClientConnectedToWebServiceDirect, ISystemArguments.ClientTypeIndex.WinClientConnectedToWebServiceViaProxy
                 Dim saveResult As New MethodResult
-                If mSysArgs.DalvaVanProvider.SaveCheckedListData(DirectCast(Me, DebitNoteOperationalCost), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, saveResult.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, saveResult.ErrorMessage) Then
                     saveResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     saveResult.Result = IMethodResult.MethodResultStatus.SystemError

@@ -704,7 +704,7 @@ SELECT DISTINCT Despatch.DespatchID
 
         mbIsNew = True
         OldId = CType(0, Object)
-        mDataRow("DespatchID") = CType(0, Integer)
+        mDataRow("DespatchID") = 0
 
     End Sub
 

@@ -654,7 +654,7 @@ Required(ErrorMessage:="Pallet is required"), _
             .ClearFilterParameters()
             ' OldId is used rather than ID, matching the WHERE clause of the update command.
             .Id = CInt(OldId)
-            .ConcurTimeStamp = CType(Me.ConcurTimeStamp, Byte())
+            .ConcurTimeStamp = Me.ConcurTimeStamp
             Return IsTimeStampCurrent(CType(myfilterArguments, IFilterArguments))
         End With
     End Function

@@ -250,7 +250,7 @@ Public Class [DespatchDocument]
    If IsDBNull(mDataRow(FieldNames.DespatchDocumentId)) Then
     Return 0
    Else
-    Return CType(mDataRow(FieldNames.DespatchDocumentId), Object)
+    Return mDataRow(FieldNames.DespatchDocumentId)
    End If
   End Get
   Set(ByVal Value As Object)
@@ -801,7 +801,7 @@ Public Class [DespatchDocument]
 
    Case Else
     Try
-     Result = CType(OpenRecord(value), IMethodResult)
+     Result = OpenRecord(value)
 
      If Result.Result <> IMethodResult.MethodResultStatus.Succeeded Then
       Return Result
@@ -813,7 +813,7 @@ Public Class [DespatchDocument]
      End If
 
      ' If record delete cannot be performed then quit
-     Result = CType(DeleteRecordOK(value, True), IMethodResult)
+     Result = DeleteRecordOK(value, True)
      If Result.Result <> IMethodResult.MethodResultStatus.Succeeded Then
       Return Result
      End If

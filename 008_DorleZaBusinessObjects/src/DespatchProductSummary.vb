@@ -949,7 +949,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             ' On insert the stamp is output only, since the server makes it. On update it is
             ' InputOutput: the loaded stamp goes in for the WHERE and the new one comes back. The
             ' Binary size of 14 is fixed here and applies to both directions.
-            With CType(.Parameters.Add("@ConcurTimeStamp", SqlDbType.Binary, 14), SqlClient.SqlParameter)
+            With .Parameters.Add("@ConcurTimeStamp", SqlDbType.Binary, 14)
                 If bIsInsert Then
                     .Direction = ParameterDirection.Output
                 Else
@@ -1871,7 +1871,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             .Columns.Add(dc)
             dc = New DataColumn("RequiresCostRecalculation", GetType(System.Boolean))
             ' New rows default to needing cost recalculation.
-            dc.DefaultValue = CType(True, Boolean)
+            dc.DefaultValue = True
             .Columns.Add(dc)
             dc = New DataColumn("PickTypeId", GetType(System.Int32))
             dc.DefaultValue = CType(-1, Int32)

@@ -230,7 +230,7 @@ Imports Torvovia.Interfaces
         Set(ByVal Value As String)
             ' Leading and trailing spaces are removed before storing, so " A123 " is kept as
             ' "A123". VB Trim turns Nothing into "".
-            mDataRow.Item(DuplicatePack.DISPLAY_FIELDNAME) = CType(Trim(Value), String)
+            mDataRow.Item(DuplicatePack.DISPLAY_FIELDNAME) = Trim(Value)
         End Set
     End Property
 
@@ -279,7 +279,7 @@ RadListFilter(True, 0)>
             Return CStr(mDataRow.Item("DuplicatePackNumber"))
         End Get
         Set(ByVal Value As String)
-            mDataRow.Item("DuplicatePackNumber") = CType(Trim(Value), String)
+            mDataRow.Item("DuplicatePackNumber") = Trim(Value)
         End Set
     End Property
 
@@ -473,7 +473,7 @@ RadListFilter(True, 0)>
         ' Starting at EmptyDateValue keeps a new record active, matching RecordIsDeleted =
         ' False above. CreatedDateTime is set from the local clock, but the INSERT does not
         ' list that column, so the insert does not write this value.
-        mDataRow.Item("DeletedDate") = CDate(Torvovia.Interfaces.Constants.EmptyDateValue)
+        mDataRow.Item("DeletedDate") = Torvovia.Interfaces.Constants.EmptyDateValue
     End Sub
 #End Region
 
@@ -877,7 +877,7 @@ RadListFilter(True, 0)>
             errorList.Add(New ValidateRecordResult(DuplicatePack.DISPLAY_FIELDNAME, "Original Pack Number must be specified."))
         End If
 
-        If Me.OriginalPackHarvestDate = CDate(Torvovia.Interfaces.Constants.EmptyDateValue) Then
+        If Me.OriginalPackHarvestDate = Torvovia.Interfaces.Constants.EmptyDateValue Then
             errorList.Add(New ValidateRecordResult("OriginalPackHarvestDate", "Original Pack Harvest Date must be specified."))
         End If
 
@@ -885,7 +885,7 @@ RadListFilter(True, 0)>
             errorList.Add(New ValidateRecordResult("DuplicatePackNumber", "Duplicate Pack Number must be specified."))
         End If
 
-        If Me.DuplicatePackHarvestDate = CDate(Torvovia.Interfaces.Constants.EmptyDateValue) Then
+        If Me.DuplicatePackHarvestDate = Torvovia.Interfaces.Constants.EmptyDateValue Then
             errorList.Add(New ValidateRecordResult("DuplicatePackHarvestDate", "Duplicate Pack Harvest Date must be specified."))
         End If
 

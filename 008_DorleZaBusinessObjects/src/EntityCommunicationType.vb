@@ -761,7 +761,7 @@ Public Class EntityCommunicationType
             param.Direction = ParameterDirection.Output
         Else
             param.Direction = ParameterDirection.InputOutput
-            param.Value = CType(ConcurTimeStamp(), Byte())
+            param.Value = ConcurTimeStamp()
         End If
         ' Add the return parameter ID - i.e. a unique number (Record Id) auto-generated based on the record inserted.  
         myDb.AddOutParameter(myDbCommand, "ReturnId", DbType.Int32, 4)

@@ -552,7 +552,7 @@ Partial Public Class EntityType
 
         Else
             prm4.Direction = ParameterDirection.InputOutput
-            prm4.Value = CType(Me.ConcurTimeStamp, Byte())
+            prm4.Value = Me.ConcurTimeStamp
 
         End If
         ' ReturnId is filled by both commands. The insert sets it to the new identity, and the
@@ -604,7 +604,7 @@ Partial Public Class EntityType
             ' The check uses OldId with the stored timestamp, so it compares against the row as it
             ' was loaded.
             .Id = CInt(OldId)
-            .ConcurTimeStamp() = CType(Me.ConcurTimeStamp, Byte())
+            .ConcurTimeStamp() = Me.ConcurTimeStamp
         End With
         Return IsTimeStampCurrent(args)
 	End Function
@@ -1061,7 +1061,7 @@ Partial Public Class EntityType
 
 		Public Property Id(Optional ByVal arithOperator As String = "=") As Integer
 			Get
-				Return Me.GetFilterValue(Of Integer)(TABLE_NAME, "EntityTypeId", CInt(DefaultId))
+				Return Me.GetFilterValue(Of Integer)(TABLE_NAME, "EntityTypeId", DefaultId)
 			End Get
 			Set(ByVal value As Integer)
 				Me.SetFilter(TABLE_NAME, "EntityTypeId", DbType.Int32, value, arithOperator)

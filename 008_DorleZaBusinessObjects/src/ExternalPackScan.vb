@@ -872,7 +872,7 @@ Public Class ExternalPackScan
 
    Public Overloads Overrides Function FetchList(filterArgs As IFilterArguments) As Object
       Dim orderBySQL As String = String.Empty
-      Return FetchList(CType(filterArgs, IFilterArguments), orderBySQL)
+      Return FetchList(filterArgs, orderBySQL)
    End Function
 
 

@@ -836,8 +836,8 @@ Public Class FacilityDaysToArrive
                             ' replacing whatever row it held before.
                             Me.AddNew()
 
-                            Me.FacilityId = CType(.FacilityId, Integer)
-                            Me.PortId = CType(.PortId, Integer)
+                            Me.FacilityId = .FacilityId
+                            Me.PortId = .PortId
 
                             ' Events are not broadcast for these inserts, and the full
                             ' validation in SaveRecord still applies. The first failure ends

@@ -1208,7 +1208,7 @@ Public Class FixedLabelTemplate
 				' CStr of an unset argument gives Nothing, and VB string comparison treats
 				' Nothing as equal to "", so an unset argument takes the default query. Any
 				' other value throws.
-				Select Case CStr(filterArgs.OptionalStringArgument)
+				Select Case filterArgs.OptionalStringArgument
 					Case ""
 						selectSql = LIST_SQL
 						orderBySql = LIST_SQL_ORDER_BY
@@ -1249,7 +1249,7 @@ Public Class FixedLabelTemplate
 		Dim orderBySql As String
 		Dim groupBySql As String
 
-		Select Case CStr(filterArgs.OptionalStringArgument)
+		Select Case filterArgs.OptionalStringArgument
 			Case ""
 				' Default FetchList - ID and Description
 				groupBySql = ""
@@ -1316,7 +1316,7 @@ Public Class FixedLabelTemplate
 		Dim selectSql As String
 		Dim fromWhereSql As String
 		Dim groupBySql As String
-		Select Case CStr(filterArgs.OptionalStringArgument)
+		Select Case filterArgs.OptionalStringArgument
 			Case ""
 				' Default FetchList - ID and Description
 				selectSql = "SELECT" &

@@ -437,7 +437,7 @@ Public Class FreightLegTemplateSet
         Try
             ' SaveRecordDbCommandCreate picks INSERT or UPDATE from mbIsNew, and both the command
             ' and the stamp direction depend on it.
-            Dim myDbCommand As Common.DbCommand = CType(SaveRecordDbCommandCreate(mDb, mbIsNew), Common.DbCommand)
+            Dim myDbCommand As Common.DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
 
             '    Return record count to check for any concurrency issues
             Dim recCount As Integer = Core.Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand)
@@ -1183,14 +1183,14 @@ Public Class FreightLegTemplateSet
         With args
             ' ">=" includes rows whose DeletedDate equals value exactly. The default DeletedDate
             ' parameter from the constructor is also present in args.
-            .DeletedDate(">=") = CType([value], DateTime)
+            .DeletedDate(">=") = [value]
         End With
         Return FreightLegTemplateSets(args)
     End Function
     Public Function ListAsDataTableByDeletedDate(ByVal [value] As DateTime) As DataTable
         Dim args As New FilterArguments
         With args
-            .DeletedDate(">=") = CType([value], DateTime)
+            .DeletedDate(">=") = [value]
         End With
         Return ListAsDataTable(args)
     End Function
@@ -1198,21 +1198,21 @@ Public Class FreightLegTemplateSet
     Public Function ListAsFreightLegTemplateSetsByDeletedDate(ByVal [value] As DateTime) As List(Of FreightLegTemplateSet)
         Dim args As New FilterArguments
         With args
-            .DeletedDate(">=") = CType([value], DateTime)
+            .DeletedDate(">=") = [value]
         End With
         Return ListAsFreightLegTemplateSets(args)
     End Function
     Public Function FetchListForComboControlByDeletedDate(ByVal [value] As DateTime) As DataTable
         Dim args As New FilterArguments
         With args
-            .DeletedDate(">=") = CType([value], DateTime)
+            .DeletedDate(">=") = [value]
         End With
         Return FetchListForComboControl(args)
     End Function
     Public Function RecordCountByDeletedDate(ByVal [value] As DateTime) As Integer
         Dim args As New FilterArguments
         With args
-            .DeletedDate(">=") = CType([value], DateTime)
+            .DeletedDate(">=") = [value]
         End With
         Return RecordCount(args)
     End Function

@@ -682,7 +682,7 @@ Public Class FreshPlatformReportFilter
         ' For the two Windows service client types the whole save is handed to DalvaVanProvider
         ' and no local validation runs. A provider failure is reported as msReadError.
         Select Case mSysArgs.ClientType
-            Case CType(ISystemArguments.ClientTypeIndex.WindowsService, ISystemArguments.ClientTypeIndex), ISystemArguments.ClientTypeIndex.WindowsServiceJustWCF
+            Case ISystemArguments.ClientTypeIndex.WindowsService, ISystemArguments.ClientTypeIndex.WindowsServiceJustWCF
                 Dim r As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveRecordData(Me, r.ErrorMessage) Then
                     If broadCastEvents Then Broadcast(softAction, Me.ID)
@@ -768,7 +768,7 @@ Public Class FreshPlatformReportFilter
     Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, ByVal parentObjectTypeName As String, ByVal parentId As Object, ByVal checkedValues() As Object, ByVal unCheckedValues() As Object, ByVal optionalArgument As Object) As IMethodResult
 
         Select Case mSysArgs.ClientType
-            Case CType(ISystemArguments.ClientTypeIndex.WindowsService, ISystemArguments.ClientTypeIndex), ISystemArguments.ClientTypeIndex.WindowsServiceJustWCF
+            Case ISystemArguments.ClientTypeIndex.WindowsService, ISystemArguments.ClientTypeIndex.WindowsServiceJustWCF
                 Dim r As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, r.ErrorMessage) Then
                     r.Result = MethodResultStatus.Ok
@@ -949,7 +949,7 @@ Public Class FreshPlatformReportFilter
 
         ' CType to SqlCommand means this only works when mDb creates SqlCommand objects. A
         ' command from any other provider raises InvalidCastException here.
-        Dim parameter As SqlParameter = DirectCast(CType(myDbCommand, SqlCommand).Parameters.Add("@" & "ConcurTimeStamp", SqlDbType.Binary, 14), SqlParameter)
+        Dim parameter As SqlParameter = CType(myDbCommand, SqlCommand).Parameters.Add("@" & "ConcurTimeStamp", SqlDbType.Binary, 14)
         ' On insert the timestamp is only received. On update the loaded value is sent for the
         ' WHERE match, and the new value comes back in the same parameter.
         If bIsInsert Then
@@ -1037,7 +1037,7 @@ Public Class FreshPlatformReportFilter
 
         ' Service clients hand the delete to DalvaVanProvider and pass EnforceDelete with it.
         Select Case mSysArgs.ClientType
-            Case CType(ISystemArguments.ClientTypeIndex.WindowsService, ISystemArguments.ClientTypeIndex), ISystemArguments.ClientTypeIndex.WindowsServiceJustWCF
+            Case ISystemArguments.ClientTypeIndex.WindowsService, ISystemArguments.ClientTypeIndex.WindowsServiceJustWCF
                 Dim r As New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, r.ErrorMessage) Then
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.EventActionDelete, value)
@@ -1110,7 +1110,7 @@ Public Class FreshPlatformReportFilter
         Dim r As New MethodResult(MethodResultStatus.[Error])
 
         Select Case mSysArgs.ClientType
-            Case CType(ISystemArguments.ClientTypeIndex.WindowsService, ISystemArguments.ClientTypeIndex), ISystemArguments.ClientTypeIndex.WindowsServiceJustWCF
+            Case ISystemArguments.ClientTypeIndex.WindowsService, ISystemArguments.ClientTypeIndex.WindowsServiceJustWCF
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, r.ErrorMessage, r.WarningMessage, ignoreWarnings) Then
                     r.Result = MethodResultStatus.Ok
                 Else
@@ -1330,7 +1330,7 @@ Public Class FreshPlatformReportFilter
     Public Overrides Function ListAsDataTable(filterArgs As IFilterArguments) As DataTable
 
         Select Case mSysArgs.ClientType
-            Case CType(ISystemArguments.ClientTypeIndex.WindowsService, ISystemArguments.ClientTypeIndex), ISystemArguments.ClientTypeIndex.WindowsServiceJustWCF
+            Case ISystemArguments.ClientTypeIndex.WindowsService, ISystemArguments.ClientTypeIndex.WindowsServiceJustWCF
                 Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
         End Select
 
@@ -1465,7 +1465,7 @@ Public Class FreshPlatformReportFilter
     Public Overrides Function FetchDataSet(fetchName As String, filterArgs As IFilterArguments) As DataSet
 
         Select Case mSysArgs.ClientType
-            Case CType(ISystemArguments.ClientTypeIndex.WindowsService, ISystemArguments.ClientTypeIndex), ISystemArguments.ClientTypeIndex.WindowsServiceJustWCF
+            Case ISystemArguments.ClientTypeIndex.WindowsService, ISystemArguments.ClientTypeIndex.WindowsServiceJustWCF
                 Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
         End Select
 
@@ -1483,7 +1483,7 @@ Public Class FreshPlatformReportFilter
     Public Overrides Function PerformGenericOperation(methodName As String, szData As String, ByRef errmsg As String) As Boolean
 
         Select Case mSysArgs.ClientType
-            Case CType(ISystemArguments.ClientTypeIndex.WindowsService, ISystemArguments.ClientTypeIndex), ISystemArguments.ClientTypeIndex.WindowsServiceJustWCF
+            Case ISystemArguments.ClientTypeIndex.WindowsService, ISystemArguments.ClientTypeIndex.WindowsServiceJustWCF
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
         End Select
 
@@ -1499,7 +1499,7 @@ Public Class FreshPlatformReportFilter
     Public Overrides Function PerformGenericOperation(fetchName As String, dsData As DataSet, ByRef errMsg As String) As Boolean
 
         Select Case mSysArgs.ClientType
-            Case CType(ISystemArguments.ClientTypeIndex.WindowsService, ISystemArguments.ClientTypeIndex), ISystemArguments.ClientTypeIndex.WindowsServiceJustWCF
+            Case ISystemArguments.ClientTypeIndex.WindowsService, ISystemArguments.ClientTypeIndex.WindowsServiceJustWCF
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
         End Select
 

@@ -407,7 +407,7 @@ Public Class FreshPlatformReportFilterType
                 With outcomeResult
                     ' The remote path does no local validation, uniqueness or timestamp check. Any
                     ' failure text comes back in ErrorMessage, and the result is UnspecifiedError.
-                    If CType(mSysArgs.DalvaVanProvider, IDalvaVanProvider).SaveRecordData(Me, .ErrorMessage) Then
+                    If mSysArgs.DalvaVanProvider.SaveRecordData(Me, .ErrorMessage) Then
                         If broadCastEvents Then
                             Broadcast(sa, ID)
                         End If
@@ -522,7 +522,7 @@ Public Class FreshPlatformReportFilterType
                     '----------------------------------------------------------------------------------------
                     'Modify the parent record via WCF            
                     '----------------------------------------------------------------------------------------
-                    If CType(mSysArgs.DalvaVanProvider, IDalvaVanProvider).SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, .ErrorMessage) Then
+                    If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, .ErrorMessage) Then
                         .Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful
                     Else
                         .Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.UnspecifiedError
@@ -760,7 +760,7 @@ Public Class FreshPlatformReportFilterType
                 '----------------------------------------------------------------------------------------------------------
                 Dim outcomeResult As New Torvovia.Core.MethodResult
                 With outcomeResult
-                    If CType(mSysArgs.DalvaVanProvider, IDalvaVanProvider).DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
+                    If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
                         If broadCastEvents Then
                             Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, value)
                         End If
@@ -854,7 +854,7 @@ Public Class FreshPlatformReportFilterType
                 With outcomeResult
                     ' A failed remote check is reported as InvalidArgument. The provider fills the
                     ' error and warning text.
-                    If CType(mSysArgs.DalvaVanProvider, IDalvaVanProvider).DeleteRecordOK(Me, value, .ErrorMessage, .WarningMessage, ignoreWarnings) Then
+                    If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, .ErrorMessage, .WarningMessage, ignoreWarnings) Then
                         outcomeResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful
                     Else
                         outcomeResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.InvalidArgument
@@ -1060,7 +1060,7 @@ Public Class FreshPlatformReportFilterType
                 '----------------------------------------------------------------------------------------------------------
                 ' Use the WCF Server to do save the record data
                 '----------------------------------------------------------------------------------------------------------
-                Return CType(mSysArgs.DalvaVanProvider, IDalvaVanProvider).ListAsDataTable(Me, filterArgs)
+                Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
 
             Case Else
                 '----------------------------------------------------------------------------------------------------------
@@ -1191,7 +1191,7 @@ Public Class FreshPlatformReportFilterType
                 '----------------------------------------------------------------------------------------------------------
                 ' Use the WCF Server to do save the record data
                 '----------------------------------------------------------------------------------------------------------
-                Return CType(mSysArgs.DalvaVanProvider, IDalvaVanProvider).FetchDataSet(Me, fetchName, filterArgs)
+                Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
 
             Case Else
                 ' Locally, every fetchName throws. PerformGenericOperation returns False with a
@@ -1210,7 +1210,7 @@ Public Class FreshPlatformReportFilterType
                 '----------------------------------------------------------------------------------------------------------
                 ' Use the WCF Server to do save the record data
                 '----------------------------------------------------------------------------------------------------------
-                Return CType(mSysArgs.DalvaVanProvider, IDalvaVanProvider).PerformGenericOperation(Me, methodName, szData, errmsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
 
             Case Else
                 ' Unlike FetchDataSet, this reports the problem through errmsg and returns False
@@ -1230,7 +1230,7 @@ Public Class FreshPlatformReportFilterType
                 '----------------------------------------------------------------------------------------------------------
                 ' Use the WCF Server to do save the record data
                 '----------------------------------------------------------------------------------------------------------
-                Return CType(mSysArgs.DalvaVanProvider, IDalvaVanProvider).PerformGenericOperation(Me, fetchName, dsData, errMsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
 
             Case Else
                 errMsg = "FetchName = " & fetchName & " is not supported for " & Me.GetType.Name

@@ -725,7 +725,7 @@ Public Class GrowerPayment
 
                 ' Remote clients save the checked list through DalvaVanProvider. Its message is
                 ' copied back into ErrorMessage after the call.
-                If mSysArgs.DalvaVanProvider.SaveCheckedListData(DirectCast(Me, GrowerPayment), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, tempMethodResult.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, tempMethodResult.ErrorMessage) Then
                     tempMethodResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     tempMethodResult.Result = IMethodResult.MethodResultStatus.FailedOnServer

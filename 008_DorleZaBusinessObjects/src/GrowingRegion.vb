@@ -1346,10 +1346,10 @@ Imports System.Data.SqlClient
                 tmpdatacolumn.DefaultValue = 0
                 .Columns.Add(tmpdatacolumn)
                 tmpdatacolumn = New DataColumn("GrowingRegionCode", GetType(String))
-                tmpdatacolumn.DefaultValue = CStr("")
+                tmpdatacolumn.DefaultValue = ""
                 .Columns.Add(tmpdatacolumn)
                 tmpdatacolumn = New DataColumn(GrowingRegion.DISPLAY_FIELDNAME, GetType(String))
-                tmpdatacolumn.DefaultValue = CStr("")
+                tmpdatacolumn.DefaultValue = ""
                 .Columns.Add(tmpdatacolumn)
                 tmpdatacolumn = New DataColumn("DeletedDate", GetType(Date))
                 tmpdatacolumn.DefaultValue = Constants.EmptyDateValue

@@ -225,7 +225,7 @@ Public Class InspectionOperator
             ' cannot disagree.
             If value = Nothing Then value = Constants.EmptyDateValue
             RecordIsDeleted = (value <> Constants.EmptyDateValue)
-            mDataRow.Item(FieldNames.DeletedDate) = Ctype(value,Date)
+            mDataRow.Item(FieldNames.DeletedDate) = value
         End Set
     End Property
 #End Region
@@ -651,7 +651,7 @@ Public Class InspectionOperator
         With filterArgs
             .ClearFilterParameters()
             .Id("=") = CType(OldId, Integer)
-            .ConcurTimeStamp("=") = CType(ConcurTimeStamp, Byte())
+            .ConcurTimeStamp("=") = ConcurTimeStamp
         End With
         Return IsTimeStampCurrent(filterArgs)
     End Function

@@ -511,8 +511,8 @@ Public Class IntendedRunType
     ''' <param name="myDbCommand">EnterpriseLibrary.Database.Common.DbCommand</param>
     ''' <param name="bIsInsert">Boolean indicating whether commandtype is an INSERT (i.e. not INSERT or UPDATE)</param>
     Protected Overrides Sub SaveRecordDbCommandCreateAddParameters(ByRef myDb As Microsoft.Practices.EnterpriseLibrary.Data.Database, ByVal myDbCommand As System.Data.Common.DbCommand, ByVal bIsInsert As Boolean)
-        myDb.AddInParameter(myDbCommand, "IntendedRunTypeCode", DbType.String, CType(IntendedRunTypeCode, String))
-        myDb.AddInParameter(myDbCommand, "IntendedRunTypeDescription", DbType.String, CType(IntendedRunTypeDescription, String))
+        myDb.AddInParameter(myDbCommand, "IntendedRunTypeCode", DbType.String, IntendedRunTypeCode)
+        myDb.AddInParameter(myDbCommand, "IntendedRunTypeDescription", DbType.String, IntendedRunTypeDescription)
         myDb.AddInParameter(myDbCommand, "DeletedDate", DbType.DateTime, DeletedDate)
         ' The cast requires the command to be a SqlClient command, so this path only works against
         ' SQL Server. An insert has no stamp yet and only receives one; an update sends the

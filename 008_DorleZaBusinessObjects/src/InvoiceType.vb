@@ -1683,7 +1683,7 @@ Public Class InvoiceType
             mbIsNew = (CInt(mDataRow("InvoiceTypeId")) = 0)
             ' This uses the same rule as the DeletedDate setter: anything but the empty date
             ' marker means deleted.
-            RecordIsDeleted = (CType(DeletedDate, Date) <> Constants.EmptyDateValue)
+            RecordIsDeleted = (DeletedDate <> Constants.EmptyDateValue)
         End Set
     End Property
 

@@ -36,7 +36,7 @@ Imports System.ComponentModel.DataAnnotations
 
     Public Property Id(Optional ByVal arithOperator As String = Constants.EqualsOperator) As Integer
       Get
-        Return GetFilterValue(Of Integer)(TABLE_NAME, "InwardsBinId", CInt(0))
+        Return GetFilterValue(Of Integer)(TABLE_NAME, "InwardsBinId", 0)
       End Get
       Set(ByVal value As Integer)
         SetFilter(TABLE_NAME, "InwardsBinId", DbType.Int32, value, arithOperator)
@@ -44,7 +44,7 @@ Imports System.ComponentModel.DataAnnotations
     End Property
     Public Property InwardsReceiptId(Optional ByVal arithOperator As String = Constants.EqualsOperator) As Integer
       Get
-        Return GetFilterValue(Of Integer)(TABLE_NAME, "InwardsReceiptId", CInt(0))
+        Return GetFilterValue(Of Integer)(TABLE_NAME, "InwardsReceiptId", 0)
       End Get
       Set(ByVal value As Integer)
         SetFilter(TABLE_NAME, "InwardsReceiptId", DbType.Int32, value, arithOperator)
@@ -52,7 +52,7 @@ Imports System.ComponentModel.DataAnnotations
     End Property
     Public Property BinNumber(Optional ByVal arithOperator As String = Constants.EqualsOperator) As Integer
       Get
-        Return GetFilterValue(Of Integer)(TABLE_NAME, DISPLAY_FIELDNAME, CInt(0))
+        Return GetFilterValue(Of Integer)(TABLE_NAME, DISPLAY_FIELDNAME, 0)
       End Get
       Set(ByVal value As Integer)
         SetFilter(TABLE_NAME, DISPLAY_FIELDNAME, DbType.Int32, value, arithOperator)
@@ -60,7 +60,7 @@ Imports System.ComponentModel.DataAnnotations
     End Property
     Public Property ProductStatusId(Optional ByVal arithOperator As String = Constants.EqualsOperator) As Integer
       Get
-        Return GetFilterValue(Of Integer)(TABLE_NAME, "ProductStatusId", CInt(0))
+        Return GetFilterValue(Of Integer)(TABLE_NAME, "ProductStatusId", 0)
       End Get
       Set(ByVal value As Integer)
         SetFilter(TABLE_NAME, "ProductStatusId", DbType.Int32, value, arithOperator)
@@ -232,7 +232,7 @@ Imports System.ComponentModel.DataAnnotations
   Public Overrides Property ID() As Object
     Get
       If IsDBNull(mDataRow("InwardsBinId")) Then
-        Return CInt(0)
+        Return 0
       Else
         Return mDataRow("InwardsBinId")
       End If
@@ -246,7 +246,7 @@ Imports System.ComponentModel.DataAnnotations
     End Set
   End Property
 
-  <RadPropertyKey(InwardsBin.TABLE_NAME, "InwardsReceiptId"), DisplayName("Inwards Receipt")> <UIHint("DDLInwardsReceipts"), RadListFilterAttribute(True, CInt(0))> Public Property InwardsReceiptId() As Integer
+  <RadPropertyKey(InwardsBin.TABLE_NAME, "InwardsReceiptId"), DisplayName("Inwards Receipt")> <UIHint("DDLInwardsReceipts"), RadListFilterAttribute(True, 0)> Public Property InwardsReceiptId() As Integer
     Get
       Return mDataRow("InwardsReceiptId")
     End Get
@@ -295,7 +295,7 @@ Imports System.ComponentModel.DataAnnotations
   End Property
 
 
-  <RadPropertyKey(InwardsBin.TABLE_NAME, "ProductStatusId"), DisplayName("Product Status")> <UIHint("DDLProductStatuss"), RadListFilterAttribute(True, CInt(0))> Public Property ProductStatusId() As Integer
+  <RadPropertyKey(InwardsBin.TABLE_NAME, "ProductStatusId"), DisplayName("Product Status")> <UIHint("DDLProductStatuss"), RadListFilterAttribute(True, 0)> Public Property ProductStatusId() As Integer
     Get
       Return mDataRow("ProductStatusId")
     End Get

@@ -523,16 +523,16 @@ Public Class InwardsReceiptHelper
 		If args.Product.Produce.RequiresInwardsWeights Then
 
 			' Pallet Weight
-			If (args.PalletWeight < (args.PalletType.TareWeight + (CInt(args.UnitQuantity) * args.Product.HandlingUnit.TareWeight))) Then
+			If (args.PalletWeight < (args.PalletType.TareWeight + (args.UnitQuantity * args.Product.HandlingUnit.TareWeight))) Then
 				Throw New Exception("The entered pallet weight " & CStr(args.PalletWeight) &
-					" can not be smaller than the total tare weight " & CStr(args.PalletType.TareWeight + (CInt(args.UnitQuantity) * args.Product.HandlingUnit.TareWeight)) & ".")
+					" can not be smaller than the total tare weight " & CStr(args.PalletType.TareWeight + (args.UnitQuantity * args.Product.HandlingUnit.TareWeight)) & ".")
 			End If
 
 			' Net unit weight is (gross - pallet tare - units * unit tare) / units. For
 			' example, (500 - 20 - 40 * 2) / 40 = 10. UnitQuantity must be above zero, because
 			' zero makes the division throw.
 			args.Weight = args.PalletWeight - args.PalletType.TareWeight
-			args.Weight = args.Weight - (CInt(args.UnitQuantity) * args.Product.HandlingUnit.TareWeight)
+			args.Weight = args.Weight - (args.UnitQuantity * args.Product.HandlingUnit.TareWeight)
 			args.Weight = args.Weight / args.UnitQuantity
 
 		Else

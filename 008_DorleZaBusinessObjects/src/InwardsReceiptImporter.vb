@@ -1711,7 +1711,7 @@ Public Class InwardsReceiptImporter
 
         If supplier.Plantings.Count = 0 Then
             With planting
-                If CType(supplier.Supplier, Supplier).IsReceiptByVariety = True Then
+                If supplier.Supplier.IsReceiptByVariety = True Then
                     .AddNew()
                     .SupplierModuleId = supplier.ID
                     .ProduceId = product.ProduceId
@@ -1743,7 +1743,7 @@ Public Class InwardsReceiptImporter
             If planting.OpenRecordByFilterArguments(filters).Result = IMethodResult.MethodResultStatus.Success Then
                 Return CType(planting.ID, Integer)
             Else
-                If CType(supplier.Supplier, Supplier).IsReceiptByVariety = True Then
+                If supplier.Supplier.IsReceiptByVariety = True Then
 
                     Return planting.CreateNewPlanting(product.VarietyId, product.ProduceId, supplier.ID, inwardsreceipt.ReceiptedDate)
                 Else

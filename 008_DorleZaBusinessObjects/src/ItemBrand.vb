@@ -199,7 +199,7 @@ Public Class ItemBrand
 
 	Public ReadOnly Property DisplayClassName As String Implements ICharacteristicType.DisplayClassName
 		Get
-			Return CStr(ClassNameToText)
+			Return ClassNameToText
 		End Get
 	End Property
 
@@ -846,7 +846,7 @@ Public Class ItemBrand
 					' CreateForeignKeyConstraintErrorMessage. Any other exception gets the
 					' generic delete message.
 					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
-						myMethodResult = New MethodResult(CType(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), String), ex)
+						myMethodResult = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 
 					Else
 						myMethodResult = New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

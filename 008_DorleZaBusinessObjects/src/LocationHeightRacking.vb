@@ -667,7 +667,7 @@ Partial Public Class LocationHeightRacking
         Dim strSql As New StringBuilder()
         With strSql
             .Append("INSERT INTO [dbo].[LocationHeightRacking](")
-            .Append(CStr(DISPLAY_FIELDNAME))
+            .Append(DISPLAY_FIELDNAME)
 
             .Append(", DeletedDate")
             .Append(") VALUES(")

@@ -934,7 +934,7 @@ Public Class LocationRoom
     Public Function FetchListForComboControlByFacilityIdIsMapRoom(ByVal value As Integer, ByVal deletedDate As DateTime) As DataTable
         Dim filterArgs As New LocationRoom.FilterArguments
 
-        Dim fArgs As LocationRoom.FilterArguments = CType(filterArgs, LocationRoom.FilterArguments)
+        Dim fArgs As LocationRoom.FilterArguments = filterArgs
 
         fArgs.DeletedDate(">=") = deletedDate
         ' A value of 0 or below adds no facility filter here, so the user's facility mapping

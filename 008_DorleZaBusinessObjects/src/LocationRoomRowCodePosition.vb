@@ -1163,7 +1163,7 @@ Public Class LocationRoomRowCodePosition
             Case Else
                 Throw New NotImplementedException("filterArgs.OptionalStringArgument not supported.")
         End Select
-        where = Data.CreateWhereFromArrayList(DirectCast(filterArgs, IFilterArguments))
+        where = Data.CreateWhereFromArrayList(filterArgs)
         Return Me.FetchListForComboControl(filterArgs, select1, where, OrderBy, OrderBy2)
     End Function
     ''' <summary>

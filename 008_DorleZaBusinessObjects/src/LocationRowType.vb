@@ -698,7 +698,7 @@ Public Class LocationRowType
         Dim originalDeletedDate As Date
         ' This captures the stamp one minute before the parent's deletion, for example 10:30
         ' becomes 10:29. It must be taken before the next line clears DeletedDate.
-        originalDeletedDate = CType(loBO.DeletedDate.AddMinutes(-1), Date)
+        originalDeletedDate = loBO.DeletedDate.AddMinutes(-1)
         loBO.DeletedDate = Constants.EmptyDateValue
 
         ' The reactivation goes through the normal save, so it is subject to the same

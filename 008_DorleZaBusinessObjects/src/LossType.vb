@@ -253,7 +253,7 @@ Public Class LossType
         '-- NOTE:  When using this Method in UI Code it can be a time consuming Method as it needs to create and open another instance of this object class
         '--        if the Id is required for many rows in a DataGridView it is better to create an instance of this class, open the Codes record and cache
         '           the Id value in the calling UI Class for later use.
-        Return CType(MyBase.GetIdByCode(Of Integer)(value), Integer)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 
     Public Overrides Function GetFieldNames() As String()

@@ -98,7 +98,7 @@ Public Class MarketerToCustomerGroup
         Public Property [Id](Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' Returns 0 when no Id filter has been set.
-                Return CInt(GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.MarketerToCustomerGroupId, 0))
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.MarketerToCustomerGroupId, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.MarketerToCustomerGroupId, DbType.Int32, value, arithOperator)
@@ -110,7 +110,7 @@ Public Class MarketerToCustomerGroup
 
         Public Property [MarketerId](Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return CInt(GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.MarketerId, 0))
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.MarketerId, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.MarketerId, DbType.Int32, value, arithOperator)
@@ -119,7 +119,7 @@ Public Class MarketerToCustomerGroup
 
         Public Property [CustomerGroupId](Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return CInt(GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.CustomerGroupId, 0))
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.CustomerGroupId, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.CustomerGroupId, DbType.Int32, value, arithOperator)
@@ -129,7 +129,7 @@ Public Class MarketerToCustomerGroup
         Public Property [VendorNumber](Optional ByVal arithOperator As String = "=") As String
             Get
                 ' The filter key is DISPLAY_FIELDNAME, the same string as FieldNames.VendorNumber.
-                Return CStr(GetFilterValue(Of String)(TABLE_NAME, DISPLAY_FIELDNAME, ""))
+                Return GetFilterValue(Of String)(TABLE_NAME, DISPLAY_FIELDNAME, "")
             End Get
             Set(ByVal value As String)
                 SetFilter(TABLE_NAME, DISPLAY_FIELDNAME, DbType.String, value, arithOperator)
@@ -139,7 +139,7 @@ Public Class MarketerToCustomerGroup
         Public Property [DeletedDate](Optional ByVal arithOperator As String = "=") As DateTime
             Get
                 ' CDate(Nothing) is DateTime.MinValue, returned when no DeletedDate filter is set.
-                Return CDate(GetFilterValue(Of DateTime)(TABLE_NAME, FieldNames.DeletedDate, CDate(Nothing)))
+                Return GetFilterValue(Of DateTime)(TABLE_NAME, FieldNames.DeletedDate, CDate(Nothing))
             End Get
             Set(ByVal value As DateTime)
                 SetFilter(TABLE_NAME, FieldNames.DeletedDate, DbType.DateTime, value, arithOperator)
@@ -157,7 +157,7 @@ Public Class MarketerToCustomerGroup
 
         Public Property [CreatedDateTime](Optional ByVal arithOperator As String = "=") As DateTime
             Get
-                Return CDate(GetFilterValue(Of DateTime)(TABLE_NAME, FieldNames.CreatedDateTime, CDate(Nothing)))
+                Return GetFilterValue(Of DateTime)(TABLE_NAME, FieldNames.CreatedDateTime, CDate(Nothing))
             End Get
             Set(ByVal value As DateTime)
                 SetFilter(TABLE_NAME, FieldNames.CreatedDateTime, DbType.DateTime, value, arithOperator)
@@ -177,7 +177,7 @@ Public Class MarketerToCustomerGroup
             Get
                 ' Returns Nothing when no timestamp filter is set; IsTimeStampCurrent sets it for
                 ' the equality check.
-                Return CType(GetFilterValue(Of Byte())(TABLE_NAME, FieldNames.ConcurTimeStamp, DirectCast(Nothing, Byte())), Byte())
+                Return GetFilterValue(Of Byte())(TABLE_NAME, FieldNames.ConcurTimeStamp, DirectCast(Nothing, Byte()))
             End Get
             Set(ByVal value As Byte())
                 SetFilter(TABLE_NAME, FieldNames.ConcurTimeStamp, DbType.Binary, value, arithOperator)

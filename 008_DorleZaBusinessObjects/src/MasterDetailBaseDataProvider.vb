@@ -96,7 +96,7 @@ Public Class MasterDetailBaseDataProvider
 
         ' The relation puts a unique constraint on the master column, so its values must not
         ' repeat across groups. Every detail value must also match a master row.
-        Dim relation As DataRelation = New DataRelation("Detail", CType(masterDt.Columns(masterRelationField), System.Data.DataColumn), CType(detailDt.Columns(detailRelationField), System.Data.DataColumn))
+        Dim relation As DataRelation = New DataRelation("Detail", masterDt.Columns(masterRelationField), detailDt.Columns(detailRelationField))
         masterDetailDs.Relations.Add(relation)
 
         Return masterDetailDs

@@ -176,7 +176,7 @@ Public Class OfflineReceiptSyncError
     <RadPropertyKey("[dbo].[OfflineReceiptSyncError]", "OfflineReceiptSyncStagingId")>
     <Required(ErrorMessage:="Offline Receipt Sync Staging is required")>
     <UIHint("DDLOfflineReceiptSyncStagings")> _
-    <RadListFilter(True, CInt(0))> _
+    <RadListFilter(True, 0)> _
     Public Property OfflineReceiptSyncStagingId As Integer
         Get
             ' CInt on this column relies on the default of 0 set in mDataTableInit for new rows.

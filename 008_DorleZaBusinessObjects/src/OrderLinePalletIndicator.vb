@@ -306,7 +306,7 @@ Public Class OrderLinePalletIndicator
 
     Public Overrides Sub AddNew()
         mbIsNew = True
-        Me.OldId = CType(0, Integer)
+        Me.OldId = 0
         Me.RecordIsDeleted = False
         mDataRow = CreateDataRow()
 
@@ -322,8 +322,8 @@ Public Class OrderLinePalletIndicator
         ' Clone keeps all field values but resets the id and OldId to 0, so the next save inserts
         ' a copy.
         mbIsNew = True
-        Me.OldId = CType(0, Integer)
-        mDataRow("OrderLinePalletIndicatorId") = CType(0, Integer)
+        Me.OldId = 0
+        mDataRow("OrderLinePalletIndicatorId") = 0
     End Sub
 
     Public Overrides Function RecordExists(ByVal filterArgs As IFilterArguments) As Boolean
@@ -352,7 +352,7 @@ Public Class OrderLinePalletIndicator
     End Sub
 
     Public Function GetIdByCode(ByVal value As String) As Integer
-        Return CInt(MyBase.GetIdByCode(Of Integer)(value))
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 
     Public Overrides Function GetFieldNames() As String()
@@ -666,7 +666,7 @@ Public Class OrderLinePalletIndicator
     Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult
         ' Only a boxed Integer 0 matches this test; a usable id is required for the single-row
         ' delete below.
-        If value.Equals(CType(0, Integer)) Then
+        If value.Equals(0) Then
             Return New MethodResult(IMethodResult.MethodResultStatus.OutOfRange, "Unable to delete " & ClassNameAsWords & " & record where OrderLinePalletIndicatorId has not been specified.")
         End If
 

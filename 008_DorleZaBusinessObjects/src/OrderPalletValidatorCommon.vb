@@ -53,7 +53,7 @@ Public Class OrderPalletValidatorCommon
                                 sb.Append(String.Format("Pallet {0} is not allocated to this despatch.{1}", pallet.LookupField, vbCrLf))
                                 isInvalid = True
 
-                            ElseIf pallet.Packs.Item(0).PackJob.OrderLine.OrderId <> CType(despatch.OrderId, Integer) Then
+                            ElseIf pallet.Packs.Item(0).PackJob.OrderLine.OrderId <> despatch.OrderId Then
                                 sb.Append(String.Format("Pallet {0} is packed for order {1}.{2}", pallet.LookupField, pallet.Packs.Item(0).PackJob.OrderLine.Order.OrderNumber, vbCrLf))
                                 isInvalid = True
                             End If
@@ -67,7 +67,7 @@ Public Class OrderPalletValidatorCommon
                     ' Without strict allocation, touch orders only require that the first pack
                     ' was packed for this order.
                     If reg.UseTouchOrders Then
-                        If Not pallet.Packs.Item(0).PackJob.OrderLine.OrderId = CType(despatch.OrderId, Integer) Then
+                        If Not pallet.Packs.Item(0).PackJob.OrderLine.OrderId = despatch.OrderId Then
                             sb.Append(String.Format("Pallet {0} is packed for order {1}.{2}", pallet.LookupField, pallet.Packs.Item(0).PackJob.OrderLine.Order.OrderNumber, vbCrLf))
                             isInvalid = True
                         End If

@@ -158,7 +158,7 @@ Public Class PackJobToPrintingStationArea
             End If
         End Get
         Set(ByVal Value As Object)
-            If Value Is Nothing OrElse IsDBNull(CObj(Value)) Then
+            If Value Is Nothing OrElse IsDBNull(Value) Then
                 mDataRow("PackJobToPrintingStationAreaId") = DBNull.Value
             Else
 

@@ -249,7 +249,7 @@ Public Class PackoutReportFormat
             Return CStr(mDataRow.Item("PackoutReportFormatCode"))
         End Get
         Set(ByVal Value As String)
-            mDataRow.Item("PackoutReportFormatCode") = CStr(Trim(Value))
+            mDataRow.Item("PackoutReportFormatCode") = Trim(Value)
         End Set
     End Property
     ''' <summary>
@@ -260,7 +260,7 @@ Public Class PackoutReportFormat
             Return CStr(mDataRow.Item(DISPLAY_FIELDNAME))
         End Get
         Set(ByVal Value As String)
-            mDataRow.Item(DISPLAY_FIELDNAME) = CStr(Trim(Value))
+            mDataRow.Item(DISPLAY_FIELDNAME) = Trim(Value)
         End Set
     End Property
     ''' <summary>

@@ -146,7 +146,7 @@ WHERE PackrunId = @PackrunId"
                                         "FROM Packrun"
         Dim strWhere As String = Torvovia.Core.Data.CreateWhereFromArrayList(args)
         Using cmd = Torvovia.Core.Data.CreateCommand(mDb, Nothing, args, selectFieldList, strWhere, String.Empty, String.Empty)
-            result = CInt(Torvovia.Core.Data.ExecuteScalar(Of Integer)(Me.SysArgs, cmd, 0))
+            result = Torvovia.Core.Data.ExecuteScalar(Of Integer)(Me.SysArgs, cmd, 0)
         End Using
         Return result
     End Function

@@ -253,7 +253,7 @@ Partial Public Class Packrun
 	Public Overrides Function OpenRecord(value As Object) As IMethodResult
 		' Nothing also converts to 0, so it is rejected here as well without querying the
 		' database. A non-numeric value makes CInt throw.
-		If CInt(value) = CInt(0) Then
+		If CInt(value) = 0 Then
 			Return New MethodResult(IMethodResult.MethodResultStatus.Failed, "Unable to open record where Id has not been specified.")
 		Else
 			Dim filterArgs as New FilterArguments()

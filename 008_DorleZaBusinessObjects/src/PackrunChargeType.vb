@@ -492,7 +492,7 @@ Public Class PackrunChargeType
     Public Overrides Property ID As Object
         Get
             If IsDBNull(mDataRow("PackrunChargeTypeId")) Then
-                Return CInt(0)
+                Return 0
             Else
                 Return mDataRow("PackrunChargeTypeId")
             End If
@@ -673,7 +673,7 @@ Public Class PackrunChargeType
             ' CreatedDateTime has no column default, so it holds DBNull until AddNew sets it
             ' or a row is loaded. DateTime.MinValue stands in for it meanwhile.
             If IsDBNull(mDataRow("CreatedDateTime")) Then
-                Return CDate(DateTime.MinValue)
+                Return DateTime.MinValue
             Else
                 Return CDate(mDataRow("CreatedDateTime"))
             End If

@@ -620,7 +620,7 @@ Imports DorleZa.DapperObjects
                         ' is off, success is returned without running the delete command.
                         If myResult.Result <> MethodResultStatus.Successful Then
                             Return myResult
-                        ElseIf Me.DeletedDate < CType(mSysArgs, ISystemArguments).GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        ElseIf Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                             Return New MethodResult(MethodResultStatus.Successful)
                         End If
 

@@ -1183,7 +1183,7 @@ Public Class PackrunLabourUnit
         ' One minute before the deletion time, so 10:15 gives 10:14. Children deleted along with
         ' this record would have a DeletedDate after this bound. ReActivateChildRecords does
         ' nothing for this class.
-        Dim originalDeletedDate As Date = DirectCast(objReActivate, PackrunLabourUnit).DeletedDate.AddMinutes(-1)
+        Dim originalDeletedDate As Date = objReActivate.DeletedDate.AddMinutes(-1)
         objReActivate.DeletedDate = Torvovia.Interfaces.Constants.EmptyDateValue ' Un Deleted a  PackrunLabourUnit
         result = objReActivate.SaveRecord()
         If result.Result <> IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException(result.ErrorMessage)

@@ -437,7 +437,7 @@ Public Class PackrunScaleRecord
                     Return New MethodResult(IMethodResult.MethodResultStatus.Failed)
                 Else
                     If mbIsNew Then
-                        mDataRow("PackrunScaleRecordId") = CInt(mDb.GetParameterValue(DirectCast(myDbCommand, DbCommand), "ReturnId"))
+                        mDataRow("PackrunScaleRecordId") = CInt(mDb.GetParameterValue(myDbCommand, "ReturnId"))
                     End If
                     'To cater for PackrunScaleRecord tables that do not have the ConcurTimeStamp field - OldId was set and then AddNew was called.
                     If FieldNames.ConcurTimeStamp.Length > 0 Then

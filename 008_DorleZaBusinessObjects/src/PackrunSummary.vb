@@ -165,7 +165,7 @@ Public Class PackrunSummary
             If IsDBNull(mDataRow.Item(FieldNames.Id)) Then
                 Return 0
             Else
-                Return CType(mDataRow.Item(FieldNames.Id), Object)
+                Return mDataRow.Item(FieldNames.Id)
             End If
         End Get
         Set(ByVal Value As Object)
@@ -583,7 +583,7 @@ Public Class PackrunSummary
     Public Overrides Sub Clone()
         mbIsNew = True
         OldID = 0
-        mDataRow.Item("PackrunSummaryId") = CType(0, Integer)
+        mDataRow.Item("PackrunSummaryId") = 0
     End Sub
 
     '--------------------------------------------------------------

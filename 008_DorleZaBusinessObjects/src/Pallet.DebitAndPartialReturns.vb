@@ -359,7 +359,7 @@ Partial Public Class Pallet
 				transPack.LookupField = packObj.LookupField
 				' The pack status follows the new pallet's status: InStore when un-returning,
 				' Returned otherwise.
-				transPack.PackStatusId = CType(If(palletOldStatus = PalletStatus.PalletStatusIndex.Instore, PackStatus.PackStatusIndex.InStore, PackStatus.PackStatusIndex.Returned), PackStatus.PackStatusIndex)
+				transPack.PackStatusId = If(palletOldStatus = PalletStatus.PalletStatusIndex.Instore, PackStatus.PackStatusIndex.InStore, PackStatus.PackStatusIndex.Returned)
 				transPack.PalletId = newPalletId
 				transPack.InwardsReceiptId = receiptId
 				transPack.FacilityId = If(unReturnPallet = True, targetFacilityId, -1)

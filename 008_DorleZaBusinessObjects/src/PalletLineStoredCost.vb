@@ -107,7 +107,7 @@ Partial Public Class PalletLineStoredCost
     End Property
 
     Public Overloads Function GetPropertyValue(propertyName As String, defaultValue As Object) As Object Implements IBulkTransactionClass.GetPropertyValue
-        Return MyBase.GetPropertyValue(propertyName, CType(defaultValue, Object))
+        Return MyBase.GetPropertyValue(propertyName, defaultValue)
     End Function
 
     Public Property LookupField As String Implements IBulkTransactionClass.LookupField
@@ -259,7 +259,7 @@ Partial Public Class PalletLineStoredCost
     <RadPropertyKey("[dbo].[PalletLineStoredCost]", DISPLAY_FIELDNAME)>
     <Required(ErrorMessage:="Pallet Line is required")>
     <UIHint("DDLPalletLines")>
-    <RadListFilterAttribute(True, CInt(0))>
+    <RadListFilterAttribute(True, 0)>
     Public Property PalletLineId As Integer
         Get
             Return CInt(mDataRow(DISPLAY_FIELDNAME))
@@ -305,7 +305,7 @@ Partial Public Class PalletLineStoredCost
     <RadPropertyKey("[dbo].[PalletLineStoredCost]", "CharacteristicParentId")>
     <Required(ErrorMessage:="Characteristic Parent is required")>
     <UIHint("DDLCharacteristicParents")>
-    <RadListFilterAttribute(True, CInt(0))>
+    <RadListFilterAttribute(True, 0)>
     Public Property CharacteristicParentId As Integer
         Get
             Return CInt(mDataRow("CharacteristicParentId"))
@@ -382,7 +382,7 @@ Partial Public Class PalletLineStoredCost
     <RadPropertyKey("[dbo].[PalletLineStoredCost]", "SundryCostTypeId")>
     <Required(ErrorMessage:="Sundry Cost Type is required")>
     <UIHint("DDLSundryCostTypes")>
-    <RadListFilterAttribute(True, CInt(0))>
+    <RadListFilterAttribute(True, 0)>
     Public Property SundryCostTypeId As Integer
         Get
             Return CInt(mDataRow("SundryCostTypeId"))
@@ -450,7 +450,7 @@ Partial Public Class PalletLineStoredCost
     <RadPropertyKey("[dbo].[PalletLineStoredCost]", "DespatchProductSummaryId")>
     <Required(ErrorMessage:="Despatch Product Summary is required")>
     <UIHint("DDLDespatchProductSummarys")>
-    <RadListFilterAttribute(True, CInt(0))>
+    <RadListFilterAttribute(True, 0)>
     Public Property DespatchProductSummaryId As Long
         Get
             Return CLng(mDataRow("DespatchProductSummaryId"))

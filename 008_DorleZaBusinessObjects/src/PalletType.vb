@@ -1722,13 +1722,13 @@ End Function
                 objHarvestEvent = New HarvestEvent(mSysArgs, mDbTransaction)
                 ' The date argument is taken from the client clock (Now), not the server date used
                 ' in DeleteRecord.
-                recordCount = objHarvestEvent.RecordCountByPalletTypeId(CInt(value), CDate(Now))
+                recordCount = objHarvestEvent.RecordCountByPalletTypeId(CInt(value), Now)
                 If recordCount > 0 Then methodResult.ErrorMessage &= _
                 objectName & " is currently assigned to " & CStr(recordCount) & " " & _
                         objHarvestEvent.ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine
 
                 objPallet = New Pallet(mSysArgs, mDbTransaction)
-                recordCount = objPallet.RecordCountByPalletTypeId(CInt(value), CType(Now, Date))
+                recordCount = objPallet.RecordCountByPalletTypeId(CInt(value), Now)
                 If recordCount > 0 Then methodResult.ErrorMessage &= _
                 objectName & " is currently assigned to " & CStr(recordCount) & " " & _
                         objPallet.ClassNameAsWords & " record(s), cannot delete" & ControlChars.NewLine

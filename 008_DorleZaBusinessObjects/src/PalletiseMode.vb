@@ -75,7 +75,7 @@ Public Class PalletiseMode
         ''' </summary>
         Public Property [Id](Optional arithOperator As String = "=") As Integer
             Get
-                Return CType(GetFilterValue(Of Integer)(PalletiseMode.TABLE_NAME, "PalletiseModeId", Nothing), Integer)
+                Return GetFilterValue(Of Integer)(PalletiseMode.TABLE_NAME, "PalletiseModeId", Nothing)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(PalletiseMode.TABLE_NAME, "PalletiseModeId", Global.System.Data.DbType.Int32, Value, arithOperator)
@@ -84,7 +84,7 @@ Public Class PalletiseMode
 
         Public Property PalletiseModeCode(Optional arithOperator As String = "=") As String
             Get
-                Return CType(GetFilterValue(Of String)(PalletiseMode.TABLE_NAME, "PalletiseModeCode", ""), String)
+                Return GetFilterValue(Of String)(PalletiseMode.TABLE_NAME, "PalletiseModeCode", "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(PalletiseMode.TABLE_NAME, "PalletiseModeCode", Global.System.Data.DbType.String, Value, arithOperator)
@@ -96,7 +96,7 @@ Public Class PalletiseMode
                 ' DISPLAY_FIELDNAME holds the same column name as
                 ' FieldNames.PalletiseModeDescription. The two must change together, or this
                 ' filter and the column mapping drift apart.
-                Return CType(GetFilterValue(Of String)(PalletiseMode.TABLE_NAME, PalletiseMode.DISPLAY_FIELDNAME, ""), String)
+                Return GetFilterValue(Of String)(PalletiseMode.TABLE_NAME, PalletiseMode.DISPLAY_FIELDNAME, "")
             End Get
             Set(ByVal Value As String)
                 SetFilter(PalletiseMode.TABLE_NAME, PalletiseMode.DISPLAY_FIELDNAME, Global.System.Data.DbType.String, Value, arithOperator)
@@ -105,7 +105,7 @@ Public Class PalletiseMode
 
         Public Property DeletedDate(Optional arithOperator As String = "=") As Date
             Get
-                Return CType(GetFilterValue(Of Date)(PalletiseMode.TABLE_NAME, "DeletedDate", Nothing), Date)
+                Return GetFilterValue(Of Date)(PalletiseMode.TABLE_NAME, "DeletedDate", Nothing)
             End Get
             Set(ByVal Value As Date)
                 SetFilter(PalletiseMode.TABLE_NAME, "DeletedDate", Global.System.Data.DbType.DateTime, Value, arithOperator)
@@ -117,7 +117,7 @@ Public Class PalletiseMode
 
         Public Property CreatedDateTime(Optional arithOperator As String = "=") As Date
             Get
-                Return CType(GetFilterValue(Of Date)(PalletiseMode.TABLE_NAME, "CreatedDateTime", Nothing), Date)
+                Return GetFilterValue(Of Date)(PalletiseMode.TABLE_NAME, "CreatedDateTime", Nothing)
             End Get
             Set(ByVal Value As Date)
                 SetFilter(PalletiseMode.TABLE_NAME, "CreatedDateTime", Global.System.Data.DbType.DateTime, Value, arithOperator)
@@ -132,7 +132,7 @@ Public Class PalletiseMode
         ''' </summary>
         Public Property ConcurTimeStamp(Optional arithOperator As String = "=") As Byte()
             Get
-                Return CType(GetFilterValue(Of Byte())(PalletiseMode.TABLE_NAME, "ConcurTimeStamp", Nothing), Byte())
+                Return GetFilterValue(Of Byte())(PalletiseMode.TABLE_NAME, "ConcurTimeStamp", Nothing)
             End Get
             Set(ByVal Value As Byte())
                 SetFilter(PalletiseMode.TABLE_NAME, "ConcurTimeStamp", Global.System.Data.DbType.Binary, Value, arithOperator)
@@ -503,7 +503,7 @@ Public Class PalletiseMode
     End Sub
 
     Function GetIdByCode(ByVal value As String) As Integer
-        Return CType(MyBase.GetIdByCode(Of Integer)(value), Integer)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 
     ''' <summary>

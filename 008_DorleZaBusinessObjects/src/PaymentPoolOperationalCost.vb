@@ -300,7 +300,7 @@ Public Class PaymentPoolOperationalCost
             End If
         End Get
         Set(ByVal value As Byte())
-            mDataRow.Item(FieldNames.ConcurTimeStamp) = CType(value, Byte())
+            mDataRow.Item(FieldNames.ConcurTimeStamp) = value
         End Set
     End Property
 #End Region
@@ -365,7 +365,7 @@ Public Class PaymentPoolOperationalCost
 
         ' The target row comes from a fresh instance's table, so it has exactly the columns and
         ' defaults defined in mDataTableInit.
-        targetDataRow = CType(New PaymentPoolOperationalCost(mSysArgs, mDbTransaction).mDataTable.NewRow(), DataRow)
+        targetDataRow = New PaymentPoolOperationalCost(mSysArgs, mDbTransaction).mDataTable.NewRow()
 
         InitDataRow(dataRow, targetDataRow, PaymentPoolOperationalCost.FieldNames.ToArray)
 

@@ -706,7 +706,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     ' A row whose DeletedDate is already earlier than the server date counts
                     ' as deleted. Success is returned without touching it again, unless
                     ' EnforceDelete forces the delete to go through.
-                    If deleteResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < CType(mSysArgs.GetServerDate(mDbTransaction), Date) And Me.EnforceDelete = False Then
+                    If deleteResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success) ' Already Deleted
                     End If
 

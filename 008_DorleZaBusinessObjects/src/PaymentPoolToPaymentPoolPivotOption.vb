@@ -231,8 +231,8 @@ Public Class PaymentPoolToPaymentPoolPivotOption
     Set(ByVal value As DateTime)
       ' Nothing (DateTime.MinValue) is first normalised to EmptyDateValue so it counts as not
       ' deleted. Any other value then sets RecordIsDeleted.
-      If value = Nothing Then value = CType(Torvovia.Interfaces.Constants.EmptyDateValue, DateTime)
-      RecordIsDeleted = value <> CType(Torvovia.Interfaces.Constants.EmptyDateValue, DateTime)
+      If value = Nothing Then value = Torvovia.Interfaces.Constants.EmptyDateValue
+      RecordIsDeleted = value <> Torvovia.Interfaces.Constants.EmptyDateValue
       mDataRow("DeletedDate") = value
     End Set
   End Property
@@ -309,7 +309,7 @@ Public Class PaymentPoolToPaymentPoolPivotOption
     Me.RecordIsDeleted = False
     mDataRow = Me.CreateDataRow
     mDataRow("CreatedDateTime") = DateTime.Now
-    mDataRow("DeletedDate") = CType(Torvovia.Interfaces.Constants.EmptyDateValue, DateTime)
+    mDataRow("DeletedDate") = Torvovia.Interfaces.Constants.EmptyDateValue
   End Sub
 
   ''' <summary>
@@ -548,7 +548,7 @@ Public Class PaymentPoolToPaymentPoolPivotOption
     sb.Append(", @Enabled")
     sb.Append(", @SortOrder")
     sb.Append("); SELECT @ReturnId = SCOPE_IDENTITY(), @ConcurTimeStamp = ConcurTimeStamp FROM [dbo].[PaymentPoolToPaymentPoolPivotOption] WHERE PaymentPoolToPaymentPoolPivotOptionId= SCOPE_IDENTITY()")
-    Return CType(myDb.GetSqlStringCommand(sb.ToString), Common.DbCommand)
+    Return myDb.GetSqlStringCommand(sb.ToString)
   End Function
   ''' <summary>
   ''' The SET list comes from SaveRecordUpdateSQLGet. The row is found by OldId, the ID as loaded,
@@ -615,7 +615,7 @@ Public Class PaymentPoolToPaymentPoolPivotOption
     With filterArgs
       .ClearFilterParameters()
       .Id = CType(Me.OldId, Integer)
-      .ConcurTimeStamp = CType(Me.ConcurTimeStamp, Byte())
+      .ConcurTimeStamp = Me.ConcurTimeStamp
     End With
     Return Me.IsTimeStampCurrent(filterArgs)
   End Function
@@ -1106,7 +1106,7 @@ Public Class PaymentPoolToPaymentPoolPivotOption
       Torvovia.Core.Data.RecordDataToDataRow(value, mDataRow)
       Me.OldId = Me.ID
       mbIsNew = (CInt(mDataRow("PaymentPoolToPaymentPoolPivotOptionId")) = 0)
-      RecordIsDeleted = (DeletedDate <> CType(Torvovia.Interfaces.Constants.EmptyDateValue, DateTime))
+      RecordIsDeleted = (DeletedDate <> Torvovia.Interfaces.Constants.EmptyDateValue)
     End Set
   End Property
 
@@ -1125,7 +1125,7 @@ Public Class PaymentPoolToPaymentPoolPivotOption
       col = New DataColumn("PaymentPoolToPaymentPoolPivotOptionId", GetType(Int32)) : col.DefaultValue = 0 : .Columns.Add(col)
       col = New DataColumn(PaymentPoolToPaymentPoolPivotOption.DISPLAY_FIELDNAME, GetType(Int32)) : col.DefaultValue = -1 : .Columns.Add(col)
       col = New DataColumn("PaymentPoolPivotOptionId", GetType(Int32)) : col.DefaultValue = 0 : .Columns.Add(col)
-      col = New DataColumn("DeletedDate", GetType(DateTime)) : col.DefaultValue = CType(Torvovia.Interfaces.Constants.EmptyDateValue, DateTime) : .Columns.Add(col)
+      col = New DataColumn("DeletedDate", GetType(DateTime)) : col.DefaultValue = Torvovia.Interfaces.Constants.EmptyDateValue : .Columns.Add(col)
       col = New DataColumn("CreatedDateTime", GetType(DateTime)) : .Columns.Add(col)
       col = New DataColumn("ConcurTimeStamp", GetType(Byte())) : col.DefaultValue = Nothing : .Columns.Add(col)
       col = New DataColumn("Enabled", GetType(Boolean)) : col.DefaultValue = False : .Columns.Add(col)

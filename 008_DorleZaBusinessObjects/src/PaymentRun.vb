@@ -2149,7 +2149,7 @@ Public Property PaymentRunNumber() As String
                    ' At this first level types are not checked against each other, so every
                    ' default here with Rate > 0 is applied.
                    If objDeductionDefault.Rate > 0 Then
-                       If AddDeductionToPayment(errmsg, CInt(objRow("ProductID")), CDec(objRow("Quantity")), CDec(objRow("Total")), MyDbTransaction, CDec(nGSTRate), objDeductionDefault, CInt(objGrowerPayment.ID)) = false Then
+                       If AddDeductionToPayment(errmsg, CInt(objRow("ProductID")), CDec(objRow("Quantity")), CDec(objRow("Total")), MyDbTransaction, nGSTRate, objDeductionDefault, CInt(objGrowerPayment.ID)) = false Then
                            Throw New Exception(errmsg)
                        End If
                        objDeductionTypes.Add(objDeductionDefault.DeductionType)
@@ -2159,7 +2159,7 @@ Public Property PaymentRunNumber() As String
 
                For Each objDeductionDefault As SupplierProductDeductionDefault In objSupplierDeductions.ListAsSupplierProductDeductionDefaultsByProductIdSupplierId(-1, CInt(objRow("ProductID")), Now)
                    If objDeductionTypes.AsEnumerable().FirstOrDefault(Function(o) CInt(o.ID) = objDeductionDefault.DeductionTypeId) Is Nothing AndAlso objDeductionDefault.Rate > 0 Then
-                       If AddDeductionToPayment(errmsg, CInt(objRow("ProductID")), CDec(objRow("Quantity")), CDec(objRow("Total")), MyDbTransaction, CDec(nGSTRate), objDeductionDefault, CInt(objGrowerPayment.ID)) = false Then
+                       If AddDeductionToPayment(errmsg, CInt(objRow("ProductID")), CDec(objRow("Quantity")), CDec(objRow("Total")), MyDbTransaction, nGSTRate, objDeductionDefault, CInt(objGrowerPayment.ID)) = false Then
                            Throw New Exception(errmsg)
                        End If
                        objDeductionTypes.Add(objDeductionDefault.DeductionType)
@@ -2169,7 +2169,7 @@ Public Property PaymentRunNumber() As String
                For Each objDeductionDefault As SupplierProductDeductionDefault In objSupplierDeductions.ListAsSupplierProductDeductionDefaultsByProductIdSupplierId(CInt(objRow("SupplierID")), -1, Now)
                    If objDeductionTypes.AsEnumerable().FirstOrDefault(Function(o) CInt(o.ID) = objDeductionDefault.DeductionTypeId) Is Nothing AndAlso objDeductionDefault.Rate > 0 Then
 
-                       If AddDeductionToPayment(errmsg, CInt(objRow("ProductID")), CDec(objRow("Quantity")), CDec(objRow("Total")), MyDbTransaction, CDec(nGSTRate), objDeductionDefault, CInt(objGrowerPayment.ID)) = false Then
+                       If AddDeductionToPayment(errmsg, CInt(objRow("ProductID")), CDec(objRow("Quantity")), CDec(objRow("Total")), MyDbTransaction, nGSTRate, objDeductionDefault, CInt(objGrowerPayment.ID)) = false Then
                            Throw New Exception(errmsg)
                        End If
                        objDeductionTypes.Add(objDeductionDefault.DeductionType)
@@ -2178,7 +2178,7 @@ Public Property PaymentRunNumber() As String
 
                For Each objDeductionDefault As SupplierProductDeductionDefault In objSupplierDeductions.ListAsSupplierProductDeductionDefaultsByProductIdSupplierId(-1, -1, Now)
                    If objDeductionTypes.AsEnumerable().FirstOrDefault(Function(o) CInt(o.ID) = objDeductionDefault.DeductionTypeId) Is Nothing AndAlso objDeductionDefault.Rate > 0 Then
-                       If AddDeductionToPayment(errmsg, CInt(objRow("ProductID")), CDec(objRow("Quantity")), CDec(objRow("Total")), MyDbTransaction, CDec(nGSTRate), objDeductionDefault, CInt(objGrowerPayment.ID)) = false Then
+                       If AddDeductionToPayment(errmsg, CInt(objRow("ProductID")), CDec(objRow("Quantity")), CDec(objRow("Total")), MyDbTransaction, nGSTRate, objDeductionDefault, CInt(objGrowerPayment.ID)) = false Then
                            Throw New Exception(errmsg)
                        End If
                        objDeductionTypes.Add(objDeductionDefault.DeductionType)

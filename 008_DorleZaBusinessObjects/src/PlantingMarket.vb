@@ -994,7 +994,7 @@ Public Class PlantingMarket
           result = OpenRecord(value)
 
           'Check if the record has already been deleted by 3rd Party
-          Dim millenium As DateTime = CType(mSysArgs.GetServerDate(mDbTransaction), DateTime)
+          Dim millenium As DateTime = mSysArgs.GetServerDate(mDbTransaction)
 
           ' A DeletedDate earlier than the server's current time is taken as an existing delete.
           ' Unless EnforceDelete is set, the call then reports Success without writing anything.

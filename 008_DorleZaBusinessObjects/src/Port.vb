@@ -584,7 +584,7 @@ Partial Public Class Port
                     End If
 
                     If FieldNames.ConcurTimeStamp.Length > 0 Then
-                        mDataRow(FieldNames.ConcurTimeStamp) = DirectCast(mDb.GetParameterValue(cmd, "ConcurTimeStamp"), Object)
+                        mDataRow(FieldNames.ConcurTimeStamp) = mDb.GetParameterValue(cmd, "ConcurTimeStamp")
                     End If
 
                     SaveRecordAudit(objEvent)

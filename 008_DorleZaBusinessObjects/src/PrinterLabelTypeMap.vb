@@ -261,7 +261,7 @@ Imports Torvovia.Core
             End If
         End Get
         Set(ByVal value As Byte())
-            mDataRow("ConcurTimeStamp") = CType(value, Byte())
+            mDataRow("ConcurTimeStamp") = value
         End Set
     End Property
 #End Region

@@ -436,8 +436,8 @@ Public Class PrintingAreaTileSize
     ' duplicate-code check. The copied timestamp is not sent, because the insert parameter is
     ' output only.
     mbIsNew = True
-    OldId = CInt(0)
-    mDataRow.Item(FieldNames.PrintingAreaTileSizeId) = CInt(0)
+    OldId = 0
+    mDataRow.Item(FieldNames.PrintingAreaTileSizeId) = 0
   End Sub
 
 #End Region

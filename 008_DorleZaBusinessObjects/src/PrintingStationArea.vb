@@ -2247,7 +2247,7 @@ Public Class PrintingStationArea
         <ParameterTypeAttribute(DbType.Int32)>
         Public Overloads Property Id(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.PrintingStationAreaId, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.PrintingStationAreaId, 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.PrintingStationAreaId, DbType.Int32, Value, arithOperator)
@@ -2260,7 +2260,7 @@ Public Class PrintingStationArea
         <ParameterTypeAttribute(DbType.Int32)>
         Public Property PringtingStationId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.PringtingStationId, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.PringtingStationId, 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.PringtingStationId, DbType.Int32, Value, arithOperator)
@@ -2273,7 +2273,7 @@ Public Class PrintingStationArea
         <ParameterTypeAttribute(DbType.Int32)>
         Public Property BackColour(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.BackColour, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.BackColour, 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.BackColour, DbType.Int32, Value, arithOperator)
@@ -2286,7 +2286,7 @@ Public Class PrintingStationArea
         <ParameterTypeAttribute(DbType.Int32)>
         Public Property RowIndex(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.RowIndex, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.RowIndex, 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.RowIndex, DbType.Int32, Value, arithOperator)
@@ -2299,7 +2299,7 @@ Public Class PrintingStationArea
         <ParameterTypeAttribute(DbType.Int32)>
         Public Property ColumnIndex(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.ColumnIndex, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.ColumnIndex, 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.ColumnIndex, DbType.Int32, Value, arithOperator)
@@ -2357,7 +2357,7 @@ Public Class PrintingStationArea
         <ParameterTypeAttribute(DbType.Int32)>
         Public Property PrintingAreaDisplayModeId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.PrintingAreaDisplayModeId, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.PrintingAreaDisplayModeId, 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.PrintingAreaDisplayModeId, DbType.Int32, Value, arithOperator)
@@ -2367,7 +2367,7 @@ Public Class PrintingStationArea
         <ParameterTypeAttribute(DbType.Int32)>
         Public Property PrinterId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.PrinterId, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.PrinterId, 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.PrinterId, DbType.Int32, Value, arithOperator)
@@ -2389,7 +2389,7 @@ Public Class PrintingStationArea
         <ParameterTypeAttribute(DbType.Int32)>
         Public Property SecondaryPrinterId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.SecondaryPrinterId, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.SecondaryPrinterId, 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.SecondaryPrinterId, DbType.Int32, Value, arithOperator)
@@ -2403,7 +2403,7 @@ Public Class PrintingStationArea
         <ParameterTypeAttribute(DbType.Int32)>
         Public Property FirstQuantity(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.FirstQuantity, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.FirstQuantity, 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.FirstQuantity, DbType.Int32, Value, arithOperator)
@@ -2416,7 +2416,7 @@ Public Class PrintingStationArea
         <ParameterTypeAttribute(DbType.Int32)>
         Public Property SecondQuantity(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.SecondQuantity, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.SecondQuantity, 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.SecondQuantity, DbType.Int32, Value, arithOperator)
@@ -2429,7 +2429,7 @@ Public Class PrintingStationArea
         <ParameterTypeAttribute(DbType.Boolean)>
         Public Property ListenOnComPort(Optional ByVal arithOperator As String = "=") As Boolean
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.ListenOnComPort, CBool(False))
+                Return GetFilterValue(TABLE_NAME, FieldNames.ListenOnComPort, False)
             End Get
             Set(ByVal Value As Boolean)
                 SetFilter(TABLE_NAME, FieldNames.ListenOnComPort, DbType.Boolean, Value, arithOperator)
@@ -2439,7 +2439,7 @@ Public Class PrintingStationArea
         <ParameterTypeAttribute(DbType.Int32)>
         Public Property TileSizeId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.TileSizeId, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.TileSizeId, 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.TileSizeId, DbType.Int32, Value, arithOperator)
@@ -2452,7 +2452,7 @@ Public Class PrintingStationArea
         <ParameterTypeAttribute(DbType.Int32)>
         Public Property OutletNumber(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.OutletNumber, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.OutletNumber, 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.OutletNumber, DbType.Int32, Value, arithOperator)
@@ -2462,7 +2462,7 @@ Public Class PrintingStationArea
         <ParameterTypeAttribute(DbType.Int32)>
         Public Property PrintingAreaCustomDisplayModeId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, FieldNames.PrintingAreaCustomDisplayModeId, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FieldNames.PrintingAreaCustomDisplayModeId, 0)
             End Get
             Set(ByVal Value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.PrintingAreaCustomDisplayModeId, DbType.Int32, Value, arithOperator)

@@ -187,7 +187,7 @@ Public Class ProductBreakdown
                            ' The cache is cleared before throwing, so the next read starts with a
                            ' fresh instance instead of a half-opened one.
                            _product = Nothing
-                           Throw New System.ApplicationException("Unable to open " & CStr(.ClassNameAsWords) & " record. " & oReturn.ErrorMessage)
+                           Throw New System.ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & oReturn.ErrorMessage)
                        End If
                    End If
                End If
@@ -230,7 +230,7 @@ Public Class ProductBreakdown
                        If oReturn.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK Then
                            ' Cleared before throwing, so a later read retries the open.
                            _subProduct = Nothing
-                           Throw New System.ApplicationException("Unable to open " & CStr(.ClassNameAsWords) & " record. " & oReturn.ErrorMessage)
+                           Throw New System.ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & oReturn.ErrorMessage)
                        End If
                    End If
                End If

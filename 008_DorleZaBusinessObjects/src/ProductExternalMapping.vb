@@ -589,7 +589,7 @@ Public Class ProductExternalMapping
         ' produce SqlClient commands. It is Output on insert because the row has no timestamp yet.
         ' It is InputOutput on update: the current value feeds the WHERE match and the refreshed
         ' value comes back in the same parameter.
-        With CType(CType(myDbCommand, System.Data.SqlClient.SqlCommand).Parameters.Add("@ConcurTimeStamp", SqlDbType.Binary, 14), SqlClient.SqlParameter)
+        With CType(myDbCommand, System.Data.SqlClient.SqlCommand).Parameters.Add("@ConcurTimeStamp", SqlDbType.Binary, 14)
             If bIsInsert Then
                 .Direction = ParameterDirection.Output
             Else

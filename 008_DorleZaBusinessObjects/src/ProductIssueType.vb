@@ -763,7 +763,7 @@ Imports System.Runtime.Serialization
 
     ' Only a boxed Integer 0 matches here. A Long 0 or the string "0" does not equal Integer 0 and
     ' gets past this check.
-    If value.Equals(CInt(0)) Then
+    If value.Equals(0) Then
       Return New MethodResult(MethodResult.MethodResultStatus.Fail, "Unable to delete " & ClassNameAsWords & " record where ProductIssueTypeId has not been specified.")
     End If
 

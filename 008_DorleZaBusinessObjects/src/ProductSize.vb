@@ -1366,7 +1366,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     result = OpenRecord(value)
 
                     'Then attempt deletion
-                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso CType(DeletedDate, Date) < mSysArgs.GetServerDate(mDbTransaction) _
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) _
                         And Not EnforceDelete Then
 
                         'If record is already deleted and not EnforceDelete, then just ignore as record is already deleted

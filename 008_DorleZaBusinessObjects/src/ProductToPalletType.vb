@@ -55,7 +55,7 @@ Public Class ProductToPalletType
         ''' </summary>
         Public Property Id(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "ProductToPalletTypeId", CInt(0))
+                Return GetFilterValue(TABLE_NAME, "ProductToPalletTypeId", 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, "ProductToPalletTypeId", DbType.Int32, value, arithOperator)
@@ -63,7 +63,7 @@ Public Class ProductToPalletType
         End Property
         Public Property ProductId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, DISPLAY_FIELDNAME, CInt(0))
+                Return GetFilterValue(TABLE_NAME, DISPLAY_FIELDNAME, 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, DISPLAY_FIELDNAME, DbType.Int32, value, arithOperator)
@@ -71,7 +71,7 @@ Public Class ProductToPalletType
         End Property
         Public Property PalletTypeId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "PalletTypeId", CInt(0))
+                Return GetFilterValue(TABLE_NAME, "PalletTypeId", 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, "PalletTypeId", DbType.Int32, value, arithOperator)
@@ -133,7 +133,7 @@ Public Class ProductToPalletType
         End Property
         Public Property PackagingMaterialSetId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "PackagingMaterialSetId", CInt(0))
+                Return GetFilterValue(TABLE_NAME, "PackagingMaterialSetId", 0)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, "PackagingMaterialSetId", DbType.Int32, value, arithOperator)
@@ -141,7 +141,7 @@ Public Class ProductToPalletType
         End Property
         Public Property FacilitySpecificMaterialSet(Optional ByVal arithOperator As String = "=") As Boolean
             Get
-                Return GetFilterValue(TABLE_NAME, "FacilitySpecificMaterialSet", CBool(False))
+                Return GetFilterValue(TABLE_NAME, "FacilitySpecificMaterialSet", False)
             End Get
             Set(ByVal value As Boolean)
                 SetFilter(TABLE_NAME, "FacilitySpecificMaterialSet", DbType.Boolean, value, arithOperator)

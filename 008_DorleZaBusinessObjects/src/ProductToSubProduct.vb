@@ -976,7 +976,7 @@ Public Class ProductToSubProduct
 
                 whereStatement = Data.CreateWhereFromArrayList(filterArgs)
 
-            Using myDbCommand As DbCommand = Data.CreateCommand(mDb, mDbTransaction, CType(filterArgs, IFilterArguments), selectStatement, whereStatement, orderBy, groupBy)
+            Using myDbCommand As DbCommand = Data.CreateCommand(mDb, mDbTransaction, filterArgs, selectStatement, whereStatement, orderBy, groupBy)
                     ' Return the results - Sorted by Description ASC
                     Return (Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand))
                 End Using

@@ -1187,7 +1187,7 @@ Public Overrides Function IsTimeStampCurrent() As Boolean
   With filterArgs
     .ClearFilterParameters()
     .ID("=") = CInt(OldId)
-    .ConcurTimeStamp("=") = CType(ConcurTimeStamp, Byte())
+    .ConcurTimeStamp("=") = ConcurTimeStamp
   End With
   Return IsTimeStampCurrent(filterArgs)
 End Function

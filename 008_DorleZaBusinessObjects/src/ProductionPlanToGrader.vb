@@ -228,7 +228,7 @@ Public Class ProductionPlanToGrader
             If value = Nothing Then
                 value = Torvovia.Interfaces.Constants.EmptyDateValue
             End If
-            RecordIsDeleted = CBool((value <> Torvovia.Interfaces.Constants.EmptyDateValue))
+            RecordIsDeleted = (value <> Torvovia.Interfaces.Constants.EmptyDateValue)
             Me.mDataRow("DeletedDate") = value
         End Set
     End Property

@@ -1310,7 +1310,7 @@ Public Class PurchaseOrderLine
 
 		Select Case mSysArgs.ClientType
 			Case ISystemArguments.ClientTypeIndex.ApiClient, ISystemArguments.ClientTypeIndex.MobileClient
-				Return CType(mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs), DataTable)
+				Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
 			Case Else
 
 				Dim sqlListColumnsOnly As String
@@ -1871,7 +1871,7 @@ Public Class PurchaseOrderLine
 
 		Select Case mSysArgs.ClientType
 			Case ISystemArguments.ClientTypeIndex.ApiClient, ISystemArguments.ClientTypeIndex.MobileClient
-				Return CType(mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs), DataTable)
+				Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
 			Case Else
 
 				' Unlike ListAsDataTable, this ignores OptionalStringArgument and adds the line's

@@ -848,7 +848,7 @@ Public Class PurchaseOrderSundryCost
             parmConcurTimeStamp.Direction = ParameterDirection.Output
         Else
             parmConcurTimeStamp.Direction = ParameterDirection.InputOutput
-            parmConcurTimeStamp.Value = DirectCast(ConcurTimeStamp, Byte())
+            parmConcurTimeStamp.Value = ConcurTimeStamp
         End If
         myDb.AddOutParameter(myDbCommand, "ReturnId", DbType.Int32, 4)
 

@@ -438,7 +438,7 @@ Public Class ReasonForLoss
     End Sub
 
     Public Function GetIdByCode(ByVal value As String) As Integer
-        Return CInt(MyBase.GetIdByCode(Of Integer)(value))
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 
     Public Overrides Function GetFieldNames() As String()

@@ -39,7 +39,7 @@ Partial Public Class ReportDataFactory : Implements IReportDataFactory
 
         Public Property IncludeEndOfDayStock() As Boolean
             Get
-                Return GetFilterValue(ViewTableName, "IncludeEndOfDayStock", CType(False, Boolean))
+                Return GetFilterValue(ViewTableName, "IncludeEndOfDayStock", False)
             End Get
             Set(ByVal value As Boolean)
                 ' The flag travels as an ordinary filter on the view with a fixed "=" operator. It

@@ -55,7 +55,7 @@ Partial Public Class ReportDataFactory
             ' the description is "Pack Product Colour = (A, B)". The codes are only joined for
             ' display; the values list is what gets filtered.
             If codes IsNot Nothing Then
-                description = CType(String.Join(", ", codes), String)
+                description = String.Join(", ", codes)
                 ' The wrapper is added only when the join produced text, so an empty codes
                 ' list does not give "Pack Product Colour = ()".
                 If Len(description) > 0 Then description = "Pack Product Colour = (" & description & ")"
@@ -123,7 +123,7 @@ Partial Public Class ReportDataFactory
             ' A Nothing or empty codes list leaves the description empty. For codes {"A", "B"}
             ' it becomes "Pack Brand = (A, B)".
             If codes IsNot Nothing Then
-                description = CType(String.Join(", ", codes), String)
+                description = String.Join(", ", codes)
                 If Len(description) > 0 Then description = "Pack Brand = (" & description & ")"
             Else
                 description = String.Empty
@@ -180,7 +180,7 @@ Partial Public Class ReportDataFactory
             ' A Nothing or empty codes list leaves the description empty; otherwise the joined
             ' codes are wrapped as "Pack Batch = (...)".
             If codes IsNot Nothing Then
-                description = CType(String.Join(", ", codes), String)
+                description = String.Join(", ", codes)
                 If Len(description) > 0 Then description = "Pack Batch = (" & description & ")"
             Else
                 description = String.Empty
@@ -240,7 +240,7 @@ Partial Public Class ReportDataFactory
             ' A Nothing or empty codes list leaves the description empty; otherwise the joined
             ' codes are wrapped as "Pack Planting = (...)".
             If codes IsNot Nothing Then
-                description = CType(String.Join(", ", codes), String)
+                description = String.Join(", ", codes)
                 If Len(description) > 0 Then description = "Pack Planting = (" & description & ")"
             Else
                 description = String.Empty
@@ -296,7 +296,7 @@ Partial Public Class ReportDataFactory
             ' A Nothing or empty codes list leaves the description empty; otherwise the joined
             ' codes are wrapped as "Pack Supplier Module = (...)".
             If codes IsNot Nothing Then
-                description = CType(String.Join(", ", codes), String)
+                description = String.Join(", ", codes)
                 If Len(description) > 0 Then description = "Pack Supplier Module = (" & description & ")"
             Else
                 description = String.Empty
@@ -352,7 +352,7 @@ Partial Public Class ReportDataFactory
             ' A Nothing or empty codes list leaves the description empty; otherwise the joined
             ' codes are wrapped as "Pack Supplier = (...)".
             If codes IsNot Nothing Then
-                description = CType(String.Join(", ", codes), String)
+                description = String.Join(", ", codes)
                 If Len(description) > 0 Then description = "Pack Supplier = (" & description & ")"
             Else
                 description = String.Empty

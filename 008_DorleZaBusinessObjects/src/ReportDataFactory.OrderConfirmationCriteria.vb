@@ -55,7 +55,7 @@ Partial Public Class ReportDataFactory
               values.Add(value)
             Next
           Else
-            values.Add(CType(filterParam.FieldValue, Object))
+            values.Add(filterParam.FieldValue)
           End If
           Return values
         End If
@@ -147,7 +147,7 @@ Partial Public Class ReportDataFactory
               values.Add(value)
             Next
           Else
-            values.Add(CType(filterParam.FieldValue, Object))
+            values.Add(filterParam.FieldValue)
           End If
           Return values
         End If
@@ -233,7 +233,7 @@ Partial Public Class ReportDataFactory
               values.Add(value)
             Next
           Else
-            values.Add(CType(filterParam.FieldValue, Object))
+            values.Add(filterParam.FieldValue)
           End If
           Return values
         End If
@@ -340,7 +340,7 @@ Partial Public Class ReportDataFactory
               values.Add(value)
             Next
           Else
-            values.Add(CType(filterParam.FieldValue, Object))
+            values.Add(filterParam.FieldValue)
           End If
           Return values
         End If
@@ -490,7 +490,7 @@ Partial Public Class ReportDataFactory
               values.Add(value)
             Next
           Else
-            values.Add(CType(filterParam.FieldValue, Object))
+            values.Add(filterParam.FieldValue)
           End If
           Return values
         End If

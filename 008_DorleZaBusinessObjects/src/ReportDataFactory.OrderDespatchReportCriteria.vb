@@ -118,10 +118,10 @@ Partial Public Class ReportDataFactory
                 If TypeOf param.FieldValue Is IList Then
                     For Each item In CType(param.FieldValue, IList)
                         Dim value = item
-                        result.Add(CType(value, Object))
+                        result.Add(value)
                     Next
                 Else
-                    result.Add(CType(param.FieldValue, Object))
+                    result.Add(param.FieldValue)
                 End If
                 Return result
             End Get

@@ -59,7 +59,7 @@ Partial Public Class ReportDataFactory
                     ' one-element branch rather than being split.
                     If TypeOf ParameterValue.FieldValue Is IList Then
                         For Each CastID In DirectCast(ParameterValue.FieldValue, IList)
-                            CastIDs.Add(CType(CastID, Object))
+                            CastIDs.Add(CastID)
                         Next
                     Else
                         CastIDs.Add(ParameterValue.FieldValue)
@@ -143,7 +143,7 @@ Partial Public Class ReportDataFactory
                     Dim CastIDs As New List(Of Object)
                     If TypeOf ParameterValue.FieldValue Is IList Then
                         For Each CastID In DirectCast(ParameterValue.FieldValue, IList)
-                            CastIDs.Add(CType(CastID, Object))
+                            CastIDs.Add(CastID)
                         Next
                     Else
                         CastIDs.Add(ParameterValue.FieldValue)
@@ -219,7 +219,7 @@ Partial Public Class ReportDataFactory
                     Dim CastIDs As New List(Of Object)
                     If TypeOf ParameterValue.FieldValue Is IList Then
                         For Each CastID In DirectCast(ParameterValue.FieldValue, IList)
-                            CastIDs.Add(CType(CastID, Object))
+                            CastIDs.Add(CastID)
                         Next
                     Else
                         CastIDs.Add(ParameterValue.FieldValue)
@@ -285,7 +285,7 @@ Partial Public Class ReportDataFactory
                     Dim CastIDs As New List(Of Object)
                     If TypeOf ParameterValue.FieldValue Is IList Then
                         For Each CastID In DirectCast(ParameterValue.FieldValue, IList)
-                            CastIDs.Add(CType(CastID, Object))
+                            CastIDs.Add(CastID)
                         Next
                     Else
                         CastIDs.Add(ParameterValue.FieldValue)
@@ -677,7 +677,7 @@ Partial Public Class ReportDataFactory
                     Dim CastIDs As New List(Of Object)
                     If TypeOf ParameterValue.FieldValue Is IList Then
                         For Each CastID In DirectCast(ParameterValue.FieldValue, IList)
-                            CastIDs.Add(CType(CastID, Object))
+                            CastIDs.Add(CastID)
                         Next
                     Else
                         CastIDs.Add(ParameterValue.FieldValue)

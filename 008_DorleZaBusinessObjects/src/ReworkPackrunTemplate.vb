@@ -690,7 +690,7 @@ Public Class ReworkPackrunTemplate
                 Try
                     result = OpenRecord(value)
                     'check if business class already deleted
-                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < CType(mSysArgs.GetServerDate(Me.mDbTransaction), Date) And Not EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then
                         ' record already deleted, therefore nothing to do
                         result = New MethodResult(IMethodResult.MethodResultStatus.Success)
                         Return result

@@ -780,7 +780,7 @@ Public Class ReworkRunReportFormat : Inherits BaseBusinessClass
         With filterargs
             .ClearFilterParameters()
             .Id("=") = CType(Me.OldId, Integer) ' was pk
-            .ConcurTimeStamp("=") = CType(Me.ConcurTimeStamp, Byte())
+            .ConcurTimeStamp("=") = Me.ConcurTimeStamp
         End With
         Return Me.IsTimeStampCurrent(filterargs)
     End Function

@@ -1202,7 +1202,7 @@ Public Class SalesInvoice
 
     Public Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As System.Data.DataSet
         If mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.Client Or mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.Combined Then
-            Return CType(Me.mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs), DataSet)
+            Return Me.mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
         Else
             ' On the server side no fetch names are handled, so this always throws.
             Select Case fetchName
@@ -1214,7 +1214,7 @@ Public Class SalesInvoice
 
     Public Overrides Function PerformGenericOperation(ByVal methodName As String, ByVal szData As String, ByRef errmsg As String) As Boolean
         If mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.Client Or mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.Combined Then
-            Return CBool(Me.mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg))
+            Return Me.mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
         Else
             ' On the server side no method names are handled. This always returns False with
             ' errmsg set.
@@ -1228,7 +1228,7 @@ Public Class SalesInvoice
 
     Public Overrides Function PerformGenericOperation(ByVal fetchName As String, ByVal dsData As DataSet, ByRef errMsg As String) As Boolean
         If mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.Client Or mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.Combined Then
-            Return CBool(Me.mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg))
+            Return Me.mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
         Else
             Select Case fetchName
                 Case Else

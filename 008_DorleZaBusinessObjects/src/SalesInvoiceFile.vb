@@ -735,7 +735,7 @@ Public Class SalesInvoiceFile
         ' FileName is trimmed on assignment, so a name of only spaces arrives here empty and
         ' is rejected.
         If String.IsNullOrEmpty(Me.FileName) Then
-            results.Add(New ValidateRecordResult(CStr(DISPLAY_FIELDNAME), "File Name must be specified."))
+            results.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "File Name must be specified."))
         End If
         If Me.ImportDate = Constants.EmptyDateValue Then
             results.Add(New ValidateRecordResult("ImportDate", "Import Date must be specified."))
@@ -770,7 +770,7 @@ Public Class SalesInvoiceFile
             .Id("<>") = CInt(ID)
 
             If RecordCount(filterArgs) > 0 Then
-                errors.Add(New ValidateRecordResult(CStr(DISPLAY_FIELDNAME), "A record with this File Name already exists.  Note: Check for any deleted record(s) which may conflict and reactivate if necessary."))
+                errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "A record with this File Name already exists.  Note: Check for any deleted record(s) which may conflict and reactivate if necessary."))
             End If
 
             'Check if concurrency error

@@ -759,7 +759,7 @@ Public Class SecurityGroup
                         ' back after a save. Without it, the next update would send the old
                         ' timestamp and fail as a concurrency error.
                         If FieldNames.ConcurTimeStamp.Length > 0 Then
-                            mDataRow("ConcurTimeStamp") = CType(mDb.GetParameterValue(mc, "ConcurTimeStamp"), Object)
+                            mDataRow("ConcurTimeStamp") = mDb.GetParameterValue(mc, "ConcurTimeStamp")
                         End If
                         ' The audit runs before AcceptChanges, so at that point the DataRow
                         ' still holds both its original and current versions. After
@@ -1796,7 +1796,7 @@ Public Class SecurityGroup
             .Columns.Add(c)
             c = New DataColumn(FieldNames.DeletedDate, GetType(System.DateTime))
             ' New rows start not deleted, matching AddNew.
-            c.DefaultValue = CType(Torvovia.Interfaces.Constants.EmptyDateValue, Date)
+            c.DefaultValue = Torvovia.Interfaces.Constants.EmptyDateValue
             .Columns.Add(c)
             ' With no default, a new row holds DBNull here, which the CreatedDateTime getter
             ' reports as Date.MinValue.

@@ -995,7 +995,7 @@ Public Class StockTakeGroup
                     If mbIsNew Then
                         ' Only an insert needs this. Before the save the id column still holds
                         ' 0 from AddNew, Clone or the column default.
-                        mDataRow(FieldNames.StockTakeGroupId) = CInt(CType(mDb.GetParameterValue(myDbCmd, "ReturnId"), System.Int32))
+                        mDataRow(FieldNames.StockTakeGroupId) = CType(mDb.GetParameterValue(myDbCmd, "ReturnId"), System.Int32)
                     End If
                     If FieldNames.ConcurTimeStamp.Length > 0 Then
                         ' The stamp read back from the table must replace the old one in

@@ -198,7 +198,7 @@ Public Class SundryCostType
             If Value Is Nothing OrElse IsDBNull(Value) Then
                 mDataRow(FieldNames.SundryCostTypeId) = DBNull.Value
             Else
-                mDataRow(FieldNames.SundryCostTypeId) = CObj(Value)
+                mDataRow(FieldNames.SundryCostTypeId) = Value
             End If
         End Set
     End Property

@@ -556,7 +556,7 @@ Public Class SundryCostTypeHandlingUnit
             If "ConcurTimeStamp".Length > 0 Then
                 ' The stamp just read back is stored, so the next save or IsTimeStampCurrent
                 ' compares against the row as it now stands in the database.
-                mDataRow("ConcurTimeStamp") = CType(mDb.GetParameterValue(dbCommand, "ConcurTimeStamp"), Object)
+                mDataRow("ConcurTimeStamp") = mDb.GetParameterValue(dbCommand, "ConcurTimeStamp")
             End If
 
             SaveRecordAudit(SaveType)

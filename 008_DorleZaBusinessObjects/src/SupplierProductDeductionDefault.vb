@@ -917,7 +917,7 @@ Public Class SupplierProductDeductionDefault
 				Dim sWhereFromArrayList As String
 				' CStr(Nothing) yields an empty string, so an unset OptionalStringArgument takes
 				' the first case. Any other value throws.
-				Select Case CStr(filterArgs.OptionalStringArgument)
+				Select Case filterArgs.OptionalStringArgument
 					Case ""
 						sSql = LIST_SQL
 						sOrderBy = LIST_SQL_ORDER_BY
@@ -940,7 +940,7 @@ Public Class SupplierProductDeductionDefault
 
 	Public Overrides Function FetchListForComboControl(ByVal filterArgs As IFilterArguments) As DataTable
 		Dim sSelect, sOrderBy, sFrom, sWhere As String
-		Select Case CStr(filterArgs.OptionalStringArgument)
+		Select Case filterArgs.OptionalStringArgument
 			Case ""
 				sFrom = ""
 				sOrderBy = ""
@@ -980,7 +980,7 @@ Public Class SupplierProductDeductionDefault
 		Dim selectSql As String
 		Dim fromSql As String
 		Dim whereFromArrayList As String
-		Select Case CStr(filterArgs.OptionalStringArgument)
+		Select Case filterArgs.OptionalStringArgument
 			Case ""
 				' These INNER JOINs drop any row whose supplier, product or deduction type has no
 				' match. For example, rows with a -1 key are excluded unless such a row exists in

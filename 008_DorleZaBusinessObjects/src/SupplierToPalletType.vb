@@ -650,9 +650,9 @@ Public Class SupplierToPalletType
         ' Add parameters for data fields
         '
         With myDb
-            .AddInParameter(myDbCommand, DISPLAY_FIELDNAME, DbType.Int32, CType(SupplierId, System.Int32))
-            .AddInParameter(myDbCommand, FieldNames.PalletTypeId, DbType.Int32, CType(PalletTypeId, System.Int32))
-            .AddInParameter(myDbCommand, FieldNames.DeletedDate, DbType.DateTime, CType(DeletedDate, System.DateTime))
+            .AddInParameter(myDbCommand, DISPLAY_FIELDNAME, DbType.Int32, SupplierId)
+            .AddInParameter(myDbCommand, FieldNames.PalletTypeId, DbType.Int32, PalletTypeId)
+            .AddInParameter(myDbCommand, FieldNames.DeletedDate, DbType.DateTime, DeletedDate)
 
             '
             ' Add specific parameters

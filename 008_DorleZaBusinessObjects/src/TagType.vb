@@ -679,7 +679,7 @@ Public Class TagType
 
                         Dim currentWeighmentId = CInt(checkedValues(counter))
                         .ClearFilterParameters()
-                        .Id = CInt(currentWeighmentId)
+                        .Id = currentWeighmentId
 
                         If Not RecordExists(filterArgs) Then
 

@@ -459,7 +459,7 @@ Public Class TempRecorderPallet
                             If mbIsNew Then mDataRow.Item("TempRecorderPalletId") = CType(mDb.GetParameterValue(sqlCommand, "ReturnId"), Integer)
                             ' The literal is non-empty, so the refreshed timestamp is always
                             ' copied back after a successful write.
-                            If "ConcurTimeStamp".Length > 0 Then mDataRow.Item("ConcurTimeStamp") = CType(mDb.GetParameterValue(sqlCommand, "ConcurTimeStamp"), Object)
+                            If "ConcurTimeStamp".Length > 0 Then mDataRow.Item("ConcurTimeStamp") = mDb.GetParameterValue(sqlCommand, "ConcurTimeStamp")
                             SaveRecordAudit(eAction)
                             mDataRow.AcceptChanges()
                             If broadCastEvents Then Broadcast(eAction, [ID])

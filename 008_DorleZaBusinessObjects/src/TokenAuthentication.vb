@@ -1050,7 +1050,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                 Throw New InvalidOperationException(ar.ErrorMessage)
             End If
             ' We remove 1 minutes so then when this record gets saved the related data objects do not think this record is deleted.
-            Dim originalDeletedDate As Date = CDate(.DeletedDate.AddMinutes(-1))
+            Dim originalDeletedDate As Date = .DeletedDate.AddMinutes(-1)
             ' We set the current record as not delete.
             .DeletedDate = Torvovia.Interfaces.Constants.EmptyDateValue
             ar = .SaveRecord()

@@ -430,7 +430,7 @@ Public Class Trader
 
 #Region " GetIdByCode "
   Public Function GetIdByCode(ByVal value As String) As Integer
-    Return CInt(MyBase.GetIdByCode(Of Integer)(value))
+    Return MyBase.GetIdByCode(Of Integer)(value)
   End Function
 
 #End Region

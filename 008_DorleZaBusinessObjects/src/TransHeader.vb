@@ -748,7 +748,7 @@ Public Class TransHeader
         ' the same set is added for either command.
         myDb.AddInParameter(myDbCommand, FieldNames.Reference, DbType.String, Reference)
         myDb.AddInParameter(myDbCommand, FieldNames.Description, DbType.String, Description)
-        myDb.AddInParameter(myDbCommand, FieldNames.AppUserId, DbType.Int32, CType(AppUserId, Integer))
+        myDb.AddInParameter(myDbCommand, FieldNames.AppUserId, DbType.Int32, AppUserId)
         myDb.AddInParameter(myDbCommand, FieldNames.ComputerName, DbType.String, ComputerName)
         myDb.AddInParameter(myDbCommand, FieldNames.SoftwareVersion, DbType.String, SoftwareVersion)
         myDb.AddInParameter(myDbCommand, FieldNames.TransTypeId, DbType.Int32, TransTypeId)

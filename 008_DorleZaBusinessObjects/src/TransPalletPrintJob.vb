@@ -514,7 +514,7 @@ Public Class TransPalletPrintJob
     End Sub
 
     Public Function GetIdByCode(ByVal value As String) As Integer
-        Return CInt(MyBase.GetIdByCode(Of Integer)(value))
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 
     Public Overrides Function GetFieldNames() As String()

@@ -378,7 +378,7 @@ Partial Public Class TransactionManager
         End If
         ' The packrun comes from the first pallet only. Every pallet in the header is costed
         ' under this one packrun.
-        Dim packrunId As Integer = CType(transhead.TransPallet.First.TippedPackrunId, Integer)
+        Dim packrunId As Integer = transhead.TransPallet.First.TippedPackrunId
         'Instead of doing all the smaller inserts...
 
         'Process InwardsBinLine updates in one hit, inwardsTran inserts all in one hit 
@@ -505,7 +505,7 @@ Partial Public Class TransactionManager
         Next
 
         'For system wide tipping this causes problems...
-        Dim packrunId As Integer = CType(transhead.TransPallet.First.TippedPackrunId, Integer)
+        Dim packrunId As Integer = transhead.TransPallet.First.TippedPackrunId
         'queue the transactions
         Dim costsQueue As New DorleZa.BusinessObjects.BusinessObjectHelpers.StoredCostsProcessQueue(mSysArgs, mDbTransaction)
         ' Queued only after every pallet and TransPallet has saved. Any earlier failure throws

@@ -246,7 +246,7 @@ Partial Public Class TransactionManager
             ' Cancelling a CustomerDamaged credit is refused when the pack's despatch date is
             ' later than the credit date. This check runs before the line lookup, so its message
             ' takes precedence. Other credit types are not date-checked.
-            If processObjects.CreditNote.CreditTypeId = DorleZaConstants.CreditType.CustomerDamaged AndAlso CDate(transPack.DespatchDate) > CDate(processObjects.CreditNote.CreditDate) Then
+            If processObjects.CreditNote.CreditTypeId = DorleZaConstants.CreditType.CustomerDamaged AndAlso transPack.DespatchDate > processObjects.CreditNote.CreditDate Then
                 Throw New ArgumentException("Process_TransPack_CreditNoteCreation :  Pack has been despatched since this credit note was created, cannot delete Credit Note")
             End If
 
@@ -428,7 +428,7 @@ Partial Public Class TransactionManager
             Else
                 ' Unlike the single-line path, this compares the date of the specific despatch
                 ' matching transPack.DespatchId.
-                If CDate(despatchedPack.Despatch.DespatchDate) > CDate(processObjects.CreditNote.CreditDate) _
+                If despatchedPack.Despatch.DespatchDate > processObjects.CreditNote.CreditDate _
                      AndAlso processObjects.CreditNote.CreditTypeId = DorleZaConstants.CreditType.CustomerDamaged Then
                     Throw New ArgumentException("Process_TransPack_CreditNoteCreation :" & " Pack has been despatched since this credit note was created, cannot delete Credit Note")
                 End If
@@ -581,7 +581,7 @@ Partial Public Class TransactionManager
                     Throw New ArgumentException("Process_TransPallet_CreditNoteCreation : Open Pallet " + mResult.ErrorMessage)
                 End If
 
-                If CDate(despatchDate) > CDate(.CreditDate) AndAlso .CreditTypeId = DorleZaConstants.CreditType.CustomerDamaged Then
+                If despatchDate > .CreditDate AndAlso .CreditTypeId = DorleZaConstants.CreditType.CustomerDamaged Then
                     Throw New ArgumentException("Process_TransPallet_CreditNoteCreation :" & " Pallet has been despatched since this credit note was created, cannot delete Credit Note")
                 End If
             End With

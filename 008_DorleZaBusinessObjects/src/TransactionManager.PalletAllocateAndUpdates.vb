@@ -520,7 +520,7 @@ Partial Public Class TransactionManager
             ' Pack weight is the gross weight less the pallet tare and one handling-unit tare per
             ' pack, shared evenly. For example, gross 1000, pallet tare 20, handling-unit tare 0.5
             ' and 40 packs give (1000 - 20 - 0.5 * 40) / 40 = 24.
-            mPackWeight = (mGrossWeight - CDec(mPallet.PalletType.TareWeight) - (mPallet.Product.HandlingUnit.TareWeight * mPallet.Packs.Count)) / mPallet.Packs.Count
+            mPackWeight = (mGrossWeight - mPallet.PalletType.TareWeight - (mPallet.Product.HandlingUnit.TareWeight * mPallet.Packs.Count)) / mPallet.Packs.Count
         End If
 
         If updateWeightAsNetWeight Then

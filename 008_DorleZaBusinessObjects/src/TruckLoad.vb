@@ -2293,7 +2293,7 @@ DATEADD(dd, 0, DATEDIFF(dd, 0, DespatchDate)) <> @TruckLoadDate
         With CType(mSysArgs, SystemArguments).Db
             Try
                 Dim cmd As DbCommand = .GetSqlStringCommand(sql)
-                .AddInParameter(cmd, "TransportCompanyId", DbType.Int32, CType(Me.TransportCompanyId, Integer))
+                .AddInParameter(cmd, "TransportCompanyId", DbType.Int32, Me.TransportCompanyId)
 
                 ' No matching row yields String.Empty, which SaveRecord treats as the start of
                 ' a new sequence.

@@ -578,7 +578,7 @@ Public Class Vendor
             parTimeStamp.Direction = ParameterDirection.Output
         Else
             parTimeStamp.Direction = ParameterDirection.InputOutput
-            parTimeStamp.Value = CType(ConcurTimeStamp, Byte())
+            parTimeStamp.Value = ConcurTimeStamp
         End If
 
         'Add the standard identity return parameter.

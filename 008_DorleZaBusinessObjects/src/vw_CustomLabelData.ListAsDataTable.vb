@@ -346,7 +346,7 @@ Partial Public Class vw_CustomLabelData
                   & " dbo.vw_CustomLabelData.LargeText, " _
                   & " dbo.vw_CustomLabelData.Grower, " _
                   & " dbo.vw_CustomLabelData.GrowerDetail, " _
-                  & " dbo.vw_CustomLabelData.PropertyNumber + '-' + dbo.vw_CustomLabelData.ExportLabelCode + '-' + '" & Replace(CStr(Application.SessionCache.ExportYearCode), "'", "''") & "' AS [PropertyNumber], " _
+                  & " dbo.vw_CustomLabelData.PropertyNumber + '-' + dbo.vw_CustomLabelData.ExportLabelCode + '-' + '" & Replace(Application.SessionCache.ExportYearCode, "'", "''") & "' AS [PropertyNumber], " _
                   & " dbo.vw_CustomLabelData.ExportLabelCode, " _
                   & " dbo.vw_CustomLabelData.FacilityCode, " _
                   & " dbo.vw_CustomLabelData.FacilityDescription, " _
@@ -357,14 +357,14 @@ Partial Public Class vw_CustomLabelData
                   & " dbo.vw_CustomLabelData.MarketerAddress, " _
                   & " dbo.vw_CustomLabelData.PONumber, " _
                   & " dbo.vw_CustomLabelData.VendorNumber" _
-                  & String.Format(", '{0}-TCPACK-{1}' AS PackhouseNumber", Replace(CStr(Application.SessionCache.ExportPackhouseNo), "'", "''"), Replace(CStr(Application.SessionCache.ExportYearCode), "'", "''")) & ", " _
+                  & String.Format(", '{0}-TCPACK-{1}' AS PackhouseNumber", Replace(Application.SessionCache.ExportPackhouseNo, "'", "''"), Replace(Application.SessionCache.ExportYearCode, "'", "''")) & ", " _
                   & " dbo.vw_CustomLabelData.JulianPackDate, " _
                   & " dbo.vw_CustomLabelData.MMCount, " _
                   & " dbo.vw_CustomLabelData.SupplierCode, " _
                   & " dbo.vw_CustomLabelData.SupplierDescription, " _
                   & " dbo.vw_CustomLabelData.SupplierHpin" _
-                  & String.Format(", dbo.vw_CustomLabelData.[Product GS1 No Barcode] + '{0}' AS [Product GS1 No Barcode]", Replace(CStr(Application.SessionCache.VendorNumber), "'", "''")) _
-                  & String.Format(", dbo.vw_CustomLabelData.[Product GS1 No Barcode Readable] + '{0}' AS [Product GS1 No Barcode Readable]", Replace(CStr(Application.SessionCache.VendorNumber), "'", "''")) _
+                  & String.Format(", dbo.vw_CustomLabelData.[Product GS1 No Barcode] + '{0}' AS [Product GS1 No Barcode]", Replace(Application.SessionCache.VendorNumber, "'", "''")) _
+                  & String.Format(", dbo.vw_CustomLabelData.[Product GS1 No Barcode Readable] + '{0}' AS [Product GS1 No Barcode Readable]", Replace(Application.SessionCache.VendorNumber, "'", "''")) _
                   & ", dbo.vw_CustomLabelData.PackWeight, " _
                   & " dbo.vw_CustomLabelData.WeightOrQuantity, " _
                   & " dbo.vw_CustomLabelData.DespatchDate, " _

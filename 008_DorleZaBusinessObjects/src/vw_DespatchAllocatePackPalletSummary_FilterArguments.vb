@@ -25,7 +25,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
                 ' 0 is the fallback passed in, so reading 0 cannot tell an unset filter from a
                 ' filter on 0. The same holds for "", DateTime.MinValue and False in the
                 ' getters below.
-                Return GetFilterValue(Of Integer)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.DespatchId, 0)
+                Return GetFilterValue(Of Integer)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.DespatchId, 0)
             End Get
             Set(value As Integer)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.DespatchId, DbType.Int32, value, arithOperator)
@@ -45,7 +45,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property Pallet(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(Of String)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.Pallet, "")
+                Return GetFilterValue(Of String)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.Pallet, "")
             End Get
             Set(value As String)
                 ' AnsiString sends a non-Unicode parameter, so characters outside the database
@@ -58,7 +58,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property Pack(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(Of String)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.Pack, "")
+                Return GetFilterValue(Of String)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.Pack, "")
             End Get
             Set(value As String)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.Pack, DbType.AnsiString, value, arithOperator)
@@ -68,7 +68,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property Product(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(Of String)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.Product, "")
+                Return GetFilterValue(Of String)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.Product, "")
             End Get
             Set(value As String)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.Product, DbType.AnsiString, value, arithOperator)
@@ -82,7 +82,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
         ''' </summary>
         Public Property LineNumber(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(Of String)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.LineNumber, "")
+                Return GetFilterValue(Of String)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.LineNumber, "")
             End Get
             Set(value As String)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.LineNumber, DbType.AnsiString, value, arithOperator)
@@ -92,7 +92,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property PalletProduct(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(Of String)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.PalletProduct, "")
+                Return GetFilterValue(Of String)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.PalletProduct, "")
             End Get
             Set(value As String)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.PalletProduct, DbType.AnsiString, value, arithOperator)
@@ -105,7 +105,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
         ''' </summary>
         Public Property PalletId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.PalletId, 0)
+                Return GetFilterValue(Of Integer)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.PalletId, 0)
             End Get
             Set(value As Integer)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.PalletId, DbType.Int32, value, arithOperator)
@@ -124,7 +124,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property ProductId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.ProductId, 0)
+                Return GetFilterValue(Of Integer)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.ProductId, 0)
             End Get
             Set(value As Integer)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.ProductId, DbType.Int32, value, arithOperator)
@@ -142,7 +142,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property OrderLineId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.OrderLineId, 0)
+                Return GetFilterValue(Of Integer)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.OrderLineId, 0)
             End Get
             Set(value As Integer)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.OrderLineId, DbType.Int32, value, arithOperator)
@@ -164,7 +164,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
         ''' </summary>
         Public Property PricePerUnit(Optional arithOperator As String = "=") As Decimal
             Get
-                Return GetFilterValue(Of Decimal)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.PricePerUnit, 0D)
+                Return GetFilterValue(Of Decimal)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.PricePerUnit, 0D)
             End Get
             Set(value As Decimal)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.PricePerUnit, DbType.Decimal, value, arithOperator)
@@ -174,7 +174,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property BatchId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.BatchId, 0)
+                Return GetFilterValue(Of Integer)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.BatchId, 0)
             End Get
             Set(value As Integer)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.BatchId, DbType.Int32, value, arithOperator)
@@ -196,7 +196,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
         ''' </summary>
         Public Property PackedOnDate(Optional arithOperator As String = "=") As DateTime
             Get
-                Return GetFilterValue(Of DateTime)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.PackedOnDate, DateTime.MinValue)
+                Return GetFilterValue(Of DateTime)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.PackedOnDate, DateTime.MinValue)
             End Get
             Set(value As DateTime)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.PackedOnDate, DbType.DateTime, value, arithOperator)
@@ -214,7 +214,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property BestBeforeDate(Optional arithOperator As String = "=") As DateTime
             Get
-                Return GetFilterValue(Of DateTime)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.BestBeforeDate, DateTime.MinValue)
+                Return GetFilterValue(Of DateTime)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.BestBeforeDate, DateTime.MinValue)
             End Get
             Set(value As DateTime)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.BestBeforeDate, DbType.DateTime, value, arithOperator)
@@ -230,7 +230,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property HarvestDate(Optional arithOperator As String = "=") As DateTime
             Get
-                Return GetFilterValue(Of DateTime)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.HarvestDate, DateTime.MinValue)
+                Return GetFilterValue(Of DateTime)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.HarvestDate, DateTime.MinValue)
             End Get
             Set(value As DateTime)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.HarvestDate, DbType.DateTime, value, arithOperator)
@@ -249,7 +249,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
         ''' </summary>
         Public Property ProduceId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.ProduceId, 0)
+                Return GetFilterValue(Of Integer)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.ProduceId, 0)
             End Get
             Set(value As Integer)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.ProduceId, DbType.Int32, value, arithOperator)
@@ -267,7 +267,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property FruitPerPack(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.FruitPerPack, 0)
+                Return GetFilterValue(Of Integer)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.FruitPerPack, 0)
             End Get
             Set(value As Integer)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.FruitPerPack, DbType.Int32, value, arithOperator)
@@ -277,7 +277,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property Weight(Optional arithOperator As String = "=") As Decimal
             Get
-                Return GetFilterValue(Of Decimal)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.Weight, 0D)
+                Return GetFilterValue(Of Decimal)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.Weight, 0D)
             End Get
             Set(value As Decimal)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.Weight, DbType.Decimal, value, arithOperator)
@@ -287,7 +287,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property PalletTypeDescription(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(Of String)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.PalletTypeDescription, "")
+                Return GetFilterValue(Of String)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.PalletTypeDescription, "")
             End Get
             Set(value As String)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.PalletTypeDescription, DbType.AnsiString, value, arithOperator)
@@ -297,7 +297,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property PackId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.PackId, 0)
+                Return GetFilterValue(Of Integer)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.PackId, 0)
             End Get
             Set(value As Integer)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.PackId, DbType.Int32, value, arithOperator)
@@ -315,7 +315,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property OrderUnitTypeId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.OrderUnitTypeId, 0)
+                Return GetFilterValue(Of Integer)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.OrderUnitTypeId, 0)
             End Get
             Set(value As Integer)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.OrderUnitTypeId, DbType.Int32, value, arithOperator)
@@ -338,7 +338,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
         ''' </summary>
         Public Property CountUnitsAtPalletLevel(Optional arithOperator As String = "=") As Boolean
             Get
-                Return GetFilterValue(Of Boolean)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.CountUnitsAtPalletLevel, False)
+                Return GetFilterValue(Of Boolean)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.CountUnitsAtPalletLevel, False)
             End Get
             Set(value As Boolean)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.CountUnitsAtPalletLevel, DbType.Boolean, value, arithOperator)
@@ -348,7 +348,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property Location(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(Of String)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.Location, "")
+                Return GetFilterValue(Of String)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.Location, "")
             End Get
             Set(value As String)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.Location, DbType.AnsiString, value, arithOperator)
@@ -361,7 +361,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
         ''' </summary>
         Public Property Despatched(Optional arithOperator As String = "=") As Boolean
             Get
-                Return GetFilterValue(Of Boolean)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.Despatched, False)
+                Return GetFilterValue(Of Boolean)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.Despatched, False)
             End Get
             Set(value As Boolean)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.Despatched, DbType.Boolean, value, arithOperator)
@@ -370,7 +370,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property Supplier(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(Of String)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.Supplier, "")
+                Return GetFilterValue(Of String)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.Supplier, "")
             End Get
             Set(value As String)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.Supplier, DbType.AnsiString, value, arithOperator)
@@ -379,7 +379,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property ProductCode(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(Of String)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.ProductCode, "")
+                Return GetFilterValue(Of String)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.ProductCode, "")
             End Get
             Set(value As String)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.ProductCode, DbType.AnsiString, value, arithOperator)
@@ -388,7 +388,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property ProductDescription(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(Of String)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.ProductDescription, "")
+                Return GetFilterValue(Of String)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.ProductDescription, "")
             End Get
             Set(value As String)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.ProductDescription, DbType.AnsiString, value, arithOperator)
@@ -397,7 +397,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property Grade(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(Of String)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.Grade, "")
+                Return GetFilterValue(Of String)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.Grade, "")
             End Get
             Set(value As String)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.Grade, DbType.AnsiString, value, arithOperator)
@@ -406,7 +406,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property Variety(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(Of String)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.Variety, "")
+                Return GetFilterValue(Of String)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.Variety, "")
             End Get
             Set(value As String)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.Variety, DbType.AnsiString, value, arithOperator)
@@ -415,7 +415,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property HandlingUnit(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(Of String)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.HandlingUnit, "")
+                Return GetFilterValue(Of String)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.HandlingUnit, "")
             End Get
             Set(value As String)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.HandlingUnit, DbType.AnsiString, value, arithOperator)
@@ -424,7 +424,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property ProductSize(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(Of String)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.ProductSize, "")
+                Return GetFilterValue(Of String)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.ProductSize, "")
             End Get
             Set(value As String)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.ProductSize, DbType.AnsiString, value, arithOperator)
@@ -437,7 +437,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
         ''' </summary>
         Public Property NewPalletNumber(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(Of String)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.NewPalletNumber, "")
+                Return GetFilterValue(Of String)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.NewPalletNumber, "")
             End Get
             Set(value As String)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.NewPalletNumber, DbType.AnsiString, value, arithOperator)
@@ -446,7 +446,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property PalletStatusId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.PalletStatusId, 0)
+                Return GetFilterValue(Of Integer)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.PalletStatusId, 0)
             End Get
             Set(value As Integer)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.PalletStatusId, DbType.Int32, value, arithOperator)
@@ -464,7 +464,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property PalletStatusDescription(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(Of String)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.PalletStatusDescription, "")
+                Return GetFilterValue(Of String)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.PalletStatusDescription, "")
             End Get
             Set(value As String)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.PalletStatusDescription, DbType.AnsiString, value, arithOperator)
@@ -473,7 +473,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property PlantingCode(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(Of String)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.PlantingCode, "")
+                Return GetFilterValue(Of String)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.PlantingCode, "")
             End Get
             Set(value As String)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.PlantingCode, DbType.AnsiString, value, arithOperator)
@@ -482,7 +482,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property SupplierCode(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(Of String)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.SupplierCode, "")
+                Return GetFilterValue(Of String)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.SupplierCode, "")
             End Get
             Set(value As String)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.SupplierCode, DbType.AnsiString, value, arithOperator)
@@ -491,7 +491,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property SupplierModuleCode(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(Of String)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.SupplierModuleCode, "")
+                Return GetFilterValue(Of String)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.SupplierModuleCode, "")
             End Get
             Set(value As String)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.SupplierModuleCode, DbType.AnsiString, value, arithOperator)
@@ -500,7 +500,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property SupplierModuleDescription(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(Of String)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.SupplierModuleDescription, "")
+                Return GetFilterValue(Of String)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.SupplierModuleDescription, "")
             End Get
             Set(value As String)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.SupplierModuleDescription, DbType.AnsiString, value, arithOperator)
@@ -509,7 +509,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
 
         Public Property SupplierDescription(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(Of String)(DirectCast(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, String), FieldNames.SupplierDescription, "")
+                Return GetFilterValue(Of String)(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.SupplierDescription, "")
             End Get
             Set(value As String)
                 SetFilter(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.SupplierDescription, DbType.AnsiString, value, arithOperator)

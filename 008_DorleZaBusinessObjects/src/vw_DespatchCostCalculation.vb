@@ -150,7 +150,7 @@ Public Class vw_DespatchCostCalculation
                 ' type raises InvalidCastException, which the Catch below turns into a plain
                 ' Exception. The command is disposed when Return leaves the Using block, after the
                 ' table has been filled.
-                Return CType(Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mdbTransaction, cmd), DataTable)
+                Return Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mdbTransaction, cmd)
 
             End Using
 

@@ -29,7 +29,7 @@ Public Class vw_LastDespatchPalletForPack
             Get
                 ' The getter reads by the literal "PackId" while the setter uses
                 ' FieldNames.PackId, so the two must stay equal.
-                Return MyBase.GetFilterValue(TABLE_NAME, "PackId", CType(0, Int32))
+                Return MyBase.GetFilterValue(TABLE_NAME, "PackId", 0)
             End Get
             Set(ByVal value As Int32)
                 MyBase.SetFilter(TABLE_NAME, vw_LastDespatchPalletForPack.FieldNames.PackId, DbType.Int32, value, arithOperator)

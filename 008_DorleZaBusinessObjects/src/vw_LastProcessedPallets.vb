@@ -28,7 +28,7 @@ Public Class vw_LastProcessedPallets
             Get
                 ' Getters here read by literal names while setters use FieldNames constants, so
                 ' each pair must stay equal.
-                Return MyBase.GetFilterValue(TABLE_NAME, "PalletId", CType(0, Int32))
+                Return MyBase.GetFilterValue(TABLE_NAME, "PalletId", 0)
             End Get
             Set(ByVal value As Int32)
                 MyBase.SetFilter(TABLE_NAME, vw_LastProcessedPallets.FieldNames.PalletId, DbType.Int32, value, arithOperator)
@@ -56,7 +56,7 @@ Public Class vw_LastProcessedPallets
 
         Public Property PalletStatusId(Optional ByVal arithOperator As String = "=") As Int32
             Get
-                Return MyBase.GetFilterValue(TABLE_NAME, "PalletStatusId", CType(0, Int32))
+                Return MyBase.GetFilterValue(TABLE_NAME, "PalletStatusId", 0)
             End Get
             Set(ByVal value As Int32)
                 MyBase.SetFilter(TABLE_NAME, vw_LastProcessedPallets.FieldNames.PalletStatusId, DbType.Int32, value, arithOperator)
@@ -89,7 +89,7 @@ Public Class vw_LastProcessedPallets
 
         Public Property TransTypeId(Optional ByVal arithOperator As String = "=") As Int32
             Get
-                Return MyBase.GetFilterValue(TABLE_NAME, "TransTypeId", CType(0, Int32))
+                Return MyBase.GetFilterValue(TABLE_NAME, "TransTypeId", 0)
             End Get
             Set(ByVal value As Int32)
                 MyBase.SetFilter(TABLE_NAME, vw_LastProcessedPallets.FieldNames.TransTypeId, DbType.Int32, value, arithOperator)
@@ -104,7 +104,7 @@ Public Class vw_LastProcessedPallets
 
         Public Property Packs(Optional ByVal arithOperator As String = "=") As Int32
             Get
-                Return MyBase.GetFilterValue(TABLE_NAME, "Packs", CType(0, Int32))
+                Return MyBase.GetFilterValue(TABLE_NAME, "Packs", 0)
             End Get
             Set(ByVal value As Int32)
                 MyBase.SetFilter(TABLE_NAME, vw_LastProcessedPallets.FieldNames.Packs, DbType.Int32, value, arithOperator)

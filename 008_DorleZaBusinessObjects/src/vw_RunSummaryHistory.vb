@@ -191,10 +191,10 @@ Public Class vw_RunSummaryHistory
                 Dim runPackedWeight As Decimal = pr.Sum(Function(row) row.NzDec("PackedWeight"))
                 For Each item In pr.GroupBy(Function(row) New With {Key .Grade = row.NzStr("GradeDescription")})
 
-                    drv.Item(item.Key.Grade & " kg") = String.Format("{0}kg", Math.Round(CDec(item.Sum(Function(row) row.NzDec("PackedWeight"))), 2))
+                    drv.Item(item.Key.Grade & " kg") = String.Format("{0}kg", Math.Round(item.Sum(Function(row) row.NzDec("PackedWeight")), 2))
                     ' The share is the grade's packed kg over the run's total packed kg. For
                     ' example, 30 kg of a 120 kg run gives 25%, rounded to 2 places.
-                    drv.Item(item.Key.Grade & " %") = String.Format("{0}%", If(runPackedWeight = 0, 0D, Math.Round(CDec(item.Sum(Function(row) row.NzDec("PackedWeight"))) / runPackedWeight * 100, 2)))
+                    drv.Item(item.Key.Grade & " %") = String.Format("{0}%", If(runPackedWeight = 0, 0D, Math.Round(item.Sum(Function(row) row.NzDec("PackedWeight")) / runPackedWeight * 100, 2)))
 
                 Next
 

@@ -133,7 +133,7 @@ Public Class BnzBankingExport
         Dim totalPayment As Decimal = 0.0
         Dim invoiceDate As Date = line.NzDate("InvoiceDate")
         ' The rate is a percentage. Any rate below 0.001, zero included, is raised to 0.001.
-        Dim gstRate As Decimal = Math.Max(0.001, CDec(New GSTRate(_sysArgs).GetGstRateByDate(invoiceDate)))
+        Dim gstRate As Decimal = Math.Max(0.001, New GSTRate(_sysArgs).GetGstRateByDate(invoiceDate))
         Dim applyGstToEntireInvoice As Boolean = Registry.AppReg(_sysArgs).ApplyGstToEntireInvoice
         Dim payeeBankAccountName As String = line.NzStr("AccountName")
 

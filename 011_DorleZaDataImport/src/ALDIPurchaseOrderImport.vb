@@ -1158,7 +1158,7 @@ Public Class ALDIPurchaseOrderImport
                 ' Saved as already processed because ImportPurchaseOrderFromFile creates the order
                 ' before this runs.
                 file.Processed = True
-                file.CustomerId = CInt(customerId)
+                file.CustomerId = customerId
                 file.PurchaseOrderRequiredDate = Header.RequiredByDate
                 file.PurchaseOrderDate = Header.OrderDate
                 result = file.SaveRecord()
@@ -1171,7 +1171,7 @@ Public Class ALDIPurchaseOrderImport
             file.FileName = fileName.Split("\"c).Last
             file.FileXml = document.OuterXml
             file.Processed = True
-            file.CustomerId = CInt(customerId)
+            file.CustomerId = customerId
             file.PurchaseOrderRequiredDate = Header.RequiredByDate
             file.PurchaseOrderDate = Header.OrderDate
             result = file.SaveRecord()

@@ -69,7 +69,7 @@ Public Class AverageFruitCountBrasaZaquashSub
         Dim row As DataRow
 
         ' This assumes the table binding hands back each row as a DataRowView.
-        row = DirectCast(CType(GetCurrentRow(), DataRowView).Row, DataRow)
+        row = CType(GetCurrentRow(), DataRowView).Row
         ' XrLabel11 is bound to the Weight parameter, so it must be set before each detail row
         ' prints.
         Parameters("Weight").Value = row("Weight")

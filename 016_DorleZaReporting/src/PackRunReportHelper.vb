@@ -397,7 +397,7 @@ Public Class PackRunReportHelper
             Dim totalQuantity As Integer = 0
             ' With no rows, the total stays 0 and the loop below does nothing.
             If datadata.Rows.Count > 0 Then
-                totalQuantity = CInt(datadata.AsEnumerable().Sum(Function(s) CInt(s("Quantity"))))
+                totalQuantity = datadata.AsEnumerable().Sum(Function(s) CInt(s("Quantity")))
             End If
 
             Dim dc As New DataColumn("SamplePercentage", GetType(Decimal))

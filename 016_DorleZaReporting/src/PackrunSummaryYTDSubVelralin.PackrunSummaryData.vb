@@ -85,7 +85,7 @@ Partial Public Class PackrunSummaryYTDSubVelralin
             lblClass1.Text = String.Format("{0} Trays per Bin ", gradeOneData.AsEnumerable.Select(Function(s) s("GradeDescription")).First)
             ' The rows' TCEs are summed as decimals before the sum is divided by
             ' the bin count.
-            lblClass1Tces.Text = Format(CDec(gradeOneData.Sum(Function(y) y.NzDec("TCEs"))) / totalUnits, "#0.0")
+            lblClass1Tces.Text = Format(gradeOneData.Sum(Function(y) y.NzDec("TCEs")) / totalUnits, "#0.0")
 
             lblSummaryClass1Tces.Text = Format(gradeOneData.Sum(Function(y) y.NzDec("ProductTCEs")), "#,0.0")
             lblSummaryClass1AvgSize.Text = Format(calculateAverageSize(gradeOneData.CopyToDataTable()), "#0.0")
@@ -98,7 +98,7 @@ Partial Public Class PackrunSummaryYTDSubVelralin
         Dim gradeTwoData = From x In ds Where CStr(x("ReportingCode")) = "2"
         If gradeTwoData.Count > 0 AndAlso totalUnits > 0 Then
             lblClass2.Text = String.Format("{0} Trays per Bin ", gradeTwoData.AsEnumerable.Select(Function(s) s("GradeDescription")).First)
-            lblClass2Tces.Text = Format(CDec(gradeTwoData.Sum(Function(y) y.NzDec("TCEs"))) / totalUnits, "#0.0")
+            lblClass2Tces.Text = Format(gradeTwoData.Sum(Function(y) y.NzDec("TCEs")) / totalUnits, "#0.0")
         Else
             lblClass2Tces.Text = 0
         End If
@@ -106,7 +106,7 @@ Partial Public Class PackrunSummaryYTDSubVelralin
         Dim gradeThreeData = From x In ds Where CStr(x("ReportingCode")) = "3"
         If gradeThreeData.Count > 0 AndAlso totalUnits > 0 Then
             lblClass3.Text = String.Format("{0} Trays per Bin ", gradeThreeData.AsEnumerable.Select(Function(s) s("GradeDescription")).First)
-            lblClass3Tces.Text = Format(CDec(gradeThreeData.Sum(Function(y) y.NzDec("TCEs"))) / totalUnits, "#0.0")
+            lblClass3Tces.Text = Format(gradeThreeData.Sum(Function(y) y.NzDec("TCEs")) / totalUnits, "#0.0")
         Else
             lblClass3Tces.Text = 0
         End If

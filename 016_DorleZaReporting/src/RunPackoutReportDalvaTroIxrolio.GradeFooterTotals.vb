@@ -196,8 +196,8 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
             dt.Columns.Add(New DataColumn("Average", GetType(System.Decimal)))
             For Each row As DataRow In dt.Rows
                 row.NzStr("MMCount")
-                mmcountMin = CInt(row.NzInt("MMCountMin"))
-                mmcountMax = CInt(row.NzInt("MMCountMax"))
+                mmcountMin = row.NzInt("MMCountMin")
+                mmcountMax = row.NzInt("MMCountMax")
                 ' A zero maximum means a single size, so the minimum is used.
                 If mmcountMax = 0 Then
                     mmcount = mmcountMin

@@ -74,7 +74,7 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
                 Else
                     ' Rows that are not filled by weight add their ProductTCEs to the reject
                     ' tray total.
-                    productTces += grp.Sum(Function(x) DirectCast(x, DataRow).NzDec("ProductTCEs"))
+                    productTces += grp.Sum(Function(x) x.NzDec("ProductTCEs"))
                 End If
 
                 productKgs += productWeight

@@ -90,8 +90,8 @@ Partial Public Class RunPackoutReportEVRETOCombined
             Me.lblSupplier.Text = "Mixed supplier"
         Else
             Me.lblSupplier.Text = String.Format("{0} - {1}", _
-                                                  CType((From x In packrunTable Select x("SupplierCode")).First, Object), _
-                                                  CType((From x In packrunTable Select x("SupplierDescription")).First, Object))
+                                                  (From x In packrunTable Select x("SupplierCode")).First, _
+                                                  (From x In packrunTable Select x("SupplierDescription")).First)
 
             ' DBNull address fields print as blank.
             If IsDBNull((From x In packrunTable Select x("EntityName")).First) Then

@@ -66,7 +66,7 @@ Partial Public Class RunPackoutReportEvtaLia
         ' Class 1 TCEs across all rows of the data source, divided by bins tipped. For example,
         ' 600 trays over 40 bins shows 15.00.
         If class1Grade.Count > 0 AndAlso GetCurrentColumnValue("TippedQuantity") > 0 Then
-            lblClass1TraysPerBin.Text = Format(CDec(class1Grade.Sum(Function(y) y.NzDec("TCEs"))) / GetCurrentColumnValue("TippedQuantity"), "#,0.00")
+            lblClass1TraysPerBin.Text = Format(class1Grade.Sum(Function(y) y.NzDec("TCEs")) / GetCurrentColumnValue("TippedQuantity"), "#,0.00")
         Else
             lblClass1TraysPerBin.Text = 0.0
         End If

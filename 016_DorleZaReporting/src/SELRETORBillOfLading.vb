@@ -8,7 +8,7 @@ Partial Public Class SELRETORBillOfLading
         Me.XrLabel152.StylePriority.UseTextAlignment = false
         Me.XrLabel152.Text = resources.GetString("XrLabel152.Text")
         Me.XrLabel152.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopLeft
-        Me.XrLabel151.Font = New System.Drawing.Font("Tahoma", 9.75!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.XrLabel151.Font = New System.Drawing.Font("Tahoma", 9.75!, (System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.XrLabel151.LocationFloat = New DevExpress.Utils.PointFloat(422.1706!, 446.4982!)
         Me.XrLabel151.Multiline = true
         Me.XrLabel151.Name = "XrLabel151"
@@ -55,7 +55,7 @@ Partial Public Class SELRETORBillOfLading
         Me.XrLabel144.StylePriority.UseTextAlignment = false
         Me.XrLabel144.Text = resources.GetString("XrLabel144.Text")
         Me.XrLabel144.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopLeft
-        Me.XrLabel146.Font = New System.Drawing.Font("Tahoma", 8.25!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.XrLabel146.Font = New System.Drawing.Font("Tahoma", 8.25!, (System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.XrLabel146.LocationFloat = New DevExpress.Utils.PointFloat(25.73194!, 517.0751!)
         Me.XrLabel146.Multiline = true
         Me.XrLabel146.Name = "XrLabel146"
@@ -92,7 +92,7 @@ Partial Public Class SELRETORBillOfLading
         Me.XrLabel142.StylePriority.UseTextAlignment = false
         Me.XrLabel142.Text = "•"
         Me.XrLabel142.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopCenter
-        Me.XrLabel143.Font = New System.Drawing.Font("Tahoma", 8.25!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.XrLabel143.Font = New System.Drawing.Font("Tahoma", 8.25!, (System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.XrLabel143.LocationFloat = New DevExpress.Utils.PointFloat(25.73267!, 457.37!)
         Me.XrLabel143.Multiline = true
         Me.XrLabel143.Name = "XrLabel143"
@@ -133,7 +133,7 @@ Partial Public Class SELRETORBillOfLading
         Me.XrLabel139.StylePriority.UseTextAlignment = false
         Me.XrLabel139.Text = "that allow air to circulate under the"
         Me.XrLabel139.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopLeft
-        Me.XrLabel140.Font = New System.Drawing.Font("Tahoma", 8.25!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.XrLabel140.Font = New System.Drawing.Font("Tahoma", 8.25!, (System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.XrLabel140.LocationFloat = New DevExpress.Utils.PointFloat(25.73237!, 397.3699!)
         Me.XrLabel140.Multiline = true
         Me.XrLabel140.Name = "XrLabel140"
@@ -170,7 +170,7 @@ Partial Public Class SELRETORBillOfLading
         Me.XrLabel134.StylePriority.UseTextAlignment = false
         Me.XrLabel134.Text = "•"
         Me.XrLabel134.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopCenter
-        Me.XrLabel135.Font = New System.Drawing.Font("Tahoma", 8.25!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.XrLabel135.Font = New System.Drawing.Font("Tahoma", 8.25!, (System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.XrLabel135.LocationFloat = New DevExpress.Utils.PointFloat(25.73265!, 366.8317!)
         Me.XrLabel135.Multiline = true
         Me.XrLabel135.Name = "XrLabel135"
@@ -217,7 +217,7 @@ Partial Public Class SELRETORBillOfLading
         Me.XrLabel132.StylePriority.UseTextAlignment = false
         Me.XrLabel132.Text = "to direct the air from the blower to the rear of"
         Me.XrLabel132.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopLeft
-        Me.XrLabel131.Font = New System.Drawing.Font("Tahoma", 8.25!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.XrLabel131.Font = New System.Drawing.Font("Tahoma", 8.25!, (System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Italic), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.XrLabel131.LocationFloat = New DevExpress.Utils.PointFloat(25.73265!, 279.0016!)
         Me.XrLabel131.Multiline = true
         Me.XrLabel131.Name = "XrLabel131"
@@ -416,7 +416,7 @@ Partial Public Class SELRETORBillOfLading
         Me.XrLabel114.StylePriority.UseTextAlignment = false
         Me.XrLabel114.Text = "Features in refrigerated trailers and van containers must include:"
         Me.XrLabel114.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopLeft
-        Me.XrLabel113.Font = New System.Drawing.Font("Tahoma", 9.75!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.XrLabel113.Font = New System.Drawing.Font("Tahoma", 9.75!, (System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.XrLabel113.LocationFloat = New DevExpress.Utils.PointFloat(422.1006!, 173.0434!)
         Me.XrLabel113.Multiline = true
         Me.XrLabel113.Name = "XrLabel113"
@@ -426,7 +426,7 @@ Partial Public Class SELRETORBillOfLading
         Me.XrLabel113.StylePriority.UseTextAlignment = false
         Me.XrLabel113.Text = "Precooling Product and Trailer"
         Me.XrLabel113.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleCenter
-        Me.XrLabel112.Font = New System.Drawing.Font("Tahoma", 9.75!, CType((System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline), System.Drawing.FontStyle), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.XrLabel112.Font = New System.Drawing.Font("Tahoma", 9.75!, (System.Drawing.FontStyle.Bold Or System.Drawing.FontStyle.Underline), System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.XrLabel112.LocationFloat = New DevExpress.Utils.PointFloat(10.00015!, 23.12497!)
         Me.XrLabel112.Multiline = true
         Me.XrLabel112.Name = "XrLabel112"

@@ -161,10 +161,10 @@ Public Class SupplierDeductionsSummary
     Private Sub imgShowHide_PreviewClick(ByVal sender As Object, ByVal e As DevExpress.XtraReports.UI.PreviewMouseEventArgs) Handles imgShowHide.PreviewMouseUp
         ' The brick value is the UniqueRowID bound to the picture's Tag, so it matches the keys
         ' tested in Detail_BeforePrint and xrsrProductDetails_BeforePrint.
-        If collapsedValues.Contains(CStr(CType(e.Brick, DevExpress.XtraPrinting.Brick).Value)) Then
-            collapsedValues.Remove(CStr(CType(e.Brick, DevExpress.XtraPrinting.Brick).Value))
+        If collapsedValues.Contains(CStr(e.Brick.Value)) Then
+            collapsedValues.Remove(CStr(e.Brick.Value))
         Else
-            collapsedValues.Add(CStr(CType(e.Brick, DevExpress.XtraPrinting.Brick).Value))
+            collapsedValues.Add(CStr(e.Brick.Value))
         End If
         ' The whole document is rebuilt so every row re-reads collapsedValues and redraws its icon
         ' and sub-report.

@@ -67,7 +67,7 @@ Partial Public Class PrintingService
         End If
     End Sub
     Private Function LoginUserByAppId(ByVal appUserId As Integer) As Torvovia.Interfaces.IMethodResult
-        Dim appUser = New Torvovia.Core.AppUser(CType(MainSysArgs, Torvovia.Core.SystemArguments))
+        Dim appUser = New Torvovia.Core.AppUser(MainSysArgs)
         Dim methodResult As Torvovia.Interfaces.IMethodResult = appUser.OpenRecord(appUserId)
         If (methodResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success) Then
             Return methodResult

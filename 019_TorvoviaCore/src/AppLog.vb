@@ -1083,7 +1083,7 @@ Partial Public Class AppLog
     Dim f As New FilterArguments
 
     With f
-      .AppUserID() = CInt(value)
+      .AppUserID() = value
     End With
 
     Return DeleteRecordsByFilterArguments(f, bBroadCastEvents, bIgnoreWarnings)
@@ -1387,7 +1387,7 @@ Partial Public Class AppLog
 
     Dim f As New FilterArguments
     With f
-      .IsFlagged() = CBool(value)
+      .IsFlagged() = value
     End With
 
     Return ListAsDataTable(f)
@@ -1399,7 +1399,7 @@ Partial Public Class AppLog
 
     Dim f As New FilterArguments
     With f
-      .IsFlagged() = CBool(value)
+      .IsFlagged() = value
     End With
 
     Return ListAsAppLogs(f)
@@ -1412,7 +1412,7 @@ Partial Public Class AppLog
     Dim f As New FilterArguments
 
     With f
-      .AppUserID() = CInt(Value)
+      .AppUserID() = Value
     End With
 
     Return [AppLogs](f)
@@ -1424,7 +1424,7 @@ Partial Public Class AppLog
     Dim f As New FilterArguments
 
     With f
-      .AppUserID() = CInt(value)
+      .AppUserID() = value
     End With
 
     Return ListAsDataTable(f)
@@ -1436,7 +1436,7 @@ Partial Public Class AppLog
     Dim f As New FilterArguments
 
     With f
-      .AppUserID() = CInt(value)
+      .AppUserID() = value
     End With
 
     Return ListAsAppLogs(f)
@@ -1449,7 +1449,7 @@ Partial Public Class AppLog
     Dim f As New FilterArguments
 
     With f
-      .AppUserID() = CInt(value)
+      .AppUserID() = value
     End With
 
     Return FetchListForComboControl(f)
@@ -1461,7 +1461,7 @@ Partial Public Class AppLog
     Dim f As New FilterArguments
 
     With f
-      .IsFlagged() = CBool(value)
+      .IsFlagged() = value
     End With
 
     Return MyBase.RecordCount(f)
@@ -1473,7 +1473,7 @@ Partial Public Class AppLog
     Dim f As New FilterArguments
 
     With f
-      .AppUserID() = CInt(value)
+      .AppUserID() = value
     End With
 
     Return MyBase.RecordCount(f)

@@ -35,7 +35,7 @@ Partial Public Class AppUserConnection
 #Region "Properties"
     Public Property AppUserId As Integer
         Get
-            Return CInt(Data.Nz(mDataRow("AppUserId"), 0))
+            Return Data.Nz(mDataRow("AppUserId"), 0)
         End Get
         Set(value As Integer)
             mDataRow("AppUserId") = value
@@ -43,7 +43,7 @@ Partial Public Class AppUserConnection
     End Property
     Public Property AppUserConnectionActionID As Integer
         Get
-            Return CInt(Data.Nz(mDataRow("AppUserConnectionActionID"), 0))
+            Return Data.Nz(mDataRow("AppUserConnectionActionID"), 0)
         End Get
         Set(value As Integer)
             mDataRow("AppUserConnectionActionID") = value
@@ -51,7 +51,7 @@ Partial Public Class AppUserConnection
     End Property
     Public Property ComputerName As String
         Get
-            Return CStr(Data.Nz(mDataRow("ComputerName"), String.Empty))
+            Return Data.Nz(mDataRow("ComputerName"), String.Empty)
         End Get
         Set(value As String)
             mDataRow("ComputerName") = value
@@ -59,7 +59,7 @@ Partial Public Class AppUserConnection
     End Property
     Public Property LastActivity As Date
         Get
-            Return CDate(Data.Nz(mDataRow("LastActivity"), EmptyDateValue))
+            Return Data.Nz(mDataRow("LastActivity"), EmptyDateValue)
         End Get
         Set(value As Date)
             mDataRow("LastActivity") = value
@@ -67,7 +67,7 @@ Partial Public Class AppUserConnection
     End Property
     Public Property Information As String
         Get
-            Return CStr(Data.Nz(mDataRow("Information"), String.Empty))
+            Return Data.Nz(mDataRow("Information"), String.Empty)
         End Get
         Set(value As String)
             mDataRow("Information") = value
@@ -75,7 +75,7 @@ Partial Public Class AppUserConnection
     End Property
     Public Property DeletedDate As Date
         Get
-            Return CDate(Data.Nz(mDataRow("DeletedDate"), EmptyDateValue))
+            Return Data.Nz(mDataRow("DeletedDate"), EmptyDateValue)
         End Get
         Set(value As Date)
             mDataRow("DeletedDate") = value
@@ -83,7 +83,7 @@ Partial Public Class AppUserConnection
     End Property
     Public ReadOnly Property CreatedDateTime As Date
         Get
-            Return CDate(Data.Nz(mDataRow("CreatedDateTime"), Date.MinValue))
+            Return Data.Nz(mDataRow("CreatedDateTime"), Date.MinValue)
         End Get
     End Property
 #End Region

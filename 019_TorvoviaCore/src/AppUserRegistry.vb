@@ -1094,7 +1094,7 @@ Partial Public Class AppUserRegistry
     ''' </summary>
     Public Function GetValue(ByVal lUserId As Integer, ByVal szBranchName As String, ByVal szKeyName As String, ByVal szDefault As String) As String
         If Me.OpenRecordByAppUserIdBranchNameKeyName(lUserId, szBranchName, szKeyName).Result = IMethodResult.MethodResultStatus.Good Then
-            Return CStr(Me.KeyValue)
+            Return Me.KeyValue
         Else
             Return szDefault
         End If

@@ -136,7 +136,7 @@ Partial Public Class Audit
 			If IsDBNull(mDataRow("AuditId")) Then
 				Return 0
 			End If
-			Return CObj(mDataRow("AuditId"))
+			Return mDataRow("AuditId")
 		End Get
 		Set(ByVal Value As Object)
 			If Value Is Nothing OrElse IsDBNull(Value) Then
@@ -674,7 +674,7 @@ Partial Public Class Audit
 		If AuditActionId Is Nothing OrElse Not AuditActionId.HasValue OrElse AuditActionId = 0 Then
 			errors.Add(New ValidateRecordResult("AuditActionId", "Action must be specified."))
 		End If
-		If CDate(EventDate) = Constants.EmptyDateValue Then
+		If EventDate = Constants.EmptyDateValue Then
 			errors.Add(New ValidateRecordResult("EventDate", "Event Date must be specified."))
 		End If
 		If AppUserId Is Nothing OrElse Not AppUserId.HasValue OrElse AppUserId = 0 Then

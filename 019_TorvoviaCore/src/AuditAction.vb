@@ -659,7 +659,7 @@ Private Const LIST_SQL_ORDER_BY As String = " ORDER BY AuditActionName"
             Case Else
                 ' CStr(Nothing) is "", so an unset OptionalStringArgument takes the standard list.
                 ' Any other value throws.
-                Select Case CStr(filterArgs.OptionalStringArgument)
+                Select Case filterArgs.OptionalStringArgument
                     Case ""
                         sListSql = LIST_SQL
                         sListSqlOrderBy = LIST_SQL_ORDER_BY
@@ -682,7 +682,7 @@ Private Const LIST_SQL_ORDER_BY As String = " ORDER BY AuditActionName"
         Rem Start sqlstr
         Dim sqlStrFields As String = ""
         Dim sqlStrFrom, sqlStrWhere, strWhere As String
-        Select Case CStr(filterArgs.OptionalStringArgument)
+        Select Case filterArgs.OptionalStringArgument
             Case ""
                 sqlStrWhere = ""
                 sqlStrFrom = ""
@@ -717,7 +717,7 @@ Private Const LIST_SQL_ORDER_BY As String = " ORDER BY AuditActionName"
             filterArgs = New AuditAction.FilterArguments()
         End If
 
-        Select Case CStr(filterArgs.OptionalStringArgument)
+        Select Case filterArgs.OptionalStringArgument
             Case ""
                 sqlStrFields = "SELECT [Core].[AuditAction].AuditActionId AS [ID], [Core].[AuditAction].AuditActionName AS [Name], [Core].[AuditAction].ConcurTimeStamp AS [Concur Time Stamp], [Core].[AuditAction].DeletedDate AS [Deleted Date] FROM [Core].[AuditAction] "
                 sqlStrFrom = ""

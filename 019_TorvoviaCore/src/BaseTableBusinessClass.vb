@@ -25,7 +25,7 @@ Public MustInherit Class BaseTableBusinessClass
     End Property
     Public Overrides ReadOnly Property UniqueDescription As String
         Get
-            Return CStr(Data.Nz(mDataRow(DisplayMember), String.Empty))
+            Return Data.Nz(mDataRow(DisplayMember), String.Empty)
         End Get
     End Property
     Public Overrides Function GetOpenRecordSelect() As String

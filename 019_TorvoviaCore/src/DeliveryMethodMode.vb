@@ -254,7 +254,7 @@ Public Class DeliveryMethodMode
     End Sub
 
     Public Function GetIdByCode(ByVal value As String) As Integer
-        Return CType(MyBase.GetIdByCode(Of Integer)(value), Integer)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 
     Public Overrides Function GetFieldNames() As String()
@@ -496,7 +496,7 @@ Public Class DeliveryMethodMode
         With oFilterArgs
             .ClearFilterParameters()
             .Id("=") = CInt(Me.OldId)
-            .ConcurTimeStamp("=") = CType(Me.ConcurTimeStamp, Byte())
+            .ConcurTimeStamp("=") = Me.ConcurTimeStamp
         End With
         Return (IsTimeStampCurrent(oFilterArgs))
     End Function
@@ -749,7 +749,7 @@ Public Class DeliveryMethodMode
                     dt = Data.ExecuteDataTable(mSysArgs, mDbTransaction, cmd)
                 End Using
 
-                Return CType(dt, System.Data.DataTable)
+                Return dt
 
         End Select
     End Function

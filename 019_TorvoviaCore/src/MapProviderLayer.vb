@@ -608,7 +608,7 @@ Partial Public Class MapProviderLayer
 
         ' Only the default empty argument is supported. Any other value throws rather than falling
         ' back to this query.
-        Select Case CType(filterArgs, IFilterArguments).OptionalStringArgument
+        Select Case filterArgs.OptionalStringArgument
             Case ""
                 SQL_SELECT = "SELECT [Core].[MapProviderLayer].MapProviderLayerId AS [ID], " &
                              "[Core].[MapProvider].MapProviderDescription AS [Map Provider], " &
@@ -725,7 +725,7 @@ Partial Public Class MapProviderLayer
 
         ' filterArgs must not be Nothing here, unlike FetchList, which substitutes an empty
         ' filter.
-        Select Case CType(filterArgs, IFilterArguments).OptionalStringArgument
+        Select Case filterArgs.OptionalStringArgument
             Case ""
                 sSQL_Select = LIST_SQL
                 sSQL_OrderBy = LIST_SQL_ORDER_BY
@@ -765,7 +765,7 @@ Partial Public Class MapProviderLayer
         Dim sSQLSelect As String = String.Empty
         Dim sSQLWhere, sSQLOrderBy, sSQLGroupBy As String
 
-        Select Case CType(filterArgs, IFilterArguments).OptionalStringArgument
+        Select Case filterArgs.OptionalStringArgument
             Case ""
                 sSQLGroupBy = String.Empty
                 sSQLWhere = String.Empty

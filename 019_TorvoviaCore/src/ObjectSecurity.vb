@@ -1525,7 +1525,7 @@ Partial Public Class ObjectSecurity
         dr = datTable.NewRow
         ' This is the set version written into every export; SecuritySetVersionGet reads it
         ' back.
-        dr(0) = CDbl(2.0)
+        dr(0) = 2.0
         datTable.Rows.Add(dr)
 
         Return datTable

@@ -36,7 +36,7 @@ Partial Public Class ObjectSecurityMap
 #Region "Properties"
     Public Property ObjectSecurityGroupId As Integer
         Get
-            Return CInt(Data.Nz(mDataRow("ObjectSecurityGroupId"), 0))
+            Return Data.Nz(mDataRow("ObjectSecurityGroupId"), 0)
         End Get
         Set(value As Integer)
             mDataRow("ObjectSecurityGroupId") = value
@@ -44,7 +44,7 @@ Partial Public Class ObjectSecurityMap
     End Property
     Public Property ObjectSecurityId As Integer
         Get
-            Return CInt(Data.Nz(mDataRow("ObjectSecurityId"), 0))
+            Return Data.Nz(mDataRow("ObjectSecurityId"), 0)
         End Get
         Set(value As Integer)
             mDataRow("ObjectSecurityId") = value
@@ -52,7 +52,7 @@ Partial Public Class ObjectSecurityMap
     End Property
     Public Property PropertyName As String
         Get
-            Return CStr(Data.Nz(mDataRow("PropertyName"), String.Empty))
+            Return Data.Nz(mDataRow("PropertyName"), String.Empty)
         End Get
         Set(value As String)
             mDataRow("PropertyName") = value
@@ -60,7 +60,7 @@ Partial Public Class ObjectSecurityMap
     End Property
     Public Property DeletedDate As Date
         Get
-            Return CDate(Data.Nz(mDataRow("DeletedDate"), EmptyDateValue))
+            Return Data.Nz(mDataRow("DeletedDate"), EmptyDateValue)
         End Get
         Set(value As Date)
             mDataRow("DeletedDate") = value
@@ -68,7 +68,7 @@ Partial Public Class ObjectSecurityMap
     End Property
     Public ReadOnly Property CreatedDateTime As Date
         Get
-            Return CDate(Data.Nz(mDataRow("CreatedDateTime"), Date.MinValue))
+            Return Data.Nz(mDataRow("CreatedDateTime"), Date.MinValue)
         End Get
     End Property
 #End Region

@@ -60,9 +60,9 @@ Public Module RadExtensions
         ' The "n" formats use the current culture's separators. In en-US, 1234 gives "1,234" and
         ' 1234.5 gives "1,234.50". 1234.999 is not whole, so with 2 decimals it prints "1,235.00".
         If aNumber.IsWholeNumber Then
-            Return CStr(aNumber.ToString("n0"))
+            Return aNumber.ToString("n0")
         Else
-            Return CStr(aNumber.ToString("n" & CStr(decimalsIfPresent)))
+            Return aNumber.ToString("n" & CStr(decimalsIfPresent))
         End If
     End Function
 
@@ -90,9 +90,9 @@ Public Module RadExtensions
         ' Double values carry binary error. 0.1 + 0.2 is not exactly 0.3 and is not whole, so with
         ' 2 decimals it prints "0.30".
         If aNumber.IsWholeNumber Then
-            Return CStr(aNumber.ToString("n0"))
+            Return aNumber.ToString("n0")
         Else
-            Return CStr(aNumber.ToString("n" & CStr(decimalsIfPresent)))
+            Return aNumber.ToString("n" & CStr(decimalsIfPresent))
         End If
     End Function
 

@@ -44,7 +44,7 @@ Partial Public Class ReportCriteriaControlFilterArgument
     End Property
     Public Property CriteriaName As String
         Get
-            Return CStr(Data.Nz(mDataRow("CriteriaName"), String.Empty))
+            Return Data.Nz(mDataRow("CriteriaName"), String.Empty)
         End Get
         Set(value As String)
             mDataRow("CriteriaName") = value
@@ -52,7 +52,7 @@ Partial Public Class ReportCriteriaControlFilterArgument
     End Property
     Public Property CriteriaDescription As String
         Get
-            Return CStr(Data.Nz(mDataRow("CriteriaDescription"), String.Empty))
+            Return Data.Nz(mDataRow("CriteriaDescription"), String.Empty)
         End Get
         Set(value As String)
             mDataRow("CriteriaDescription") = value
@@ -60,7 +60,7 @@ Partial Public Class ReportCriteriaControlFilterArgument
     End Property
     Public Property AppUserId As Integer
         Get
-            Return CInt(Data.Nz(mDataRow("AppUserId"), 0))
+            Return Data.Nz(mDataRow("AppUserId"), 0)
         End Get
         Set(value As Integer)
             mDataRow("AppUserId") = value
@@ -68,7 +68,7 @@ Partial Public Class ReportCriteriaControlFilterArgument
     End Property
     Public Property AppUserGroupId As Integer
         Get
-            Return CInt(Data.Nz(mDataRow("AppUserGroupId"), 0))
+            Return Data.Nz(mDataRow("AppUserGroupId"), 0)
         End Get
         Set(value As Integer)
             mDataRow("AppUserGroupId") = value
@@ -76,7 +76,7 @@ Partial Public Class ReportCriteriaControlFilterArgument
     End Property
     Public Property SettingsXml As String
         Get
-            Return CStr(Data.Nz(mDataRow("SettingsXml"), String.Empty))
+            Return Data.Nz(mDataRow("SettingsXml"), String.Empty)
         End Get
         Set(value As String)
             mDataRow("SettingsXml") = value
@@ -84,7 +84,7 @@ Partial Public Class ReportCriteriaControlFilterArgument
     End Property
     Public Property GridLayoutXml As String
         Get
-            Return CStr(Data.Nz(mDataRow("GridLayoutXml"), String.Empty))
+            Return Data.Nz(mDataRow("GridLayoutXml"), String.Empty)
         End Get
         Set(value As String)
             mDataRow("GridLayoutXml") = value
@@ -92,7 +92,7 @@ Partial Public Class ReportCriteriaControlFilterArgument
     End Property
     Public Property PivotGridLayoutXml As String
         Get
-            Return CStr(Data.Nz(mDataRow("PivotGridLayoutXml"), String.Empty))
+            Return Data.Nz(mDataRow("PivotGridLayoutXml"), String.Empty)
         End Get
         Set(value As String)
             mDataRow("PivotGridLayoutXml") = value
@@ -100,7 +100,7 @@ Partial Public Class ReportCriteriaControlFilterArgument
     End Property
     Public Property AppUserOwnerId As Integer
         Get
-            Return CInt(Data.Nz(mDataRow("AppUserOwnerId"), 0))
+            Return Data.Nz(mDataRow("AppUserOwnerId"), 0)
         End Get
         Set(value As Integer)
             mDataRow("AppUserOwnerId") = value
@@ -108,7 +108,7 @@ Partial Public Class ReportCriteriaControlFilterArgument
     End Property
     Public Property Locked As Boolean
         Get
-            Return CBool(Data.Nz(mDataRow("Locked"), False))
+            Return Data.Nz(mDataRow("Locked"), False)
         End Get
         Set(value As Boolean)
             mDataRow("Locked") = value
@@ -116,7 +116,7 @@ Partial Public Class ReportCriteriaControlFilterArgument
     End Property
     Public Property DateLastModified As Date
         Get
-            Return CDate(Data.Nz(mDataRow("DateLastModified"), EmptyDateValue))
+            Return Data.Nz(mDataRow("DateLastModified"), EmptyDateValue)
         End Get
         Set(value As Date)
             mDataRow("DateLastModified") = value
@@ -124,7 +124,7 @@ Partial Public Class ReportCriteriaControlFilterArgument
     End Property
     Public Property DeletedDate As Date
         Get
-            Return CDate(Data.Nz(mDataRow("DeletedDate"), EmptyDateValue))
+            Return Data.Nz(mDataRow("DeletedDate"), EmptyDateValue)
         End Get
         Set(value As Date)
             mDataRow("DeletedDate") = value
@@ -132,7 +132,7 @@ Partial Public Class ReportCriteriaControlFilterArgument
     End Property
     Public ReadOnly Property CreatedDateTime As Date
         Get
-            Return CDate(Data.Nz(mDataRow("CreatedDateTime"), Date.MinValue))
+            Return Data.Nz(mDataRow("CreatedDateTime"), Date.MinValue)
         End Get
     End Property
 #End Region

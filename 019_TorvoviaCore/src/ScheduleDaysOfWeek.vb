@@ -35,7 +35,7 @@ Partial Public Class ScheduleDaysOfWeek
 #Region "Properties"
     Public Property ScheduleDaysOfWeekCode As String
         Get
-            Return CStr(Data.Nz(mDataRow("ScheduleDaysOfWeekCode"), String.Empty))
+            Return Data.Nz(mDataRow("ScheduleDaysOfWeekCode"), String.Empty)
         End Get
         Set(value As String)
             mDataRow("ScheduleDaysOfWeekCode") = value
@@ -43,7 +43,7 @@ Partial Public Class ScheduleDaysOfWeek
     End Property
     Public Property ScheduleDaysOfWeekDescription As String
         Get
-            Return CStr(Data.Nz(mDataRow("ScheduleDaysOfWeekDescription"), String.Empty))
+            Return Data.Nz(mDataRow("ScheduleDaysOfWeekDescription"), String.Empty)
         End Get
         Set(value As String)
             mDataRow("ScheduleDaysOfWeekDescription") = value
@@ -51,7 +51,7 @@ Partial Public Class ScheduleDaysOfWeek
     End Property
     Public Property DeletedDate As Date
         Get
-            Return CDate(Data.Nz(mDataRow("DeletedDate"), EmptyDateValue))
+            Return Data.Nz(mDataRow("DeletedDate"), EmptyDateValue)
         End Get
         Set(value As Date)
             mDataRow("DeletedDate") = value
@@ -59,7 +59,7 @@ Partial Public Class ScheduleDaysOfWeek
     End Property
     Public ReadOnly Property CreatedDateTime As Date
         Get
-            Return CDate(Data.Nz(mDataRow("CreatedDateTime"), Date.MinValue))
+            Return Data.Nz(mDataRow("CreatedDateTime"), Date.MinValue)
         End Get
     End Property
 #End Region

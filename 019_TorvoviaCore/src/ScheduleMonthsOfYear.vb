@@ -197,7 +197,7 @@ End Property
         Get
             ' A null id reads as 0, which OpenRecord, DeleteRecord and RecordData all treat as "no
             ' record".
-            If CBool(IsDBNull(mDataRow("ScheduleMonthsOfYearId"))) Then
+            If IsDBNull(mDataRow("ScheduleMonthsOfYearId")) Then
                 Return 0
             Else
                 Return mDataRow("ScheduleMonthsOfYearId")
@@ -205,7 +205,7 @@ End Property
         End Get
 
 		Set
-			If value Is Nothing OrElse CBool(IsDBNull(value)) Then
+			If value Is Nothing OrElse IsDBNull(value) Then
 				mDataRow("ScheduleMonthsOfYearId") = DBNull.Value
 			Else
 				mDataRow("ScheduleMonthsOfYearId") = value
@@ -265,7 +265,7 @@ End Property
 #Region "CreatedDateTime"
 	<DisplayName("Created Date Time")> <DataAnnotations.DisplayFormat(DataFormatString:="{0:dd/MM/yy}")> Public ReadOnly Property CreatedDateTime() As DateTime
         Get
-            If CBool(IsDBNull(mDataRow("CreatedDateTime"))) Then
+            If IsDBNull(mDataRow("CreatedDateTime")) Then
                 ' CreatedDateTime has no column default, so a row that did not come through AddNew
                 ' or the database reads as DateTime.MinValue.
                 Return Nothing
@@ -280,7 +280,7 @@ End Property
 #Region "ConcurTimeStamp"
 	<DisplayName("Concur Time Stamp")> <DataAnnotations.UIHint("HiddenInput")> Public Overrides Property ConcurTimeStamp() As Byte()
         Get
-            If CBool(IsDBNull(mDataRow("ConcurTimeStamp"))) Then
+            If IsDBNull(mDataRow("ConcurTimeStamp")) Then
                 Return Nothing
             Else
                 Return mDataRow("ConcurTimeStamp")
@@ -384,7 +384,7 @@ End Property
 
 Public Overrides Function RecordExists(Value As Object) As Boolean
     ' DBNull returns False without a query. Any other value must convert to Integer.
-    If CBool(IsDBNull(Value)) Then
+    If IsDBNull(Value) Then
         Return False
     End If
     Dim filterArgs As New FilterArguments

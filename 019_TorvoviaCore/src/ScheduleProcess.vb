@@ -251,7 +251,7 @@ Partial Public Class ScheduleProcess
     End Property
     Public ReadOnly Property CreatedDateTime As Date
         Get
-            Return CDate(Data.Nz(mDataRow("CreatedDateTime"), Date.MinValue))
+            Return Data.Nz(mDataRow("CreatedDateTime"), Date.MinValue)
         End Get
     End Property
 #End Region
@@ -414,7 +414,7 @@ Partial Public Class ScheduleProcess
     End Sub
     Public Overrides Sub AddNew()
         MyBase.AddNew()
-        CreatedByAppUserId = CInt(Data.Nz(mSysArgs.AppUserId, 0))
+        CreatedByAppUserId = Data.Nz(mSysArgs.AppUserId, 0)
     End Sub
 #End Region
 

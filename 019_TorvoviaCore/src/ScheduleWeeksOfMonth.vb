@@ -103,7 +103,7 @@ Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatu
         Get
 			' DBNull reads as Integer 0, and 0 means "not saved". OpenRecord and DeleteRecord
 			' reject it, and the RecordData setter marks such a row as new.
-			If IsDBNull(mDataRow("ScheduleWeeksOfMonthId")) Then Return CType(0, Integer)
+			If IsDBNull(mDataRow("ScheduleWeeksOfMonthId")) Then Return 0
 			Return mDataRow("ScheduleWeeksOfMonthId")
         End Get
         Set(value As Object)

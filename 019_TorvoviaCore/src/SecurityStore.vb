@@ -44,8 +44,8 @@ Public Class SecurityStore
         If mSecurityRows Is Nothing OrElse obj Is Nothing Then Return Nothing
         Dim childName As String = PropertyText(obj, If(translatableRow Is Nothing, "Name", translatableRow.NameProperty))
         Dim parentName As String = If(String.IsNullOrEmpty(inheritingName), PropertyText(rootObject, "Name"), inheritingName)
-        Return mSecurityRows.Rows.Cast(Of DataRow).FirstOrDefault(Function(r) CStr(Data.Nz(r("ChildName"), "")) = childName AndAlso
-            (CStr(Data.Nz(r("ParentName"), "")) = parentName OrElse CStr(Data.Nz(r("InheritingName"), "")) = parentName))
+        Return mSecurityRows.Rows.Cast(Of DataRow).FirstOrDefault(Function(r) Data.Nz(r("ChildName"), "") = childName AndAlso
+            (Data.Nz(r("ParentName"), "") = parentName OrElse Data.Nz(r("InheritingName"), "") = parentName))
     End Function
 
     ''' <summary>
@@ -55,9 +55,9 @@ Public Class SecurityStore
         If mSecurityRows Is Nothing Then LoadSecurityObjectsForAppUser(CInt(mSysArgs.AppUserId))
         Dim result As DataTable = mSecurityRows.Clone
         For Each r As DataRow In mSecurityRows.Rows
-            If CStr(Data.Nz(r("AssemblyName"), "")) <> appAssemblyName OrElse CStr(Data.Nz(r("ParentName"), "")) <> parentName Then Continue For
-            If Not String.IsNullOrEmpty(childName) AndAlso CStr(Data.Nz(r("ChildName"), "")) <> childName Then Continue For
-            If Not String.IsNullOrEmpty(keyName) AndAlso CStr(Data.Nz(r("KeyName"), "")) <> keyName Then Continue For
+            If Data.Nz(r("AssemblyName"), "") <> appAssemblyName OrElse Data.Nz(r("ParentName"), "") <> parentName Then Continue For
+            If Not String.IsNullOrEmpty(childName) AndAlso Data.Nz(r("ChildName"), "") <> childName Then Continue For
+            If Not String.IsNullOrEmpty(keyName) AndAlso Data.Nz(r("KeyName"), "") <> keyName Then Continue For
             result.ImportRow(r)
         Next
         Return result
@@ -152,7 +152,7 @@ Public Class SecurityStore
     End Function
 
     Private Shared Function Text(ByVal row As DataRow, ByVal columnName As String) As String
-        Return CStr(Data.Nz(row(columnName), ""))
+        Return Data.Nz(row(columnName), "")
     End Function
 #End Region
 

@@ -951,9 +951,9 @@ Partial Public Class Statistic
                         Throw New SystemException("filterArgs.OptionalStringArgument not supported.")
                 End Select
                 'Some custom Arg support
-                Dim whereSQL = Data.CreateWhereFromArrayList(CType(filterArgs, IFilterArguments))
+                Dim whereSQL = Data.CreateWhereFromArrayList(filterArgs)
                 'NOTE: By passing in the sqlOptionalArgs as "" and orderBySQL, we override the record manager's default action of filtering by the active property
-                Using myDbCommand As DbCommand = Data.CreateCommand(mDb, mDbTransaction, CType(filterArgs, IFilterArguments), sql, whereSQL, orderBySQL, optionalJoins)
+                Using myDbCommand As DbCommand = Data.CreateCommand(mDb, mDbTransaction, filterArgs, sql, whereSQL, orderBySQL, optionalJoins)
                     'Perform the open
                     Return Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
                 End Using
@@ -975,8 +975,8 @@ Partial Public Class Statistic
                 Throw New SystemException("filterArgs.OptionalStringArgument not supported.")
         End Select
         'Some custom Arg support
-        Dim whereSQL = Data.CreateWhereFromArrayList(CType(filterArgs, IFilterArguments))
-        Return MyBase.FetchListForComboControl(CType(filterArgs, IFilterArguments), sql, whereSQL, orderBySQL, optionalJoins)
+        Dim whereSQL = Data.CreateWhereFromArrayList(filterArgs)
+        Return MyBase.FetchListForComboControl(filterArgs, sql, whereSQL, orderBySQL, optionalJoins)
     End Function
     Public Overridable Function FetchListTestUnique(datTable As DataTable, row As DataRow) As Boolean
         Dim uniquefieldnames() As String = {DISPLAY_FIELDNAME}
@@ -1001,9 +1001,9 @@ Partial Public Class Statistic
         End Select
 
         'Some custom Arg support
-        Dim whereSQL = Data.CreateWhereFromArrayList(CType(filterArgs, IFilterArguments))
+        Dim whereSQL = Data.CreateWhereFromArrayList(filterArgs)
 
-        Return Me.FetchList(CType(filterArgs, IFilterArguments), sql, whereSQL, orderBySQL, optionalJoins)
+        Return Me.FetchList(filterArgs, sql, whereSQL, orderBySQL, optionalJoins)
     End Function
     Public Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As IFilterArguments) As DataSet
         'Return a dataset

@@ -35,7 +35,7 @@ Partial Public Class StatisticBaseFilter
 #Region "Properties"
     Public Property StatisticId As Integer
         Get
-            Return CInt(Data.Nz(mDataRow("StatisticId"), 0))
+            Return Data.Nz(mDataRow("StatisticId"), 0)
         End Get
         Set(value As Integer)
             mDataRow("StatisticId") = value
@@ -43,7 +43,7 @@ Partial Public Class StatisticBaseFilter
     End Property
     Public Property Description As String
         Get
-            Return CStr(Data.Nz(mDataRow("Description"), String.Empty))
+            Return Data.Nz(mDataRow("Description"), String.Empty)
         End Get
         Set(value As String)
             mDataRow("Description") = value
@@ -51,7 +51,7 @@ Partial Public Class StatisticBaseFilter
     End Property
     Public Property FullTableName As String
         Get
-            Return CStr(Data.Nz(mDataRow("TableName"), String.Empty))
+            Return Data.Nz(mDataRow("TableName"), String.Empty)
         End Get
         Set(value As String)
             mDataRow("TableName") = value
@@ -59,7 +59,7 @@ Partial Public Class StatisticBaseFilter
     End Property
     Public Property FieldName As String
         Get
-            Return CStr(Data.Nz(mDataRow("FieldName"), String.Empty))
+            Return Data.Nz(mDataRow("FieldName"), String.Empty)
         End Get
         Set(value As String)
             mDataRow("FieldName") = value
@@ -67,7 +67,7 @@ Partial Public Class StatisticBaseFilter
     End Property
     Public Property FilterSQLDataTypeId As Integer
         Get
-            Return CInt(Data.Nz(mDataRow("FilterSQLDataTypeId"), 0))
+            Return Data.Nz(mDataRow("FilterSQLDataTypeId"), 0)
         End Get
         Set(value As Integer)
             mDataRow("FilterSQLDataTypeId") = value
@@ -75,7 +75,7 @@ Partial Public Class StatisticBaseFilter
     End Property
     Public Property UserCanSpecify As Boolean
         Get
-            Return CBool(Data.Nz(mDataRow("UserCanSpecify"), False))
+            Return Data.Nz(mDataRow("UserCanSpecify"), False)
         End Get
         Set(value As Boolean)
             mDataRow("UserCanSpecify") = value
@@ -83,7 +83,7 @@ Partial Public Class StatisticBaseFilter
     End Property
     Public Property LookUpTableName As String
         Get
-            Return CStr(Data.Nz(mDataRow("LookUpTableName"), String.Empty))
+            Return Data.Nz(mDataRow("LookUpTableName"), String.Empty)
         End Get
         Set(value As String)
             mDataRow("LookUpTableName") = value
@@ -91,7 +91,7 @@ Partial Public Class StatisticBaseFilter
     End Property
     Public Property LookUpValueFieldName As String
         Get
-            Return CStr(Data.Nz(mDataRow("LookUpValueFieldName"), String.Empty))
+            Return Data.Nz(mDataRow("LookUpValueFieldName"), String.Empty)
         End Get
         Set(value As String)
             mDataRow("LookUpValueFieldName") = value
@@ -99,7 +99,7 @@ Partial Public Class StatisticBaseFilter
     End Property
     Public Property LookUpDisplayFieldName As String
         Get
-            Return CStr(Data.Nz(mDataRow("LookUpDisplayFieldName"), String.Empty))
+            Return Data.Nz(mDataRow("LookUpDisplayFieldName"), String.Empty)
         End Get
         Set(value As String)
             mDataRow("LookUpDisplayFieldName") = value
@@ -107,7 +107,7 @@ Partial Public Class StatisticBaseFilter
     End Property
     Public Property DeletedDate As Date
         Get
-            Return CDate(Data.Nz(mDataRow("DeletedDate"), EmptyDateValue))
+            Return Data.Nz(mDataRow("DeletedDate"), EmptyDateValue)
         End Get
         Set(value As Date)
             mDataRow("DeletedDate") = value
@@ -115,7 +115,7 @@ Partial Public Class StatisticBaseFilter
     End Property
     Public ReadOnly Property CreatedDateTime As Date
         Get
-            Return CDate(Data.Nz(mDataRow("CreatedDateTime"), Date.MinValue))
+            Return Data.Nz(mDataRow("CreatedDateTime"), Date.MinValue)
         End Get
     End Property
 #End Region

@@ -35,7 +35,7 @@ Partial Public Class StatisticCanvasLayout
 #Region "Properties"
     Public Property StatisticCanvasLayoutName As String
         Get
-            Return CStr(Data.Nz(mDataRow("StatisticCanvasLayoutName"), String.Empty))
+            Return Data.Nz(mDataRow("StatisticCanvasLayoutName"), String.Empty)
         End Get
         Set(value As String)
             mDataRow("StatisticCanvasLayoutName") = value
@@ -43,7 +43,7 @@ Partial Public Class StatisticCanvasLayout
     End Property
     Public Property AppUserId As Integer
         Get
-            Return CInt(Data.Nz(mDataRow("AppUserId"), 0))
+            Return Data.Nz(mDataRow("AppUserId"), 0)
         End Get
         Set(value As Integer)
             mDataRow("AppUserId") = value
@@ -51,7 +51,7 @@ Partial Public Class StatisticCanvasLayout
     End Property
     Public Property Layout As String
         Get
-            Return CStr(Data.Nz(mDataRow("Layout"), String.Empty))
+            Return Data.Nz(mDataRow("Layout"), String.Empty)
         End Get
         Set(value As String)
             mDataRow("Layout") = value
@@ -59,7 +59,7 @@ Partial Public Class StatisticCanvasLayout
     End Property
     Public Property DeletedDate As Date
         Get
-            Return CDate(Data.Nz(mDataRow("DeletedDate"), EmptyDateValue))
+            Return Data.Nz(mDataRow("DeletedDate"), EmptyDateValue)
         End Get
         Set(value As Date)
             mDataRow("DeletedDate") = value
@@ -67,7 +67,7 @@ Partial Public Class StatisticCanvasLayout
     End Property
     Public ReadOnly Property CreatedDateTime As Date
         Get
-            Return CDate(Data.Nz(mDataRow("CreatedDateTime"), Date.MinValue))
+            Return Data.Nz(mDataRow("CreatedDateTime"), Date.MinValue)
         End Get
     End Property
 #End Region

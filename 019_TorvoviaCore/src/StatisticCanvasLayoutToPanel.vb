@@ -35,7 +35,7 @@ Partial Public Class StatisticCanvasLayoutToPanel
 #Region "Properties"
     Public Property StatisticCanvasLayoutId As Integer
         Get
-            Return CInt(Data.Nz(mDataRow("StatisticCanvasLayoutId"), 0))
+            Return Data.Nz(mDataRow("StatisticCanvasLayoutId"), 0)
         End Get
         Set(value As Integer)
             mDataRow("StatisticCanvasLayoutId") = value
@@ -43,7 +43,7 @@ Partial Public Class StatisticCanvasLayoutToPanel
     End Property
     Public Property StatisticId As Integer
         Get
-            Return CInt(Data.Nz(mDataRow("StatisticId"), 0))
+            Return Data.Nz(mDataRow("StatisticId"), 0)
         End Get
         Set(value As Integer)
             mDataRow("StatisticId") = value
@@ -51,7 +51,7 @@ Partial Public Class StatisticCanvasLayoutToPanel
     End Property
     Public Property PanelName As String
         Get
-            Return CStr(Data.Nz(mDataRow("PanelName"), String.Empty))
+            Return Data.Nz(mDataRow("PanelName"), String.Empty)
         End Get
         Set(value As String)
             mDataRow("PanelName") = value
@@ -59,7 +59,7 @@ Partial Public Class StatisticCanvasLayoutToPanel
     End Property
     Public Property Pinned As Boolean
         Get
-            Return CBool(Data.Nz(mDataRow("Pinned"), False))
+            Return Data.Nz(mDataRow("Pinned"), False)
         End Get
         Set(value As Boolean)
             mDataRow("Pinned") = value
@@ -67,7 +67,7 @@ Partial Public Class StatisticCanvasLayoutToPanel
     End Property
     Public ReadOnly Property CreatedDateTime As Date
         Get
-            Return CDate(Data.Nz(mDataRow("CreatedDateTime"), Date.MinValue))
+            Return Data.Nz(mDataRow("CreatedDateTime"), Date.MinValue)
         End Get
     End Property
 #End Region

@@ -35,7 +35,7 @@ Partial Public Class StatisticFilter
 #Region "Properties"
     Public Property StatisticId As Integer
         Get
-            Return CInt(Data.Nz(mDataRow("StatisticId"), 0))
+            Return Data.Nz(mDataRow("StatisticId"), 0)
         End Get
         Set(value As Integer)
             mDataRow("StatisticId") = value
@@ -43,7 +43,7 @@ Partial Public Class StatisticFilter
     End Property
     Public Property StatisticBaseFilterId As Integer
         Get
-            Return CInt(Data.Nz(mDataRow("StatisticBaseFilterId"), 0))
+            Return Data.Nz(mDataRow("StatisticBaseFilterId"), 0)
         End Get
         Set(value As Integer)
             mDataRow("StatisticBaseFilterId") = value
@@ -51,7 +51,7 @@ Partial Public Class StatisticFilter
     End Property
     Public Property FilterOperatorId As Integer
         Get
-            Return CInt(Data.Nz(mDataRow("FilterOperatorId"), 0))
+            Return Data.Nz(mDataRow("FilterOperatorId"), 0)
         End Get
         Set(value As Integer)
             mDataRow("FilterOperatorId") = value
@@ -59,7 +59,7 @@ Partial Public Class StatisticFilter
     End Property
     Public Property AppUserId As Integer
         Get
-            Return CInt(Data.Nz(mDataRow("AppUserId"), 0))
+            Return Data.Nz(mDataRow("AppUserId"), 0)
         End Get
         Set(value As Integer)
             mDataRow("AppUserId") = value
@@ -67,7 +67,7 @@ Partial Public Class StatisticFilter
     End Property
     Public Property Value As String
         Get
-            Return CStr(Data.Nz(mDataRow("Value"), String.Empty))
+            Return Data.Nz(mDataRow("Value"), String.Empty)
         End Get
         Set(value As String)
             mDataRow("Value") = value
@@ -75,7 +75,7 @@ Partial Public Class StatisticFilter
     End Property
     Public Property Description As String
         Get
-            Return CStr(Data.Nz(mDataRow("Description"), String.Empty))
+            Return Data.Nz(mDataRow("Description"), String.Empty)
         End Get
         Set(value As String)
             mDataRow("Description") = value
@@ -83,7 +83,7 @@ Partial Public Class StatisticFilter
     End Property
     Public Property DeletedDate As Date
         Get
-            Return CDate(Data.Nz(mDataRow("DeletedDate"), EmptyDateValue))
+            Return Data.Nz(mDataRow("DeletedDate"), EmptyDateValue)
         End Get
         Set(value As Date)
             mDataRow("DeletedDate") = value
@@ -91,7 +91,7 @@ Partial Public Class StatisticFilter
     End Property
     Public ReadOnly Property CreatedDateTime As Date
         Get
-            Return CDate(Data.Nz(mDataRow("CreatedDateTime"), Date.MinValue))
+            Return Data.Nz(mDataRow("CreatedDateTime"), Date.MinValue)
         End Get
     End Property
 #End Region

@@ -1612,7 +1612,7 @@ Partial Public Class Subscription
 
         Public Property [RadProcessID](Optional ByVal arithOperator As String = "=") As System.Guid
             Get
-                Return GetFilterValue(Of System.Guid)(FieldNames.TABLE_NAME, FieldNames.RadProcessID, CType(System.Guid.Empty, System.Guid))
+                Return GetFilterValue(Of System.Guid)(FieldNames.TABLE_NAME, FieldNames.RadProcessID, System.Guid.Empty)
             End Get
             Set(ByVal value As System.Guid)
                 SetFilter(FieldNames.TABLE_NAME, FieldNames.RadProcessID, System.Data.DbType.Guid, value, arithOperator)

@@ -494,7 +494,7 @@ Partial Public Class ObjectWalkerSecurityManager
     _Enabled = m_AppRegistry.SecurityEnabled
     ' Security settings are read once, here. Later registry changes are not seen by this
     ' instance.
-    _SecuritySystemId = CInt(m_AppRegistry.SecuritySystemId)
+    _SecuritySystemId = m_AppRegistry.SecuritySystemId
     m_AppRegistry = Nothing
   End Sub
 

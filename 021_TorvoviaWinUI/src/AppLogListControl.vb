@@ -253,7 +253,7 @@ Public Class AppLogListControl
       End If
     Else
       DeleteIdList = New List(Of Object)
-      DeleteIdList.Add(DirectCast(e.KeyValues, Object))
+      DeleteIdList.Add(e.KeyValues)
     End If
     errMsg = ""
     If AllowEnforcedDelete AndAlso Not HideDeleted Then errMsg = "Do you want to PERMANTLY "

@@ -100,7 +100,7 @@ Public Class AppUserGroupToObjectSecurityGroupListControl
             Return CInt(Me.CmbAppUserGroupId.EditValue)
         End Get
         Set(ByVal value As Integer)
-            Me.CmbAppUserGroupId.EditValue = CType(value, Integer)
+            Me.CmbAppUserGroupId.EditValue = value
         End Set
     End Property
     ''' <summary>
@@ -146,7 +146,7 @@ Public Class AppUserGroupToObjectSecurityGroupListControl
             Return CInt(Me.CmbObjectSecurityGroupId.EditValue)
         End Get
         Set(ByVal value As Integer)
-            Me.CmbObjectSecurityGroupId.EditValue = CType(value, Integer)
+            Me.CmbObjectSecurityGroupId.EditValue = value
         End Set
     End Property
     ''' <summary>

@@ -147,7 +147,7 @@ Partial Public Class BaseReportCriteriaControlUsingComponent
                     radRep = report
                     ' The criteria description is set before the row check, even though an empty
                     ' result discards the report.
-                    radRep.ReportCriteria = CType(args, IFilterArguments).GetFilterParametersDescription
+                    radRep.ReportCriteria = args.GetFilterParametersDescription
                 End If
 
                 ' ****** PREPARE DATA FOR REPORT

@@ -639,7 +639,7 @@ Public Class DesktopCanvas
           If Not statisticItem.DrillDownStatisticId.HasValue Then
             .DrillDownStatisticId = 0
           Else
-            .DrillDownStatisticId = CInt(statisticItem.DrillDownStatisticId.Value)
+            .DrillDownStatisticId = statisticItem.DrillDownStatisticId.Value
           End If
 
         End With

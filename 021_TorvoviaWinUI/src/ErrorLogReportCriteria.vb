@@ -293,7 +293,7 @@ Public Class ErrorLogReportCriteria
     <System.ComponentModel.Browsable(False), System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> Public Property Submitted() As YesNoAnyState
         Get
             Try
-                Return CType(rsYseNoAnySubmitted.YesNoAnyState, YesNoAnyState)
+                Return rsYseNoAnySubmitted.YesNoAnyState
             Catch
             End Try
         End Get

@@ -734,7 +734,7 @@ Public Class InstallRequirementEdit
     Private Sub BaseTabsRefresh()
 
         If Me.ShowBaseTabControl Then
-            Dim currentTabName As String = DirectCast(Me.XtraTabCtrlBase.SelectedTabPage, DevExpress.XtraTab.XtraTabPage).Name
+            Dim currentTabName As String = Me.XtraTabCtrlBase.SelectedTabPage.Name
         End If
 
     End Sub 'Refresh

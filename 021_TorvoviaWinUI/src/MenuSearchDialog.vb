@@ -167,7 +167,7 @@ Public Class MenuSearchDialog
                         .RelevanceCount = iNbrOfMatchesInCaption
                         ' Shown as "Group: Item". The link itself is kept as the tag and is handed
                         ' back to the parent when clicked.
-                        .Caption = CStr(lNavItem.Links(0).Group.Caption) & ": " & CStr(lNavItem.Caption)
+                        .Caption = lNavItem.Links(0).Group.Caption & ": " & lNavItem.Caption
                         .Tag = lNavItem.Links(0)
                         Dim indx As Integer = 0
                         bInserted = False

@@ -202,7 +202,7 @@ System.ComponentModel.DesignerSerializationVisibility(Global.System.ComponentMod
                     ' reused and rebound to this grid instead of a second one being opened.
                     If testForm.Name = "PurgeTableEdit" AndAlso Not testForm.IsDisposed Then
                         frmExisting = testForm
-                        If CInt(frmExisting.Id) = CInt(recordID) Then
+                        If CInt(frmExisting.Id) = recordID Then
                             'Form is already open, just set it to the active window 
                             With frmExisting
                                 .SourceGridView = Me.GridView

@@ -565,7 +565,7 @@ Partial Public Class ReportCriteriaControlEdit
     Private Sub BaseTabsRefresh()
 
         If ShowBaseTabControl = True Then
-            Dim tabPageName As String = CStr(XtraTabCtrlBase.SelectedTabPage.Name)
+            Dim tabPageName As String = XtraTabCtrlBase.SelectedTabPage.Name
         End If
 
     End Sub

@@ -915,7 +915,7 @@ Public Class ScheduleProcessEditControl
     End Sub
 
     Private Sub DateEditToDateTimeEdit(ByRef ctrl As DevExpress.XtraEditors.DateEdit)
-        With CType(ctrl.Properties, RepositoryItemDateEdit)
+        With ctrl.Properties
             .VistaDisplayMode = DefaultBoolean.True
             .VistaEditTime = DevExpress.Utils.DefaultBoolean.[True]
 

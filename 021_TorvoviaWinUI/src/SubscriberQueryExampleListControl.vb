@@ -315,7 +315,7 @@ Public Class SubscriberQueryExampleListControl
             ' The type name must be exactly DataTable or DataView. A DataView is saved through
             ' its underlying Table, and any other source is refused with False before anything
             ' is written.
-            Select Case CType(Grid.DataSource, Object).GetType.Name
+            Select Case Grid.DataSource.GetType.Name
                 Case "DataTable"
                     objDT = CType(Grid.DataSource, DataTable)
                 Case "DataView"

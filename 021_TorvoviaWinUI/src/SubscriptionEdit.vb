@@ -216,7 +216,7 @@ Public Class SubscriptionEdit
     With EditCtrl
       Dim visible As Boolean
       If Not .RadProcess Is Nothing Then
-        Select Case CType(.RadProcess.SubscriptionTypeId, Torvovia.Interfaces.Constants.SubscriptionTypeIndex)
+        Select Case .RadProcess.SubscriptionTypeId
           Case Torvovia.Interfaces.Constants.SubscriptionTypeIndex.CustomCriteria
             visible = True
         End Select
@@ -244,7 +244,7 @@ Public Class SubscriptionEdit
       End If
       ' Output settings are saved only for CustomCriteria and DataDriven processes. This comes
       ' after the main save so a new subscription already has its id.
-      Select Case CType(.RadProcess.SubscriptionTypeId, Torvovia.Interfaces.Constants.SubscriptionTypeIndex)
+      Select Case .RadProcess.SubscriptionTypeId
         Case Torvovia.Interfaces.Constants.SubscriptionTypeIndex.CustomCriteria,
              Torvovia.Interfaces.Constants.SubscriptionTypeIndex.DataDriven
           If Not OutputSubscriptionSaveRecord(CInt(.Id)) Then

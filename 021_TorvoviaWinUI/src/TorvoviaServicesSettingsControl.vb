@@ -276,7 +276,7 @@ Public Class TorvoviaServicesSettingsControl
                 If .Columns.Count > 0 Then
                     For Each gc As DevExpress.XtraGrid.Columns.GridColumn In .Columns
                         With gc
-                            Select Case CType(.ColumnType, Type).Name
+                            Select Case .ColumnType.Name
                                 Case "DateTime"
                                     ' 12-hour clock with an AM/PM designator; day, month and
                                     ' two-digit year are separated by spaces.

@@ -619,7 +619,7 @@ Public Class TranslationTypeEdit : Inherits BaseForms.BaseEditForm
             If .GridEditable And SavingParentRecord Then Exit Sub
             ' Init and the parent key column are set once per form.
             If _translationTextListControlInitialized = False Then
-                .Init(DirectCast(mSysArgs, Interfaces.ISystemArguments))
+                .Init(mSysArgs)
                 'Do not use the Id as the KeyFieldName - type silmiar yet different and the Id is already used by MasterKey_Id
                 .ParentKeyColumnName = "TranslationTypeID"
                 _translationTextListControlInitialized = True

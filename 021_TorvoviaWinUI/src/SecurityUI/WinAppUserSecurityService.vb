@@ -622,9 +622,9 @@ Public Class WinAppUserSecurityService
 							If Len(inheritingName) > 0 Then
 								' With inheritingName, the search starts at obj, which may have
 								' been moved above to the container named by inheritingName.
-								myFormControl = CType(GetControl(ObjectName, obj, Nothing), Control)
+								myFormControl = GetControl(ObjectName, obj, Nothing)
 							Else
-								myFormControl = CType(GetControl(ObjectName, Nothing, CType(MyForm, Form)), Control)
+								myFormControl = GetControl(ObjectName, Nothing, CType(MyForm, Form))
 							End If
 							Select Case childTypeName
 								Case "DevExpress.XtraLayout.LayoutControlGroup"

@@ -352,16 +352,16 @@ Partial Public Class UIHelper
             ' below is always met after Clear.
             .Columns.Clear()
             .NullText = String.Empty
-            If CType(.Columns, LookUpColumnInfoCollection).Count = 0 Then
+            If .Columns.Count = 0 Then
                 For Each datColumn As DataColumn In datTable.Columns
                     .Columns.Add(New LookUpColumnInfo(datColumn.ColumnName, datColumn.Caption))
                 Next
             End If
             ' The key column is hidden when there is more than one column. The header shows only
             ' when two or more visible columns remain.
-            If CType(.Columns, LookUpColumnInfoCollection).Count > 1 Then
+            If .Columns.Count > 1 Then
                 .Columns(0).Visible = False
-                If CType(.Columns, LookUpColumnInfoCollection).Count > 2 Then
+                If .Columns.Count > 2 Then
                     .ShowHeader = True
                 Else
                     .ShowHeader = False
@@ -2132,7 +2132,7 @@ Partial Public Class UIHelper
 
             .Columns.Clear()
             .NullText = String.Empty
-            If CType(.Columns, LookUpColumnInfoCollection).Count = 0 Then
+            If .Columns.Count = 0 Then
                 For Each datColumn As DataColumn In MyDataTable.Columns
                     If datColumn.ColumnMapping <> MappingType.Hidden Then
                         .Columns.Add(New LookUpColumnInfo(datColumn.ColumnName, datColumn.Caption))
@@ -2141,9 +2141,9 @@ Partial Public Class UIHelper
             End If
 
 
-            If CType(.Columns, LookUpColumnInfoCollection).Count > 1 Then
+            If .Columns.Count > 1 Then
                 .Columns(0).Visible = False
-                If CType(.Columns, LookUpColumnInfoCollection).Count > 2 Then
+                If .Columns.Count > 2 Then
                     .ShowHeader = True
                 Else
                     .ShowHeader = False

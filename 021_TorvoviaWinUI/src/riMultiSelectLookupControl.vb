@@ -205,7 +205,7 @@ Partial Public Class riMultiSelectLookupControl
             GridCtrlMultiSelectLookUp.DataSource = Nothing
 
             If value Is Nothing OrElse TypeOf (value) Is DataTable Then
-                _DataSource = CType(value, DataTable)
+                _DataSource = value
             Else
                 Dim nType As String = value.GetType.FullName
                 Throw New ArgumentException(String.Format("Type of {0} is not supported as a data source.", nType))
@@ -918,7 +918,7 @@ Partial Public Class riMultiSelectLookupControl
             ' happens on load, on OK and whenever the popup closes.
             RejectDataChanges()
 
-            CType(PopupContainerControl1.OwnerEdit, PopupContainerEdit).CancelPopup()
+            PopupContainerControl1.OwnerEdit.CancelPopup()
         Catch ex As Exception
             ShowEx(Reflection.MethodBase.GetCurrentMethod().Name, ex)
 
@@ -930,7 +930,7 @@ Partial Public Class riMultiSelectLookupControl
         Try
             AcceptDataChanges()
 
-            CType(PopupContainerControl1.OwnerEdit, PopupContainerEdit).ClosePopup()
+            PopupContainerControl1.OwnerEdit.ClosePopup()
         Catch ex As Exception
             ShowEx(Reflection.MethodBase.GetCurrentMethod().Name, ex)
 

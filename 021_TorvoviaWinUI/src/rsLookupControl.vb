@@ -465,7 +465,7 @@ Public Class rsLookupControl
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
     Public Property EditValue() As Object
         Get
-            Return CType(Value, Object)
+            Return Value
         End Get
         Set(ByVal value As Object)
             Me.Value = value

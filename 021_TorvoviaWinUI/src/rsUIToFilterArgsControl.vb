@@ -91,7 +91,7 @@ Public Class rsUIToFilterArgsControl
 				With .Properties
 					' A LookUpEdit is reset only when it has a data source, a ValueMember and at
 					' least one row. Otherwise its value stays as it was.
-					If Not CType(CType(Control, LookUpEdit).Properties, RepositoryItemLookUpEdit).DataSource Is Nothing And CType(Control, LookUpEdit).Properties.ValueMember.Length > 0 Then
+					If Not CType(Control, LookUpEdit).Properties.DataSource Is Nothing And CType(Control, LookUpEdit).Properties.ValueMember.Length > 0 Then
 						If CType(System.Windows.Forms.ListBindingHelper.GetList(CType(Control, LookUpEdit).Properties.DataSource), System.Collections.IList).Count > 0 Then
 							'select first item if there is anyy row
 							If TypeOf .DataSource Is DataTable Then

@@ -39,7 +39,7 @@ Public Class GenericDevExpSubReport
             Me.PageWidth = CInt(maxWidthSumF)
             ' headerY is the group header height minus the detail height. Header labels start this
             ' far down the band.
-            CreateControls(CInt((Me.GroupHeader1.Height - Me.Detail.Height)), datTable, Me.GroupHeader1, maxWidthSumF)
+            CreateControls((Me.GroupHeader1.Height - Me.Detail.Height), datTable, Me.GroupHeader1, maxWidthSumF)
             Me.DataSource = datTable
             subReport.ReportSource = Me
         Catch ex As Exception

@@ -1035,12 +1035,12 @@ Public Class GenericListControl
             action.Ids = New List(Of Object)
             Select Case action.SelectMode
                 Case UIAction.SelectModeIndex.Single
-                    DirectCast(action.Ids, List(Of Object)).Add(CurrentId)
+                    action.Ids.Add(CurrentId)
                 Case UIAction.SelectModeIndex.Multiple
                     ' In Multiple mode Ids is a one-item list, and that item is the whole
                     ' Collection from CurrentIds, not the ids one by one. In Single mode it holds
                     ' the focused id. Any other mode leaves it empty.
-                    DirectCast(action.Ids, List(Of Object)).Add(CurrentIds)
+                    action.Ids.Add(CurrentIds)
 
             End Select
             ' Set up an Edit Form

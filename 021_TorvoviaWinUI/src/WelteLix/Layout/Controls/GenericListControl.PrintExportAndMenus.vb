@@ -587,7 +587,7 @@ Namespace WelteLix.Layout.Controls
             Try
                 If Me.DataObject Is Nothing Then Exit Sub
                 Dim grdView As GridView = CType(sender, GridView)
-                Dim Row As DataRow = CType(grdView.GetDataRow(e.RowHandle), DataRow)
+                Dim Row As DataRow = grdView.GetDataRow(e.RowHandle)
                 ' The data object handles the expanding row before subscribers receive the event.
                 DataObject.FetchListMasterRowExpanding(Row)
                 RaiseEvent MasterRowExpanding(sender, e)

@@ -1821,16 +1821,16 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             dc.DefaultValue = 0
             .Columns.Add(dc)
             dc = New DataColumn(DISPLAY_FIELDNAME, GetType(System.Int32))
-            dc.DefaultValue = CType(-1, Int32)
+            dc.DefaultValue = -1
             .Columns.Add(dc)
             dc = New DataColumn("InwardsReceiptId", GetType(System.Int32))
-            dc.DefaultValue = CType(-1, Int32)
+            dc.DefaultValue = -1
             .Columns.Add(dc)
             dc = New DataColumn("InwardsReceiptProductId", GetType(System.Int32))
-            dc.DefaultValue = CType(-1, Int32)
+            dc.DefaultValue = -1
             .Columns.Add(dc)
             dc = New DataColumn("ProductId", GetType(System.Int32))
-            dc.DefaultValue = CType(-1, Int32)
+            dc.DefaultValue = -1
             .Columns.Add(dc)
             dc = New DataColumn("Quantity", GetType(System.Decimal))
             dc.DefaultValue = 0
@@ -1858,10 +1858,10 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             dc.DefaultValue = 0
             .Columns.Add(dc)
             dc = New DataColumn("InwardsBatchId", GetType(System.Int32))
-            dc.DefaultValue = CType(-1, Int32)
+            dc.DefaultValue = -1
             .Columns.Add(dc)
             dc = New DataColumn("PaymentAccountId", GetType(System.Int32))
-            dc.DefaultValue = CType(-1, Int32)
+            dc.DefaultValue = -1
             .Columns.Add(dc)
             dc = New DataColumn("PackedOnDate", GetType(System.DateTime))
             dc.DefaultValue = Constants.EmptyDateValue
@@ -1874,13 +1874,13 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             dc.DefaultValue = True
             .Columns.Add(dc)
             dc = New DataColumn("PickTypeId", GetType(System.Int32))
-            dc.DefaultValue = CType(-1, Int32)
+            dc.DefaultValue = -1
             .Columns.Add(dc)
             dc = New DataColumn("CalculationQuantity", GetType(System.Decimal))
             dc.DefaultValue = 0
             .Columns.Add(dc)
             dc = New DataColumn("DespatchProductSummaryTypeId", GetType(System.Int32))
-            dc.DefaultValue = CType(-1, Int32)
+            dc.DefaultValue = -1
             .Columns.Add(dc)
         End With
     End Sub

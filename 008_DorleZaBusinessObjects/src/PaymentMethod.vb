@@ -1334,7 +1334,7 @@ Public Class PaymentMethod
                 ' PaymentMethod.FilterArguments, or the CType throws InvalidCastException.
                 sqlOrderBy = " ORDER BY [dbo].[PaymentMethod].PaymentMethodDescription ASC"
                 'Define the Filter Arguments that this Fetch list accepts.
-                CType(filterArgs, FilterArguments).Id(">") = CInt(-1)
+                CType(filterArgs, FilterArguments).Id(">") = -1
 
             Case Else
                 Throw New SystemException("filterArgs.OptionalStringArgument not supported.")

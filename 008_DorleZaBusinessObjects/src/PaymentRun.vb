@@ -2206,7 +2206,7 @@ Public Property PaymentRunNumber() As String
                             Dim LocalFreight as decimal = GetLocalFreightChargesForProductGroup(CInt(ID), objIncomeLine.Product.ProductGroupId, MyDbTransaction)
                             ' Freight still to be recovered from growers: the group's OOT freight
                             ' minus the local freight charges for the group.
-                            Dim nValuePerProduct as decimal = CDec(objPaymentRunProductGroups.OotFreight - LocalFreight)
+                            Dim nValuePerProduct as decimal = objPaymentRunProductGroups.OotFreight - LocalFreight
 
                             'Divide the rate required from the amount of oot freight we are actually paying
 
@@ -2216,7 +2216,7 @@ Public Property PaymentRunNumber() As String
                                 ' OotFrieghtRate 4000 give a rate of 0.2. An income line of 150
                                 ' then gets Total 30 and, at 15% GST, Gst 4.5. A rate of 0 or
                                 ' less, or no OotFreight, adds no line.
-                                Dim nRate as decimal = CDec(nValuePerProduct / objPaymentRunProductGroups.OotFrieghtRate)
+                                Dim nRate as decimal = nValuePerProduct / objPaymentRunProductGroups.OotFrieghtRate
                                
                                 If nRate > 0 AndAlso objPaymentRunProductGroups.OotFreight > 0 Then
                                     With objGrowerPaymentDeductions

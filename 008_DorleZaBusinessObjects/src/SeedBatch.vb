@@ -2760,7 +2760,7 @@ Public Class SeedBatch
             For Each myMet As PackagingMaterialSetMaterial In Me.PackType.PackagingMaterialSet.PackagingMaterialSetMaterials
                 ' Per-material quantity is the pack delta times the material's quantity per pack:
                 ' 20 packs at 0.5 gives 10.
-                quantity = CDec(packQuantityAdjusted * myMet.Quantity)
+                quantity = packQuantityAdjusted * myMet.Quantity
                 Dim myResult = PackagingInventoryAdjustmentHelper.AdjustPackagingMaterialInventory(mSysArgs,
                                                                                                     PackagingInventoryAdjustmentHelper.AdjustmentType.PutOut,
                                                                                                     quantity,

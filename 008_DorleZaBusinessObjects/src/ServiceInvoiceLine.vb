@@ -1961,7 +1961,7 @@ Imports System.Data.SqlClient
         ' charge rate. Example: 600 over 4 spaces gives 150 per space. With zero spaces the
         ' divisor is 1. AddInvoiceLine uses the override only when it is above 0, so a zero
         ' transport cost falls back to the template rate.
-        transportCost = CDec(despatch.TransportCost / If(quantity = 0, 1, quantity))
+        transportCost = despatch.TransportCost / If(quantity = 0, 1, quantity)
         Return AddInvoiceLine(sysArgs, newInvoiceLine, templateLine, quantity, serviceInvoiceId, transportCost, despatch.DespatchRef)
 
 

@@ -742,7 +742,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                             ' GetGSTRate returns a percentage, so it is divided by 100. For
                             ' example, rate 15 gives 0.15, and a Total of 250.00 then gives a Gst
                             ' of 37.50. A negative Total yields a negative Gst.
-                            Dim lineGstRate As Decimal = CDec(lastCreditLineGstRate / 100)
+                            Dim lineGstRate As Decimal = lastCreditLineGstRate / 100
                             ' CDec on a DBNull Total throws, which ends the whole listing rather
                             ' than skipping the row.
                             Dim lineGST As Decimal = CDec(row("Total")) * lineGstRate
@@ -765,7 +765,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                             End If
                             ' Only calculate GST if GSTRate > 0
                             If lastCreditLineGstRate > 0 Then
-                                Dim lineGstRate As Decimal = CDec(lastCreditLineGstRate / 100)
+                                Dim lineGstRate As Decimal = lastCreditLineGstRate / 100
                                 Dim lineGST As Decimal = CDec(row("Total")) * lineGstRate
                                 row("Gst") = lineGST
                             End If
@@ -785,7 +785,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                             End If
                             ' Only calculate GST if GSTRate > 0
                             If lastCreditLineGstRate > 0 Then
-                                Dim lineGstRate As Decimal = CDec(lastCreditLineGstRate / 100)
+                                Dim lineGstRate As Decimal = lastCreditLineGstRate / 100
                                 Dim lineGST As Decimal = CDec(row("Total")) * lineGstRate
                                 row("Gst") = lineGST
                             End If

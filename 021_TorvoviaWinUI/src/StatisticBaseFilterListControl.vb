@@ -301,7 +301,7 @@ Public Class StatisticBaseFilterListControl
             Dim row As System.Data.DataRow = CType(sender, DevExpress.XtraGrid.Views.Base.ColumnView).GetDataRow(e.RowHandle)
             Me.BusinessObject.InitDataRow(row)
             If Len(Me.ParentKeyColumnName) > 0 Then
-                row(Me.ParentKeyColumnName) = CInt(-1)
+                row(Me.ParentKeyColumnName) = -1
             End If
             If Me.StatisticId <> 0 Then row("StatisticId") = Me.StatisticId
             If Me.FilterSQLDataTypeId <> 0 Then row("FilterSQLDataTypeId") = Me.FilterSQLDataTypeId

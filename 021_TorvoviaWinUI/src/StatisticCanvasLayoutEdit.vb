@@ -510,7 +510,7 @@ Public Class StatisticCanvasLayoutEdit
             End If
             If Id.Equals(0) Then
                 ' A new layout has no key yet, so -1 is used as the filter instead of 0.
-                .StatisticCanvasLayoutId = CType(-1, System.Int32)
+                .StatisticCanvasLayoutId = -1
             Else
                 ' A new key is assigned to the control. The same key is reloaded with RefreshData
                 ' instead.

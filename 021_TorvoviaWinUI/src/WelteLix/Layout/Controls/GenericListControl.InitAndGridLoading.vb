@@ -320,7 +320,7 @@ Partial Class GenericListControl
 
         ' GetNextVisibleRow(-1) gives the first visible row index and Integer.MinValue marks the
         ' end; lrow is a visible index and is turned into a row handle before each cell is read.
-        lrow = view.GetNextVisibleRow(CInt(-1))
+        lrow = view.GetNextVisibleRow(-1)
         Do While lrow <> Integer.MinValue
             szData = ""
 

@@ -965,7 +965,7 @@ Public Class GenericEditForm
 
         Catch ex As Exception
 
-            Me.SysArgs.ShowErr(CStr(Me.Name & "." & System.Reflection.MethodBase.GetCurrentMethod.Name), ex.ToString)
+            Me.SysArgs.ShowErr(Me.Name & "." & System.Reflection.MethodBase.GetCurrentMethod.Name, ex.ToString)
 
         End Try
 

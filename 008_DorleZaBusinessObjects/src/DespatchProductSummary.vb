@@ -949,7 +949,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             ' On insert the stamp is output only, since the server makes it. On update it is
             ' InputOutput: the loaded stamp goes in for the WHERE and the new one comes back. The
             ' Binary size of 14 is fixed here and applies to both directions.
-            With CType(.Parameters.Add("@ConcurTimeStamp", SqlDbType.Binary, 14), SqlClient.SqlParameter)
+            With .Parameters.Add("@ConcurTimeStamp", SqlDbType.Binary, 14)
                 If bIsInsert Then
                     .Direction = ParameterDirection.Output
                 Else
@@ -1821,16 +1821,16 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             dc.DefaultValue = 0
             .Columns.Add(dc)
             dc = New DataColumn(DISPLAY_FIELDNAME, GetType(System.Int32))
-            dc.DefaultValue = CType(-1, Int32)
+            dc.DefaultValue = -1
             .Columns.Add(dc)
             dc = New DataColumn("InwardsReceiptId", GetType(System.Int32))
-            dc.DefaultValue = CType(-1, Int32)
+            dc.DefaultValue = -1
             .Columns.Add(dc)
             dc = New DataColumn("InwardsReceiptProductId", GetType(System.Int32))
-            dc.DefaultValue = CType(-1, Int32)
+            dc.DefaultValue = -1
             .Columns.Add(dc)
             dc = New DataColumn("ProductId", GetType(System.Int32))
-            dc.DefaultValue = CType(-1, Int32)
+            dc.DefaultValue = -1
             .Columns.Add(dc)
             dc = New DataColumn("Quantity", GetType(System.Decimal))
             dc.DefaultValue = 0
@@ -1858,10 +1858,10 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             dc.DefaultValue = 0
             .Columns.Add(dc)
             dc = New DataColumn("InwardsBatchId", GetType(System.Int32))
-            dc.DefaultValue = CType(-1, Int32)
+            dc.DefaultValue = -1
             .Columns.Add(dc)
             dc = New DataColumn("PaymentAccountId", GetType(System.Int32))
-            dc.DefaultValue = CType(-1, Int32)
+            dc.DefaultValue = -1
             .Columns.Add(dc)
             dc = New DataColumn("PackedOnDate", GetType(System.DateTime))
             dc.DefaultValue = Constants.EmptyDateValue
@@ -1871,16 +1871,16 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             .Columns.Add(dc)
             dc = New DataColumn("RequiresCostRecalculation", GetType(System.Boolean))
             ' New rows default to needing cost recalculation.
-            dc.DefaultValue = CType(True, Boolean)
+            dc.DefaultValue = True
             .Columns.Add(dc)
             dc = New DataColumn("PickTypeId", GetType(System.Int32))
-            dc.DefaultValue = CType(-1, Int32)
+            dc.DefaultValue = -1
             .Columns.Add(dc)
             dc = New DataColumn("CalculationQuantity", GetType(System.Decimal))
             dc.DefaultValue = 0
             .Columns.Add(dc)
             dc = New DataColumn("DespatchProductSummaryTypeId", GetType(System.Int32))
-            dc.DefaultValue = CType(-1, Int32)
+            dc.DefaultValue = -1
             .Columns.Add(dc)
         End With
     End Sub

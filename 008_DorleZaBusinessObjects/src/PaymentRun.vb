@@ -2149,7 +2149,7 @@ Public Property PaymentRunNumber() As String
                    ' At this first level types are not checked against each other, so every
                    ' default here with Rate > 0 is applied.
                    If objDeductionDefault.Rate > 0 Then
-                       If AddDeductionToPayment(errmsg, CInt(objRow("ProductID")), CDec(objRow("Quantity")), CDec(objRow("Total")), MyDbTransaction, CDec(nGSTRate), objDeductionDefault, CInt(objGrowerPayment.ID)) = false Then
+                       If AddDeductionToPayment(errmsg, CInt(objRow("ProductID")), CDec(objRow("Quantity")), CDec(objRow("Total")), MyDbTransaction, nGSTRate, objDeductionDefault, CInt(objGrowerPayment.ID)) = false Then
                            Throw New Exception(errmsg)
                        End If
                        objDeductionTypes.Add(objDeductionDefault.DeductionType)
@@ -2159,7 +2159,7 @@ Public Property PaymentRunNumber() As String
 
                For Each objDeductionDefault As SupplierProductDeductionDefault In objSupplierDeductions.ListAsSupplierProductDeductionDefaultsByProductIdSupplierId(-1, CInt(objRow("ProductID")), Now)
                    If objDeductionTypes.AsEnumerable().FirstOrDefault(Function(o) CInt(o.ID) = objDeductionDefault.DeductionTypeId) Is Nothing AndAlso objDeductionDefault.Rate > 0 Then
-                       If AddDeductionToPayment(errmsg, CInt(objRow("ProductID")), CDec(objRow("Quantity")), CDec(objRow("Total")), MyDbTransaction, CDec(nGSTRate), objDeductionDefault, CInt(objGrowerPayment.ID)) = false Then
+                       If AddDeductionToPayment(errmsg, CInt(objRow("ProductID")), CDec(objRow("Quantity")), CDec(objRow("Total")), MyDbTransaction, nGSTRate, objDeductionDefault, CInt(objGrowerPayment.ID)) = false Then
                            Throw New Exception(errmsg)
                        End If
                        objDeductionTypes.Add(objDeductionDefault.DeductionType)
@@ -2169,7 +2169,7 @@ Public Property PaymentRunNumber() As String
                For Each objDeductionDefault As SupplierProductDeductionDefault In objSupplierDeductions.ListAsSupplierProductDeductionDefaultsByProductIdSupplierId(CInt(objRow("SupplierID")), -1, Now)
                    If objDeductionTypes.AsEnumerable().FirstOrDefault(Function(o) CInt(o.ID) = objDeductionDefault.DeductionTypeId) Is Nothing AndAlso objDeductionDefault.Rate > 0 Then
 
-                       If AddDeductionToPayment(errmsg, CInt(objRow("ProductID")), CDec(objRow("Quantity")), CDec(objRow("Total")), MyDbTransaction, CDec(nGSTRate), objDeductionDefault, CInt(objGrowerPayment.ID)) = false Then
+                       If AddDeductionToPayment(errmsg, CInt(objRow("ProductID")), CDec(objRow("Quantity")), CDec(objRow("Total")), MyDbTransaction, nGSTRate, objDeductionDefault, CInt(objGrowerPayment.ID)) = false Then
                            Throw New Exception(errmsg)
                        End If
                        objDeductionTypes.Add(objDeductionDefault.DeductionType)
@@ -2178,7 +2178,7 @@ Public Property PaymentRunNumber() As String
 
                For Each objDeductionDefault As SupplierProductDeductionDefault In objSupplierDeductions.ListAsSupplierProductDeductionDefaultsByProductIdSupplierId(-1, -1, Now)
                    If objDeductionTypes.AsEnumerable().FirstOrDefault(Function(o) CInt(o.ID) = objDeductionDefault.DeductionTypeId) Is Nothing AndAlso objDeductionDefault.Rate > 0 Then
-                       If AddDeductionToPayment(errmsg, CInt(objRow("ProductID")), CDec(objRow("Quantity")), CDec(objRow("Total")), MyDbTransaction, CDec(nGSTRate), objDeductionDefault, CInt(objGrowerPayment.ID)) = false Then
+                       If AddDeductionToPayment(errmsg, CInt(objRow("ProductID")), CDec(objRow("Quantity")), CDec(objRow("Total")), MyDbTransaction, nGSTRate, objDeductionDefault, CInt(objGrowerPayment.ID)) = false Then
                            Throw New Exception(errmsg)
                        End If
                        objDeductionTypes.Add(objDeductionDefault.DeductionType)
@@ -2206,7 +2206,7 @@ Public Property PaymentRunNumber() As String
                             Dim LocalFreight as decimal = GetLocalFreightChargesForProductGroup(CInt(ID), objIncomeLine.Product.ProductGroupId, MyDbTransaction)
                             ' Freight still to be recovered from growers: the group's OOT freight
                             ' minus the local freight charges for the group.
-                            Dim nValuePerProduct as decimal = CDec(objPaymentRunProductGroups.OotFreight - LocalFreight)
+                            Dim nValuePerProduct as decimal = objPaymentRunProductGroups.OotFreight - LocalFreight
 
                             'Divide the rate required from the amount of oot freight we are actually paying
 
@@ -2216,7 +2216,7 @@ Public Property PaymentRunNumber() As String
                                 ' OotFrieghtRate 4000 give a rate of 0.2. An income line of 150
                                 ' then gets Total 30 and, at 15% GST, Gst 4.5. A rate of 0 or
                                 ' less, or no OotFreight, adds no line.
-                                Dim nRate as decimal = CDec(nValuePerProduct / objPaymentRunProductGroups.OotFrieghtRate)
+                                Dim nRate as decimal = nValuePerProduct / objPaymentRunProductGroups.OotFrieghtRate
                                
                                 If nRate > 0 AndAlso objPaymentRunProductGroups.OotFreight > 0 Then
                                     With objGrowerPaymentDeductions

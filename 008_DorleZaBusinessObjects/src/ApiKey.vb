@@ -870,7 +870,7 @@ Public Class ApiKey
         Dim groupBy As String
         Dim sWhere As String
 
-        ' CStr turns Nothing into "", so a null argument uses the default select.
+        ' Nothing compares equal to "" in VB, so a null argument uses the default select.
         Select Case filterArgs.OptionalStringArgument
             Case ""
                 ' Column aliases here are the display names from the property attributes, not

@@ -1025,7 +1025,7 @@ Public Class CreditPack
             Case ISystemArguments.ClientTypeIndex.Data_Logic, ISystemArguments.ClientTypeIndex.Bussiness_Logic_MTS
                 dt = mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
             Case Else
-                ' CStr(Nothing) is "", so a missing OptionalStringArgument selects the default
+                ' Nothing compares equal to "", so a missing OptionalStringArgument selects the default
                 ' list; any other value throws.
                 Select Case filterArgs.OptionalStringArgument
                     Case ""

@@ -1090,7 +1090,7 @@ Public Class CustomerPlan
 				Dim szGroupBy As String
 				Dim szWhere As String
 
-				' CStr of an unset argument gives Nothing, which Select Case treats as "". Any
+				' An unset argument is Nothing, which Select Case treats as "". Any
 				' other value throws.
 				Select Case filterArgs.OptionalStringArgument
                     Case "" '  No change to basic list SQL

@@ -6264,7 +6264,7 @@ FROM [dbo].[Pack] pk
 WHERE plt.[IsBinPalletType] = 1 AND pa.[TippedPackrunId] > 0
 GROUP BY pk.[BatchId];
 GO
--- #19 DespatchProducts (the data service's counter despatch: Pallet.GetInventoryForDespatch reads vw_PalletListForMarketStoreSale
+-- DespatchProducts (the data service's counter despatch: Pallet.GetInventoryForDespatch reads vw_PalletListForMarketStoreSale
 -- and vw_RolledUpPalletListForMarketStoreSale with the same columns and merges them): the packs of each pallet, one row a pallet,
 -- product, grower (the pack's planting's supplier) and pack day, with their count (Units) and weight; the product's weight and
 -- order unit, its handling unit's CountUnitsAtPalletLevel. The rolled-up view holds the pallets whose handling unit counts its
@@ -6303,7 +6303,7 @@ GROUP BY Pallet.PalletId, Pallet.PalletNumber, Pallet.FacilityId, Pallet.PalletT
   CAST(Pack.PackedOnDate AS DATE), HandlingUnit.CountUnitsAtPalletLevel, Pack.ProductID, SupplierModule.SupplierId, Product.Weight,
   Product.OrderUnitTypeID;
 GO
--- #19 DespatchProducts' return (Pallet.GetInventoryForUndespatch): the packs on a despatch, one row a despatched pack, with the
+-- DespatchProducts' return (Pallet.GetInventoryForUndespatch): the packs on a despatch, one row a despatched pack, with the
 -- pallet it went on and the order line it went to; its product, pack day and grower as in the sale views above.
 CREATE VIEW [dbo].[vw_PalletListForUndespatchMarketStore] AS
 SELECT DespatchPack.PalletId, Pallet.PalletNumber, DespatchPack.PackId AS PackID, CAST(Pack.PackedOnDate AS DATE) AS PackedDate,
@@ -6318,7 +6318,7 @@ FROM [dbo].[DespatchPack]
   LEFT JOIN [dbo].[SupplierModule] ON Planting.SupplierModuleId = SupplierModule.SupplierModuleId
 WHERE DespatchPack.DeletedDate > GETDATE();
 GO
--- #19 PrintOrderTaxInvoice (format 1: ReportHelper.CreateSalesInvoiceReport reads an exported despatch, as FinaliseOrder leaves
+-- PrintOrderTaxInvoice (format 1: ReportHelper.CreateSalesInvoiceReport reads an exported despatch, as FinaliseOrder leaves
 -- it, through ReportDataFactory.GetDespatchSalesInvoiceDataSource): one row a sales invoice line of a despatch, with its
 -- invoice, order line, product, despatch, order, customer, delivery address, source facility and trader; the despatch's
 -- supplier. No table holds a payment method code, a customer payment method code, fair trade figures, a credit note of an
@@ -6367,7 +6367,7 @@ FROM [dbo].[SalesInvoiceLine] AS SIL
   LEFT OUTER JOIN [dbo].[Grade] AS G ON PR.GradeId = G.GradeId
 WHERE SIL.DeletedDate > GETDATE();
 GO
--- #19 FreshShift inwards (FreshShiftService's GetGraderProductionData, ReturnInwardsQty: FreshShiftProductionDataFetch's inwards
+-- FreshShift inwards (FreshShiftService's GetGraderProductionData, ReturnInwardsQty: FreshShiftProductionDataFetch's inwards
 -- rows): the bins tipped onto a grader's packruns (the pallets of its TipBin transactions, type 4), counted by the day of the
 -- transaction and the variety of the bin's product.
 CREATE VIEW [dbo].[vw_FreshShiftInwardsData] AS
@@ -6382,7 +6382,7 @@ FROM [dbo].[TransPallet]
 WHERE TransHeader.TransTypeId = 4
 GROUP BY CAST(TransHeader.TransactionDate AS DATE), Variety.VarietyCode, Grader.GraderCode;
 GO
--- #19 FreshShift waste (FreshShiftService's GetGraderProductionData, ReturnRejectQty: FreshShiftProductionDataFetch's waste rows):
+-- FreshShift waste (FreshShiftService's GetGraderProductionData, ReturnRejectQty: FreshShiftProductionDataFetch's waste rows):
 -- the bins (pallets) holding packs of a waste grade (Grade.IsWaste) packed on a grader's packruns, counted by grader and the
 -- time the bin was made.
 CREATE VIEW [dbo].[vw_FreshShiftWasteData] AS
@@ -6397,7 +6397,7 @@ FROM [dbo].[Pack]
 WHERE Grade.IsWaste = 1 AND Pack.DeletedDate > GETDATE()
 GROUP BY Grader.GraderCode, Pallet.CreatedDateTime;
 GO
--- #18 PrintPalletCard/PrintPalletCards (016 LabelGenerator's pallet card report: vw_CustomPalletCardData.ListAsDataTable): a
+-- PrintPalletCard/PrintPalletCards (016 LabelGenerator's pallet card report: vw_CustomPalletCardData.ListAsDataTable): a
 -- pallet's card data, one row a pallet line (none: one row of the pallet), with its type, facility, room and row, receipt,
 -- harvest event and despatch, and each line's product (its group, variety, grade, size, produce, pack type, handling unit,
 -- brand, fruit label, colour, country of origin), batch and planting (its block, grower, marketer, growing method, season,
@@ -6486,7 +6486,7 @@ FROM [dbo].[Pallet]
   LEFT JOIN [dbo].[Market] ON PackJob.MarketId = Market.MarketId
   LEFT JOIN [dbo].[Picker] ON PalletLine.PickerId = Picker.PickerId;
 GO
--- #18 PrintInnerLabels (016 LabelGenerator.PrintInnerLabels/PrintCustomerLabels: vw_CustomLabelData.GetLabelDesignerData, the
+-- PrintInnerLabels (016 LabelGenerator.PrintInnerLabels/PrintCustomerLabels: vw_CustomLabelData.GetLabelDesignerData, the
 -- label fields): a pack's label data, one row a pack, with its product (and its lookups), pack job (its order line's order,
 -- customer and customer group, market, grader, its order line's product and that product's lookups), packrun, batch and
 -- planting (block, grower, marketer, growing region and method, season, seed batch, sub variety and its group, table),
@@ -6663,14 +6663,14 @@ FROM [dbo].[PaymentInvoiceLine] pil
   LEFT JOIN [dbo].[AccountingBranch] ab ON ab.[AccountingBranchId] = f.[AccountingBranchId]
 WHERE pil.[DeletedDate] = '20991231' AND pi.[DeletedDate] = '20991231';
 GO
--- #18 CreateReocurringPackrun: vw_PackrunGraderCodes, the graders of a packrun, whose codes Packrun.FetchList (the check for
+-- CreateReocurringPackrun: vw_PackrunGraderCodes, the graders of a packrun, whose codes Packrun.FetchList (the check for
 -- today's packrun of a recurring grader) adds to each packrun it lists.
 CREATE VIEW [dbo].[vw_PackrunGraderCodes] AS
 SELECT PackrunToGrader.PackrunId, Grader.GraderCode, Grader.GraderDescription, Grader.GraderId
 FROM [dbo].[PackrunToGrader]
   INNER JOIN [dbo].[Grader] ON Grader.GraderId = PackrunToGrader.GraderId;
 GO
--- #18 WastePack: the waste pallet, AppReg's WastePalletId (-2 unless set), to which ReworkRun.ProcessReworkOperation moves
+-- WastePack: the waste pallet, AppReg's WastePalletId (-2 unless set), to which ReworkRun.ProcessReworkOperation moves
 -- a wasted pack of any product (so it allows mixed material) and whose packs Pallet.MovePacksToPallet takes without status checks.
 INSERT INTO [dbo].[Pallet] ([PalletId], [PalletNumber], [FullPalletNumber], [AllowMixedMaterial]) VALUES (-2, 'Waste', 'Waste', 1);
 GO
@@ -6771,7 +6771,7 @@ FROM [dbo].[Packrun] pr
   LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = pr.[FacilityId]
   LEFT JOIN [dbo].[AccountingBranch] ab ON ab.[AccountingBranchId] = f.[AccountingBranchId];
 GO
--- #19 GetSubPackDetails (the data service's pack enquiry): a pack's sub-products, their product and quantity.
+-- GetSubPackDetails (the data service's pack enquiry): a pack's sub-products, their product and quantity.
 CREATE VIEW [dbo].[vw_PackEnquirySubPacks] AS
 SELECT ps.[PackId] AS [PackID], p.[ProductCode], p.[ProductDescription], ps.[Quantity]
 FROM [dbo].[PackToSubProduct] ps

@@ -1205,7 +1205,7 @@ Public Class FixedLabelTemplate
 				Dim groupBySql As String
 				Dim whereSql As String
 
-				' CStr of an unset argument gives Nothing, and VB string comparison treats
+				' An unset argument is Nothing, and VB string comparison treats
 				' Nothing as equal to "", so an unset argument takes the default query. Any
 				' other value throws.
 				Select Case filterArgs.OptionalStringArgument

@@ -122,7 +122,6 @@ Partial Public Class ReportDataFactory
             Public Const ShipmentTypeDescription As String = "ShipmentTypeDescription"
             Public Const ShipmentTypeCode As String = "ShipmentTypeCode"
             Public Const ContainerNumber As String = "ContainerNumber"
-            '=======================================
             Public Const CreatedDateTime As String = "CreatedDateTime"
         End Class
     End Class

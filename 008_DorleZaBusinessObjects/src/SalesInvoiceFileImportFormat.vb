@@ -37,7 +37,6 @@ Public Class SalesInvoiceFileImportFormat
 
     Private Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
 
-    'Added for merge
     Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
         Return New FilterArguments
     End Function
@@ -333,7 +332,7 @@ Public Class SalesInvoiceFileImportFormat
         If errorList.Count > 0 Then
             Return New MethodResult(errorList)
         Else
-            ' Added to only save is user has changed data.
+            ' Only save if the user has changed data.
             If Not HasChanges Then Return New MethodResult(MethodResultStatus.Success)
 
             Try

@@ -942,7 +942,6 @@ Public Class ServiceInvoiceTemplateLine
             result.Add(New ValidateRecordResult("ServiceInvoiceServiceTypeId", "Service Invoice Service Type must be specified."))
         End If
 
-        ' 2000 = Daily invoice type, 9 = Per Pallet Space charge method
         If Me.ServiceInvoiceTemplate.ServiceInvoiceTypeId = ServiceInvoiceType.ServiceInvoiceTypeIndex.DailyChargeInvoice AndAlso Me.ChargeMethodId = BusinessObjects.ChargeMethod.ChargeMethodIndex.PerPalletSpace Then
             result.Add(New ValidateRecordResult("ChargeMethodId", "Charge Method cannot be Per Pallet Space on a Daily Invoice."))
         End If

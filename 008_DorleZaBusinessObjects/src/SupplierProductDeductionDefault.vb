@@ -915,7 +915,7 @@ Public Class SupplierProductDeductionDefault
 				Dim sOrderBy As String
 				Dim sFrom As String
 				Dim sWhereFromArrayList As String
-				' CStr(Nothing) yields an empty string, so an unset OptionalStringArgument takes
+				' A Nothing string equals "" in a Select Case, so an unset OptionalStringArgument takes
 				' the first case. Any other value throws.
 				Select Case filterArgs.OptionalStringArgument
 					Case ""

@@ -146,9 +146,7 @@ Public Class vw_DespatchCostCalculation
             ' in none if it was Nothing.
             Using cmd As Common.DbCommand = Torvovia.Core.Data.CreateCommand(mSysArgs, mdbTransaction, filterArgs, selectString, whereStmt, orderByStmt, groupByStmt)
 
-                ' CType under Option Strict requires the result to be a DataTable. A different
-                ' type raises InvalidCastException, which the Catch below turns into a plain
-                ' Exception. The command is disposed when Return leaves the Using block, after the
+                ' The command is disposed when Return leaves the Using block, after the
                 ' table has been filled.
                 Return Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mdbTransaction, cmd)
 

@@ -303,8 +303,8 @@ Public Class vw_InnerLabelData
         Public Property FruitPerPack(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' The getter ignores arithOperator and returns the stored value whichever operator
-                ' was used to set it. 0 is the fallback passed to GetFilterValue, and CType
-                ' converts the result to Integer.
+                ' was used to set it. 0 is the fallback passed to GetFilterValue, which
+                ' returns an Integer.
                 Return GetFilterValue(TABLE_NAME, FieldNames.FruitPerPack, 0)
             End Get
             Set(ByVal value As Integer)

@@ -223,8 +223,7 @@ Public Class vw_RunPackoutReportRiceTipped
         Public Property StartDateTime(Optional arithOperator As String = "=") As Date
             Get
                 ' Date is a value type, so the Nothing passed here becomes Date.MinValue, not
-                ' a null. The getter never returns Nothing. The CType to Date leaves the value
-                ' unchanged because GetFilterValue(Of Date) already returns a Date.
+                ' a null. The getter never returns Nothing.
                 Return GetFilterValue(Of Date)(TABLE_NAME, "StartDateTime", Nothing)
             End Get
             Set(value As Date)

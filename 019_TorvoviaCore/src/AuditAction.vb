@@ -657,7 +657,7 @@ Private Const LIST_SQL_ORDER_BY As String = " ORDER BY AuditActionName"
             Case ISystemArguments.ClientTypeIndex.eRadRestClient, ISystemArguments.ClientTypeIndex.eRadRestClientProxy
                 Return Me.mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
             Case Else
-                ' CStr(Nothing) is "", so an unset OptionalStringArgument takes the standard list.
+                ' Nothing compares equal to "", so an unset OptionalStringArgument takes the standard list.
                 ' Any other value throws.
                 Select Case filterArgs.OptionalStringArgument
                     Case ""

@@ -1506,11 +1506,11 @@ Public Class PurchaseOrder
             itm.ReActivateRecord(itm.ID)
         Next
 
-        Dim purchaseOrderLines As List(Of PurchaseOrderLine)
+        Dim orderLines As List(Of PurchaseOrderLine)
         Dim record1 As New PurchaseOrderLine(mSysArgs, mDbTransaction)
 
-        purchaseOrderLines = record1.ListAsPurchaseOrderLinesByPurchaseOrderId(value, originalDeletedDate)
-        For Each itm As PurchaseOrderLine In purchaseOrderLines
+        orderLines = record1.ListAsPurchaseOrderLinesByPurchaseOrderId(value, originalDeletedDate)
+        For Each itm As PurchaseOrderLine In orderLines
             itm.ReActivateRecord(itm.ID)
         Next
 

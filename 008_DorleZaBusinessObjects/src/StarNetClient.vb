@@ -32,7 +32,7 @@ Public Class StarNetClient
     End Sub
 
     ''' <summary>
-    ''' Parses the incomming message buffer into one or more full message codes ready for processing
+    ''' Parses the incoming message buffer into one or more full message codes ready for processing
     ''' </summary>
     ''' <param name="buffer"></param>
     ''' <param name="newData"></param>

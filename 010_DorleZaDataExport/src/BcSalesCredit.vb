@@ -66,14 +66,14 @@ Public Class BcSalesCredit
 			' and removing them lets the escaped text replace the placeholder, which is already
 			' inside the quoted payload value.
 			Dim jsonOut1 = JsonConvert.ToString(JsonConvert.SerializeObject(creditNote))
-			Dim bcSalesInvoiceJson As New BcSalesInvoiceJson With
+			Dim invoiceJson As New BcSalesInvoiceJson With
 					{
 					.type = "Sales Document",
 					.payload = _payloadReplacePlaceholder,
 					.reference = Date.Now.ToString("yyyy MM dd HH:mm:ss")
 					}
 
-			Dim jsonOut As String = JsonConvert.SerializeObject(bcSalesInvoiceJson, Formatting.Indented).Replace(_payloadReplacePlaceholder, jsonOut1.Substring(1, jsonOut1.Length - 2))
+			Dim jsonOut As String = JsonConvert.SerializeObject(invoiceJson, Formatting.Indented).Replace(_payloadReplacePlaceholder, jsonOut1.Substring(1, jsonOut1.Length - 2))
 			Dim postResult As Torvovia.Interfaces.IMethodResult = Post(jsonOut, "integrationTransactions", "")
 
 			' A failed credit stays unmarked and only its document number and error are recorded,

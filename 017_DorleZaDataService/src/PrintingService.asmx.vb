@@ -442,8 +442,8 @@ Partial Public Class PrintingService
     <WebMethod(Description:="Fetches order templates for mobile updating"), XmlInclude(GetType(MobileOrderTemplateModel))>
     Public Function FetchOrderTemplates(ByVal lastConcurTimeStamp As Byte()) As List(Of MobileOrderTemplateModel) Implements IFreshMobileContract.FetchOrderTemplates
         Try
-            Dim pdf As New OrderTemplateDataFetch(Me.MainSysArgs,, lastConcurTimeStamp)
-            Return pdf.FetchOrderTemplates()
+            Dim templateFetch As New OrderTemplateDataFetch(Me.MainSysArgs,, lastConcurTimeStamp)
+            Return templateFetch.FetchOrderTemplates()
         Catch ex As Exception
             Throw ex
         End Try
@@ -452,8 +452,8 @@ Partial Public Class PrintingService
     <WebMethod(Description:="Fetches graders for mobile updating")>
     Public Function FetchGraders(ByVal lastConcurTimeStamp As Byte()) As List(Of MobileGraderModel) Implements IFreshMobileContract.FetchGraders
         Try
-            Dim pdf As New GraderDataFetch(Me.MainSysArgs,, lastConcurTimeStamp)
-            Return pdf.FetchGraders()
+            Dim graderFetch As New GraderDataFetch(Me.MainSysArgs,, lastConcurTimeStamp)
+            Return graderFetch.FetchGraders()
         Catch ex As Exception
             Throw ex
         End Try

@@ -942,7 +942,7 @@ Partial Public Class FilterDataType
     ''' </summary>
     Public Overrides Function FetchListForComboControl(filterArgs As IFilterArguments) As DataTable
 
-        Const q As String = ""
+        Const groupBySql As String = ""
         Dim orderBySql As String
         Dim whereSql As String
         Dim select_list As String = ""
@@ -963,7 +963,7 @@ Partial Public Class FilterDataType
         ' base overload in that order.
         whereSql = CreateWhereFromArrayList(filterArgs)
 
-        Return FetchListForComboControl(filterArgs, select_list, whereSql, orderBySql, q)
+        Return FetchListForComboControl(filterArgs, select_list, whereSql, orderBySql, groupBySql)
     End Function
 
     Public Overridable Function FetchListTestUnique(ByVal datTable As DataTable, ByVal row As DataRow) As Boolean

@@ -143,11 +143,11 @@ namespace DorleZa.ApplicationLogic.StockReturns
                         //PROCESS PALLET TRANS****************************************
                         if (!hasMissingPacks)
                         {
-                            var pro = new TransactionManagerProcessObjects(_sysArgs, trans, transDetailHeader);
-                            trMan.Process(pro);
+                            var headerProcessObjects = new TransactionManagerProcessObjects(_sysArgs, trans, transDetailHeader);
+                            trMan.Process(headerProcessObjects);
 
-                            var processObjects = new TransactionManagerProcessObjects(_sysArgs, trans, transDetailHeaderPack);
-                            trMan.Process(processObjects);
+                            var packProcessObjects = new TransactionManagerProcessObjects(_sysArgs, trans, transDetailHeaderPack);
+                            trMan.Process(packProcessObjects);
                         }
                     }
                     
@@ -318,8 +318,8 @@ namespace DorleZa.ApplicationLogic.StockReturns
                 transPallet.FacilityId = (int)Facility.DockdoorFacilityIndex.Dockdoor;
 				transPallet.InwardsReceiptId = receiptId;
 
-				var pro = new TransactionManagerProcessObjects(_sysArgs, trans, transHeader);
-				trMan.Process(pro);
+				var headerProcessObjects = new TransactionManagerProcessObjects(_sysArgs, trans, transHeader);
+				trMan.Process(headerProcessObjects);
 
 				//UPDATE PACKS
 				TransHeader transHeadPacks = trMan.CreateTransHeader(transDetType, "");
@@ -352,8 +352,8 @@ namespace DorleZa.ApplicationLogic.StockReturns
 				    transPack.BestBeforeDate = pack.BestBeforeDate;
 				}
 
-				var processObjects = new TransactionManagerProcessObjects(_sysArgs, trans, transHeadPacks);
-				trMan.Process(processObjects);
+				var packProcessObjects = new TransactionManagerProcessObjects(_sysArgs, trans, transHeadPacks);
+				trMan.Process(packProcessObjects);
 
 				if (!outerTransaction)
 				{

@@ -117,8 +117,7 @@ Partial Public Class ReportDataFactory
                 Dim result As New List(Of Object)
                 If TypeOf param.FieldValue Is IList Then
                     For Each item In CType(param.FieldValue, IList)
-                        Dim value = item
-                        result.Add(value)
+                        result.Add(item)
                     Next
                 Else
                     result.Add(param.FieldValue)

@@ -2635,7 +2635,7 @@ Public Class ServiceInvoice
 					' starts at 1.
 					.InvoiceTypeId = type
 					' Finalised status for packrun invoices
-					.ServiceInvoiceStatusId = If(type = ServiceInvoiceType.ServiceInvoiceTypeIndex.PackrunInvoice, 2, 1)
+					.ServiceInvoiceStatusId = If(type = ServiceInvoiceType.ServiceInvoiceTypeIndex.PackrunInvoice, BusinessObjects.ServiceInvoiceStatus.ServiceInvoiceStatusIndex.Finalised, BusinessObjects.ServiceInvoiceStatus.ServiceInvoiceStatusIndex.Open)
 					.ReferenceId = CInt(refObject.ID)
 					.Comment = String.Empty
 					.SupplierId = supplierId
@@ -2864,7 +2864,7 @@ Public Class ServiceInvoice
 							invoiceTemplate = templateDefault.ServiceInvoiceTemplate
 
 							currentServiceInvoice.InvoiceTypeId = ServiceInvoiceType.ServiceInvoiceTypeIndex.DailyChargeInvoice
-							currentServiceInvoice.ServiceInvoiceStatusId = 1
+							currentServiceInvoice.ServiceInvoiceStatusId = BusinessObjects.ServiceInvoiceStatus.ServiceInvoiceStatusIndex.Open
 							' Daily invoices are not tied to one despatch or packrun, so
 							' ReferenceId is -1. The lines below carry the per-despatch and
 							' per-packrun references.
@@ -3078,7 +3078,7 @@ Public Class ServiceInvoice
 				End If
 
 				.InvoiceTypeId = type
-				.ServiceInvoiceStatusId = 1
+				.ServiceInvoiceStatusId = BusinessObjects.ServiceInvoiceStatus.ServiceInvoiceStatusIndex.Open
 				.ReferenceId = CInt(despatch.ID)
 				.Comment = String.Empty
 				' Customer invoices keep SupplierId at -1. See the supplier invoice code,

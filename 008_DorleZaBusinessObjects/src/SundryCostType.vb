@@ -1178,7 +1178,7 @@ Public Class SundryCostType
         ' message calls the Free On Board type. The error is reported against ChargeMethodId.
         ' CostAnalysisTypeId 1 is also the value FetchListForComboControl leaves out unless
         ' IncludeFOBCosts is set.
-        If ChargeMethodId = 48 OrElse ChargeMethodId = 5 Then
+        If ChargeMethodId = BusinessObjects.ChargeMethod.ChargeMethodIndex.PercentageOfFob OrElse ChargeMethodId = BusinessObjects.ChargeMethod.ChargeMethodIndex.PercentageofSales Then
             If CostAnalysisTypeId = BusinessObjects.CostAnalysisType.CostAnalysisTypeIndex.FreeOnBoard Then
                 errors.Add(New ValidateRecordResult(FieldNames.ChargeMethodId, "This Charge Method can not be used with the Free On Board Cost Analysis Type."))
             End If

@@ -115,9 +115,9 @@ Public Class RunPackoutReportASPCombined
         Select Case reportMode
             Case CombinedPackoutReportFactory.ReportMode.Original
                 ' Original keeps packrun type 1 only. Final also keeps type 4.
-                filterArgs.PackrunTypeIds("=") = (From r As Integer In {1} Select r).ToList
+                filterArgs.PackrunTypeIds("=") = {1}.ToList
             Case CombinedPackoutReportFactory.ReportMode.Final
-                filterArgs.PackrunTypeIds("=") = (From r As Integer In {1, 4} Select r).ToList
+                filterArgs.PackrunTypeIds("=") = {1, 4}.ToList
         End Select
 
         ' Latest run start, moved to end of day. An empty caller's table gives the default date.

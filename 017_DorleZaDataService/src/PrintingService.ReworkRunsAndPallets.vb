@@ -30,7 +30,7 @@ Partial Public Class PrintingService
             If productIds.Count = 0 Then
                 ' The ProductId filter is never built from an empty list. When no pending pack has
                 ' a downgrade product, -99 becomes the only filter value.
-                productIds = (From a As Integer In {-99} Select a).ToList
+                productIds = {-99}.ToList
             End If
             Dim filterArgs As New FilterArguments
             filterArgs.FilterParameters.Add(New FilterParameter("[dbo].[Product]", "ProductId", DbType.Int32, productIds, "="))

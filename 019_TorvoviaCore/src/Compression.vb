@@ -57,9 +57,6 @@ Public Class Compression
 
                 ZipOutput.CloseEntry()
             Next
-
-            ' This is set before Close, so closing the zip also closes fsOut.
-            ZipOutput.IsStreamOwner = True
         End Using
 
         'zip is left unlocked

@@ -207,7 +207,7 @@ Partial Public Class ScheduleDaysOfMonth
             ' the record deleted. For example, setting EmptyDateValue clears RecordIsDeleted, and
             ' setting today's date sets it.
             If value = Nothing Then value = EmptyDateValue
-            RecordIsDeleted = If(value = EmptyDateValue, False, True)
+            RecordIsDeleted = (value <> EmptyDateValue)
             mDataRow.Item("DeletedDate") = value
         End Set
     End Property

@@ -44,8 +44,8 @@ Public Class SecurityStore
         If mSecurityRows Is Nothing OrElse obj Is Nothing Then Return Nothing
         Dim childName As String = PropertyText(obj, If(translatableRow Is Nothing, "Name", translatableRow.NameProperty))
         Dim parentName As String = If(String.IsNullOrEmpty(inheritingName), PropertyText(rootObject, "Name"), inheritingName)
-        Return mSecurityRows.Rows.Cast(Of DataRow).FirstOrDefault(Function(r) Data.Nz(r("ChildName"), "") = childName AndAlso
-            (Data.Nz(r("ParentName"), "") = parentName OrElse Data.Nz(r("InheritingName"), "") = parentName))
+        Return mSecurityRows.Rows.Cast(Of DataRow).FirstOrDefault(Function(r) Text(r, "ChildName") = childName AndAlso
+            (Text(r, "ParentName") = parentName OrElse Text(r, "InheritingName") = parentName))
     End Function
 
     ''' <summary>
@@ -55,9 +55,9 @@ Public Class SecurityStore
         If mSecurityRows Is Nothing Then LoadSecurityObjectsForAppUser(CInt(mSysArgs.AppUserId))
         Dim result As DataTable = mSecurityRows.Clone
         For Each r As DataRow In mSecurityRows.Rows
-            If Data.Nz(r("AssemblyName"), "") <> appAssemblyName OrElse Data.Nz(r("ParentName"), "") <> parentName Then Continue For
-            If Not String.IsNullOrEmpty(childName) AndAlso Data.Nz(r("ChildName"), "") <> childName Then Continue For
-            If Not String.IsNullOrEmpty(keyName) AndAlso Data.Nz(r("KeyName"), "") <> keyName Then Continue For
+            If Text(r, "AssemblyName") <> appAssemblyName OrElse Text(r, "ParentName") <> parentName Then Continue For
+            If Not String.IsNullOrEmpty(childName) AndAlso Text(r, "ChildName") <> childName Then Continue For
+            If Not String.IsNullOrEmpty(keyName) AndAlso Text(r, "KeyName") <> keyName Then Continue For
             result.ImportRow(r)
         Next
         Return result

@@ -483,7 +483,7 @@ Public NotInheritable Class Util
 		dt.Columns.Add(dcKey)
 
 		Dim dcValue As New DataColumn(ValueField, GetType(String))
-		dt.Columns.Add(ValueField)
+		dt.Columns.Add(dcValue)
 
 		For Each intKey As Object In [Enum].GetValues(EnumObject)
 			dr = dt.NewRow

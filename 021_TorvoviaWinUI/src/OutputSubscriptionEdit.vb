@@ -985,11 +985,8 @@ Public Class OutputSubscriptionEdit
                             frm.OpenForm(CInt(Me.Id))
                             frm.Text = "Re-opened: " & frm.Text
                             frm = Nothing
-                            Return False
-
-                        Else
-                            Return False
                         End If
+                        Return False
 
                     Case IMethodResult.MethodResultStatus.Success
                         'No probs.

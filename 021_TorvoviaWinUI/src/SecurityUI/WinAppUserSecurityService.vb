@@ -366,10 +366,7 @@ Public Class WinAppUserSecurityService
 						rsLookupControlEdit(MyChildControl)
 					Case Else
 						If TypeOf MyChildControl Is DevExpress.XtraGrid.GridControl Then
-							Dim _GridCntrl As DevExpress.XtraGrid.GridControl, mygridctrlType As DevExpress.XtraGrid.GridControl
-							mygridctrlType = MyChildControl
-							_GridCntrl = mygridctrlType
-							DevExpressGridEdit(_GridCntrl)
+							DevExpressGridEdit(CType(MyChildControl, DevExpress.XtraGrid.GridControl))
 							Continue For
 						ElseIf TypeOf MyChildControl Is BaseListControl Then
 							BaseListControlEdit(MyChildControl)
@@ -438,10 +435,7 @@ Public Class WinAppUserSecurityService
 						rsLookupControlNoEdit(MyChildControl)
 					Case Else
 						If TypeOf MyChildControl Is DevExpress.XtraGrid.GridControl Then
-							Dim _GridCntrl As DevExpress.XtraGrid.GridControl, mygridctrlType As DevExpress.XtraGrid.GridControl
-							mygridctrlType = MyChildControl
-							_GridCntrl = mygridctrlType
-							DevExpressGridNoEdit(_GridCntrl)
+							DevExpressGridNoEdit(CType(MyChildControl, DevExpress.XtraGrid.GridControl))
 							Continue For
 						ElseIf TypeOf MyChildControl Is BaseListControl Then
 							BaseListControlNoEdit(MyChildControl)

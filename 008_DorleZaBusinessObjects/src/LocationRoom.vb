@@ -934,15 +934,13 @@ Public Class LocationRoom
     Public Function FetchListForComboControlByFacilityIdIsMapRoom(ByVal value As Integer, ByVal deletedDate As DateTime) As DataTable
         Dim filterArgs As New LocationRoom.FilterArguments
 
-        Dim fArgs As LocationRoom.FilterArguments = filterArgs
-
-        fArgs.DeletedDate(">=") = deletedDate
+        filterArgs.DeletedDate(">=") = deletedDate
         ' A value of 0 or below adds no facility filter here, so the user's facility mapping
         ' in FetchListForComboControl decides which facilities appear.
         If value > 0 Then
-            fArgs.FacilityId("=") = value
+            filterArgs.FacilityId("=") = value
         End If
-        fArgs.IsCoolstoreMapRoom("=") = True
+        filterArgs.IsCoolstoreMapRoom("=") = True
 
         Return FetchListForComboControl(filterArgs)
     End Function

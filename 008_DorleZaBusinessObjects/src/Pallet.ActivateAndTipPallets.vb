@@ -391,7 +391,7 @@ Partial Public Class Pallet
                 Dim strPalletNumber = oFirstPallet.NzStr(DISPLAY_FIELDNAME)
                 Dim strFullPalletNumber = oFirstPallet.NzStr("FullPalletNumber")
                 Dim nInwardsReceiptId = oFirstPallet.NzInt("InwardsReceiptId")
-                Dim nSortOder = oFirstPallet.NzInt("SortOrder")
+                Dim nSortOrder = oFirstPallet.NzInt("SortOrder")
 
                 tp = th.CreateTransPallet()
                 tp.PalletId = nPalletId
@@ -400,7 +400,7 @@ Partial Public Class Pallet
                 tp.PalletTypeId = nPalletTypeId
                 tp.InwardsReceiptId = nInwardsReceiptId
                 tp.TippedPackrunId = packrunId
-                tp.SortOrder = nSortOder
+                tp.SortOrder = nSortOrder
                 tp.FacilityId = nFacilityId
                 tp.DespatchId = -1
                 tp.FullPalletNumber = strFullPalletNumber

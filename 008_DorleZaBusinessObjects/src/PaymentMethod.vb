@@ -1175,9 +1175,9 @@ Public Class PaymentMethod
 
             'Pickup the original deleted date and save then roll back a minute 
             'from that date so that the child deleted items can be reactivated.
-            Dim orginalDeletedDate As DateTime = record.DeletedDate
+            Dim originalDeletedDate As DateTime = record.DeletedDate
             ' For example, a record deleted at 10:30 looks up its children with 10:29 as the date.
-            orginalDeletedDate = orginalDeletedDate.AddMinutes(-1)
+            originalDeletedDate = originalDeletedDate.AddMinutes(-1)
             'Set the Payment Method to re-activate
             record.DeletedDate = Constants.EmptyDateValue
             ' The parent is saved before the children are reactivated, so children are never
@@ -1187,7 +1187,7 @@ Public Class PaymentMethod
                 Throw New ApplicationException(returnResult.ErrorMessage)
             End If
 
-            ReActivateChildRecords(value, orginalDeletedDate)
+            ReActivateChildRecords(value, originalDeletedDate)
         End If
 
     End Sub

@@ -2585,12 +2585,12 @@ Public Class PaymentPool
   End Function
 
   Public Function AddThroughputCostType() As IMethodResult
-    ' Any payment level other than Packrun removes the cost type -3 rows instead of adding them.
+    ' Any payment level other than Packrun removes the Throughput cost type rows instead of adding them.
     ' Packrun level adds that cost type.
     If Me.PaymentLevelId <> PaymentLevel.PaymentLevelIndex.Packrun Then
       Return Me.RemoveThroughputCosts()
     Else
-      Return Me.AddDefaultCostType(-3)
+      Return Me.AddDefaultCostType(CostType.CostTypeIndex.Throughput)
     End If
 
 
@@ -2640,23 +2640,23 @@ Public Class PaymentPool
 
     Dim paymentPoolSupplierCostLineFilter As New PaymentPoolSupplierCostLine.FilterArguments
     paymentPoolSupplierCostLineFilter.PaymentPoolId("=") = Me.ID
-    paymentPoolSupplierCostLineFilter.CostTypeId("=") = -3
+    paymentPoolSupplierCostLineFilter.CostTypeId("=") = CostType.CostTypeIndex.Throughput
 
-    Dim mthRsult As IMethodResult
+    Dim deleteResult As IMethodResult
     ' EnforceDelete together with ignoreWarnings True forces removal of the supplier cost lines
-    ' for cost type -3, and events are broadcast. The lines go before the pool cost row. If there
+    ' for the Throughput cost type, and events are broadcast. The lines go before the pool cost row. If there
     ' is no pool cost row afterwards, that still counts as success.
     supplierCostLine.EnforceDelete = True
-    mthRsult = supplierCostLine.DeleteRecordsByFilterArguments(paymentPoolSupplierCostLineFilter, True, True)
-    If mthRsult.Result <> IMethodResult.MethodResultStatus.Success Then
-      mthRsult.ErrorMessage = String.Format("Error deleting throughput Supplier Cost Lines - {0}", mthRsult.ErrorMessage)
-      Return mthRsult
+    deleteResult = supplierCostLine.DeleteRecordsByFilterArguments(paymentPoolSupplierCostLineFilter, True, True)
+    If deleteResult.Result <> IMethodResult.MethodResultStatus.Success Then
+      deleteResult.ErrorMessage = String.Format("Error deleting throughput Supplier Cost Lines - {0}", deleteResult.ErrorMessage)
+      Return deleteResult
     End If
 
     Dim poolCost As New PaymentPoolCost(mSysArgs, mDbTransaction)
     Dim paymentPoolCostFilter As New PaymentPoolCost.FilterArguments
     paymentPoolCostFilter.PaymentPoolId("=") = Me.ID
-    paymentPoolCostFilter.CostTypeId("=") = -3
+    paymentPoolCostFilter.CostTypeId("=") = CostType.CostTypeIndex.Throughput
     If (poolCost.OpenRecordByFilterArguments(paymentPoolCostFilter).Result <> IMethodResult.MethodResultStatus.Success) Then
       Return New MethodResult(IMethodResult.MethodResultStatus.Success)
     End If
@@ -2664,10 +2664,10 @@ Public Class PaymentPool
     poolCost.EnforceDelete = True
     ' The pool cost row is deleted with enforcement and warnings ignored, and the delete is
     ' broadcast.
-    mthRsult = poolCost.DeleteRecord(poolCost.Id, True, True)
-    If mthRsult.Result <> IMethodResult.MethodResultStatus.Success Then
-      mthRsult.ErrorMessage = String.Format("Error deleting throughput payment pool cost - {0}", mthRsult.ErrorMessage)
-      Return mthRsult
+    deleteResult = poolCost.DeleteRecord(poolCost.Id, True, True)
+    If deleteResult.Result <> IMethodResult.MethodResultStatus.Success Then
+      deleteResult.ErrorMessage = String.Format("Error deleting throughput payment pool cost - {0}", deleteResult.ErrorMessage)
+      Return deleteResult
     End If
 
     Return New MethodResult(IMethodResult.MethodResultStatus.Success)

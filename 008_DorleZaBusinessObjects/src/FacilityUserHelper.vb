@@ -42,10 +42,8 @@ Public Class FacilityUserHelper
       facilityId = mapper.FacilityId
       Return facilityId
     Catch ex As Exception
-      ' On any exception the result is Nothing, which is 0 for Integer, and the control is left
-      ' enabled.
-      controlEnabled = True
-      Return Nothing
+      ' Any exception goes to the caller, so a failed lookup never enables the control.
+      Throw
     End Try
   End Function
   ''' <summary>
@@ -146,11 +144,12 @@ Public Class FacilityUserHelper
         alternativeParamenterName = fieldName
       End If
       If mapper.OpenRecordByFilterArguments(args).Result = IMethodResult.MethodResultStatus.Success Then
-        ' Only a mapped user gets the filter. Any other status, or an exception, leaves
-        ' filterParams unchanged.
+        ' Only a mapped user gets the filter. Any other status leaves filterParams unchanged; an
+        ' exception goes to the caller.
         filterParams.Add(New FilterParameter(tableName, fieldName, DbType.Int32, mapper.FacilityId, "=", alternativeParamenterName))
       End If
     Catch ex As Exception
+      Throw
     End Try
   End Sub
 
@@ -171,10 +170,11 @@ Public Class FacilityUserHelper
       If mapper.OpenRecordByFilterArguments(args).Result = IMethodResult.MethodResultStatus.Success Then
         ' Set by reflection, so the runtime type of filterArgs must have a FacilityId property
         ' indexed by the operator string, used here with "=". If the property is missing, the
-        ' exception is swallowed and filterArgs is left unchanged.
+        ' exception goes to the caller.
         filterArgs.GetType().GetProperty("FacilityId").SetValue(filterArgs, mapper.FacilityId, propertyVals)
       End If
     Catch ex As Exception
+      Throw
     End Try
   End Sub
 End Class

@@ -54,6 +54,19 @@ Public Class QueuedDespatchAndPaymentTests
     End Sub
 
     <Fact>
+    Public Sub ClearingTheQueueOfDeletedPalletLinesKeepsTheRowsOfAnotherParentType()
+        Registry.AppReg(Db.SysArgs).EnableProfitAndLossProcessQueue = True
+        Dim otherId = Db.Insert("ProcessQueue", "ParentTypeId", 2, "ProcessTypeId", 1, "ProcessStatusId", 1, "ParentId", 987654)
+        Dim deletedLineId = Db.Insert("ProcessQueue", "ParentTypeId", 1, "ProcessTypeId", 1, "ProcessStatusId", 1, "ParentId", 987655)
+
+        Dim result = New StoredCostsProcessQueue(Db.SysArgs, Nothing).RemoveInProgressPalletLines()
+
+        Assert.True(result.IsSuccessful, result.ErrorMessage)
+        Assert.Equal(1, Db.Rows("SELECT ProcessQueueId FROM ProcessQueue WHERE ProcessQueueId = @Id", otherId).Rows.Count)
+        Assert.Equal(0, Db.Rows("SELECT ProcessQueueId FROM ProcessQueue WHERE ProcessQueueId = @Id", deletedLineId).Rows.Count)
+    End Sub
+
+    <Fact>
     Public Sub ASeasonsRunListsTheExportedDespatchesOfThatSeason()
         Dim seasonId = Db.Insert("Season", "SeasonCode", "S25")
         Dim batchId = Db.Insert("Batch", "BatchCode", "B2", "PlantingId", Db.Insert("Planting", "SeasonId", seasonId))

@@ -131,10 +131,12 @@ Public Class StoredCostsProcessQueue
         Try
 
             ' Called from RemoveInProgressPalletLines after its flag check, so this statement has
-            ' no flag check of its own. Errors come back as a failed result, which stops the
-            ' caller.
-            Dim sql As String = "DELETE FROM ProcessQueue WHERE NOT EXISTS (SELECT PalletLineId FROM PalletLine WHERE PalletLine.PalletLineId = ProcessQueue.ParentId)"
+            ' no flag check of its own. Only this class's pallet line rows are removed. Errors come
+            ' back as a failed result, which stops the caller.
+            Dim sql As String = "DELETE FROM ProcessQueue WHERE ProcessQueue.ParentTypeId = @ParentTypeId AND ProcessQueue.ProcessTypeId = @ProcessTypeId AND NOT EXISTS (SELECT PalletLineId FROM PalletLine WHERE PalletLine.PalletLineId = ProcessQueue.ParentId)"
             Using cmd As DbCommand = Data.CreateCommand(_sysArgs.Db, _dbTrans, sql)
+                _sysArgs.Db.AddInParameter(cmd, "ParentTypeId", DbType.Int32, CInt(ProcessParentType.ProcessParentTypeIndex.PalletLine))
+                _sysArgs.Db.AddInParameter(cmd, "ProcessTypeId", DbType.Int32, CInt(ProcessType.ProcessTypeIndex.RecalculateStoredCosts))
                 Data.ExecuteNonQuery(_sysArgs, _dbTrans, cmd)
             End Using
         Catch ex As Exception

@@ -199,8 +199,8 @@ Public Class BaseProductOrderLineAllocator
         Dim line As IAllocationOrderLine = Allocator.PossibleOrderLines(key).FirstOrDefault
         If line Is Nothing Then Throw New ApplicationException("No matching order lines")
 
-        ' Weight is rounded to a whole number here: 12.5 becomes 12 and 12.6 becomes 13.
-        Dim availableUnits As Integer = Convert.ToInt32(If(line.OrderUnitTypeId = OrderUnitType.OrderUnitTypeIndex.Kg, weight, units))
+        ' Weight keeps its fraction: a remaining 0.4 kg is allocated as 0.4.
+        Dim availableUnits As Decimal = If(line.OrderUnitTypeId = OrderUnitType.OrderUnitTypeIndex.Kg, weight, units)
         Allocator.AllocateUnits(key, CInt(line.ID), availableUnits, True)
     End Sub
 

@@ -234,4 +234,17 @@ Public Class DorleZaDatabaseTests
         Assert.Equal(4, UserPalletCardPrinter.FetchCurrentUserSavedPrinterId(_app.SysArgs, Nothing, 1, 7))
     End Sub
 
+    <Fact>
+    Public Sub AWeightLinesRemainderBelowAWholeKgIsStillAllocatedToIt()
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, _installed.Value.Result)
+        Dim allocator As New BaseProductOrderLineAllocator(_app.SysArgs, Nothing)
+        allocator.Allocator.AddValidOrderLineForProduct(New OrderAllocationKey(1, 2), 7)
+        allocator.Allocator.AddOrderLine(New OrderLine(_app.SysArgs) With {.ID = 7, .OrderUnitTypeId = OrderUnitType.OrderUnitTypeIndex.Kg}, 10D)
+
+        allocator.AssignUnitsToOrderLine(1, 2, 1, 10.4D)
+
+        ' 10 kg were ordered and 10.4 kg packed, so the line is over allocated by 0.4 kg.
+        Assert.Equal(-0.4D, allocator.Allocator.RemainingQuantity(7))
+    End Sub
+
 End Class

@@ -1,3 +1,5 @@
+Imports System.Data.Common
+Imports DorleZa.BusinessObjects
 Imports DorleZa.Payments
 Imports DorleZa.Payments.InvoiceDataProviders
 Imports Torvovia.Core
@@ -63,5 +65,39 @@ Public Class PricingKeyTests
         Dim otherFreight = latest.Rows(2)
         Assert.Equal({5, 40D, 20D}, {otherFreight.NzInt("PaymentInvoiceId"), otherFreight.NzDec("Advanced"), otherFreight.NzDec("PaymentDue")})
     End Sub
+
+    <Fact>
+    Public Sub ALineCarriedToTheGroupsNextPaymentHasItsAccountCostInTheUnitPriceOnce()
+        Dim db As New SummaryPerPaymentDatabase()
+        db.Answer("snapshots", CannedDatabase.Table("PaymentAccountPaymentId,PaymentGroupId,PaymentAccountId", {101, 1, 12}, {102, 1, 12}))
+        Const Columns = "PaymentAccountId,PlantingId,InwardsReceiptId,FreightChargeTypeId,ProductId,PickTypeId,DespatchId,HarvestDate,PackedDate,"
+        ' A cost of 0.50 a unit sold on receipt 500 only, whose line is not in the second payment.
+        db.Answer("vw_PaymentAccountSummaryCosts", CannedDatabase.Table(Columns & "CharacteristicParentId,Rate,ChargeMethodId",
+            {12, 3, 500, 1, 10, 1, 100, #2025-01-01#, #2025-01-02#, 7, 0.5D, CInt(ChargeMethod.ChargeMethodIndex.PerUnitSold)}))
+        Const Summary = Columns & "PaymentInvoiceId,SalesActual,Advanced,PaymentDue,UnitPrice,SoldUnitsUnrounded,SoldTceUnrounded,SoldWeightUnrounded"
+        db.Summaries(101) = CannedDatabase.Table(Summary, {12, 3, 500, 1, 10, 1, 100, #2025-01-01#, #2025-01-02#, 5, 20D, 0D, 0D, 2D, 10D, 10D, 100D})
+        db.Summaries(102) = CannedDatabase.Table(Summary, {12, 3, 501, 1, 10, 1, 100, #2025-01-01#, #2025-01-02#, 6, 30D, 0D, 0D, 3D, 10D, 10D, 100D})
+
+        Dim result = PaymentAccountSummaryDataProvider.FetchPivotReportDataSource(New SystemArguments() With {.Db = db}, Nothing, New FilterArguments())
+
+        Dim unitPrices = result.AsEnumerable().ToDictionary(Function(dr) dr.NzInt("InwardsReceiptId"), Function(dr) dr.NzDec("UnitPrice"))
+        Assert.Equal(2.5D, unitPrices(500))
+        Assert.Equal(3D, unitPrices(501))
+    End Sub
+
+    ''' <summary>Answers the account summary view with the rows of the payment its filter names.</summary>
+    Private Class SummaryPerPaymentDatabase
+        Inherits CannedDatabase
+
+        Public ReadOnly Summaries As New Dictionary(Of Integer, DataTable)
+
+        Public Overrides Function ExecuteDataSet(command As DbCommand) As DataSet
+            Dim payment = command.Parameters.Cast(Of DbParameter)().FirstOrDefault(Function(p) p.ParameterName.Contains("PaymentAccountPaymentId"))
+            If payment Is Nothing Then Return MyBase.ExecuteDataSet(command)
+            Dim ds As New DataSet()
+            ds.Tables.Add(Summaries(CInt(payment.Value)).Copy())
+            Return ds
+        End Function
+    End Class
 
 End Class

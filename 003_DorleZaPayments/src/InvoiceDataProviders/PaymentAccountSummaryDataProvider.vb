@@ -175,17 +175,19 @@ Namespace InvoiceDataProviders
                         ' Only the total is rounded. The per-unit and per-TCE values below are
                         ' divided from it without rounding.
                         Dim cost As Decimal = Math.Round(costGrp.Sum(Function(gr) gr.NzDec("Rate") * rateBase), decimalPoints)
+                        Dim addedCostPerUnit As Decimal = dr.NzDec("PaymentAccountCostPerUnit")
                         dr("TotalPaymentAccountCosts") = cost
                         ' A zero quantity or TCE leaves the earlier value in place and avoids
                         ' dividing by zero.
                         If qty <> Decimal.Zero Then dr("PaymentAccountCostPerUnit") = cost / qty
                         If tce <> Decimal.Zero Then dr("PaymentAccountCostPerTCE") = cost / tce
                         If qty <> Decimal.Zero Then
-                            ' This adds to the UnitPrice already on the row, so a row that passes
-                            ' through here again gets the cost added a second time. UnitPrice is
-                            ' not created by AddRequiredColumns, so it must already come from the
-                            ' view.
-                            dr("UnitPrice") += cost / qty
+                            ' This adds to the UnitPrice already on the row. A row carried from an
+                            ' earlier payment of the group already holds that payment's cost per
+                            ' unit, so it is taken off first and the cost is added only once.
+                            ' UnitPrice is not created by AddRequiredColumns, so it must already
+                            ' come from the view.
+                            dr("UnitPrice") += cost / qty - addedCostPerUnit
                         Else
                             dr("UnitPrice") = 0D
                         End If

@@ -72,10 +72,17 @@ Public Class PricingKey
                         Me.PlantingId,
                         Me.InwardsReceiptId
                       }
+            Case PaymentType.PaymentTypeIndex.PriceAverage
+                Return {
+                        Me.PaymentAccountId,
+                        Me.PlantingId,
+                        Me.FreightChargeTypeId
+                      }
             Case Else
                 Return {
                         Me.PaymentAccountId,
                         Me.PlantingId,
+                        Me.InwardsReceiptId,
                         Me.FreightChargeTypeId
                       }
         End Select

@@ -48,6 +48,16 @@ Public Class PricingKeyTests
     End Sub
 
     <Fact>
+    Public Sub AKeysFieldsAreThoseOfItsGroupingColumnsForEachPaymentType()
+        Dim dt = Lines()
+        dt.Rows.Add(12, 3, 500, 1)
+        For Each typeId In {CType(-1, PaymentType.PaymentTypeIndex), PaymentType.PaymentTypeIndex.WeightedAverage, PaymentType.PaymentTypeIndex.PriceAverage}
+            Dim options As New PricingKey.PricingKeyOptions With {.PaymentTypeId = typeId}
+            Assert.Equal(PricingKey.GetUniqueFieldNames(options).Select(Function(f) dt.Rows(0)(f)), New PricingKey(dt.Rows(0), options).ToArray())
+        Next
+    End Sub
+
+    <Fact>
     Public Sub OnlyTheLatestInvoiceLinesOfEachPricingKeyAreKeptWithAdvancedSummedOnce()
         Dim dt = Lines()
         dt.Rows.Add(12, 3, 500, 1, 7, 200D, 100D, 0D)

@@ -67,6 +67,27 @@ Public Class ApplicationLogicJobTests
     End Sub
 
     <Fact>
+    Public Sub AnInvoiceApprovedOnFinalisationAlreadyHoldsItsLines()
+        Dim despatchId As Integer = ApplicationLogicExamples.MakeSalesDespatch(_sysArgs, True)
+        Dim linesWhenApproved As Integer = -1
+        Dim onApproved As IObjectEvents.evtObjectChangedEventHandler =
+            Sub(objectType, action, values)
+                If objectType = "InvoiceApproval" AndAlso action = IObjectEvents.zalbeRexAction.RefreshList Then
+                    linesWhenApproved = CInt(_db.Scalar("SELECT COUNT(*) FROM SalesInvoiceLine l INNER JOIN SalesInvoice s ON s.SalesInvioceID = l.SalesInvoiceID WHERE s.DespatchID = @id AND s.DeletedDate > GETDATE()", despatchId))
+                End If
+            End Sub
+        AddHandler _sysArgs.ObjectEvents.evtObjectChanged, onApproved
+        Try
+            Dim errMsg As String = ""
+            Assert.True(New SalesInvoiceCreator(_sysArgs, Nothing).InvoiceDespatch(errMsg, despatchId,
+                ApplicationLogicExamples.DespatchScreenLines(_sysArgs, despatchId), Nothing, Nothing, FromDespatchForm:=True), errMsg)
+        Finally
+            RemoveHandler _sysArgs.ObjectEvents.evtObjectChanged, onApproved
+        End Try
+        Assert.Equal(1, linesWhenApproved)
+    End Sub
+
+    <Fact>
     Public Sub ADespatchOfAnUnpricedOrderIsNotInvoiced()
         Dim despatchId As Integer = ApplicationLogicExamples.MakeSalesDespatch(_sysArgs, False)
         Dim errMsg As String = ""

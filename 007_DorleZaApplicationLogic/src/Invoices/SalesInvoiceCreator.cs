@@ -157,13 +157,6 @@ namespace DorleZa.ApplicationLogic.Invoices
                 return false;
             }
 
-            results = ApproveSalesInvoice(Convert.ToInt32(sinv.ID));
-            if (!results.IsSuccessful)
-            {
-                errmsg = results.ErrorMessage;
-                return false;
-            }
-
             var sinvl = new SalesInvoiceLine(_sysArgs, _dbTrans);
             var sinvlbq = new SalesInvoiceLineBatchQuantities(_sysArgs, _dbTrans);
             var ol = new OrderLine(_sysArgs, _dbTrans);
@@ -264,6 +257,13 @@ namespace DorleZa.ApplicationLogic.Invoices
 
             results = despatch.SaveRecord();
             if (results.Result != IMethodResult.MethodResultStatus.Ok)
+            {
+                errmsg = results.ErrorMessage;
+                return false;
+            }
+
+            results = ApproveSalesInvoice(Convert.ToInt32(sinv.ID));
+            if (!results.IsSuccessful)
             {
                 errmsg = results.ErrorMessage;
                 return false;

@@ -55,6 +55,11 @@ Public Class QMService
         Implements IQMService.LoginToFreshPack
 
         Try
+            If Not MainSysArgs.CoreApp.Login(szUser, szPassword, False) Then
+                szErrorMessage = "Login :" & MainSysArgs.CoreApp.ReturnErrors(0).ToString
+                Return False
+            End If
+            nAppuserId = CInt(MainSysArgs.AppUserId)
             szFullUserName = "ezmode"
             Return True
 

@@ -742,7 +742,7 @@ Public Class ServiceJobsTests
 #Region "Quality"
 
     <Fact>
-    Public Sub QualityListsGradesAndGradersRefusesAnUnknownPackrunAndLetsAnyUserIn()
+    Public Sub QualityListsGradesAndGradersRefusesAnUnknownPackrunAndLogsInAKnownUserOnly()
         Dim qm = _f.Client(Of IQMService)("QMService.svc")
         _f.Insert("Grade", "GradeCode, GradeDescription", "G1", "Class One")
         Assert.Equal("Class One", qm.GetFruitClasses().Rows.Cast(Of DataRow).Single(Function(r) r("FruitClassCode").ToString() = "G1")("FruitClassDescription"))
@@ -751,11 +751,14 @@ Public Class ServiceJobsTests
         Dim resultMessage As String = ""
         Assert.False(qm.GetCurrentBatchForPackrun("NOSUCHRUN", resultMessage))
         Assert.Contains("Could not open packrun record", resultMessage)
-        ' LoginToFreshPack accepts any user, as first written.
+        ' LoginToFreshPack refuses an unknown user and gives a known one's id.
         Dim errMsg As String = ""
         Dim userId As Integer
         Dim fullName As String = ""
-        Assert.True(qm.LoginToFreshPack("nobody", "wrong", errMsg, userId, fullName))
+        Assert.False(qm.LoginToFreshPack("nobody", "wrong", errMsg, userId, fullName))
+        Assert.StartsWith("Login :", errMsg)
+        Assert.True(qm.LoginToFreshPack("admin", "admin", errMsg, userId, fullName))
+        Assert.Equal(1, userId)
         ' A pallet enquiry takes pallet numbers only.
         Dim palletData As DataSet = Nothing
         Assert.False(qm.PalletEnquiryDataSet("PAL-X", palletData, errMsg))

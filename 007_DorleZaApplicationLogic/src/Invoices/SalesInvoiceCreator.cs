@@ -250,6 +250,13 @@ namespace DorleZa.ApplicationLogic.Invoices
                 }
             }
 
+            results = ApproveSalesInvoice(Convert.ToInt32(sinv.ID));
+            if (!results.IsSuccessful)
+            {
+                errmsg = results.ErrorMessage;
+                return false;
+            }
+
             if (markAsExported)
             {
                 despatch.Exported = true;
@@ -257,13 +264,6 @@ namespace DorleZa.ApplicationLogic.Invoices
 
             results = despatch.SaveRecord();
             if (results.Result != IMethodResult.MethodResultStatus.Ok)
-            {
-                errmsg = results.ErrorMessage;
-                return false;
-            }
-
-            results = ApproveSalesInvoice(Convert.ToInt32(sinv.ID));
-            if (!results.IsSuccessful)
             {
                 errmsg = results.ErrorMessage;
                 return false;

@@ -52,8 +52,8 @@ Public Class PivotReport
     ''' Rejects blank text and any text not beginning with "select", in any case. It also rejects
     ''' a second statement, as statements need no separator: any ";", even one inside a string
     ''' literal, and, outside string literals, quoted names and comments, a further SELECT that is
-    ''' neither in brackets nor after UNION, EXCEPT or INTERSECT, or a word that starts any other
-    ''' statement (UPDATE, DELETE, EXEC, SET and the like). Only the blank test trims. " select 1"
+    ''' neither in brackets nor after UNION, EXCEPT or INTERSECT, or one of the listed words that start
+    ''' other statements (UPDATE, DELETE, EXEC, SET and the like). Only the blank test trims. " select 1"
     ''' fails the prefix test because of its leading space. errMsg is set only when False is returned.
     ''' </summary>
     Public Shared Function IsQuerySafe(ByVal sqlQuery As String, ByRef errMsg As String) As Boolean
@@ -67,8 +67,8 @@ Public Class PivotReport
             Return False
         End If
 
-        If sqlQuery.Contains(";") OrElse Regex.IsMatch(Regex.Replace(sqlQuery.Substring(6), "'[^']*'|""[^""]*""|\[[^\]]*\]|--.*|/\*[\s\S]*?\*/", " "),
-            "(?<!(\(|\b(union|all|except|intersect))\s*)\bselect\b|\b(insert|update|delete|merge|truncate|drop|alter|create|exec|execute|grant|revoke|deny|declare|set|begin|commit|rollback|save|use|waitfor|shutdown|kill|backup|restore|dbcc|bulk|reconfigure|checkpoint|setuser|revert|trigger|writetext|updatetext|if|while|goto|return|print|raiserror)\b",
+        If sqlQuery.Contains(";") OrElse Regex.IsMatch(Regex.Replace(sqlQuery.Substring(6), "'[^']*'|""[^""]*""|\[[^\]]*\]|--[^\r\n]*|/\*[\s\S]*?\*/", " "),
+            "(?<!(\(|\b(union|all|except|intersect))\s*)\bselect\b|\b(insert|update|delete|merge(?!\s+(join|union)\b)|truncate|drop|alter|create|exec|execute|grant|revoke|deny|declare|set|begin|commit|rollback|save|use(?!\s+(hint|plan)\b)|waitfor|shutdown|kill|backup|restore|dbcc|bulk|reconfigure|checkpoint|setuser|revert|trigger|writetext|updatetext|if|while|goto|return|print|raiserror)\b",
             RegexOptions.IgnoreCase) Then
             errMsg = "EXECUTION WARNING: Multi batch requests are not permitted."
             Return False

@@ -10,7 +10,7 @@ Public Class PivotReportTests
         Dim errMsg As String = ""
         Assert.True(PivotReport.IsQuerySafe("SELECT p.PalletId, p.UpdatedBy, MAX(p.DeletedDate) AS Deleted, 'update it' + [Set] FROM dbo.Pallet p" & vbCrLf &
             "INNER JOIN dbo.Facility f ON f.FacilityId = p.FacilityId WHERE p.Note <> 'drop it' AND p.PalletId IN (SELECT PalletId FROM dbo.Pack)" & vbCrLf &
-            "GROUP BY p.PalletId, p.UpdatedBy UNION ALL SELECT 1, 'x', NULL, 'y' ORDER BY 1", errMsg))
+            "GROUP BY p.PalletId, p.UpdatedBy UNION ALL SELECT 1, 'x', NULL, 'y' ORDER BY 1 OPTION (MERGE JOIN)", errMsg))
         Assert.False(PivotReport.IsQuerySafe("select 1 delete from X", errMsg))
         Assert.Equal("EXECUTION WARNING: Multi batch requests are not permitted.", errMsg)
         Assert.False(PivotReport.IsQuerySafe("SELECT 1" & vbCrLf & "SELECT 2", errMsg))

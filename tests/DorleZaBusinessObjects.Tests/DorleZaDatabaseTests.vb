@@ -247,4 +247,20 @@ Public Class DorleZaDatabaseTests
         Assert.Equal(-0.4D, allocator.Allocator.RemainingQuantity(7))
     End Sub
 
+    <Fact>
+    Public Sub AFacilityFilterThatCannotBeSetForAMappedUserStopsTheListInsteadOfListingEveryFacility()
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, _installed.Value.Result)
+        _app.SysArgs.AppUserId = 1
+        Dim mapping As New FacilityUserMapping(_app.SysArgs) With {.AppUserId = 1, .FacilityId = 1}
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, mapping.SaveRecord().Result)
+        Registry.AppReg(_app.SysArgs).EnableFacilityLevelSecurity = True
+        Try
+            ' A filter with no FacilityId cannot take the user's facility.
+            Dim gradeFilter As IFilterArguments = New Grade.FilterArguments
+            Assert.ThrowsAny(Of Exception)(Sub() FacilityUserHelper.AddBusinessObjectFilterArgument(_app.SysArgs, gradeFilter))
+        Finally
+            Registry.AppReg(_app.SysArgs).EnableFacilityLevelSecurity = False
+        End Try
+    End Sub
+
 End Class

@@ -1046,6 +1046,7 @@ Public Class CustomerPlanLine
                 With filterArgs
                     For Each itm As Integer In checkedValues
                         .ClearFilterParameters()
+                        .Id("=") = itm
                         If Not RecordExists(filterArgs) Then
                             ' Create requested link
                             AddNew()

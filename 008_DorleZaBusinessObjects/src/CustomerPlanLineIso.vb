@@ -489,6 +489,7 @@ Public Class CustomerPlanLineIso
                     For ix = 0 To checkedValues.Length - 1
                         ct = CType(checkedValues(ix), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = ct
                         If Not Me.RecordExists(ft) Then
                             '* Add
                             Me.AddNew()

@@ -449,6 +449,7 @@ Public Class CustomerPricingPeriod
             For iLp As Integer = 0 To checkedValues.Length - 1
                 Dim checkedValue As Integer = CInt(checkedValues(iLp))
                 .ClearFilterParameters()
+                .Id("=") = checkedValue
 
                 If Not RecordExists(filterArgs) Then
                     Me.AddNew()

@@ -568,6 +568,7 @@ Public Class CustomerProductPricing
             For i As Integer = 0 To checkedValues.Length - 1
                 Dim Id As Integer = CInt(checkedValues(i))
                 .ClearFilterParameters()
+                .Id = Id
                 If Not Me.RecordExists(filterArgs) Then
                     'Record needs created
                     Me.AddNew()

@@ -597,6 +597,7 @@ Public Class CustomerToSubCustomer
             For idx As Integer = 0 To checkedValues.Length - 1
                 Dim chkId As Integer = CInt(checkedValues(idx))
                 .ClearFilterParameters()
+                .Id("=") = chkId
                 If RecordExists(filterArgs) = False Then   'need to add a new record
                     AddNew()
                     Dim resultA As IMethodResult = SaveRecord(False)

@@ -628,6 +628,7 @@ Public Class DebitPack
             For idx As Integer = 0 To checkedValues.Length - 1
                 Id = CInt(checkedValues(idx))
                 .ClearFilterParameters()
+                .Id = Id
                 If Not Me.RecordExists(filterArgs) Then
                     Me.AddNew()
                     Dim mr As IMethodResult = Me.SaveRecord(False)

@@ -596,6 +596,7 @@ Public Class DefaultTransportCost
                     For iNdEx As Integer = 0 To checkedValues.Length - 1
                         Dim keyId As Integer = checkedValues(iNdEx)
                         .ClearFilterParameters()
+                        .Id = keyId
                         If Not RecordExists(filterArgs) Then
                             AddNew()
                             Dim result As Torvovia.Interfaces.IMethodResult = SaveRecord(False)

@@ -1111,7 +1111,7 @@ Public Class CustomerPricingPeriod
     Private Function CustomerPricingPeriods(filterArgs As IFilterArguments) As IQueryable(Of CustomerPricingPeriod)
         Dim datTable As DataTable
         Dim strSelect As String = "SELECT  CustomerPricingPeriodId, StartDate, EndDate, DeletedDate, CreatedDateTime, ConcurTimeStamp, PricingPeriodTypeId, Comment, PricingPriority FROM [dbo].[CustomerPricingPeriod]"
-        Dim strWhere As String = ""
+        Dim strWhere As String = Data.CreateWhereFromArrayList(filterArgs)
         Using myDbCommand As DbCommand = Torvovia.Core.Data.CreateCommand(mDb, Me.mDbTransaction, filterArgs, strSelect, strWhere, "", "")
             datTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
@@ -1229,7 +1229,7 @@ Public Class CustomerPricingPeriod
     Private Function ListAsCustomerPricingPeriods(filterArgs As IFilterArguments) As List(Of CustomerPricingPeriod)
         Dim datTable As DataTable
         Dim strSelect As String = "SELECT  CustomerPricingPeriodId, StartDate, EndDate, DeletedDate, CreatedDateTime, ConcurTimeStamp, PricingPeriodTypeId, Comment, PricingPriority FROM [dbo].[CustomerPricingPeriod]"
-        Dim strWhere As String = ""
+        Dim strWhere As String = Data.CreateWhereFromArrayList(filterArgs)
         Using myDbCommand As DbCommand = Torvovia.Core.Data.CreateCommand(mDb, Me.mDbTransaction, filterArgs, strSelect, strWhere, "", "")
             datTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using

@@ -263,4 +263,18 @@ Public Class DorleZaDatabaseTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub APricingPeriodListByTypeHoldsThatTypesPeriodsAlone()
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, _installed.Value.Result)
+        _app.SysArgs.AppUserId = 1
+        Dim ids As Integer() = {7, 8}.Select(Function(typeId)
+                                                Dim period As New CustomerPricingPeriod(_app.SysArgs) With {.PricingPeriodTypeId = typeId, .StartDate = New Date(2031, typeId, 1), .EndDate = New Date(2031, typeId, 20)}
+                                                Dim saved As IMethodResult = period.SaveRecord()
+                                                Assert.True(saved.Result = IMethodResult.MethodResultStatus.Success, saved.ErrorMessage & saved.ToValidationString())
+                                                Return CInt(period.ID)
+                                            End Function).ToArray()
+        Dim listed = New CustomerPricingPeriod(_app.SysArgs).ListAsCustomerPricingPeriodsByPricingPeriodTypeId(7, Date.Now)
+        Assert.Equal({ids(0)}, listed.Select(Function(period) CInt(period.ID)).ToArray())
+    End Sub
+
 End Class

@@ -449,6 +449,7 @@ Public Class CustomerPricingPeriod
             For iLp As Integer = 0 To checkedValues.Length - 1
                 Dim checkedValue As Integer = CInt(checkedValues(iLp))
                 .ClearFilterParameters()
+                .Id("=") = checkedValue
 
                 If Not RecordExists(filterArgs) Then
                     Me.AddNew()
@@ -1110,7 +1111,7 @@ Public Class CustomerPricingPeriod
     Private Function CustomerPricingPeriods(filterArgs As IFilterArguments) As IQueryable(Of CustomerPricingPeriod)
         Dim datTable As DataTable
         Dim strSelect As String = "SELECT  CustomerPricingPeriodId, StartDate, EndDate, DeletedDate, CreatedDateTime, ConcurTimeStamp, PricingPeriodTypeId, Comment, PricingPriority FROM [dbo].[CustomerPricingPeriod]"
-        Dim strWhere As String = ""
+        Dim strWhere As String = Data.CreateWhereFromArrayList(filterArgs)
         Using myDbCommand As DbCommand = Torvovia.Core.Data.CreateCommand(mDb, Me.mDbTransaction, filterArgs, strSelect, strWhere, "", "")
             datTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
@@ -1228,7 +1229,7 @@ Public Class CustomerPricingPeriod
     Private Function ListAsCustomerPricingPeriods(filterArgs As IFilterArguments) As List(Of CustomerPricingPeriod)
         Dim datTable As DataTable
         Dim strSelect As String = "SELECT  CustomerPricingPeriodId, StartDate, EndDate, DeletedDate, CreatedDateTime, ConcurTimeStamp, PricingPeriodTypeId, Comment, PricingPriority FROM [dbo].[CustomerPricingPeriod]"
-        Dim strWhere As String = ""
+        Dim strWhere As String = Data.CreateWhereFromArrayList(filterArgs)
         Using myDbCommand As DbCommand = Torvovia.Core.Data.CreateCommand(mDb, Me.mDbTransaction, filterArgs, strSelect, strWhere, "", "")
             datTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using

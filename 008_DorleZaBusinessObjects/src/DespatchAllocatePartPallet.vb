@@ -775,8 +775,12 @@ Public Class DespatchAllocatePartPallet
                     For index = 0 To checkedValues.Length - 1
                         Dim childId As Integer = checkedValues(index)
                         .ClearFilterParameters()
+                        .DespatchId("=") = intParentId
+                        .PalletId("=") = childId
                         If Not Me.RecordExists(FA) Then
                             Me.AddNew()
+                            Me.DespatchId = intParentId
+                            Me.PalletId = childId
                             Dim oResult As IMethodResult = Me.SaveRecord(False)
                             If oResult.Result <> IMethodResult.MethodResultStatus.Success Then
                                 Return oResult

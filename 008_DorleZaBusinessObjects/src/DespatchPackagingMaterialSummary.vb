@@ -491,9 +491,13 @@ Public Class DespatchPackagingMaterialSummary
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim value As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .DespatchId("=") = parentIdValue
+                        .PackagingMaterialId("=") = value
 
                         If Not RecordExists(f) Then
                             Me.AddNew()
+                            Me.DespatchId = parentIdValue
+                            Me.PackagingMaterialId = value
                             Dim resSave As Torvovia.Interfaces.IMethodResult
                             resSave = Me.SaveRecord(False)
                             ' The first failed save or delete ends the method with that result.

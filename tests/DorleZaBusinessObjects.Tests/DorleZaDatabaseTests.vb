@@ -120,6 +120,22 @@ Public Class DorleZaDatabaseTests
         result = New TransPackagingMaterialInventory(_app.SysArgs).SaveCheckedListData(Nothing, "TransHeader", 2, New Object() {}, New Object() {CInt(packaging.ID)}, Nothing)
         Assert.True(result.Result = IMethodResult.MethodResultStatus.Success, result.ErrorMessage)
         Assert.True(New TransPackagingMaterialInventory(_app.SysArgs).RecordExists(transOnesLink))
+
+        ' Despatch 1 has packaging material 7 and pallet 8; despatch 2 ticks both: each tick is saved or reported unsaved.
+        Dim seeded As IMethodResult = New DespatchPackagingMaterialSummary(_app.SysArgs) With {.DespatchId = 1, .PackagingMaterialId = 7, .Quantity = 1}.SaveRecord()
+        Assert.True(seeded.Result = IMethodResult.MethodResultStatus.Success, seeded.ErrorMessage & seeded.ToValidationString())
+        result = New DespatchPackagingMaterialSummary(_app.SysArgs).SaveCheckedListData(Nothing, "Despatch", 2, New Object() {7}, New Object() {}, Nothing)
+        Dim despatchTwosMaterial As New DespatchPackagingMaterialSummary.FilterArguments
+        despatchTwosMaterial.DespatchId("=") = 2
+        despatchTwosMaterial.PackagingMaterialId("=") = 7
+        Assert.True(result.Result <> IMethodResult.MethodResultStatus.Success OrElse New DespatchPackagingMaterialSummary(_app.SysArgs).RecordExists(despatchTwosMaterial))
+        seeded = New DespatchAllocatePartPallet(_app.SysArgs) With {.DespatchId = 1, .PalletId = 8, .ProductId = 1, .SupplierId = 1, .PackDate = #2026-03-01#, .HarvestDate = #2026-03-01#, .Quantity = 1}.SaveRecord()
+        Assert.True(seeded.Result = IMethodResult.MethodResultStatus.Success, seeded.ErrorMessage & seeded.ToValidationString())
+        result = New DespatchAllocatePartPallet(_app.SysArgs).SaveCheckedListData(Nothing, "Despatch", 2, New Object() {8}, New Object() {}, Nothing)
+        Dim despatchTwosPallet As New DespatchAllocatePartPallet.FilterArguments
+        despatchTwosPallet.DespatchId("=") = 2
+        despatchTwosPallet.PalletId("=") = 8
+        Assert.True(result.Result <> IMethodResult.MethodResultStatus.Success OrElse New DespatchAllocatePartPallet(_app.SysArgs).RecordExists(despatchTwosPallet))
     End Sub
 
     <Fact>

@@ -205,6 +205,7 @@ Partial Public Class Despatch
                         oId = checkedValues(Idx)
 
                         .ClearFilterParameters()
+                        .Id("=") = oId
                         If Me.RecordExists(args) = False Then ' Add the record
                             Me.AddNew()
                             Dim rs As IMethodResult = SaveRecord(False)

@@ -559,6 +559,7 @@ Public Overrides Function SaveCheckedListData(datObject As IDataObject, parentOb
       Dim id As Integer = checkedValues(i)
 
       .ClearFilterParameters()
+      .Id("=") = id
       If RecordExists(args) = False Then
         AddNew()
         MethRes = SaveRecord(False)

@@ -823,6 +823,7 @@ Public Class DespatchSundryCost
                     For intRow As Integer = 0 To checkedValues.Length - 1
                         key = checkedValues(intRow)
                         .ClearFilterParameters()
+                        .Id = key
                         If Not RecordExists(args) Then
                             AddNew()
                             Dim result As IMethodResult = SaveRecord(False)

@@ -726,6 +726,7 @@ RadListFilter(True, 0)>
                         Dim value As Integer = CType(checkedValues(ix), Integer)
                         'need to add one for this id
                         .ClearFilterParameters()
+                        .Id("=") = value
                         If Not Me.RecordExists(myArgs) Then
                             Me.AddNew()
                             Dim myResult As IMethodResult = Me.SaveRecord(False)

@@ -674,6 +674,7 @@ Public Class EmptyContainerBalance
                     For idx = 0 To checkedValues.Length - 1
                         Dim checkedId As Integer = checkedValues(idx)
                         .ClearFilterParameters()
+                        .Id = checkedId
                         If Not (RecordExists(filterArgs)) Then
                             AddNew()
                             ' The first failed save or delete stops processing and its result is

@@ -893,6 +893,7 @@ Public Class Entity
                     With filterArgs
 
                         .ClearFilterParameters()
+                        .Id("=") = idChecked
 
                     End With
 

@@ -403,6 +403,7 @@ Public Class ExternalPackScan
                   Dim listId As Integer = checkedValues(i)
                   '    ... Add record if it doesn't exist otherwise do nothing.
                   .ClearFilterParameters()
+                  .Id("=") = listId
                   If RecordExists(CType(filterArgs, IFilterArguments)) = False Then
                      Me.AddNew()
                      Dim result As IMethodResult = Me.SaveRecord(False)

@@ -592,6 +592,7 @@ Partial Public Class Facility
                 iDataValue = CInt(checkedValues(i))
                 'If not exists then add
                 .ClearFilterParameters()
+                .Id("=") = iDataValue
                 If RecordExists(oFa) = False Then
                     Me.AddNew()
                     ' False suppresses a broadcast per item. The first failed save is returned

@@ -605,6 +605,7 @@ Public Class FreightCharge
                 Dim lValue As Integer = CType(checkedValues(lCheckCount), Integer)
 
                 .ClearFilterParameters()
+                .Id = lValue
 
 
                 If Not RecordExists(filterArgs) Then

@@ -76,6 +76,13 @@ Public Class DorleZaDatabaseTests
         Assert.True(result.Result = IMethodResult.MethodResultStatus.Success, result.ErrorMessage)
         Assert.False(New AdjustmentReason(_app.SysArgs).RecordExists(ids(0)))
         Assert.True(New AdjustmentReason(_app.SysArgs).RecordExists(ids(1)))
+
+        ' Ticking an id that has no record, while another record exists, is not reported as done.
+        Dim scan As New ExternalPackScan(_app.SysArgs) With {.PackNumber = "EPS1", .Weight = 1.5D}
+        Dim scanSaved As IMethodResult = scan.SaveRecord()
+        Assert.True(scanSaved.Result = IMethodResult.MethodResultStatus.Success, scanSaved.ErrorMessage & scanSaved.ToValidationString())
+        result = New ExternalPackScan(_app.SysArgs).SaveCheckedListData(Nothing, "", 0, New Object() {CInt(scan.ID) + 1}, New Object() {}, Nothing)
+        Assert.NotEqual(IMethodResult.MethodResultStatus.Success, result.Result)
     End Sub
 
     <Fact>

@@ -62,9 +62,9 @@ Public Class EmailManager
             ' Destination addresses are checked only in the SMTP branch below.
             If _useSendGrid Then
                 If isHtmlBody Then
-                    sendGridSender.CreateMailMessage(fromAddress, "", subject, body, toAddress, isHtmlBody)
+                    sendGridSender.CreateMailMessage(fromAddress, "", subject, body, toAddress, isHtmlBody, bccAddress)
                 Else
-                    sendGridSender.CreateMailMessage(fromAddress, subject, body, toAddress)
+                    sendGridSender.CreateMailMessage(fromAddress, subject, body, toAddress, bccAddress)
                 End If
             Else
                 _mail = New System.Net.Mail.MailMessage
@@ -77,6 +77,7 @@ Public Class EmailManager
                         End If
                         .To.Add(New System.Net.Mail.MailAddress(address.Trim))
                     Next
+                    If Not String.IsNullOrWhiteSpace(bccAddress) Then .Bcc.Add(New System.Net.Mail.MailAddress(bccAddress.Trim))
                     .Body = body
                     .Subject = subject
                     .IsBodyHtml = isHtmlBody

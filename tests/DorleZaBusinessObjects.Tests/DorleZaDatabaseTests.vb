@@ -263,4 +263,55 @@ Public Class DorleZaDatabaseTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub TheDespatchProductSummaryListIsFetchedWithBothItsProducts()
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, _installed.Value.Result)
+        Dim list = CType(New DespatchProductSummary(_app.SysArgs).FetchList(Nothing), DataTable)
+        Assert.True(list.Columns.Contains("Inwards Receipt Product") AndAlso list.Columns.Contains("Product"))
+    End Sub
+
+    <Fact>
+    Public Sub AMailsBlindCopyAddressIsAmongItsRecipients()
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, _installed.Value.Result)
+        _app.SysArgs.AppUserId = 1
+        ' A one-message SMTP server on a port of its own keeps the envelope's recipients.
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        listener.Start()
+        Dim recipients = Threading.Tasks.Task.Run(
+            Function()
+                Dim rcpt As New List(Of String)
+                Using client = listener.AcceptTcpClient(), reader As New IO.StreamReader(client.GetStream()),
+                      writer As New IO.StreamWriter(client.GetStream()) With {.AutoFlush = True, .NewLine = vbCrLf}
+                    writer.WriteLine("220 sink")
+                    Dim line As String = reader.ReadLine()
+                    Do Until line Is Nothing OrElse line.StartsWith("QUIT")
+                        If line.StartsWith("RCPT") Then rcpt.Add(line)
+                        If line.StartsWith("DATA") Then
+                            writer.WriteLine("354 go on")
+                            Do Until reader.ReadLine() = "."
+                            Loop
+                        End If
+                        writer.WriteLine("250 ok")
+                        line = reader.ReadLine()
+                    Loop
+                    writer.WriteLine("221 bye")
+                End Using
+                Return rcpt
+            End Function)
+        With Registry.AppReg(_app.SysArgs)
+            .SmtpServerAddress = "127.0.0.1"
+            .SmtpServerPort = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
+            .SmtpServerUseSsl = False
+            .UseSendGrid = False
+        End With
+
+        Dim mailer As New GenericEmailManager(_app.SysArgs)
+        mailer.CreateMailMessage(New List(Of String) From {"grower@packhouse.test"}, "Body", "Subject", "office@packhouse.test", "auditor@packhouse.test")
+        mailer.SendMailMessage()
+        listener.Stop()
+
+        Assert.True(recipients.Wait(TimeSpan.FromSeconds(5)))
+        Assert.Contains(recipients.Result, Function(r) r.Contains("auditor@packhouse.test"))
+    End Sub
+
 End Class

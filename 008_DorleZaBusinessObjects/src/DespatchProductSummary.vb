@@ -810,6 +810,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                 With filter
                     For Each iteam As Integer In checkedValues
                         .ClearFilterParameters()
+                        .Id("=") = iteam
                         If Not RecordExists(filter) Then
                             Dim mrLine As IMethodResult
                             AddNew()

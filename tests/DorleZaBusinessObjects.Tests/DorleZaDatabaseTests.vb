@@ -311,44 +311,31 @@ Public Class DorleZaDatabaseTests
     Public Sub AMailsBlindCopyAddressIsAmongItsRecipients()
         Assert.Equal(IMethodResult.MethodResultStatus.Success, _installed.Value.Result)
         _app.SysArgs.AppUserId = 1
-        ' A one-message SMTP server on a port of its own keeps the envelope's recipients.
-        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        listener.Start()
-        Dim recipients = Threading.Tasks.Task.Run(
-            Function()
-                Dim rcpt As New List(Of String)
-                Using client = listener.AcceptTcpClient(), reader As New IO.StreamReader(client.GetStream()),
-                      writer As New IO.StreamWriter(client.GetStream()) With {.AutoFlush = True, .NewLine = vbCrLf}
-                    writer.WriteLine("220 sink")
-                    Dim line As String = reader.ReadLine()
-                    Do Until line Is Nothing OrElse line.StartsWith("QUIT")
-                        If line.StartsWith("RCPT") Then rcpt.Add(line)
-                        If line.StartsWith("DATA") Then
-                            writer.WriteLine("354 go on")
-                            Do Until reader.ReadLine() = "."
-                            Loop
-                        End If
-                        writer.WriteLine("250 ok")
-                        line = reader.ReadLine()
-                    Loop
-                    writer.WriteLine("221 bye")
-                End Using
-                Return rcpt
-            End Function)
+        ' The mail sink of scripts/smtp-start keeps each message with its envelope's recipients (X-RcptTo).
+        Dim root As String = IO.Path.GetFullPath(IO.Path.Combine(SourceFolder(), "..", ".."))
+        Using start = Process.Start(New ProcessStartInfo("bash", $"""{root}/scripts/smtp-start""") With {.UseShellExecute = False})
+            start.WaitForExit()
+            Assert.Equal(0, start.ExitCode)
+        End Using
         With Registry.AppReg(_app.SysArgs)
             .SmtpServerAddress = "127.0.0.1"
-            .SmtpServerPort = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
+            .SmtpServerPort = CInt(If(Environment.GetEnvironmentVariable("SMTP_PORT"), "2525"))
             .SmtpServerUseSsl = False
             .UseSendGrid = False
         End With
 
+        Dim subject As String = "Blind copy " & Guid.NewGuid().ToString("N")
         Dim mailer As New GenericEmailManager(_app.SysArgs)
-        mailer.CreateMailMessage(New List(Of String) From {"grower@packhouse.test"}, "Body", "Subject", "office@packhouse.test", "auditor@packhouse.test")
+        mailer.CreateMailMessage(New List(Of String) From {"grower@packhouse.test"}, "Body", subject, "office@packhouse.test", "auditor@packhouse.test")
         mailer.SendMailMessage()
-        listener.Stop()
 
-        Assert.True(recipients.Wait(TimeSpan.FromSeconds(5)))
-        Assert.Contains(recipients.Result, Function(r) r.Contains("auditor@packhouse.test"))
+        Dim mail As String = IO.Directory.GetFiles(IO.Path.Combine(root, ".smtp", "mail", "new")).Select(Function(file) IO.File.ReadAllText(file)).
+            Single(Function(m) m.Contains(subject))
+        Assert.Matches("X-RcptTo: .*auditor@packhouse\.test", mail)
     End Sub
+
+    Private Shared Function SourceFolder(<Runtime.CompilerServices.CallerFilePath> Optional path As String = "") As String
+        Return IO.Path.GetDirectoryName(path)
+    End Function
 
 End Class

@@ -1116,6 +1116,7 @@ Public Class FreightLeg
 
                 ' Create a new record...remove and filters set previously 
                 .ClearFilterParameters()
+                .Id = checkedId
 
                 ' test if its allready in the database 
                 If Not Me.RecordExists(filterArgs) Then

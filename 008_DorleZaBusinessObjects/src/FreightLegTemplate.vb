@@ -629,6 +629,7 @@ Public Class FreightLegTemplate
                     For ix As Integer = 0 To checkedValues.Length - 1
                         Dim iVal As Integer = checkedValues(ix)
                         .ClearFilterParameters()
+                        .Id = iVal
 
                         If RecordExists(iTestOld) = False Then
                             AddNew()

@@ -573,6 +573,7 @@ Imports DorleZa.FreshPlatformApiCommunication.FreshPlatformApiEnums
                         lCheckedValue = CType(checkedValues(parseIndex), Integer)
 
                         .ClearFilterParameters()
+                        .Id = lCheckedValue
 
                         If RecordExists(filterArgs) = False Then
                             AddNew()

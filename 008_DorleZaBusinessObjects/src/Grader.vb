@@ -931,6 +931,7 @@ Public Class Grader : Inherits BaseBusinessClass
             For i As Integer = 0 To checkedValues.Length - 1
                 Dim selectedId As Integer = CType(checkedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id = selectedId
                 If Not RecordExists(filterArgs) Then
                     AddNew()
                     Dim res As IMethodResult = SaveRecord(False)

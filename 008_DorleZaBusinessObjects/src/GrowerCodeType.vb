@@ -671,6 +671,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
      For idx = 0 To (checkedValues.Length - 1)
        Dim checkedId As Integer = CType(checkedValues(idx), Integer)
        .ClearFilterParameters()
+       .Id("=") = checkedId
        If Me.RecordExists(filterArgs) = False Then
          ' Record does not exist.
          ' Create a new one.

@@ -890,6 +890,7 @@ Public Class GrowerPaymentDeductionLine
 					For idx As Integer = 0 To checkedValues.Length - 1
 						Dim checkedId As Integer = checkedValues(idx)
 						.ClearFilterParameters()
+						.Id = checkedId
 						If Not RecordExists(filterArgs) Then
 							'add record to DB
 							Me.AddNew()

@@ -554,6 +554,7 @@ Imports Torvovia.Core
                     For i As Integer = 0 To checkedValues.Length - 1
                         myValue = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .Id = myValue
                         If Not RecordExists(filterArgs) Then
                             AddNew()
                             Dim result As Torvovia.Interfaces.IMethodResult = SaveRecord(False)

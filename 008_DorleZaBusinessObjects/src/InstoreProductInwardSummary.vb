@@ -685,6 +685,7 @@ Public Class InstoreProductInwardSummary
                         Dim OtherId As Integer
                         OtherId = checkedValues(i)
                         .ClearFilterParameters()
+                        .Id("=") = OtherId
 
                         If Not RecordExists(filterArgs) Then
                             Me.AddNew()

@@ -486,6 +486,7 @@ Public Class InvoiceApproval
 						Dim itemId As Integer = CInt(checkedValues(i))
 
 						.ClearFilterParameters()
+						.Id = itemId
 						If Me.RecordExists(filters) = False Then
 							Me.AddNew()
 							Dim mr As Torvovia.Interfaces.IMethodResult = Me.SaveRecord(False)

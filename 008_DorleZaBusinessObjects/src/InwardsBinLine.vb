@@ -689,6 +689,7 @@ Public Class InwardsBinLine
                     For Each nextid In checkedValues
                         key = nextid
                         .ClearFilterParameters()
+                        .Id("=") = key
                         If Not RecordExists(FilterArgs) Then
                             AddNew()
                             ' SaveRecord(False) sends no broadcast for each item. The first

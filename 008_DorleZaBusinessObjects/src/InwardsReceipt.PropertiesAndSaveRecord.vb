@@ -658,6 +658,7 @@ Partial Public Class InwardsReceipt
                For j = 0 To checkedValues.Length - 1
                   lProductId = CType(checkedValues(j), Integer)
                   .ClearFilterParameters()
+                  .Id = lProductId
                   If Not RecordExists(arfArgs) Then
                      AddNew()
                      Dim mr As IMethodResult = SaveRecord(False)

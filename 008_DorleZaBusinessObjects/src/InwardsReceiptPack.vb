@@ -639,6 +639,7 @@ Public Class InwardsReceiptPack
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim check As Integer = checkedValues(i)
                         .ClearFilterParameters()
+                        .Id = check
                         If RecordExists(filterArgs) = False Then
                             Me.AddNew()
                             Dim saveResult As IMethodResult = Me.SaveRecord(False)

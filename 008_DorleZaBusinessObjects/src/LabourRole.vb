@@ -649,6 +649,7 @@ Public Class LabourRole
                     For i = 0 To checkedValues.Length - 1
                         mCheckedValue = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .Id = mCheckedValue
                         If RecordExists(mFields) = False Then
                             AddNew()
                             Dim mtdResult As IMethodResult = SaveRecord(False)

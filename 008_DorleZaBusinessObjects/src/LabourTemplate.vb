@@ -546,6 +546,7 @@ Public Class LabourTemplate
             Dim iValue As Integer = checkedValues(i)
             'Check exists...
             .ClearFilterParameters()
+            .Id("=") = iValue
 
             If Not RecordExists(arg) Then
               AddNew()

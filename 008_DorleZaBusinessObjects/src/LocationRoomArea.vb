@@ -600,6 +600,7 @@ Public Class LocationRoomArea
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim iValue As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .Id = iValue
                         If Not RecordExists(filterArgs) Then
                             AddNew()
                             Dim mr As IMethodResult = SaveRecord(False)

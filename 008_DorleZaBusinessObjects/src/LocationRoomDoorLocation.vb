@@ -327,6 +327,7 @@ Public Class LocationRoomDoorLocation
 					For i = 0 To checkedValues.Length - 1
 						Dim childIdAsInteger As Integer = CInt(checkedValues(i))
 						.ClearFilterParameters()
+						.Id("=") = childIdAsInteger
 						If Not RecordExists(tempObject) Then
 							Me.AddNew()
 							Dim result As IMethodResult = Me.SaveRecord(False)

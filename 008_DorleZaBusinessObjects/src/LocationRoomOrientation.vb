@@ -494,6 +494,7 @@ Partial Public Class LocationRoomOrientation
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim childId As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .Id = childId
                         If RecordExists(args) = False Then
                             AddNew()
                             Dim saveResult As IMethodResult = SaveRecord(False)

@@ -661,7 +661,7 @@ Public Class Market
 
 			'Delete this record
 			Dim result As IMethodResult = OpenRecord(value)
-			' If Date for deletion has NOT been arrieved at and EnforceDelete = False, then DON'T DO ANYTHING
+			' A record whose deleted date has passed is already deleted: nothing is done unless EnforceDelete is set
 			If result.Result = IMethodResult.MethodResultStatus.Success AndAlso ((Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete) Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
 			If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result

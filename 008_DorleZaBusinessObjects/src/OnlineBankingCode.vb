@@ -1029,6 +1029,7 @@ Public Class OnlineBankingCode
                         value = CType(checkedValues(i), Integer)
 
                         .ClearFilterParameters()
+                        .Id = value
                         If RecordExists(filterArgs) = False Then
                             AddNew()
                             Dim methResult As IMethodResult = SaveRecord(False)

@@ -720,6 +720,7 @@ Partial Public Class Order
             For i As Integer = 0 To checkedValues.Length - 1
                 Dim intChildId As Integer = checkedValues(i)
                 .ClearFilterParameters()
+                .Id("=") = intChildId
                 If Not RecordExists(args) Then
                     'Not found add the record then.
                     AddNew()

@@ -979,7 +979,7 @@ Public Class InwardsReceiptImporter
         Dim quantityFieldName As String = receiptProducts.Columns(SollaRexXMLProductFields.quantity.EnumDescription()).ColumnName
         ' One pallet is pre-created per product row, grouped by pallet type. The dictionary maps
         ' pallet number to pallet type id.
-        newPallets = CreateNewPalletsByPalletType(receiptProducts)
+        newPallets = CreateNewPalletsByPalletType(receiptProducts, inwardsreceipt)
 
         For i As Integer = 0 To receiptProducts.Rows.Count - 1
             result = product.OpenRecord(receiptProducts(i)("Product"))
@@ -1033,7 +1033,7 @@ Public Class InwardsReceiptImporter
     ''' Counts product rows per pallet type id and asks Pallet to create that many in-store pallets
     ''' for the receipt. For example, rows of types 5, 5 and 7 give {5: 2, 7: 1}.
     ''' </summary>
-    Private Function CreateNewPalletsByPalletType(ByVal productData As DataTable) As Dictionary(Of String, Integer)
+    Private Function CreateNewPalletsByPalletType(ByVal productData As DataTable, ByVal inwardsreceipt As InwardsReceipt) As Dictionary(Of String, Integer)
         Dim pallets As New Pallet(_sysArgs, _dbTrans)
         Dim packs As New Pack(_sysArgs, _dbTrans)
 
@@ -1055,7 +1055,7 @@ Public Class InwardsReceiptImporter
                                    firstPalletNumber, _
                                    newPallets, _
                                    PalletStatus.PalletStatusIndex.Instore, _
-                                   CType(_inwardsReceipt.ID, Integer), _
+                                   CType(inwardsreceipt.ID, Integer), _
                                    _dbTrans, _
                                    ReceiptFacilityId) = False Then
 

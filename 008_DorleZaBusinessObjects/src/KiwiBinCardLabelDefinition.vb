@@ -24,8 +24,8 @@ Public Class KiwiBinCardLabelDefinition
 
 
 	''' <summary>
-	''' Adds YARD from the row's BinLotCode column and an empty BINNUMBER; the column must
-	''' exist, and a DBNull value there makes the String conversion throw.
+	''' Adds a label to args.Labels with YARD from the row's BinLotCode column and an empty
+	''' BINNUMBER; the column must exist, and a DBNull value there makes the String conversion throw.
 	''' </summary>
 	Public Shared Sub FillLabelData(args As PackingRequestArgs, sysArgs As Torvovia.Interfaces.ISystemArguments, templateId As FixedLabelTemplateIndex, binLotRow As DataRow)
 		Dim data As New LabelData(templateId)
@@ -35,6 +35,7 @@ Public Class KiwiBinCardLabelDefinition
 			.Add(Tags.BINNUMBER, String.Empty)
 
 		End With
+		args.Labels.Add(data)
 	End Sub
 
 	''' <summary>

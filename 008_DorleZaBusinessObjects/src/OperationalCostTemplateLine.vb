@@ -481,10 +481,12 @@ Public Class OperationalCostTemplateLine
                 End Select
                 If Not RecordExists(fa) Then
                     ' Me is reused for every new line. AddNew resets the row, so only the template
-                    ' and cost type ids are set and the other columns keep their defaults.
+                    ' and cost type ids and the cost type's default rate are set and the other
+                    ' columns keep their defaults.
                     Me.AddNew()
                     Me.OperationalCostTemplateId = .OperationalCostTemplateId
                     Me.SundryCostTypeId = .SundryCostTypeId
+                    Me.Rate = Me.SundryCostType.DefaultRate
                     Dim tr As IMethodResult = Me.SaveRecord(False)
                     If tr.Result <> IMethodResult.MethodResultStatus.Success Then Return tr
                 End If

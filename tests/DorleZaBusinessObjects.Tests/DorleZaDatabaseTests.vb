@@ -143,6 +143,21 @@ Public Class DorleZaDatabaseTests
         despatchTwosPallet.DespatchId("=") = 2
         despatchTwosPallet.PalletId("=") = 8
         Assert.True(result.Result <> IMethodResult.MethodResultStatus.Success OrElse New DespatchAllocatePartPallet(_app.SysArgs).RecordExists(despatchTwosPallet))
+
+        ' A cost template ticks a cost type: the new line takes the cost type's default rate.
+        Dim template As New OperationalCostTemplate(_app.SysArgs) With {.OperationalCostTemplateCode = "CT1", .OperationalCostTemplateDescription = "CT1"}
+        seeded = template.SaveRecord()
+        Assert.True(seeded.Result = IMethodResult.MethodResultStatus.Success, seeded.ErrorMessage & seeded.ToValidationString())
+        Dim costType As New SundryCostType(_app.SysArgs) With {.SundryCostTypeCode = "SC1", .SundryCostTypeDescription = "SC1", .DefaultRate = 2.5D}
+        seeded = costType.SaveRecord()
+        Assert.True(seeded.Result = IMethodResult.MethodResultStatus.Success, seeded.ErrorMessage & seeded.ToValidationString())
+        result = New OperationalCostTemplateLine(_app.SysArgs).SaveCheckedListData(Nothing, "OperationalCostTemplate", template.ID, New Object() {costType.ID}, New Object() {}, Nothing)
+        Assert.True(result.Result = IMethodResult.MethodResultStatus.Success, result.ErrorMessage & result.ToValidationString())
+        Dim templateLine As New OperationalCostTemplateLine.FilterArguments
+        templateLine.OperationalCostTemplateId("=") = CInt(template.ID)
+        templateLine.SundryCostTypeId("=") = CInt(costType.ID)
+        templateLine.Rate("=") = 2.5D
+        Assert.True(New OperationalCostTemplateLine(_app.SysArgs).RecordExists(templateLine))
     End Sub
 
     <Fact>

@@ -229,6 +229,7 @@ Partial Public Class OrderLine
                         Dim fieldId As Integer = CInt(checkedValues(iIndex))
 
                         .ClearFilterParameters()
+                        .Id("=") = fieldId
 
                         'create link if it doesn't exist
                         If Not RecordExists(filterArgs) Then

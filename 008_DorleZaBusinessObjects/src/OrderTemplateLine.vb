@@ -787,6 +787,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             For i As Integer = 0 To checkedValues.Length - 1
                 Dim itemId As Integer = checkedValues(i)
                 .ClearFilterParameters()
+                .Id("=") = itemId
                 If RecordExists(filterArgs) = False Then
                     Me.AddNew()
                     Dim result As IMethodResult = Me.SaveRecord(False)

@@ -662,6 +662,7 @@ Partial Public Class Pack
                 Dim iCheckedValue As Integer
                 iCheckedValue = CInt(checkedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = iCheckedValue
                 If RecordExists(filterArgs) = False Then
                     AddNew()
                     methResult = SaveRecord(False)

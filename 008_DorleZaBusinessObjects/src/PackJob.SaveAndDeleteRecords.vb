@@ -206,6 +206,7 @@ Partial Public Class PackJob
                     For _Index As Integer = 0 To checkedValues.Length - 1
                         Dim _Id As Integer = CInt(checkedValues(_Index))
                         .ClearFilterParameters()
+                        .Id("=") = _Id
                         If Not RecordExists(_FilterArguments) Then
                             AddNew()
                             ' Each row is saved without broadcasting events. The first failure is

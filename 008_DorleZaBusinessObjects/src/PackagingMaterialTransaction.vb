@@ -593,6 +593,7 @@ Public Class PackagingMaterialTransaction
           For i As Integer = 0 To checkedValues.Length - 1
             iCheckedValue = CInt(checkedValues(i))
             .ClearFilterParameters()
+            .Id = iCheckedValue
             If Not Me.RecordExists(filterArgs) Then
               Me.AddNew()
               Dim rslt As IMethodResult = Me.SaveRecord(False)

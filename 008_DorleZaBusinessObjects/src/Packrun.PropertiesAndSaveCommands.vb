@@ -315,6 +315,7 @@ Partial Public Class Packrun
 				For index As Integer = 0 To checkedValues.Length - 1
 					Dim myCheckedValue As Integer = CInt(checkedValues(index))
 					.ClearFilterParameters
+					.Id("=") = myCheckedValue
 					If Not RecordExists(filterArgs) Then
 						AddNew
 						methodResult = SaveRecord(False)

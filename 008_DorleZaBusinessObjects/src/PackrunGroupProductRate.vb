@@ -541,6 +541,7 @@ Public Class PackrunGroupProductRate
                     For n As Integer = 0 To checkedValues.Length - 1
                         Dim idToAdd As Integer = checkedValues(n)
                         .ClearFilterParameters()
+                        .Id("=") = idToAdd
 
                         If Not RecordExists(filterArgs) Then
                             AddNew()

@@ -708,6 +708,7 @@ Public Class PackrunInvoicePackagingLine
 					For i As Integer = 0 To checkedValues.Length - 1
 						Dim id As Integer = CInt(checkedValues(i))
 						.ClearFilterParameters()
+						.Id("=") = id
 						If Not RecordExists(filterArgs) Then
 							Me.AddNew()
 							' save related record

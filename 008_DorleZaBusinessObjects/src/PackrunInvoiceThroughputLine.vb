@@ -770,6 +770,7 @@ Partial Public Class PackrunInvoiceThroughputLine
                 Dim iValue As Integer
                 iValue = CType(checkedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id = iValue
                 ' If the record is not already on file then add it.
                 If RecordExists(filterArgs) = False Then
                     AddNew()

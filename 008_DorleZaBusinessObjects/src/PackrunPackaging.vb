@@ -581,6 +581,7 @@ Public Class PackrunPackaging
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim thisId As Integer = checkedValues(i)
                         .ClearFilterParameters()
+                        .Id("=") = thisId
 
                         If Not RecordExists(filterArgs) Then
                             AddNew()

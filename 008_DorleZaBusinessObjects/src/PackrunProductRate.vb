@@ -647,6 +647,7 @@ Public Class PackrunProductRate
                 For Each nValue As Integer In checkedValues
                     With myFilterArgs
                         .ClearFilterParameters()
+                        .Id("=") = nValue
                     End With
 
                     If Not RecordExists(myFilterArgs) Then

@@ -802,6 +802,7 @@ Public Class PackrunSummary
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim itemID As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = itemID
                         If Not RecordExists(f) Then
                             AddNew()
                             Dim res As IMethodResult = SaveRecord(False)

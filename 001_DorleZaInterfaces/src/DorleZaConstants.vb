@@ -327,7 +327,7 @@ Public Class DorleZaConstants
         DeleteBin = 159
         DeleteBulkInsertTransactionRecords = 160
         DeleteDespatch = 161
-        DeletePack = 162
+        DeletePack = PackDelete
         DeletePackaging = 163
         DeletePallet = 164
         DeleteReceipt = 165

@@ -71,7 +71,7 @@ Partial Public Class Pack
         tp.ReasonForLossId = reasonForLossId
         tp.BatchId = p.BatchId
         tp.DisplayUntilDate = p.DisplayUntilDate
-        tp.PayrollExported = Not p.PayrollExported
+        tp.PayrollExported = p.PayrollExported
         packIds.Add(p.ID)
       Next
 

@@ -497,6 +497,40 @@ Partial Public Class HostedServiceTests
     End Sub
 
     ''' <summary>A pack job on a packrun of the facility (of a planting, if given), packing a product.</summary>
+    <Fact>
+    Public Sub ThePackJobListShowsAJobWithItsOwnProduct()
+        Dim job As PackJob = NewPackJob()
+        Dim allowMixed As Boolean, palletId As Integer
+        _host.Service.CreateNewPallet(allowMixed, palletId, "station1", -1, _host.FacilityId)
+        ' The list joins every link of the job, so each is set to a row of its own.
+        job.OrderLineId = InsertRow("OrderLine", "ProductID, Quantity", job.ProductId, 1)
+        job.LabelTypeId = InsertRow("LabelType", "LabelTypeDescription", "Label")
+        job.SecondaryLabelTypeId = job.LabelTypeId
+        job.GraderId = InsertRow("Grader", "GraderDescription", "Grader")
+        job.PalletiseModeId = PalletiseMode.PalletiseModeIndex.Manual
+        job.PalletId = palletId
+        job.PalletisationPalletId = palletId
+        job.PalletTypeId = InsertRow("PalletType", "PalletTypeDescription", "Bin")
+        job.CustomerGroupId = InsertRow("CustomerGroup", "CustomerGroupDescription", "Group")
+        job.PalletIndicatorId = InsertRow("PalletIndicator", "PalletIndicatorDescription", "Indicator")
+        job.PalletCardFormatId = InsertRow("PalletCardFormat", "PalletCardFormatDescription", "Card")
+        HostedServiceFixture.Succeeded(job.SaveRecord())
+
+        Dim list = CType(New PackJob(_host.App.SysArgs).FetchList(New PackJob.FilterArguments With {.Id = CInt(job.ID)}, ""), DataTable)
+        Assert.Equal("Apples 18kg", CStr(Assert.Single(list.Rows)("Product")))
+    End Sub
+
+    <Fact>
+    Public Sub DeletingAListOfPacksMarksThemDeletedAndKeepsTheirPayrollFlag()
+        Dim args = _host.App.SysArgs
+        Dim errMsg As String = "", pack As Pack = Nothing
+        HostedServiceFixture.Succeeded(New Pack(args).CreatePacks(NewPackJob(), errMsg, pack, PackStatus.PackStatusIndex.Instore))
+        HostedServiceFixture.Succeeded(New Pack(args).DeletePacks(New List(Of Pack) From {pack}, -1))
+        Dim deleted As New Pack(args)
+        HostedServiceFixture.Succeeded(deleted.OpenRecord(pack.ID))
+        Assert.Equal((PackStatus.PackStatusIndex.Deleted, False), (CType(deleted.PackStatusId, PackStatus.PackStatusIndex), deleted.PayrollExported))
+    End Sub
+
     Private Function NewPackJob(Optional labelTypeId As Integer = -1, Optional plantingId As Integer = -1) As PackJob
         Dim args = _host.App.SysArgs
         Dim group As New ProductGroup(args) With {.ProductGroupCode = $"G{Guid.NewGuid().ToString("N").Substring(0, 6)}", .DescriptionField = "Apples"}

@@ -220,7 +220,7 @@ WHERE PackrunId = @PackrunId"
                     For Each row As DataRow In dt.Rows
 
                         Dim matchingPrintingStations = From prints In allPrintStationsForRun
-                                               Where (prints.NzStr("PrintingStationAreaName") = row.NzStr("PrintingStationAreaName"))
+                                               Where (prints.NzInt("PackJobID") = row.NzInt("PackJobID"))
                                                Order By prints.NzStr("PrintingStationAreaName")
                                                Select prints.NzStr("PrintingStationAreaName")
 

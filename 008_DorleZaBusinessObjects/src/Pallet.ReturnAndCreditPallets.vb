@@ -363,6 +363,7 @@ Partial Public Class Pallet
 
             ' Commit the data updates to the database
             dbTransaction.Commit()
+            dbTransaction = Nothing
 
             mSysArgs.ObjectEvents.CacheObjectTypeCommit()
 

@@ -258,6 +258,7 @@ Public Class DorleZaConstants
     ''' the UndespatchPallet that undespatches them and their packs in the same handler.
     ''' MixPallet (Pallet.ApplyAllowMixedMaterials, the tablet's allow-mixed switch) is the AllowMixedMaterial that Process
     ''' sends to Process_AllowMixedMaterials.
+    ''' DeletePack, which Process sends to Process_PackDelete, is the PackDelete that Pack.DeletePacks writes.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
